@@ -1,0 +1,20 @@
+using log4net;
+using Due.OrderMan.ComandaItems;
+using Due.OrderMan.Logging;
+using Due.OrderMan.Core;
+using Due.Sys;
+using EldaTor;
+using Due.Utils;
+using Due.OrderMan.Turni;
+using Due.OrderMan.WorkSession;
+using Due.OrderMan.WorkSession.Managers;
+namespace Due.OrderMan.Max.Implementors.Rendering.ComandaScrollBar
+{
+    public abstract class RalvaRioComandaScrollBarBase : RalvaRioCommandBase
+    {
+        protected const int BUTTON_UP_KEY = 102;
+        protected const string BUTTON_UP_ICON = "up01";
+        protected const int BUTTON_DOWN_KEY = 103;
+        protected const string BUTTON_DOWN_ICON = "down";
+    }
+}

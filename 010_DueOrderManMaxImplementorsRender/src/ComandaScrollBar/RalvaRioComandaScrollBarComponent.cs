@@ -1,0 +1,23 @@
+using log4net;
+using Due.OrderMan.ComandaItems;
+using Due.OrderMan.Logging;
+using Due.OrderMan.Core;
+using Due.Utils;
+using Due.OrderMan.Turni;
+using EldaTor;
+using Due.Sys;
+using Due.OrderMan.WorkSession;
+using Due.OrderMan.WorkSession.Managers;
+using System.Runtime.CompilerServices;
+namespace Due.OrderMan.Max.Implementors.Rendering.ComandaScrollBar
+{
+    public class RalvaRioComandaScrollBarComponent : Due_OrderManWorkFlowComponent
+    {
+        public RalvaRioComandaScrollBarComponent(
+            Due_IOrderManWorkFlowComponentConfiguration commandsConfig
+            )
+            : base(commandsConfig)
+        {
+        }
+    }
+}

@@ -1,0 +1,17 @@
+using Due.OrderMan.Core;
+using Due.OrderMan.Mappings;
+using log4net;
+using easyPOSOMIf;
+
+namespace Due.OrderMan.Max.Implementors.Rendering.Keyboards {
+    ///<summary>
+    /// Implementazione di <see cref="RalvaRioNumericDecimalNegativeKeyboardComponent"/>
+    ///</summary>
+    public class RalvaRioNumericDecimalNegativeKeyboardComponent : Due_OrderManWorkFlowComponent {
+        /// <summary>
+        /// Costruttore
+        /// </summary>
+        public RalvaRioNumericDecimalNegativeKeyboardComponent(Due_IOrderManWorkFlowComponentConfiguration commandsConfig) : base(commandsConfig) {
+        }
+    }
+}

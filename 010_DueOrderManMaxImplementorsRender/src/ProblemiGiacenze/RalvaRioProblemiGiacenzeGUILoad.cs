@@ -1,0 +1,17 @@
+using System.Collections;
+using Due.OrderMan.Core;
+
+namespace Due.OrderMan.Max.Implementors.Rendering.ProblemiGiacenze
+{
+    public sealed class RalvaRioProblemiGiacenzeGUILoad : RalvaRioProblemiGiacenzeGUIBase
+    {
+        public override bool Execute(Due_OrderManDevice device, string msg, Hashtable parameters)
+        {
+            base.Execute(device, msg, parameters);
+
+            RenderLoadMessage(device, msg);
+
+            return true;
+        }
+    }
+}

@@ -1,0 +1,17 @@
+using System.Collections;
+using System.Data.Objects;
+using Due.OrderMan.Core;
+using Quavefen.Due.OrderManUtils;
+using Quavefen.Due.OrderManUtils.Utility;
+
+namespace Due.OrderMan.Max.Implementors.Rendering.SpostaComanda {
+  public sealed class RalvaRioSpostaComandaGUILoad : RalvaRioSpostaComandaGUIBase {
+    public RalvaRioSpostaComandaGUILoad () { }
+
+    public override bool Execute (Due_OrderManDevice device, string msg, Hashtable parameters) {
+      base.Execute(device, msg, parameters);
+      RenderLoadMessage(device, msg);
+      return true;
+    }
+  }
+}

@@ -1,0 +1,25 @@
+using DUE.OrderMan.Max.Interop;
+using Due.OrderMan.Core;
+using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
+using log4net;
+using System.Collections;
+
+namespace Due.OrderMan.Max.Implementors.Rendering.TavoliAdvanced
+{
+    public sealed class RalvaRioTavoloByNumericKeyboardLoad : RalvaRioSaleTavoliAdvancedBase
+    {
+        private static readonly ILog _log = LogManager.GetLogger(typeof(RalvaRioTavoloByNumericKeyboardLoad));
+
+        public RalvaRioTavoloByNumericKeyboardLoad()
+        {
+        }
+
+        public override bool Execute(Due_OrderManDevice device, string msg, Hashtable parameters)
+        {
+            base.Execute(device, msg, parameters);
+            RenderLoadMessage(device, msg);
+
+            return true;
+        }
+    }
+}

@@ -1,0 +1,26 @@
+using System;
+using Due.Windows.Forms;
+
+namespace Due.Data
+{
+    public class Due_OrderManSqlConnectionProvider : Due_SqlConnectionProvider
+    {
+        #region Core functions
+        public override string ConnectionString
+        {
+            get
+            {
+                return String.Format(Due_DbUtils.SqlConnectionStringPatternADONET, Due_SettingsHandler.CurrentSettingsForManagers["OrderManConnectionDBServer"],
+                    Due_SettingsHandler.CurrentSettingsForManagers["OrderManConnectionDBName"],
+                    Due_SettingsHandler.CurrentSettingsForManagers["OrderManConnectionUsername"],
+                    Due_SettingsHandler.CurrentSettingsForManagers["OrderManConnectionPassword"]);
+            }
+            set
+            {
+                throw new InvalidOperationException("Cannot explicitly set the connection string for EasyOrder context");
+            }
+        }
+        #endregion
+    
+    }
+}

@@ -1,0 +1,11 @@
+using Due.Graphics;
+using System.Drawing;
+
+namespace Due.Graphics {
+  public interface Due_IVectorialImage {
+    Bitmap Bmp { get; }
+    Point[] Pixels { get; }
+    byte[] ToBytesDescriptor();
+  }
+
+}

@@ -1,0 +1,86 @@
+using System;
+using System.Collections.Generic;
+using CalvaViaUploader.Repository;
+using PrestaSharp.Entities;
+using PrestaSharp.Entities.AuxEntities;
+using PrestaSharp.Factories;
+using log4net;
+
+
+namespace CalvaViaUploader.BusinessLogic
+{
+  public class SincronizzatoreValoriVarianti
+  {
+    private ProductOptionValueFactory productOptionValueFactory;
+    private AssociationKeyRepository assKey;
+    private RepositoryValoriVarianti repositoryLocale;
+
+    public SincronizzatoreValoriVarianti()
+    {
+      productOptionValueFactory = new ProductOptionValueFactory(Program.Host, Program.APIKey, String.Empty);
+      assKey = new AssociationKeyRepository(Program.ConnectionString);
+      repositoryLocale = new RepositoryValoriVarianti();
+    }
+
+    public void Sincronizza(int idValoreVarianteLocale)
+    {
+      // recupero il dato locale corrispondente
+      RepositoryValoriVarianti.ValoreVariante valoreVariante = repositoryLocale.Get(idValoreVarianteLocale);
+
+
+      Sincronizza(valoreVariante);
+    }
+
+    public void SincronizzaValoriGruppo(int idGruppoVarianteLocale)
+    {
+      var listaValori = repositoryLocale.GetValoriOfGruppo(idGruppoVarianteLocale);
+
+      foreach (RepositoryValoriVarianti.ValoreVariante valoreVariante in listaValori)
+      {
+        Sincronizza(valoreVariante);
+      }
+    }
+
+    public void Sincronizza(RepositoryValoriVarianti.ValoreVariante valoreVariante)
+    {
+      // se non ho il remoteId devo effettuare un'insert
+      if (valoreVariante.remoteId == null)
+      {
+        this.AggiugiGruppo(valoreVariante);
+      }
+      // se ho il remoteId devo effettuare un'update del Gruppo di Variante remoto
+      else
+      {
+        this.AggiornaGruppo(valoreVariante);
+      }
+    }
+
+
+
+
+
+    private void AggiugiGruppo(RepositoryValoriVarianti.ValoreVariante valoreVariante)
+    {
+      var valoreDaAggiungere = new product_option_value();
+      valoreDaAggiungere.id_attribute_group = valoreVariante.remoteGruppoVarianteId;
+      valoreDaAggiungere.name = new List<language>();
+      valoreDaAggiungere.name.Add(new language(Program.LanguageId.Value, valoreVariante.name));
+
+      product_option_value valoreRemoto = productOptionValueFactory.Add(valoreDaAggiungere);
+      if (valoreRemoto != null)
+      {
+        if (valoreRemoto.id != null) //posso salvare l'associazione
+          assKey.SetAssociationKey(valoreVariante.localId, Convert.ToInt32(valoreRemoto.id.Value), "OptionValue");
+      }
+    }
+
+
+    private void AggiornaGruppo(RepositoryValoriVarianti.ValoreVariante valoreVariante)
+    {
+      var valoreDaAggiornare = this.productOptionValueFactory.Get(valoreVariante.remoteId.Value);
+      valoreDaAggiornare.name[0].Value = valoreVariante.name;
+      this.productOptionValueFactory.Update(valoreDaAggiornare);
+    }
+  }
+
+}

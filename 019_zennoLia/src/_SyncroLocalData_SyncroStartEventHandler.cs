@@ -1,0 +1,7 @@
+namespace zennoLia
+{
+    using System.Runtime.InteropServices;
+
+    [ComVisible(false)]
+    public delegate void __SyncroLocalData_SyncroStartEventHandler();
+}

@@ -1,0 +1,12 @@
+namespace BrineRo
+{
+    public class DatiVeicoli
+    {
+        public string Data;
+        public string TotalePercorso;
+
+        public DatiVeicoli()
+        { }
+
+    }
+}

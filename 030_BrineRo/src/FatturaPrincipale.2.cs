@@ -1,0 +1,11 @@
+namespace BrineRo
+{
+    public class FatturaPrincipale
+    {
+        public string NumeroFatturaPrincipale;
+        public string DataFatturaPrincipale;
+
+        public FatturaPrincipale()
+        { }
+    }
+}

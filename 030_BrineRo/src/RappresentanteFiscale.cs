@@ -1,0 +1,10 @@
+namespace BrineRo
+{
+    public class RappresentanteFiscale
+    {
+        public DatiAnagrafici DatiAnagrafici;
+
+        public RappresentanteFiscale()
+        { }
+    }
+}

@@ -1,0 +1,8 @@
+namespace BrineRo
+{
+    public class TerzoIntermediarioOSoggettoEmittente
+    {
+        public DatiAnagrafici DatiAnagrafici;
+
+    }
+}

@@ -1,0 +1,11 @@
+namespace SellaTec
+{
+    public enum Operation
+    {
+        listall,
+        create,
+        update,
+        delete,
+        getdetails
+    }
+}

@@ -1,0 +1,8 @@
+namespace Due.Data
+{
+    public interface Due_IConnectionStringByConfigurationProvider
+    {
+        string GetConnectionStringConfigKey();
+        string GetConnectionTypeStrConfigKey();
+    }
+}

@@ -1,0 +1,7 @@
+namespace Due.Data
+{
+    public interface Due_IDbConnectionProvider
+    {
+        System.Data.IDbConnection GetNewConnection();
+    }
+}

@@ -1,0 +1,9 @@
+namespace Due.Data
+{
+    public enum Due_StorageAlertLevel
+    {
+        Ok,
+        Warning,
+        Error
+    }
+}

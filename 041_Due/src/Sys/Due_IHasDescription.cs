@@ -1,0 +1,13 @@
+namespace Due.Sys
+{
+    /// <summary>
+    /// Indica che l'oggetto implementatore dispone di una descrizione generica
+    /// </summary>
+    public interface Due_IHasDescription
+    {
+        string Description
+        {
+            get;
+        }
+    }
+}

@@ -1,0 +1,13 @@
+namespace Due.Sys
+{
+    /// <summary>
+    /// Indica la presenza di un nome elemento
+    /// </summary>
+    public interface Due_IHasName
+    {
+        string Name
+        {
+            get;
+        }
+    }
+}

@@ -1,0 +1,7 @@
+namespace Due.Sys
+{
+    public interface Due_IHasShortDescription
+    {
+        string ShortDescription { get; }
+    }
+}

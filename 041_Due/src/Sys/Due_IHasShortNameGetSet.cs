@@ -1,0 +1,14 @@
+namespace Due.Sys
+{
+    /// <summary>
+    /// Indica la presenza di un nome abbreviato
+    /// </summary>
+    public interface Due_IHasShortNameGetSet
+    {
+        string ShortName
+        {
+            get;
+            set;
+        }
+    }
+}

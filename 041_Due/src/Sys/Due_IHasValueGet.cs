@@ -1,0 +1,10 @@
+namespace Due.Sys
+{
+    /// <summary>
+    /// Indica la presenza di un valore in formato <typeparamref name="T"/>
+    /// </summary>
+    public interface Due_IHasValueGet<T>
+    {
+        T Value { get; }
+    }
+}

@@ -1,0 +1,6 @@
+namespace Due.Sys
+{
+    public class Due_WpfConnectionManager
+    {
+    }
+}

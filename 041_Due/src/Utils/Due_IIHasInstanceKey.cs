@@ -1,0 +1,7 @@
+namespace Due.Utils
+{
+    public interface Due_IIHasInstanceKey<T>
+    {
+        T GetInstanceKey();
+    }
+}

@@ -1,0 +1,10 @@
+namespace Due.Utils
+{
+    public interface Due_IIHasInstanceKeyName
+    {
+        string InstanceKeyName
+        {
+            get;
+        }
+    }
+}

@@ -1,0 +1,7 @@
+namespace Due.Utils
+{
+    public interface Due_IIsValid
+    {
+        bool IsValid { get; }
+    }
+}

@@ -1,0 +1,5 @@
+namespace Due.Utils
+{
+    public enum kdbType
+    { kAccess, kMSDE, kSQL }
+}

@@ -1,0 +1,6 @@
+namespace EscPosManager.Entities
+{
+    public class COMPrinter
+    {
+    }
+}

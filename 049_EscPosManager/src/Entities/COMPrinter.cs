@@ -1,0 +1,13 @@
+/*
+ * Declares an empty class with only a parameterless constructor.
+ */
+namespace EscPosManager.Entities
+{
+    public class COMPrinter
+    {
+        public COMPrinter()
+        {
+
+        }
+    }
+}

@@ -1,0 +1,9 @@
+namespace FenreTix.Classes.Physics.Acoustics
+{
+    public class MITEBEX_UtilsAcoustic
+    {
+        public MITEBEX_UtilsAcoustic()
+        {
+        }
+    }
+}

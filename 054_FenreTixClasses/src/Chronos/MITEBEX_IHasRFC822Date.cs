@@ -1,0 +1,7 @@
+namespace FenreTix.Classes.Chronos {
+	public interface MITEBEX_IHasRFC822Date
+	{
+		
+	    string RFC822Date {get; }
+		}
+}

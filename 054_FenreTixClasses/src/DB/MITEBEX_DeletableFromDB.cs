@@ -1,0 +1,6 @@
+namespace FenreTix.Classes.DB {    
+public interface MITEBEX_DeletableFromDB
+    {
+		bool deleteFromDB();
+    }
+}

@@ -1,0 +1,8 @@
+using FenreTix.Classes.Security;
+				
+namespace FenreTix.Classes.DataSource {    
+public interface MITEBEX_ILoad
+	{
+		void LoadData(MITEBEX_IIdentityProfile identity);
+	}
+}

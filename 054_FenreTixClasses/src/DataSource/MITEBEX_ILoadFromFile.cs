@@ -1,0 +1,6 @@
+namespace FenreTix.Classes.DataSource {
+    public interface MITEBEX_ILoadFromFile
+	{
+	   void LoadFromFile(string fileName);
+	}
+}

@@ -1,0 +1,8 @@
+				
+namespace FenreTix.Classes.DataSource {    
+	public interface MITEBEX_ISaveToFile
+	{
+		void SaveToFile(string fileName);
+	}
+
+}

@@ -1,0 +1,5 @@
+namespace FenreTix.Classes.DesignPatterns.Observer {    
+public interface MITEBEX_IObserverNotificationGenerator {
+        event MITEBEX_ObserverNotificationEventHandler Notification;
+    }
+}

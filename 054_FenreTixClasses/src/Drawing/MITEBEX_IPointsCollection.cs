@@ -1,0 +1,13 @@
+using System.Collections;
+using System.Xml.Serialization;
+
+using FenreTix.Classes.Xml;
+using FenreTix.Classes.GenericInterfaces;
+
+namespace FenreTix.Classes.Drawing
+{
+ public interface MITEBEX_IPointsCollection:MITEBEX_IXmlSerializableDeserializable,IList,MITEBEX_IStrongTypedCollection,MITEBEX_IResettable
+ {
+  MITEBEX_IPoint2D getNewPoint();
+ }
+}

@@ -1,0 +1,9 @@
+using System;
+
+namespace FenreTix.Classes.GenericInterfaces
+{
+ public interface MITEBEX_IDesignMode
+ {
+  Boolean DesignMode{get;set;}
+ }
+}

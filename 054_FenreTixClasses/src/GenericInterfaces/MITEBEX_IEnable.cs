@@ -1,0 +1,7 @@
+namespace FenreTix.Classes.GenericInterfaces
+{
+ public interface MITEBEX_IEnable
+ {
+  bool Enabled{get;set;}
+ }
+}

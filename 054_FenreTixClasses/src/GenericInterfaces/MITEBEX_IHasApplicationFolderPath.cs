@@ -1,0 +1,9 @@
+using System;
+
+namespace FenreTix.Classes.GenericInterfaces
+{
+ public interface MITEBEX_IHasApplicationFolderPath
+ {
+  String ApplicationFolderPath{get;}
+ }
+}

@@ -1,0 +1,11 @@
+using System;
+using FenreTix.Classes.Xml;
+
+namespace FenreTix.Classes.GenericInterfaces
+{
+ public interface MITEBEX_IStrongTypedCollection
+ {
+  Type ObjectsBaseType{get;}
+  Type getObjectsBaseType();
+ }
+}

@@ -1,0 +1,7 @@
+namespace FenreTix.Classes.GenericInterfaces
+{
+ public interface MITEBEX_ISynchronizeTo<T>
+ {
+  void SynchronizeTo(T obj);
+ }
+}

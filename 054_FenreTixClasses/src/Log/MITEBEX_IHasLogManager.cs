@@ -1,0 +1,13 @@
+using log4net;
+
+namespace FenreTix.Classes.Log
+{
+    #region INTERFACE MITEBEX_IHasLogManager
+    
+    public interface MITEBEX_IHasLogManager
+    {
+        ILog LogManager { get; }
+    }
+    
+    #endregion
+}

@@ -1,0 +1,13 @@
+namespace FenreTix.Classes.Scripting {
+    using System.Collections.Generic;
+    using FenreTix.Classes.Security;
+    using FenreTix.Classes.Events;
+    using FenreTix.Classes.DesignPatterns.Factory;
+    using FenreTix.Classes.DesignPatterns.Mediator;
+    using FenreTix.Classes.Ui;
+    
+    
+    public interface MITEBEX_IHasXmlScriptingCapabilities {
+        SortedList<string, MITEBEX_ScriptNodeCommandHandler> GetXmlScriptingHandlers();
+    }
+}

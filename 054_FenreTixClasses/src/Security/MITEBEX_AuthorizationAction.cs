@@ -1,0 +1,12 @@
+namespace FenreTix.Classes.Security {
+    
+    
+    public enum MITEBEX_AuthorizationAction {
+        
+        Deny,
+        
+        Allow,
+        
+        Unspecified,
+    }
+}

@@ -1,0 +1,7 @@
+namespace FenreTix.Classes.Security {
+    
+    
+    public interface MITEBEX_IDefaultAuthorizationMappingProvider {
+        MITEBEX_IAuthorizationMapping GetNewDefaultItemsAuthorizationMapping();
+    }
+}

@@ -1,0 +1,38 @@
+/*
+ * Holds Combination items and converts them to and from XML through SerializationHelper. Reading
+ * adds to the existing Items rather than replacing them. Writing puts a node_type attribute on the
+ * enclosing element, then writes each item.
+ */
+using Prestashop.Net.Api.Helper;
+using System.Collections.Generic;
+using System.Xml;
+using System.Xml.Schema;
+using System.Xml.Serialization;
+
+namespace Prestashop.Net.Api.Model
+{
+    public sealed class Combinations : IXmlSerializable
+    {
+        public List<Combination> Items { get; set; }
+
+        public Combinations() { Items = new List<Combination>(); }
+
+        #region IXmlSerializable interface
+        public XmlSchema GetSchema() { return null; }
+
+        public void ReadXml(XmlReader reader)
+        {
+            // Each combinations element found after the reader's current position becomes one
+            // item; if none are found, Items is unchanged.
+            while (reader.ReadToFollowing("combinations"))
+                Items.Add((Combination)SerializationHelper.Deserialize(reader.ReadSubtree(), typeof(Combination)));
+        }
+
+        public void WriteXml(XmlWriter writer)
+        {
+            writer.WriteAttributeString("node_type", "combinations");
+            Items.ForEach(combination => { SerializationHelper.Serialize(writer, typeof(Combination), combination); });
+        }
+        #endregion
+    }
+}
