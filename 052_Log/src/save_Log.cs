@@ -8,7 +8,7 @@ namespace Log
         /// <summary>
         /// Percorso relativo al file di log.
         /// </summary>
-        public static string _pathLog = Directory.GetCurrentDirectory() + "\\FatturaPa.log";
+        public static string _pathLog = Path.Combine(Directory.GetCurrentDirectory(), "FatturaPa.log");
 
         /// <summary>
         /// Scrivere la stringa nel file di log.
