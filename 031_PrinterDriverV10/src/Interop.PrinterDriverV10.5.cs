@@ -26,10 +26,10 @@ namespace PrinterDriverV10 {
         object this[
             [In()]
             [Out()]
-            ref System.Array idFiscal, 
+            System.Array idFiscal, 
             [In()]
             [Out()]
-            ref System.Array DescrFiscal] {
+            System.Array DescrFiscal] {
             [DispId(1745027072)]
             [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
             [return: MarshalAs(UnmanagedType.Struct)]

@@ -51,6 +51,13 @@ namespace PrinterDriverV10
         public virtual extern ErroreStampante getStatoInizialeStampante();
         [DispId(0x60030013)]
         public virtual extern void GlobalResetErroriStampantiFiscaliSuRegistri();
+
+        // Events
+        public virtual extern event __OPOSFreeDriver_ErroreStampanteEventHandler ErroreStampante;
+        public virtual extern event __OPOSFreeDriver_stampaCompletataEventHandler stampaCompletata;
+        public virtual extern event __OPOSFreeDriver_coperchioAlzatoEventHandler coperchioAlzato;
+        public virtual extern event __OPOSFreeDriver_cartaEsauritaEventHandler cartaEsaurita;
+        public virtual extern event __OPOSFreeDriver_cartaInEsaurimentoEventHandler cartaInEsaurimento;
     }
 
 }

@@ -8,9 +8,6 @@ using FenreTix.Classes.GenericInterfaces;
 using FenreTix.Classes.Geo;
 using FenreTix.Classes.MetaData;
 using FenreTix.Classes.Security;
-using FenreTix.Classes.Security.Authorizations;
-using FenreTix.Classes.Security.Policies;
-using FenreTix.Classes.TextUtils.TextCodec;
 using FenreTix.Classes.Xml;
 
 namespace FenreTix.Classes.Business

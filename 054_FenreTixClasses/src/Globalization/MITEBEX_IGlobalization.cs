@@ -7,7 +7,11 @@ namespace FenreTix.Classes.Globalization
  public enum AddResourcesAssemblyResult
  {
   NewlyCached,
-  AlreadyCached
+  AlreadyCached,
+
+  // names the files use for the same results
+  Ok = NewlyCached,
+  AssemblyAlreadyExists = AlreadyCached
  }
 
  public interface MITEBEX_IHasRFC1766CultureName:MITEBEX_IHasReadOnlyRFC1766CultureName

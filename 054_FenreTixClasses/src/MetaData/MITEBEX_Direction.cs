@@ -9,7 +9,17 @@ namespace FenreTix.Classes.MetaData
     {
         Input = 0,
         Output = 1,
-        InputOutput = 2
+        InputOutput = 2,
+
+        // names the files use for the same directions
+        In = Input,
+        Read = Input,
+        Pull = Input,
+        Out = Output,
+        OutOnly = Output,
+        InOut = InputOutput,
+        OutIn = InputOutput,
+        Bidirectional = InputOutput
     }
 
     #endregion

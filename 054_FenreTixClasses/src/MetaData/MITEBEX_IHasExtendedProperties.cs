@@ -1,6 +1,5 @@
 using System.ComponentModel;
 
-using FenreTix.Classes.Collections;
 using FenreTix.Classes.MetaData;
 using FenreTix.Classes.DesignPatterns.Adapter;
 using FenreTix.Classes.Xml;

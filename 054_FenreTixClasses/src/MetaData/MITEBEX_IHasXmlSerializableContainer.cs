@@ -12,3 +12,10 @@ namespace FenreTix.Classes.MetaData
 
     #endregion
 }
+
+namespace FenreTix.Classes.MetaData
+{
+    public interface MITEBEX_IHasXmlSerializableContainer<TObject, TOwner> : MITEBEX_IHasXmlSerializableContainer
+    {
+    }
+}

@@ -9,7 +9,14 @@ namespace FenreTix.Classes.MetaData
     {
         PrimaryKey = 0,
         ForeignKey = 1,
-        DataField = 2
+        DataField = 2,
+
+        // names the files use for the same key types
+        Primary = PrimaryKey,
+        Secondary = ForeignKey,
+        None = DataField,
+        Unchecked = DataField,
+        Unknown = DataField
     }
 
     #endregion

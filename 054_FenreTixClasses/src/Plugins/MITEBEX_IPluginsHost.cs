@@ -1,7 +1,6 @@
 using FenreTix.Classes.DataSource;
 using FenreTix.Classes.Xml;
 using FenreTix.Classes.Services;
-using FenreTix.Classes.Assembly;
 using FenreTix.Classes.Business;
 using FenreTix.Classes.Scripting;
 

@@ -4,7 +4,6 @@ using System.Reflection;
 using FenreTix.Classes.Xml;
 using FenreTix.Classes.Services;
 using FenreTix.Classes.DataSource;
-using FenreTix.Classes.Serialization;
 
 
 namespace FenreTix.Classes.Reflection

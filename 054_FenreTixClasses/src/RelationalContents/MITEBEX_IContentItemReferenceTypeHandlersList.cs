@@ -8,7 +8,6 @@ namespace FenreTix.Classes.RelationalContents {
     using FenreTix.Classes.DesignPatterns.Adapter;
     using FenreTix.Classes.MetaData;
     using FenreTix.Classes.GenericInterfaces;
-    using FenreTix.Classes.Data;
     using FenreTix.Classes.DataSource;
     using FenreTix.Classes.DesignPatterns.Factory;
     using FenreTix.Classes.DesignPatterns.Observer;
@@ -16,9 +15,6 @@ namespace FenreTix.Classes.RelationalContents {
     using FenreTix.Classes.Codes;
     using FenreTix.Classes.Events;
     using FenreTix.Classes.Utils;
-    using FenreTix.Classes.Exceptions;
-    using FenreTix.Classes.Conditions;
-    using FenreTix.Classes.RFC822;
     using FenreTix.Classes.Services;
     
     

@@ -9,24 +9,16 @@ namespace FenreTix.Classes.RelationalContents {
     using FenreTix.Classes.DesignPatterns.Adapter;
     using FenreTix.Classes.MetaData;
     using FenreTix.Classes.GenericInterfaces;
-    using FenreTix.Classes.Data;
     using FenreTix.Classes.DataSource;
     using FenreTix.Classes.DesignPatterns.Factory;
     using FenreTix.Classes.DesignPatterns.Provider;
     using FenreTix.Classes.Codes;
     using FenreTix.Classes.Events;
     using FenreTix.Classes.Utils;
-    using FenreTix.Classes.Data.Sql.Views;
     using FenreTix.Classes.Scripting;
-    using FenreTix.Classes.UI.Markup;
-    using FenreTix.Classes.Exceptions;
     using FenreTix.Classes.Text;
-    using FenreTix.Classes.Conditions;
     using FenreTix.Classes.Translations;
-    using FenreTix.Classes.RFC822;
-    using FenreTix.Classes.Mvp;
     using FenreTix.Classes.Globalization;
-    using FenreTix.Classes.Ui;
     using FenreTix.Classes.Services;
     using System.Xml.Serialization;
     

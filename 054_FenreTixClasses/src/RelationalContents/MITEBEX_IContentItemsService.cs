@@ -9,29 +9,18 @@ namespace FenreTix.Classes.RelationalContents {
     using FenreTix.Classes.DesignPatterns.Adapter;
     using FenreTix.Classes.MetaData;
     using FenreTix.Classes.GenericInterfaces;
-    using FenreTix.Classes.Data;
     using FenreTix.Classes.DataSource;
     using FenreTix.Classes.DesignPatterns.Factory;
     using FenreTix.Classes.DesignPatterns.Provider;
     using FenreTix.Classes.Codes;
     using FenreTix.Classes.Events;
     using FenreTix.Classes.Utils;
-    using FenreTix.Classes.Data.Sql.Views;
     using FenreTix.Classes.Scripting;
-    using FenreTix.Classes.UI.Markup;
-    using FenreTix.Classes.Exceptions;
     using FenreTix.Classes.Text;
-    using FenreTix.Classes.Conditions;
     using FenreTix.Classes.Translations;
-    using FenreTix.Classes.RFC822;
-    using FenreTix.Classes.Mvp;
     using FenreTix.Classes.Globalization;
-    using FenreTix.Classes.Ui;
     using FenreTix.Classes.Services;
     using System.Xml.Serialization;
-    using FenreTix.Classes.UI.DetailsView;
-    using FenreTix.Classes.UI;
-    using FenreTix.Classes.UI.GridView;
     
     
     public interface MITEBEX_IContentItemsService : MITEBEX_IContentItemsProvider, MITEBEX_IProvider, MITEBEX_ISimpleProvider<MITEBEX_IItemHandler>, MITEBEX_IGenericAbstractFactory<MITEBEX_IItemHandler>, MITEBEX_IObserverNotificationGenerator, MITEBEX_IService, MITEBEX_IEnable, MITEBEX_IResettable, MITEBEX_IValid, MITEBEX_IHasName_Get, MITEBEX_IHasName_Get<string>, MITEBEX_IXmlSerializableDeserializable, MITEBEX_IXmlSerializable, MITEBEX_IXmlDeserializable, MITEBEX_IHasXmlNodeTagName, MITEBEX_IHasSerializationProcessor, System.Runtime.Serialization.ISerializable, System.Xml.Serialization.IXmlSerializable, MITEBEX_ISafeExecutionMode, MITEBEX_IDebuggable, MITEBEX_IDesignMode, MITEBEX_IDataSourceDeserializable, MITEBEX_IDataSourceSerializable, MITEBEX_IServiceProvider, MITEBEX_IHasSerializatioDeserializationDataSource, MITEBEX_ISave, MITEBEX_Initialize<MITEBEX_ICode>, MITEBEX_IHasCode<MITEBEX_ICode>, MITEBEX_IAttach<MITEBEX_IService>, MITEBEX_IDetach<MITEBEX_IService>, MITEBEX_IDetach<MITEBEX_ICode>, MITEBEX_IImpersonated, MITEBEX_IHasParent<MITEBEX_IService>, MITEBEX_ILoad<MITEBEX_ICode>, MITEBEX_ILoad, MITEBEX_IHasSupportedCultures, MITEBEX_IContentItemsProviderCap, MITEBEX_IFindAsArrayBySearchString<MITEBEX_IRelationalContentItem>, MITEBEX_IFindAsDataSetBySearchString, MITEBEX_IFindAsDataSet, MITEBEX_IFindAsIdentityAuthorizedMappingDataSetBySearchString, MITEBEX_IFindAsUsernameAuthorizedMappingDataSetBySearchString, MITEBEX_IDefaultAuthorizationMappingProvider, MITEBEX_IHasXmlScriptingCapabilities, MITEBEX_IHasReadOnlyRFC1766CultureName {

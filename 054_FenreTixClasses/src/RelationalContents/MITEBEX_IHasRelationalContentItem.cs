@@ -5,7 +5,6 @@ namespace FenreTix.Classes.RelationalContents {
     using FenreTix.Classes.GenericInterfaces;
     using FenreTix.Classes.DataSource;
     using FenreTix.Classes.Security;
-    using FenreTix.Classes.Ui;
     using FenreTix.Classes.Business;
     using FenreTix.Classes.MetaData;
     using FenreTix.Classes.Utils;

@@ -9,10 +9,8 @@ namespace FenreTix.Classes.RelationalContents {
     using FenreTix.Classes.GenericInterfaces;
     using FenreTix.Classes.DataSource;
     using FenreTix.Classes.Security;
-    using FenreTix.Classes.Ui;
     using FenreTix.Classes.Business;
     using System.ComponentModel;
-    using FenreTix.Classes.Exceptions;
     using FenreTix.Classes.Utils;
     using FenreTix.Classes.Globalization;
     using FenreTix.Classes.Translations;

@@ -3,8 +3,6 @@ namespace FenreTix.Classes.Scripting {
     using FenreTix.Classes.Security;
     using FenreTix.Classes.Events;
     using FenreTix.Classes.DesignPatterns.Factory;
-    using FenreTix.Classes.DesignPatterns.Mediator;
-    using FenreTix.Classes.Ui;
     
     
     public interface MITEBEX_IHasXmlScriptingCapabilities {

@@ -10,13 +10,9 @@ namespace FenreTix.Classes.Security {
     using FenreTix.Classes.DesignPatterns.Adapter;
     using FenreTix.Classes.MetaData;
     using FenreTix.Classes.GenericInterfaces;
-    using FenreTix.Classes.Data;
     using FenreTix.Classes.DataSource;
-    using FenreTix.Classes.Ui;
     using FenreTix.Classes.Codes;
     using FenreTix.Classes.Utils;
-    using FenreTix.Classes.Exceptions;
-    using FenreTix.Classes.Resources;
 
     public interface MITEBEX_IAuthorizationManager {
         XmlDocument GetAuthorizationRulesXmlDocument(MITEBEX_ICode key);

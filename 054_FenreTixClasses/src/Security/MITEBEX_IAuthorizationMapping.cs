@@ -8,9 +8,7 @@ namespace FenreTix.Classes.Security {
     using FenreTix.Classes.Xml;
     using FenreTix.Classes.MetaData;
     using FenreTix.Classes.GenericInterfaces;
-    using FenreTix.Classes.Data;
     using FenreTix.Classes.DataSource;
-    using FenreTix.Classes.Ui;
     using FenreTix.Classes.Codes;
     
     

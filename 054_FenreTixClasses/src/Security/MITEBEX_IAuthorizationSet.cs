@@ -10,9 +10,7 @@ namespace FenreTix.Classes.Security {
     using FenreTix.Classes.Xml;
     using FenreTix.Classes.MetaData;
     using FenreTix.Classes.GenericInterfaces;
-    using FenreTix.Classes.Data;
     using FenreTix.Classes.DataSource;
-    using FenreTix.Classes.Ui;
     using FenreTix.Classes.Utils;
     using FenreTix.Classes.Codes;
     

@@ -5,12 +5,9 @@ namespace FenreTix.Classes.Security {
     using FenreTix.Classes.Xml;
     using FenreTix.Classes.MetaData;
     using FenreTix.Classes.GenericInterfaces;
-    using FenreTix.Classes.Data;
     using System.Collections.Generic;
     using FenreTix.Classes.DataSource;
-    using FenreTix.Classes.Ui;
     using FenreTix.Classes.Codes;
-    using FenreTix.Classes.Exceptions;
     using FenreTix.Classes.Utils;
     
     

@@ -483,7 +483,14 @@ namespace FenreTix.Classes.Xml
         UTF8,
         UTF16,
         ISO88591,
-        BASE64
+        BASE64,
+
+        // names the files use for the same encodings (no name: plain xml)
+        ISO = ISO88591,
+        ISO_8859_1 = ISO88591,
+        None = UTF8,
+        Auto = UTF8,
+        Unknown = UTF8
     }
     #endregion
 
@@ -610,15 +617,6 @@ namespace FenreTix.Classes.Utils
     public interface MITEBEX_IHasParent<T>
     {
         T Parent { get; }
-    }
-
-    /// <summary>
-    /// Interfaccia implementata per oggetti che
-    /// esplicitano delle eccezioni.
-    /// </summary>
-    public interface MITEBEX_IException
-    {
-        long Code { get; }
     }
 
     /// <summary>

@@ -67,3 +67,10 @@ namespace FenreTix.Classes.Xml
         bool CheckItemsValidityByReflectionInspection();
     }
 }
+
+namespace FenreTix.Classes.Xml
+{
+    public interface MITEBEX_IXmlSerializablePropertyBag<T> : MITEBEX_IXmlSerializablePropertyBag<string, T>
+    {
+    }
+}

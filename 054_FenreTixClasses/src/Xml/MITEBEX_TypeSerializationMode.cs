@@ -24,6 +24,24 @@ namespace FenreTix.Classes.Xml
                //  <MITEBEX_TypeName>MyClass,Version=../Culture=..</MITEBEX_TypeName>
                //  <Valore>...</Valore>
                //</Nome>
-      ClassAssemblyQualifiedName = 3
+      ClassAssemblyQualifiedName = 3,
+
+      //Nomi usati dai file per le stesse modalita'
+      ValueAlone = DontSerialize,
+      Content = DontSerialize,
+      Inner = DontSerialize,
+      InnerXmlTokenized = DontSerialize,
+      Local = DontSerialize,
+      Embedded = DontSerialize,
+      ByData = DontSerialize,
+      NonSecure = DontSerialize,
+      XmlInjection = DontSerialize,
+      Default = DontSerialize,
+      Full = ClassFullName,
+      Assembly = ClassAssemblyQualifiedName,
+      AssemblyQualifiedName = ClassAssemblyQualifiedName,
+      AlwaysSerializeAnyway = ClassAssemblyQualifiedName,
+      FullNode = ClassAssemblyQualifiedName,
+      NodeObject = ClassAssemblyQualifiedName
     }
 }

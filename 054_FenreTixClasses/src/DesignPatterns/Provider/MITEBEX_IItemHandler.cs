@@ -9,7 +9,12 @@ namespace FenreTix.Classes.DesignPatterns.Provider
  public enum MITEBEX_CacheBehaviour
  {
   CacheItem,
-  DontCacheItem
+  DontCacheItem,
+
+  // names the files use for the same behaviours
+  Cached = CacheItem,
+  PermanentCacheWithDynamicReload = CacheItem,
+  NotCached = DontCacheItem
  }
 
  public interface MITEBEX_IItemHandler:MITEBEX_ITrackingHandler,MITEBEX_IHasCode<MITEBEX_ICode>

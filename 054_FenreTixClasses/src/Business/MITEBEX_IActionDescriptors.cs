@@ -1,0 +1,10 @@
+namespace FenreTix.Classes.Business
+{
+    public interface MITEBEX_ICreationDescriptor
+    {
+    }
+
+    public interface MITEBEX_ILastUpdateDescriptor
+    {
+    }
+}

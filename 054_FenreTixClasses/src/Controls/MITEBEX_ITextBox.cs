@@ -1,0 +1,6 @@
+namespace FenreTix.Classes.Controls
+{
+    public interface MITEBEX_ITextBox : System.Web.UI.ITextControl
+    {
+    }
+}

@@ -1,0 +1,11 @@
+using FenreTix.Classes.Services;
+
+namespace FenreTix.Classes.DataSource
+{
+    /// <summary>
+    /// The service that hands out data sources.
+    /// </summary>
+    public interface MITEBEX_IDALProvider : MITEBEX_IService
+    {
+    }
+}

@@ -1,0 +1,11 @@
+using FenreTix.Classes.Xml;
+
+namespace FenreTix.Classes.DesignPatterns.Observer
+{
+    /// <summary>
+    /// The source or destination of an observer notification.
+    /// </summary>
+    public interface MITEBEX_IObserverNotificationTarget : MITEBEX_IXmlSerializableDeserializable
+    {
+    }
+}

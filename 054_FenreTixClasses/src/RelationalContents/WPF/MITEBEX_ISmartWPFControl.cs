@@ -1,0 +1,6 @@
+namespace FenreTix.Classes.RelationalContents.WPF
+{
+    public interface MITEBEX_ISmartWPFControl
+    {
+    }
+}

@@ -1,0 +1,6 @@
+namespace FenreTix.Classes.Security
+{
+    public interface MITEBEX_IRolesAuthorizationsList : MITEBEX_IAuthorizationsList
+    {
+    }
+}

@@ -1,0 +1,8 @@
+using System;
+
+namespace FenreTix.Classes.SystemCore
+{
+    public class MITEBEX_SystemCoreEventArgs : EventArgs
+    {
+    }
+}
