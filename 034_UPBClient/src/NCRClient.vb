@@ -5,7 +5,7 @@ Option Explicit On
 ''' and default packing. Field order, field types and array sizes must match the native definitions
 ''' exactly, and adding, removing or reordering a field shifts every later offset.
 ''' </summary>
-Module NCRCLient
+Public Module NCRCLient
     ' NO EXPORT H FILE acCardApi.h FULL
     '=============================================================================================================
     ' NCRCL_XDATA it is used to represent compound data (xData) in the pin pad

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Text;
 using UPBClient;
-using UPBClient.NCRCLient;
+using static UPBClient.NCRCLient;
 using System.Data;
 
 namespace UPBSimpleClient
