@@ -10,11 +10,9 @@ using System.Runtime.Serialization;
 using System.Security.Permissions;
 using System.Web;
 
-using FenreTix.Classes.ErrHandling;
 using FenreTix.Classes.Xml;
 using FenreTix.Classes.Utils;
 using FenreTix.Classes.Codes;
-using FenreTix.Classes.DAO;
 using System.Globalization;
 
 /// @file

@@ -5,7 +5,6 @@ using System.Data.SqlClient;
 using System.Xml;
 
 using log4net;
-using FenreTix.Classes.DataSets;
 using FenreTix.Classes.DataSource;
 using FenreTix.Classes.Reflection;
 using FenreTix.Classes.Services;

@@ -6,7 +6,6 @@ using System.Security.Permissions;
 
 using log4net;
 using FenreTix.Classes.Codes;
-using FenreTix.Classes.DataSets;
 using FenreTix.Classes.DesignPatterns.Adapter;
 using FenreTix.Classes.MetaData;
 using FenreTix.Classes.Utils;

@@ -6,10 +6,7 @@ using System.Linq;
 
 using System.Xml;
 
-using FenreTix.Classes.Annotations;
-using FenreTix.Classes.Collections;
 using FenreTix.Classes.GenericInterfaces;
-using FenreTix.Classes.Maths;
 using FenreTix.Classes.Reflection;
 using FenreTix.Classes.Utils;
 using FenreTix.Classes.Xml;

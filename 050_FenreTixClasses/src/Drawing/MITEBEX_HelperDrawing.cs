@@ -6,7 +6,6 @@ using System.Drawing.Imaging;
 
 using FenreTix.Classes.Codes;
 using FenreTix.Classes.Utils;
-using FenreTix.Classes.Images;
 
 namespace FenreTix.Classes.Drawing
 {
@@ -64,8 +63,8 @@ namespace FenreTix.Classes.Drawing
 
             gph.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic;
             gph.DrawImage(sourceImg,
-                Math.Abs(newSize.Width - newImgSize.Width) / 2,
-                Math.Abs(newSize.Height - newImgSize.Height) / 2,
+                System.Math.Abs(newSize.Width - newImgSize.Width) / 2,
+                System.Math.Abs(newSize.Height - newImgSize.Height) / 2,
                 newImgSize.Width,
                 newImgSize.Height);
 

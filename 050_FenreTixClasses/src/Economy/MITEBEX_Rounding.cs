@@ -102,7 +102,7 @@ namespace FenreTix.Classes.Economy
                 case MITEBEX_RoundingMethod.None:
                     return input;
                 case MITEBEX_RoundingMethod.MidpointRoundingAwayFromZero:
-                    return (Math.Round(Math.Round(input * Parameter1, MidpointRounding.AwayFromZero) / Parameter1, (Int32) Parameter2));
+                    return (System.Math.Round(System.Math.Round(input * Parameter1, MidpointRounding.AwayFromZero) / Parameter1, (Int32) Parameter2));
                 default:
                     return input;
             }

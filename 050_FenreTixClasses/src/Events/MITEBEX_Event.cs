@@ -298,7 +298,7 @@ namespace FenreTix.Classes.Events
             _code = new MITEBEX_StringCode(obj.Code.Value);
             Description = obj.Description;
             
-            _extendedProperties.Initialize(obj.ExtendedProperties);
+            _extendedProperties.Initialize(obj.ExtendedProperties, null);
             ShortDescription = obj.ShortDescription;
             MetaData = obj.MetaData;
         }

@@ -16,17 +16,17 @@ namespace FenreTix.Classes.Geo
         public static String DDtoDMS(double coordinate, MITEBEX_CoordinateType type)
         {
             bool isNegative = coordinate < 0;
-            coordinate = Math.Abs(coordinate);
+            coordinate = System.Math.Abs(coordinate);
 
-            double coordinateDegree = Math.Floor(coordinate);
+            double coordinateDegree = System.Math.Floor(coordinate);
             coordinate -= coordinateDegree;
             coordinate *= 60;
 
-            double coordinateMinutes = Math.Floor(coordinate);
+            double coordinateMinutes = System.Math.Floor(coordinate);
             coordinate -= coordinateMinutes;
             coordinate *= 60;
 
-            double coordinateSeconds = Math.Round(coordinate);
+            double coordinateSeconds = System.Math.Round(coordinate);
 
             Char zeroChar;
             char.TryParse("0", out zeroChar);

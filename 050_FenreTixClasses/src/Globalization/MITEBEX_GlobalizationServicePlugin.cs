@@ -4,7 +4,6 @@ using FenreTix.Classes.Plugins;
 using FenreTix.Classes.Services;
 using FenreTix.Classes.Codes;
 using FenreTix.Classes.Security;
-using FenreTix.Classes.Enumerations;
 using FenreTix.Classes.Utils;
 
 namespace FenreTix.Classes.Globalization

@@ -8,7 +8,6 @@ using FenreTix.Classes.Utils;
 using FenreTix.Classes.Xml;
 using FenreTix.Classes.MetaData;
 using FenreTix.Classes.Codes;
-using FenreTix.Classes.DataSources;
 
 namespace FenreTix.Classes.Globalization
 {

@@ -7,7 +7,6 @@ using FenreTix.Classes.Web;
 using System.IO;
 using System.Xml;
 using System.Runtime.Serialization;
-using FenreTix.Classes.DataSources;
 
 namespace FenreTix.Classes.IO
 {

@@ -11,7 +11,6 @@ using System.Collections.Generic;
 using System.Data;
 using System.Security.Principal;
 using System.Web.Security;
-using FenreTix.Classes.Resources;
 using FenreTix.Classes.Security;
 using FenreTix.Classes.Utils;
 

@@ -4,8 +4,6 @@ using System.Xml;
 using FenreTix.Classes.Codes;
 using FenreTix.Classes.DataSource;
 using FenreTix.Classes.GenericInterfaces;
-using FenreTix.Classes.Logging;
-using FenreTix.Classes.Processing;
 using FenreTix.Classes.Security;
 using FenreTix.Classes.Text;
 using FenreTix.Classes.Utils;

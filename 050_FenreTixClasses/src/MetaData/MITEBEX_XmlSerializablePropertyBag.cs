@@ -10,7 +10,7 @@ using FenreTix.Classes.Utils;
 
 namespace FenreTix.Classes.MetaData
 {
-    public class MITEBEX_XmlSerializablePropertyBag : MITEBEX_XmlSerializablePropertyBag<string>, MITEBEX_IApplySubstitutionRules
+    public class MITEBEX_XmlSerializablePropertyBag : MITEBEX_XmlSerializablePropertyBag<string>, MITEBEX_IXmlSerializablePropertyBag, MITEBEX_IApplySubstitutionRules
     {
         #region INIT
         public MITEBEX_XmlSerializablePropertyBag() { }

@@ -4,7 +4,6 @@ using System.Security.Principal;
 using System.Collections.Generic;
 using System.Xml;
 using FenreTix.Classes.Codes;
-using FenreTix.Classes.DataInterface;
 using FenreTix.Classes.DesignPatterns.Adapter;
 using FenreTix.Classes.MetaData;
 using FenreTix.Classes.Services;

@@ -1,6 +1,5 @@
 using System.Security.Principal;
 
-using FenreTix.Classes.Core;
 using FenreTix.Classes.Membership;
 using FenreTix.Classes.Services;
 using FenreTix.Classes.Utils;

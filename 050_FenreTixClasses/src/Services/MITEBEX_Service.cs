@@ -9,7 +9,6 @@ using FenreTix.Classes.GenericInterfaces;
 using FenreTix.Classes.Security;
 using FenreTix.Classes.Utils;
 using FenreTix.Classes.Xml;
-using FenreTix.Classes.Conversions;
 using System.Collections;
 
 namespace FenreTix.Classes.Services

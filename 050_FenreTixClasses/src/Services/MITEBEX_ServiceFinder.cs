@@ -82,7 +82,7 @@ namespace FenreTix.Classes.Services
 		public MITEBEX_IService FindService(MITEBEX_IService current, string t)
 		//=====================================================================================
 		{
-			return FindService(current, new MITEBEX_StringCode(t));
+			return FindService(current, (MITEBEX_ICode)new MITEBEX_StringCode(t));
 		}
 
 		//=====================================================================================

@@ -7,7 +7,6 @@ using FenreTix.Classes.Services;
 using FenreTix.Classes.Utils;
 using FenreTix.Classes.Xml;
 using FenreTix.Classes.Reflection;
-using FenreTix.Classes.Xml.Serializers;
 
 
 namespace FenreTix.Classes.Services

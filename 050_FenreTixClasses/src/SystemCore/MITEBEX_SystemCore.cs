@@ -108,7 +108,7 @@ namespace FenreTix.Classes.SystemCore
             {
                 if ( _lazyProductDeveloperHandler == null )
                 {
-                    MITEBEX_IProvider contactsService = (MITEBEX_IProvider)this.FindService( this._contactsServiceKey );
+                    MITEBEX_IProvider contactsService = (MITEBEX_IProvider)this.FindService( (MITEBEX_ICode)this._contactsServiceKey );
                     if ( contactsService == null )
                     {
                         throw new MITEBEX_InvalidOperationException( 665, "Cannot retrieve the Product Developer of the System Core, since no Contacts Service was found" );
@@ -136,7 +136,7 @@ namespace FenreTix.Classes.SystemCore
             {
                 if ( this._lazyProductTechSupportHandler == null )
                 {
-                    MITEBEX_IProvider contactsService = (MITEBEX_IProvider)this.FindService( this._contactsServiceKey );
+                    MITEBEX_IProvider contactsService = (MITEBEX_IProvider)this.FindService( (MITEBEX_ICode)this._contactsServiceKey );
                     if ( contactsService == null )
                     {
                         throw new MITEBEX_InvalidOperationException( 667, "Cannot retrieve the Product Tech Support of the System Core, since no Contacts Service was found" );
@@ -166,7 +166,7 @@ namespace FenreTix.Classes.SystemCore
             {
                 if ( this._lazyProductResellerHandler == null )
                 {
-                    MITEBEX_IProvider contactsService = (MITEBEX_IProvider)this.FindService( this._contactsServiceKey );
+                    MITEBEX_IProvider contactsService = (MITEBEX_IProvider)this.FindService( (MITEBEX_ICode)this._contactsServiceKey );
                     if ( contactsService == null )
                     {
                         throw new MITEBEX_InvalidOperationException( 669, "Cannot retrieve the Product Reseller of the System Core, since no Contacts Service was found" );
@@ -195,7 +195,7 @@ namespace FenreTix.Classes.SystemCore
             {
                 if ( this._lazyProductCustomerHandler == null )
                 {
-                    MITEBEX_IProvider contactsService = (MITEBEX_IProvider)this.FindService( this._contactsServiceKey );
+                    MITEBEX_IProvider contactsService = (MITEBEX_IProvider)this.FindService( (MITEBEX_ICode)this._contactsServiceKey );
                     if ( contactsService == null )
                     {
                         throw new MITEBEX_InvalidOperationException( 671, "Cannot retrieve the Product Customer of the System Core, since no Contacts Service was found" );

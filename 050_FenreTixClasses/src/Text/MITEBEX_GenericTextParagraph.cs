@@ -5,12 +5,8 @@ using System.Runtime.Serialization;
 using System.Text;
 using System.Xml;
 using FenreTix.Classes.Codes;
-using FenreTix.Classes.Enums;
 using FenreTix.Classes.GenericInterfaces;
-using FenreTix.Classes.Logging;
-using FenreTix.Classes.Processing;
 using FenreTix.Classes.Utils;
-using FenreTix.Classes.Validators;
 using FenreTix.Classes.Xml;
 using System.Xml.Serialization;
 

@@ -7,7 +7,6 @@ using System.Collections;
 using System.IO;
 using System.Windows.Forms;
 using System.Text.RegularExpressions;
-using FenreTix.Classes.Base;
 using FenreTix.Classes.Utils;
 
 namespace FenreTix.Classes.Xml

@@ -180,7 +180,7 @@ namespace FenreTix.Classes.Xml
                             MemoryStream ms = new MemoryStream();
                             e.Extract(ms);
                             byte[] fileData = ms.ToArray();
-                            string fileContent = System.Text.Encoding.UTF8.GetString(fileData);
+                            string fileContent = System.Text.Encoding.UTF8.GetString(fileData).TrimStart('\uFEFF');
                             XmlNode nodo = MITEBEX_UtilsXml.GetDocumentElementFromXmlString(fileContent);
                             this.FromXmlNode(nodo);
                         }
@@ -194,7 +194,7 @@ namespace FenreTix.Classes.Xml
                             MemoryStream ms = new MemoryStream();
                             e.ExtractWithPassword(ms, arguments[0]);
                             byte[] fileData = ms.ToArray();
-                            string fileContent = System.Text.Encoding.UTF8.GetString(fileData);
+                            string fileContent = System.Text.Encoding.UTF8.GetString(fileData).TrimStart('\uFEFF');
                             XmlNode nodo = MITEBEX_UtilsXml.GetDocumentElementFromXmlString(fileContent);
                             this.FromXmlNode(nodo);
                         }

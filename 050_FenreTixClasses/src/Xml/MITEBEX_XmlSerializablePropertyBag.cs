@@ -611,7 +611,7 @@ namespace FenreTix.Classes.Xml
     /// </summary>
     /// <typeparam name="T"></typeparam>
     [DataObject]
-    public abstract class MITEBEX_XmlSerializablePropertyBag<T> : MITEBEX_XmlSerializablePropertyBag<string, T> where T : class
+    public abstract class MITEBEX_XmlSerializablePropertyBag<T> : MITEBEX_XmlSerializablePropertyBag<string, T>, MITEBEX_IXmlSerializablePropertyBag<T> where T : class
     {
         public MITEBEX_XmlSerializablePropertyBag()
         {

@@ -15,7 +15,10 @@ namespace FenreTix.Classes.MetaData
 
 namespace FenreTix.Classes.MetaData
 {
-    public interface MITEBEX_IHasXmlSerializableContainer<TObject, TOwner> : MITEBEX_IHasXmlSerializableContainer
+    /// <summary>
+    /// An xml serializable object of type TOwner holding a serializable container of TObject items.
+    /// </summary>
+    public interface MITEBEX_IHasXmlSerializableContainer<TObject, TOwner> : MITEBEX_IHasXmlSerializableContainer, FenreTix.Classes.Xml.MITEBEX_IXmlSerializableDeserializable
     {
     }
 }

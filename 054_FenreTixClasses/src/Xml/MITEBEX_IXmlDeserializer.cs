@@ -29,7 +29,7 @@ namespace FenreTix.Classes.Xml
         List<string> FromParentXmlNode_StringList(XmlNode parentNode, string tagName, List<string> defVal);
         
         //Restituisce la deserializzazione di una Stringa
-        String FromParentXmlNode_String(XmlNode parentNode, string tagName, String defVal);
+        String FromParentXmlNode_String(XmlNode parentNode, string tagName, String defVal = "");
     
         //Restituisce la deserializzazione di un Integer
         Int32 FromParentXmlNode_Int32(XmlNode parentNode, string tagName, int defVal);

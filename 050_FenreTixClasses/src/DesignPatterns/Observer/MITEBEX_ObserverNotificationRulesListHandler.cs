@@ -1,17 +1,13 @@
 using FenreTix.Classes.Utils;
 using FenreTix.Classes.Xml;
-using FenreTix.Classes.Classificators;
 using FenreTix.Classes.GenericInterfaces;
 using FenreTix.Classes.Codes;
 using FenreTix.Classes.Security;
-using FenreTix.Classes.Integration;
-using FenreTix.Classes.Filesystem;
 using FenreTix.Classes.Membership;
 using FenreTix.Classes.DesignPatterns.Provider;
 using System.Data;
 using FenreTix.Classes.Reflection;
 using FenreTix.Classes.DesignPatterns.Factory;
-using FenreTix.Classes.Reflection.Props;
 
 
 namespace FenreTix.Classes.DesignPatterns.Observer {

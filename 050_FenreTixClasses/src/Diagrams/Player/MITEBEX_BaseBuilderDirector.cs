@@ -7,7 +7,6 @@ using System;
 using FenreTix.Classes.DesignPatterns.Builder;
 using FenreTix.Classes.DesignPatterns.Command;
 using FenreTix.Classes.Security;
-using FenreTix.Classes.Diagrams.Layouts;
 
 namespace FenreTix.Classes.Diagrams.Player
 {

@@ -1,3 +1,4 @@
+using FenreTix.Classes.Codes;
 using FenreTix.Classes.Xml;
 
 namespace FenreTix.Classes.DesignPatterns.Observer
@@ -7,5 +8,6 @@ namespace FenreTix.Classes.DesignPatterns.Observer
     /// </summary>
     public interface MITEBEX_IObserverNotificationTarget : MITEBEX_IXmlSerializableDeserializable
     {
+        MITEBEX_ICode Code { get; }
     }
 }
