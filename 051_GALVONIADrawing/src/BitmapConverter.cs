@@ -135,7 +135,7 @@ namespace GALVONIA.Drawing
 				Bitmap colorList = new Bitmap(ConvertToGrayScale(image));
 				if(storeGrayScale)
 				{
-					colorList.Save(Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName)+"\\gray.bmp", ImageFormat.Bmp);
+					colorList.Save(Path.Combine(Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName), "gray.bmp"), ImageFormat.Bmp);
 				}
 
 				Bitmap ret = new Bitmap(image.Width, image.Height);
@@ -182,7 +182,7 @@ namespace GALVONIA.Drawing
 				Bitmap colorList = new Bitmap(ConvertToGrayScale(image));
 				if(storeGrayScale)
 				{
-					colorList.Save(Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName)+"\\gray.bmp", ImageFormat.Bmp);
+					colorList.Save(Path.Combine(Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName), "gray.bmp"), ImageFormat.Bmp);
 				}
 
 				Bitmap ret = new Bitmap(image.Width, image.Height);
@@ -233,7 +233,7 @@ namespace GALVONIA.Drawing
 				Bitmap preview = new Bitmap(ConvertToOMColor(image, OMColors, storeGrayScale));
 				if(storePreview)
 				{
-					preview.Save(Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName)+"\\prev.bmp", ImageFormat.Bmp);
+					preview.Save(Path.Combine(Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName), "prev.bmp"), ImageFormat.Bmp);
 				}
 				int width = preview.Width;
 				int height = preview.Height;

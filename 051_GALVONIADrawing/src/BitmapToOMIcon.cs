@@ -168,7 +168,7 @@ No arguments displays this help.
 								{
 									try	{
 										string prevfile = finfo.FullName.Remove(finfo.FullName.Length - finfo.Extension.Length, finfo.Extension.Length) + ".prev.bmp";
-										string srcfile = Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName) + "\\prev.bmp";
+										string srcfile = Path.Combine(Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName), "prev.bmp");
 
 										if(File.Exists(srcfile))									
 										{
@@ -186,7 +186,7 @@ No arguments displays this help.
 									try
 									{
 										string grayfile = finfo.FullName.Remove(finfo.FullName.Length - finfo.Extension.Length, finfo.Extension.Length) + ".gray.bmp";
-										string srcfile = Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName) + "\\gray.bmp";
+										string srcfile = Path.Combine(Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName), "gray.bmp");
 
 										if(File.Exists(srcfile))
 										{
@@ -242,7 +242,7 @@ No arguments displays this help.
 		{		
 			try
 			{
-				int last = file.LastIndexOf("\\");
+				int last = file.LastIndexOfAny(new char[] { '\\', '/' });
 				string path = file.Substring(0, last+1);
 				if(path.Length == 0)
 				{

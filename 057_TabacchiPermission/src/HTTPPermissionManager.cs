@@ -18,7 +18,7 @@ namespace TabacchiPermission
     {
         public bool isPermitted(string activationKey, out bool connectionError, out string descrError)
         {
-            string sURI = "http://extranet.vendor.example/validatetabacchi.asp?Code=";
+            string sURI = Properties.Settings.Default.validateTabacchiURI;
             activationKey = activationKey.Replace(" ", "%20");
             sURI += activationKey;
 
