@@ -249,7 +249,7 @@ namespace CyvaRia
             }
             catch (Exception e)
             {
-                // do nothing
+                return (-5); // the device API failed: no more devices
             }
             return (0);
         }

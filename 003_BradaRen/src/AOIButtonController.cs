@@ -25,6 +25,8 @@ public class AOIButtonController : AOIButtonMethod
     public static Mutex mMutex = new Mutex(false);
     public static CallBackKeyIn mCb = cb_key;
     public static Timer timer = new System.Timers.Timer();
+    // the log file; the host's setting "logIbutton" points it elsewhere where c:/ can't be written
+    private static readonly string LogFile = System.Configuration.ConfigurationManager.AppSettings["logIbutton"] ?? "c:/logIbutton.txt";
 
     private OnLoggedInDelegate m_OnLoggedIn;
 
@@ -102,7 +104,7 @@ public class AOIButtonController : AOIButtonMethod
     }
     public Boolean DeviceOpen(string errorString)
     {
-        using (System.IO.StreamWriter textFile = new System.IO.StreamWriter("c:/logIbutton.txt", true))
+        using (System.IO.StreamWriter textFile = new System.IO.StreamWriter(LogFile, true))
         {
             textFile.WriteLine("Device open...start.");
         }
@@ -111,14 +113,14 @@ public class AOIButtonController : AOIButtonMethod
         try
         {
 
-            using (System.IO.StreamWriter textFile = new System.IO.StreamWriter("c:/logIbutton.txt", true))
+            using (System.IO.StreamWriter textFile = new System.IO.StreamWriter(LogFile, true))
             {
                 textFile.WriteLine("Device open...try...");
             }
 
             if (XHidDev_LoadDriver(mCb))
             {
-                using (System.IO.StreamWriter textFile = new System.IO.StreamWriter("c:/logIbutton.txt", true))
+                using (System.IO.StreamWriter textFile = new System.IO.StreamWriter(LogFile, true))
                 {
                     textFile.WriteLine("Device open...ok...");
                 }
@@ -130,7 +132,7 @@ public class AOIButtonController : AOIButtonMethod
             }
             else 
             { 
-                using (System.IO.StreamWriter textFile = new System.IO.StreamWriter("c:/logIbutton.txt", true))
+                using (System.IO.StreamWriter textFile = new System.IO.StreamWriter(LogFile, true))
                 {
                     textFile.WriteLine("Device open...error...");
                 }
@@ -141,7 +143,7 @@ public class AOIButtonController : AOIButtonMethod
         }
         catch
         {
-            using (System.IO.StreamWriter textFile = new System.IO.StreamWriter("c:/logIbutton.txt", true))
+            using (System.IO.StreamWriter textFile = new System.IO.StreamWriter(LogFile, true))
             {
                 textFile.WriteLine("Device open ... fatal error...");
             }
@@ -155,6 +157,7 @@ public class AOIButtonController : AOIButtonMethod
         try
         {
             XHidDev_UnloadDriver();
+            timer.Elapsed -= on_timer;
             return true;
         }
         catch
@@ -181,7 +184,7 @@ public class AOIButtonController : AOIButtonMethod
         }
         catch (Exception ex)
         {
-            using (System.IO.StreamWriter textFile = new System.IO.StreamWriter("c:/logIbutton.txt", true))
+            using (System.IO.StreamWriter textFile = new System.IO.StreamWriter(LogFile, true))
             {
                 textFile.WriteLine(ex.Message);
             }
@@ -195,7 +198,7 @@ public class AOIButtonController : AOIButtonMethod
         }
         catch (Exception ex)
         {
-            using (System.IO.StreamWriter textFile = new System.IO.StreamWriter("c:/logIbutton.txt", true))
+            using (System.IO.StreamWriter textFile = new System.IO.StreamWriter(LogFile, true))
             {
                 textFile.WriteLine(ex.Message);
             }
@@ -243,7 +246,7 @@ public class AOIButtonController : AOIButtonMethod
                 bool isNum = double.TryParse(s_result, out num);
                 if (isNum && num == 0)
                 {
-                    using (System.IO.StreamWriter textFile = new System.IO.StreamWriter("c:/logIbutton.txt", true))
+                    using (System.IO.StreamWriter textFile = new System.IO.StreamWriter(LogFile, true))
                     {
                         textFile.WriteLine(DateTime.Now.ToString() + " OnLoggedOutEvent");
                     }
@@ -255,7 +258,7 @@ public class AOIButtonController : AOIButtonMethod
                 }
                 else
                 {
-                    using (System.IO.StreamWriter textFile = new System.IO.StreamWriter("c:/logIbutton.txt", true))
+                    using (System.IO.StreamWriter textFile = new System.IO.StreamWriter(LogFile, true))
                     {
                         textFile.WriteLine(DateTime.Now.ToString() + " OnLoggedInEvent");
                     }
@@ -276,7 +279,7 @@ public class AOIButtonController : AOIButtonMethod
         {
             mMutex.ReleaseMutex();
 
-            using (System.IO.StreamWriter textFile = new System.IO.StreamWriter("c:/logIbutton.txt", true))
+            using (System.IO.StreamWriter textFile = new System.IO.StreamWriter(LogFile, true))
             {
                 textFile.WriteLine(ex.Message);
             }
