@@ -5,6 +5,7 @@ using System.Windows.Forms;
 using System.Drawing;
 using System.IO;
 using System.Dynamic;
+using System.Configuration;
 
 namespace Due.Facebook
 {
@@ -12,6 +13,7 @@ namespace Due.Facebook
 	{
 		private string appId;
 		private string accessToken;
+		public static string LoginRedirectUrl = ConfigurationManager.AppSettings["FacebookRedirectUri"] ?? "http://127.0.0.1:8096/";
 
 		public FacebookManager(string appId)
 		{
@@ -59,7 +61,7 @@ namespace Due.Facebook
 
 		private Uri GetLoginUrl()
 		{
-			var client = new FacebookOAuthClient { ClientId = appId, RedirectUri = new Uri("https://www.facebook.com/") };
+			var client = new FacebookOAuthClient { ClientId = appId, RedirectUri = new Uri(LoginRedirectUrl) };
 
 			var loginParameters = new Dictionary<string, object>
 				{

@@ -1,4 +1,3 @@
-using Due_Facebook_Com;
 using System;
 using System.Runtime.InteropServices;
 

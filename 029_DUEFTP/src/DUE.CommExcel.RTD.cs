@@ -4,7 +4,7 @@ using System.IO;
 
 
 #region  CONNECT TO PHP
-using System.Net.FtpClient;
+using FluentFTP;
 using System.Net;
 using System.Net.Security;
 #endregion
@@ -173,7 +173,7 @@ namespace DUE_FTP
                         string remoteFileName = string.Format("{0}\\{1}", destinatinFolder, Path.GetFileName(remoteFile));
 
                         using (Stream ftpStream = ftpClient.OpenRead(remoteFile))
-                        using (FileStream outputStream = File.Create(remoteFileName, (int)ftpStream.Length))
+                        using (FileStream outputStream = File.Create(remoteFileName, Math.Max(1, (int)ftpStream.Length)))
                         {
                             byte[] buffer = new byte[16384];
                             int bytesRead;
@@ -182,6 +182,7 @@ namespace DUE_FTP
                                 outputStream.Write(buffer, 0, bytesRead);
                             }
                         }
+                        ftpClient.GetReply();
                         ftpClient.Disconnect();
                         return true;
                     }
@@ -231,7 +232,7 @@ namespace DUE_FTP
                                         try
                                         {
                                             string remoteFileName = string.Format("{0}\\{1}", destFolder, Path.GetFileName(item.Name)); ;
-                                            using (FileStream outputStream = File.Create(remoteFileName, (int)ftpStream.Length))
+                                            using (FileStream outputStream = File.Create(remoteFileName, Math.Max(1, (int)ftpStream.Length)))
                                             {
                                                 byte[] buffer = new byte[16384];
                                                 int bytesRead;
@@ -247,6 +248,7 @@ namespace DUE_FTP
                                             ftpStream.Close();
                                         }
                                     }
+                                    ftpClient.GetReply();
                                 }
                             }
                         }
@@ -304,6 +306,7 @@ namespace DUE_FTP
                             }
 
                         }
+                        ftpClient.GetReply();
                         ftpClient.Disconnect();
                         return true;
 
@@ -342,6 +345,7 @@ namespace DUE_FTP
                                         os.Write(buffer, 0, bytesRead);
                                     }
                                 }
+                                ftpClientEncrypt.GetReply();
 
                                 ftpClientEncrypt.Disconnect();
                                 return true;
@@ -360,7 +364,7 @@ namespace DUE_FTP
                         {
                             _errorDescription = exE.Message;
                             _errorDescription = " " + _errorDescription + fex.Message;
-                            throw new InvalidOperationException();
+                            throw new InvalidOperationException(_errorDescription);
                         }
                         #endregion AutoEncrypt
                         #endregion

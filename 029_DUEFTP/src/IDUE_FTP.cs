@@ -1,7 +1,7 @@
 using System;
 using System.Runtime.InteropServices;
 
-using System.Net.FtpClient;
+using FluentFTP;
 using System.Net.Cache;
 
 namespace DUE_FTP

@@ -1074,6 +1074,8 @@ namespace FenreTix.Classes.Diagnostics
         {
             base.SerializeIntoXmlNode(parentNode);
 
+            SerializationProcessor.SerializeIntoXmlNode_String(parentNode, _name, nameTagName, MITEBEX_TypeSerializationMode.Local);
+            SerializationProcessor.SerializeIntoXmlNode_String(parentNode, _description, descriptionTagName, MITEBEX_TypeSerializationMode.Local);
             SerializationProcessor.SerializeIntoXmlNode_String(parentNode, _pSInfo.Arguments, argumentsTagName, MITEBEX_TypeSerializationMode.Local);
             SerializationProcessor.SerializeIntoXmlNode(parentNode, _pSInfo.CreateNoWindow, createNoWindowTagName, MITEBEX_TypeSerializationMode.Local);
             SerializationProcessor.SerializeIntoXmlNode_String(parentNode, _pSInfo.Domain, domainTagName, MITEBEX_TypeSerializationMode.Local);

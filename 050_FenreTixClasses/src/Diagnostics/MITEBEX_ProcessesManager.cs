@@ -61,8 +61,8 @@ namespace FenreTix.Classes.Diagnostics
             foreach (XmlNode n in nodo.ChildNodes)
             {
                 MITEBEX_ProcessDriver pd = new MITEBEX_ProcessDriver();
-                pd = this.SerializationProcessor.FromParentXmlNode<MITEBEX_ProcessDriver>(n, pd, processDriverTagName);
-                _processDrivers.Add(pd);
+                pd = this.SerializationProcessor.FromXmlNode<MITEBEX_ProcessDriver>(n, pd);
+                Add(pd);
             }
         }
 

@@ -1,0 +1,231 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Xml;
+using FenreTix.Classes.Codes;
+using FenreTix.Classes.DataSource;
+using FenreTix.Classes.Diagnostics;
+using FenreTix.Classes.Economy;
+using FenreTix.Classes.MetaData;
+using FenreTix.Classes.Plugins;
+using FenreTix.Classes.Security;
+using FenreTix.Classes.Services;
+using FenreTix.Classes.Utils;
+using FenreTix.Classes.Xml;
+using Xunit;
+
+public class XmlSerializationTests
+{
+    [Fact]
+    public void PluginDescriptorsListRoundTripsThroughAnXmlString()
+    {
+        var list = new MITEBEX_PluginDescriptorsList();
+        list.Add(new MITEBEX_PluginDescriptor("A-1", "Some.Type, Some"));
+        list.Add(new MITEBEX_PluginDescriptor("B-2", "Other.Type, Other"));
+
+        string xml = list.ToXmlString(MITEBEX_EncodingXml.UTF8);
+        var back = new MITEBEX_PluginDescriptorsList();
+        back.FromXmlString(xml, MITEBEX_EncodingXml.None);
+
+        Assert.Equal(2, back.Count);
+        Assert.Equal("B-2", back[1].CodeString);
+        Assert.Equal("Other.Type, Other", back[1].AssemblyQualifiedName);
+    }
+
+    [Fact]
+    public void PropertyBagKeepsItsValuesThroughBase64AndAFile()
+    {
+        var bag = new MITEBEX_XmlSerializablePropertyBag();
+        bag.Add("table", "12");
+        bag.Add("waiter", "Anna <&> Bea");
+
+        var viaBase64 = new MITEBEX_XmlSerializablePropertyBag();
+        viaBase64.FromXmlString(bag.ToXmlString(MITEBEX_EncodingXml.BASE64), MITEBEX_EncodingXml.BASE64);
+        Assert.Equal("Anna <&> Bea", viaBase64["waiter"]);
+
+        string file = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName(), "bag.zip");
+        bag.ToXmlFile(file, MITEBEX_XmlDataFileType.Encrypted, "secret");
+        var viaFile = new MITEBEX_XmlSerializablePropertyBag();
+        viaFile.FromXmlFile(file, MITEBEX_XmlDataFileType.Encrypted, "secret");
+        Assert.Equal("12", viaFile["table"]);
+        Assert.Equal(2, viaFile.Count);
+    }
+
+    [Fact]
+    public void SerializerTellsAMissingNodeFromANullOneAndFailsOnBadValues()
+    {
+        var p = MITEBEX_XmlSerializerDeserializer.Instance;
+        var dom = new XmlDocument();
+        var root = dom.AppendChild(dom.CreateElement("r"));
+        p.SerializeIntoXmlNode_String(root, null, "s");
+        p.SerializeIntoXmlNode_Double(root, 0.1, "d");
+        root.AppendChild(dom.CreateElement("n")).InnerText = "x";
+
+        Assert.Null(p.FromParentXmlNode_String(root, "s", "def"));
+        Assert.Equal("def", p.FromParentXmlNode_String(root, "missing", "def"));
+        Assert.Equal(0.1, p.FromParentXmlNode_Double(root, "d", 0));
+        Assert.Throws<MITEBEX_DeserializationException>(() => p.FromParentXmlNode_Int32(root, "n", 0));
+    }
+}
+
+public class FolderDalTests
+{
+    [Fact]
+    public void SaveModesGuardOverwritesAndKeepBackups()
+    {
+        string folder;
+        var dal = ServiceTreeTests.NewFolderDal(new MITEBEX_RootService(), out folder);
+        var sa = MITEBEX_IdentityProfile.CreateSuperAdministrator();
+        var doc = new XmlDocument();
+        doc.LoadXml("<order><table>4</table></order>");
+        var key = new MITEBEX_StringCode("ord1");
+
+        dal.SaveData(doc.DocumentElement, key, MITEBEX_DataSourceSaveMode.DontAllowOverwrite, sa);
+        var again = Assert.Throws<MITEBEX_Exception>(() => dal.SaveData(doc.DocumentElement, key, MITEBEX_DataSourceSaveMode.DontAllowOverwrite, sa));
+        Assert.Equal(1235, again.Code);
+
+        doc.DocumentElement["table"].InnerText = "5";
+        var backups = dal.SaveData(doc.DocumentElement, key, MITEBEX_DataSourceSaveMode.AllowOverwriteWithBackup, sa);
+        Assert.Single(backups);
+        Assert.Equal("5", dal.LoadData(key, sa)["table"].InnerText);
+        Assert.Equal("4", dal.LoadBackupData(backups[0]).SelectSingleNode("//table").InnerText);
+        Assert.Single(dal.GetAllBackupDescriptors(key));
+
+        var found = dal.FindBySearchHandler("/order[table=$t]", new System.Collections.Generic.Dictionary<string, object> { { "t", "5" } }, sa);
+        Assert.Single(found);
+        Assert.Equal(0, dal.CountBySearchHandler("/order[table='9']", null, sa));
+
+        dal.DeleteData(key, sa);
+        Assert.False(dal.CheckDataExistence(key, sa));
+        Assert.Empty(dal.GetAllKeys());
+    }
+}
+
+public class SecurityTests
+{
+    [Fact]
+    public void FirstMatchingRuleDecidesAndUserRulesWinOverRoleRules()
+    {
+        var set = new MITEBEX_AuthorizationSet();
+        set.SetRoleAuthorization("waiters", MITEBEX_AuthorizationAction.Allow);
+        set.SetRoleAuthorization("*", MITEBEX_AuthorizationAction.Deny);
+        set.SetUserAuthorization("bob", MITEBEX_AuthorizationAction.Deny);
+        set.SetUserAuthorization("?", MITEBEX_AuthorizationAction.Deny);
+
+        Assert.Equal(MITEBEX_AuthorizationAction.Allow, set.EvaluateAuthorization(new MITEBEX_IdentityProfile("anna", "waiters")));
+        Assert.Equal(MITEBEX_AuthorizationAction.Deny, set.EvaluateAuthorization(new MITEBEX_IdentityProfile("carl", "cooks")));
+        Assert.Equal(MITEBEX_AuthorizationAction.Deny, set.EvaluateAuthorization(new MITEBEX_IdentityProfile("bob", "waiters")));
+        Assert.Equal(MITEBEX_AuthorizationAction.Allow, set.EvaluateAuthorization(MITEBEX_IdentityProfile.CreateSuperAdministrator()));
+        Assert.True(MITEBEX_IdentityProfile.CreateAnonymousUser().IsAnonymous);
+
+        var copy = new MITEBEX_AuthorizationSet();
+        copy.FromXmlString(set.ToXmlString(MITEBEX_EncodingXml.UTF8), MITEBEX_EncodingXml.None);
+        Assert.True(copy.IsUserDenied("bob"));
+        Assert.True(copy.IsRoleAllowed("waiters"));
+    }
+
+    [Fact]
+    public void RijndaelProviderEncryptsADocument()
+    {
+        MITEBEX_EncryptionProvider provider = MITEBEX_EncryptionProvider.GetNewProviderInstance<MITEBEX_RijndaelEncryptionProvider>();
+        var pair = provider.GetNewRandomKeyPair();
+        var src = new XmlDocument();
+        src.LoadXml("<conto><totale>12.50</totale></conto>");
+
+        XmlDocument enc = provider.GetEncryptedDom(src, string.Empty, pair.GetEncryptionKey());
+        Assert.DoesNotContain("12.50", enc.OuterXml);
+        Assert.Equal("EncryptedData", enc.DocumentElement.LocalName);
+        // Decrypting needs Mono's EncryptedXml to resolve a key by name, which it doesn't (GetDecryptionKey throws)
+    }
+}
+
+public class EconomyAndCodesTests
+{
+    [Fact]
+    public void RoundingToFiveCentsGoesHalfwayUp()
+    {
+        var r = MITEBEX_Rounding.GetNewRoundingAt5Cent_HalfwayRoundedUp();
+        Assert.Equal(1.25, r.Apply(1.225));
+        Assert.Equal(1.20, r.Apply(1.224));
+        Assert.Equal(1.224, new MITEBEX_Rounding().Apply(1.224));
+
+        var total = new MITEBEX_Price(2.5, "€") + new MITEBEX_Price(1.25, "€");
+        Assert.Equal(3.75, total.Value);
+        var back = new MITEBEX_Price();
+        back.FromXmlString(total.ToXmlString(MITEBEX_EncodingXml.UTF8), MITEBEX_EncodingXml.None);
+        Assert.Equal(total, back);
+    }
+
+    private class OrderCode : MITEBEX_PrefixedTimeCode
+    {
+        public OrderCode() { }
+        public OrderCode(string v) : base(v) { }
+        public override string Prefix { get { return "ORD"; } }
+    }
+
+    [Fact]
+    public void PrefixedTimeCodesAreUniqueAndCheckedWhenParsed()
+    {
+        var a = new OrderCode();
+        var b = new OrderCode();
+        Assert.NotEqual(a.Value, b.Value);
+        Assert.StartsWith("ORD", a.Value);
+        Assert.Equal(a.Value, new OrderCode(a.Value).Value);
+        var wrongPrefix = Assert.Throws<MITEBEX_ArgumentException>(() => new OrderCode("XYZ" + a.Value.Substring(3)));
+        Assert.Equal(1213, wrongPrefix.Code);
+    }
+}
+
+public class ProcessDriverTests
+{
+    [Fact]
+    public void DriverConfiguredFromXmlStartsTheProcess()
+    {
+        var dom = new XmlDocument();
+        dom.LoadXml("<process><name>eco</name><fileName>/bin/echo</fileName><arguments>conto pronto</arguments>"
+            + "<useShellExecute>false</useShellExecute><redirectStandardOutput>true</redirectStandardOutput></process>");
+        var driver = new MITEBEX_ProcessDriver();
+        driver.FromXmlNode(dom.DocumentElement);
+
+        Process p = driver.Start();
+        string output = driver.StandardOutput.ReadToEnd();
+        p.WaitForExit();
+        Assert.Equal("conto pronto", output.Trim());
+        Assert.Equal(0, driver.ExitCode);
+        Assert.Equal("eco", driver.Name);
+    }
+
+    [Fact]
+    public void ManagerKeepsItsDriversThroughXmlAndStartsThemAll()
+    {
+        var manager = new MITEBEX_ProcessesManager();
+        manager.FromXmlString("<processes>"
+            + "<processDriver><name>one</name><fileName>/bin/true</fileName><useShellExecute>false</useShellExecute></processDriver>"
+            + "<processDriver><name>two</name><fileName>/bin/false</fileName><useShellExecute>false</useShellExecute></processDriver>"
+            + "</processes>", MITEBEX_EncodingXml.None);
+        Assert.Equal(2, manager.Count);
+
+        var copy = new MITEBEX_ProcessesManager();
+        copy.FromXmlString(manager.ToXmlString(MITEBEX_EncodingXml.UTF8), MITEBEX_EncodingXml.None);
+        var drivers = (System.Collections.Generic.IList<MITEBEX_ProcessDriver>)copy;
+        Assert.Equal("one", drivers[0].Name);
+        Assert.Equal("two", drivers[1].Name);
+
+        copy.Start();
+        foreach (var d in drivers)
+            while (!d.HasExited) System.Threading.Thread.Sleep(20);
+        Assert.Equal(0, drivers[0].ExitCode);
+        Assert.Equal(1, drivers[1].ExitCode);
+    }
+}
+
+public class InternetCheckTests
+{
+    [Fact]
+    public void InternetCheckAnswersThroughTheWininetStandIn()
+    {
+        // the stand-in counts a non-loopback interface that is up as a connection, as the OS does
+        Assert.Equal(System.Net.NetworkInformation.NetworkInterface.GetIsNetworkAvailable(),
+            FenreTix.Classes.Web.MITEBEX_InternetCS.verificaConnessioneInternet());
+    }
+}

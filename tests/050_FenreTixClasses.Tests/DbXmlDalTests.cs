@@ -1,0 +1,52 @@
+using System;
+using System.Xml;
+using FenreTix.Classes.Codes;
+using FenreTix.Classes.DataSource;
+using FenreTix.Classes.Security;
+using FenreTix.Classes.Services;
+using FenreTix.Classes.Utils;
+using Xunit;
+
+public class DbXmlDalTests
+{
+    private static MITEBEX_DbXmlDAL NewDal()
+    {
+        string server = Environment.GetEnvironmentVariable("DUE_SQLSERVER");
+        Assert.False(string.IsNullOrEmpty(server), "DUE_SQLSERVER must name the SQL Server stand-in (e.g. 127.0.0.1,14330)");
+        // the DAL is configured from xml, as its data source list would configure it
+        var config = new XmlDocument();
+        config.LoadXml("<dal><codeString>orders</codeString>"
+            + "<connectionString>Data Source=" + server + ";Initial Catalog=FenreTix;User ID=sa;Password=x</connectionString>"
+            + "<loadCommand>XmlItems_Load</loadCommand><saveAllowOverwriteCommand>XmlItems_SaveAllowOverwrite</saveAllowOverwriteCommand>"
+            + "<saveDontAllowOverwriteCommand>XmlItems_SaveDontAllowOverwrite</saveDontAllowOverwriteCommand>"
+            + "<deleteCommand>XmlItems_Delete</deleteCommand><getAllCodesCommand>XmlItems_GetAllCodes</getAllCodesCommand>"
+            + "<checkDataExistenceCommand>XmlItems_CheckDataExistence</checkDataExistenceCommand></dal>");
+        var dal = new MITEBEX_DbXmlDAL(new MITEBEX_RootService());
+        dal.FromXmlNode(config.DocumentElement);
+        return dal;
+    }
+
+    [Fact]
+    public void ItemsAreSavedLoadedListedAndDeletedThroughTheStoredProcedures()
+    {
+        var dal = NewDal();
+        var sa = MITEBEX_IdentityProfile.CreateSuperAdministrator();
+        var key = new MITEBEX_StringCode("ord-" + Guid.NewGuid().ToString("N"));
+        var doc = new XmlDocument();
+        doc.LoadXml("<order><table>7</table></order>");
+
+        dal.SaveData(doc.DocumentElement, key, MITEBEX_DataSourceSaveMode.DontAllowOverwrite, sa);
+        Assert.True(dal.CheckDataExistence(key, sa));
+        Assert.Throws<System.Data.SqlClient.SqlException>(() => dal.SaveData(doc.DocumentElement, key, MITEBEX_DataSourceSaveMode.DontAllowOverwrite, sa));
+
+        doc.DocumentElement["table"].InnerText = "8";
+        dal.SaveData(doc.DocumentElement, key, MITEBEX_DataSourceSaveMode.AllowOverwrite, sa);
+        Assert.Equal("8", dal.LoadData(key, sa)["table"].InnerText);
+        Assert.Contains(dal.GetAllKeys(), k => k.Value == key.Value);
+
+        dal.DeleteData(key, sa);
+        Assert.False(dal.CheckDataExistence(key, sa));
+        var missing = Assert.Throws<MITEBEX_InvalidOperationException>(() => dal.LoadData(key, sa));
+        Assert.Equal(8882002, missing.Code);
+    }
+}

@@ -1,0 +1,44 @@
+using System.Drawing;
+using System.IO;
+using System.Xml;
+using FenreTix.Classes.Drawing;
+using FenreTix.Classes.Globalization;
+using FenreTix.Classes.Services;
+using FenreTix.Classes.Utils;
+using Xunit;
+
+public class GlobalizationTests
+{
+    [Fact]
+    public void FirstSupportedCultureIsTheDefaultAndBadNamesAreRefused()
+    {
+        var dom = new XmlDocument();
+        dom.LoadXml("<service><supportedCultures><cultureName>it-IT</cultureName><cultureName>en-US</cultureName></supportedCultures></service>");
+        var g = new MITEBEX_GlobalizationService(new MITEBEX_RootService());
+        g.FromXmlNode(dom.DocumentElement);
+        Assert.Equal("it-IT", g.RFC1766CultureName);
+        Assert.Equal(2, g.SupportedCultures.Count);
+
+        var bad = new XmlDocument();
+        bad.LoadXml("<service><supportedCultures><cultureName>xx-notaculture</cultureName></supportedCultures></service>");
+        var e = Assert.Throws<MITEBEX_DeserializationException>(() => new MITEBEX_GlobalizationService(new MITEBEX_RootService()).FromXmlNode(bad.DocumentElement));
+        Assert.Equal(810, Assert.IsType<MITEBEX_Exception>(e.InnerException).Code);
+    }
+}
+
+public class ThumbnailTests
+{
+    [Fact]
+    public void PngThumbnailFitsTheRequestedSize()
+    {
+        var svc = new MITEBEX_ThumbnailService(new MITEBEX_RootService());
+        using (var src = new Bitmap(200, 100))
+        {
+            using (var g = Graphics.FromImage(src)) g.Clear(Color.Red);
+            byte[] png;
+            svc.GeneratePNGThumbnail(src, out png, Color.White, new Size(50, 50));
+            using (var thumb = Image.FromStream(new MemoryStream(png)))
+                Assert.Equal(new Size(50, 50), thumb.Size);
+        }
+    }
+}
