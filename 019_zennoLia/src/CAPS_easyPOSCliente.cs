@@ -24,7 +24,7 @@ namespace zennoLia
     [Guid("5E48A05E-EDE1-4FC5-8913-793667021A71")]
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(2)]
-    public class easyPOSClienteClass : _easyPOSCliente, easyPOSCliente
+    public partial class easyPOSClienteClass : _easyPOSCliente, easyPOSCliente
     {
         /// <summary>
         /// Both arguments are marshaled [In, Out], so the caller passes variables and the COM side

@@ -5,7 +5,7 @@ using System.Runtime.InteropServices;
 namespace zennoLia
 {
    [ComImport, ClassInterface(ClassInterfaceType.None), Guid("3F5C160E-74EA-43A9-B8FA-16087BF33783"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-   public class CategoriaClass : _Categoria, Categoria
+   public partial class CategoriaClass : _Categoria, Categoria
    {
       [MethodImpl(MethodImplOptions.InternalCall), DispId(1610809385)]
       public virtual extern void loadCategorieVariazioni();

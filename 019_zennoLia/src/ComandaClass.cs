@@ -5,7 +5,7 @@ namespace zennoLia
     using System.Runtime.InteropServices;
 
     [ComImport, ComSourceInterfaces("zennoLia.__Comanda\0\0"), Guid("07C829BE-A0B8-4B72-9F46-CEC55A96EF8A"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
-    public class ComandaClass : _Comanda, Comanda, __Comanda_Event
+    public partial class ComandaClass : _Comanda, Comanda, __Comanda_Event
     {
         [DispId(0x68040021)]
         public virtual extern LinguaListino LinguaComanda { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }

@@ -27,7 +27,7 @@ namespace zennoLia {
         [System.Runtime.CompilerServices.SpecialName]
         [System.Runtime.InteropServices.DispId(1745027082)]
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        Utilities2bit.LinguaListino get_lingua();
+        LinguaListino get_lingua();
 
         /// <summary>
         /// The value goes in by ref with In and Out, so callers must pass a variable, and the
@@ -36,7 +36,7 @@ namespace zennoLia {
         [System.Runtime.CompilerServices.SpecialName]
         [System.Runtime.InteropServices.DispId(1745027082)]
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        void set_lingua([System.Runtime.InteropServices.In] [System.Runtime.InteropServices.Out] ref Utilities2bit.LinguaListino p0);
+        void set_lingua([System.Runtime.InteropServices.In] [System.Runtime.InteropServices.Out] ref LinguaListino p0);
 
         /// <summary>
         /// Every argument travels both ways, so any of them can come back altered.
@@ -167,6 +167,12 @@ namespace zennoLia {
         [System.Runtime.InteropServices.DispId(1610809344)]
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         void load();
+        [System.Runtime.InteropServices.DispId(1610809347)]
+        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        bool TotaleConsegneInCarico([System.Runtime.InteropServices.In] [System.Runtime.InteropServices.Out] ref System.DateTime oraTarget, [System.Runtime.InteropServices.In] [System.Runtime.InteropServices.Out] ref int retTotConsegne_RitCli, [System.Runtime.InteropServices.In] [System.Runtime.InteropServices.Out] ref int retTotConsegne_ConsDom, [System.Runtime.InteropServices.In] [System.Runtime.InteropServices.Out] ref int retTotConsegne_Banco);
+        [System.Runtime.InteropServices.DispId(1610809348)]
+        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        int MaxConsegnePossibili_TuttiCDPAsporto();
     }
 
     [System.Runtime.InteropServices.ComImport]

@@ -4,7 +4,7 @@ namespace zennoLia
     [System.Runtime.InteropServices.GuidAttribute("CE890069-BCFC-4B06-8446-CB2786F22550")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(2)))]
-    public class Pietanze_DatiUlterioriClass : Pietanze_DatiUlteriori, _Pietanze_DatiUlteriori
+    public partial class Pietanze_DatiUlterioriClass : Pietanze_DatiUlteriori, _Pietanze_DatiUlteriori
     {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(1745027085)]

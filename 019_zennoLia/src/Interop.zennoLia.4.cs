@@ -8,7 +8,7 @@ namespace zennoLia
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(2)]
     [ComImport]
-    public class RistampaDocClass : _RistampaDoc, RistampaDoc
+    public partial class RistampaDocClass : _RistampaDoc, RistampaDoc
     {
         [DispId(0x68030004)]
         [MethodImpl(MethodImplOptions.InternalCall)]
@@ -47,7 +47,7 @@ namespace zennoLia
     [TypeLibType(2)]
     [Guid("39156CD0-6B4F-4462-99E7-57E29D28DCC3")]
     [ClassInterface(ClassInterfaceType.None)]
-    public class SalaClass : _Sala, Sala
+    public partial class SalaClass : _Sala, Sala
     {
         [DispId(0x6803000B)]
         [MethodImpl(MethodImplOptions.InternalCall)]
@@ -124,7 +124,7 @@ namespace zennoLia
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(2)]
     [ComImport]
-    public class ScontoClass : _Sconto, Sconto
+    public partial class ScontoClass : _Sconto, Sconto
     {
         [DispId(0x68030003)]
         [MethodImpl(MethodImplOptions.InternalCall)]
@@ -190,15 +190,6 @@ namespace zennoLia
         public virtual extern Pietanza getPietanzaTrasporto();
     }
 
-    [Guid("DF9F4398-AF05-4C7A-9F32-296E10977745")]
-    public enum StatoImportConsegna
-    {
-        ic_Ok = 1,
-        ic_ConsegnaDuplicata = 2,
-        ic_Errore = -1,
-        id_ChiaveTrasferimentoNonTrovata = 3
-    }
-
     [ComImport]
     [ClassInterface(ClassInterfaceType.None)]
     [ComConversionLoss]
@@ -210,13 +201,6 @@ namespace zennoLia
         [DispId(0x60030001)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern Comanda GetComandaDocumento([In, Out] ref kkTipoDocumento TipoDocumento, [In, Out, MarshalAs(UnmanagedType.Interface)] ref Tavolo TavoloRif);
-    }
-
-    [StructLayout(LayoutKind.Sequential, Pack = 4), Guid("1E690533-B21C-42EE-8D46-86B575EB46A2")]
-    public struct StrutturaDescrizione
-    {
-        [MarshalAs(UnmanagedType.ByValArray, ArraySubType = (UnmanagedType)80, SizeConst = 4)]
-        public descrizioneElemento[] descrizioneLingua;
     }
 
     [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(2), ComSourceInterfaces("zennoLia.__SyncroLocalData\0\0"), Guid("9969A351-BAA6-4658-8A7B-EF4A4360145E")]

@@ -5,10 +5,13 @@ namespace zennoLia
     using System.Runtime.InteropServices;
 
     [ComImport, Guid("4356C5D8-7A24-4CBA-BCE2-884AA6981806"), TypeLibType((short) 2), ComConversionLoss, ClassInterface((short) 0)]
-    public class categoriaVariazioniClass : _categoriaVariazioni, categoriaVariazioni
+    public partial class categoriaVariazioniClass : _categoriaVariazioni, categoriaVariazioni
     {
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6003000d)]
         public virtual extern void load([In, Out] ref int id);
+
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6003000b)]
+        public virtual extern void loadEx_1([In, Out] ref int id, [In, Out, MarshalAs(UnmanagedType.BStr)] ref string LDdescrizione, [In, Out, MarshalAs(UnmanagedType.BStr)] ref string LDDescrizionePulsante, [In, Out] ref int LDColoreTesto, [In, Out] ref int LDColorePulsante, [In, Out] ref short LDFiltroPietanza, [In, Out, MarshalAs(UnmanagedType.SafeArray, SafeArraySubType = VarEnum.VT_RECORD, SafeArrayUserDefinedSubType = typeof(descrizioneElemento))] ref Array LDVettoreDescrizioni);
 
         [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x68030002)]
         [return: MarshalAs(UnmanagedType.BStr)]
@@ -64,16 +67,6 @@ namespace zennoLia
 
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030004)]
         public virtual extern int MaxConsegnePossibili_TuttiCDPAsporto();
-    }
-
-    [Guid("841B63AD-39BE-4549-962F-96B34AE0925C"), StructLayout(LayoutKind.Sequential, Pack=4)]
-    public struct comandaLight
-    {
-        public OptionManager.tipoConsegnaAsporto tipoComanda;
-        public int idComanda;
-        [MarshalAs(UnmanagedType.BStr)]
-        public string cliente;
-        public DateTime ora;
     }
 
     [ComImport, TypeLibType((short) 2), Guid("707B2FE4-DAF0-4CC1-89F4-F577DC6C4DBF"), ClassInterface((short) 0)]

@@ -66,7 +66,13 @@ namespace zennoLia
     public enum kTipoVariazione
     {
         k_Aggiunta = 1,
-        k_Diminuzione = -1
+        k_Diminuzione = -1,
+        // The names the callers use for these values
+        ktvAggiunta = k_Aggiunta,
+        ktvDiminuzione = k_Diminuzione,
+        kTipoVariazione_Up = k_Aggiunta,
+        kTipoVariazione_Down = k_Diminuzione,
+        Pizza = k_Aggiunta
     }
     
     [Guid("5AD76659-A426-4579-98F4-4F88274A1598")]
@@ -133,17 +139,6 @@ namespace zennoLia
         kkSospeso
     }
     
-    [ComImport()]
-    [ClassInterface(ClassInterfaceType.None)]
-    [Guid("5230992B-B4D8-4DA7-8896-964496229ED2")]
-    [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class listaIngredientiClass : _listaIngredienti, listaIngredienti
-    {
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        [DispId(1610809344)]
-        public virtual extern void aggiungiIngrediente([In, Out] ref int idIngrediente, [In, Out] ref int idPietanza, [In, Out] ref int idCategoria, [In, Out, MarshalAs(UnmanagedType.BStr)] ref string descrizioneIngrediente, [In, Out, MarshalAs(UnmanagedType.BStr)] ref string descrizioneBreveIngrediente);
-    }
-    
     [Guid("9F919374-75BB-4906-85EB-A65AE67175E8")]
     public enum methodSendMailType
     {
@@ -173,7 +168,9 @@ namespace zennoLia
         ordinamentoComanda_RaggruppatoCategoriaTurno_AlfabeticoAZ = 8,
         ordinamentoComanda_Codice = 9,
         ordinamentoComanda_CodiceDecrescente = 10,
-        ordinamentoComanda_Menu_Cat_Descr = 11
+        ordinamentoComanda_Menu_Cat_Descr = 11,
+        // The names the callers use for these values
+        Tutte = ordinamentoComanda_Crescente
     }
     
     [Guid("886F9B48-2287-4330-BE66-3A03399753CB")]
@@ -315,7 +312,25 @@ namespace zennoLia
         stato_CaffeAlTavolo = -7,
         stato_preordine = -8,
         stato_PortatoPreconto = -9,
-        stato_HasSoloCoperti = -10
+        stato_HasSoloCoperti = -10,
+        // The names the callers use for these values
+        TAVOLO_FISSO_VUOTO = stato_libero,
+        TAVOLO_APERTO = stato_occupato,
+        statoOccupato = stato_occupato,
+        TAVOLO_DISABLED = stato_disattivato,
+        TAVOLO_ASSOCIATO_UNITO = stato_doppio,
+        TAVOLO_DISABILITATO_SALA = stato_doppio_disattivato,
+        TAVOLO_PRENOTATO = stato_prenotato,
+        statoOccupatoComandaNonStampata = stato_InOrdinazione,
+        Tavolo_StaServendo = stato_InOrdinazione,
+        statoInConto = stato_ConConto,
+        TAVOLO_CONTO_STAMPATO = stato_ConConto,
+        TAVOLO_COMANDA_CONCLUSA = stato_AttesaConto,
+        PRECONTO = stato_PortatoPreconto,
+        Tavolo_Richiamato = -11,
+        Tavolo_Pagato = -12,
+        Tavolo_ReportVoU = -13,
+        Tavolo_StaBloccato = -14
     }
     
     [Guid("BBFC50A2-6661-47FD-8365-EAC5F535E739")]

@@ -41,7 +41,9 @@ namespace zennoLia
         /// This member is set to -1 explicitly, so it stays outside the 0 to 4 range the other
         /// members take implicitly.
         /// </summary>
-        lingua_Nessuna = -1
+        lingua_Nessuna = -1,
+        // The names the callers use for these values
+        linguaPrincFastBasic = lingua_Default
     }
 
     /// <summary>

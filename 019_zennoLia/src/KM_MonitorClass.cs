@@ -5,7 +5,7 @@ namespace zennoLia
     using System.Runtime.InteropServices;
 
     [ComImport, TypeLibType((short) 2), Guid("38F43C0B-4268-4EB6-82B3-8BC05DA511F4"), ClassInterface((short) 0)]
-    public class KM_MonitorClass : _KM_Monitor, KM_Monitor
+    public partial class KM_MonitorClass : _KM_Monitor, KM_Monitor
     {
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60048007)]
         public virtual extern bool Carica([In, Out] ref int idMonitor);

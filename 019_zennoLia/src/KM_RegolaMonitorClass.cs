@@ -12,7 +12,7 @@ namespace zennoLia
     using System.Runtime.InteropServices;
 
     [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("784AFF0D-F447-4466-8DA1-9C3DAF605DE5"), ClassInterface(ClassInterfaceType.None)]
-    public class KM_RegolaMonitorClass : _KM_RegolaMonitor, KM_RegolaMonitor
+    public partial class KM_RegolaMonitorClass : _KM_RegolaMonitor, KM_RegolaMonitor
     {
         /// <summary>
         /// idRegola is passed by reference in both directions, so the COM side may change the

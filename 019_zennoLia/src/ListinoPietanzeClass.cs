@@ -11,7 +11,7 @@ namespace zennoLia
     using System.Runtime.CompilerServices;
 
     [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None), Guid("00234397-D5CC-4E35-9F3A-8D742F1481E9")]
-    public class ListinoPietanzeClass : _ListinoPietanze, ListinoPietanze
+    public partial class ListinoPietanzeClass : _ListinoPietanze, ListinoPietanze
     {
         [DispId(0x60030006), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void load();

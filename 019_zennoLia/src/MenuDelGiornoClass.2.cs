@@ -5,7 +5,7 @@ namespace zennoLia
     using System.Runtime.InteropServices;
 
     [ComImport, TypeLibType((short) 2), Guid("AB8BE83D-8548-49CA-B19A-10A6721D781A"), ClassInterface((short) 0)]
-    public class MenuDelGiornoClass : _MenuDelGiorno, MenuDelGiorno
+    public partial class MenuDelGiornoClass : _MenuDelGiorno, MenuDelGiorno
     {
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6804800a), SpecialName]
         public virtual extern int get_IdMenu();

@@ -10,7 +10,7 @@ namespace zennoLia
     using System.Runtime.InteropServices;
 
     [TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("A298A0A6-EB81-4F7E-84CD-65584DDAA3B9"), ClassInterface(ClassInterfaceType.None), ComImport]
-    public class MenuFissoClass : _MenuFisso, MenuFisso
+    public partial class MenuFissoClass : _MenuFisso, MenuFisso
     {
         /// <summary>
         /// Here setters come before getters, but the shared DispId, not the order in the class,

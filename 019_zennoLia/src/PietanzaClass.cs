@@ -8,7 +8,7 @@ namespace zennoLia;
 [ClassInterface(ClassInterfaceType.None)]
 [TypeLibType((short)2)]
 [Guid("EE9CD1CD-B5D9-40CE-9375-198B1F431968")]
-public class PietanzaClass : _Pietanza, Pietanza
+public partial class PietanzaClass : _Pietanza, Pietanza
 {
     [DispId(1610809459)]
     [MethodImpl(MethodImplOptions.InternalCall)]

@@ -40,7 +40,7 @@ public class ConfigurazioneDatiClass : _ConfigurazioneDati, ConfigurazioneDati
 [ClassInterface(ClassInterfaceType.None)]
 [ComConversionLoss]
 [Guid("A87CD22E-62F7-4CD2-9D70-4A9461C309FF")]
-public class ContoClass : _Conto, Conto
+public partial class ContoClass : _Conto, Conto
 {
     /// <summary>
     /// The result is marshalled as a COM interface pointer and typed as Conto, so callers use it

@@ -8,7 +8,7 @@ namespace zennoLia
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[Guid("AC92CD91-A4FB-457A-A023-3850B83708ED")]
-	public class PonyClass : _Pony, Pony
+	public partial class PonyClass : _Pony, Pony
 	{
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809354)]

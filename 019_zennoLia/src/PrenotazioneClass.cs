@@ -16,7 +16,7 @@ namespace zennoLia
 	/// The class PrenotazioneClass wraps the class for OLE server zennoLia.Prenotazione
 	/// </summary>
 	[ComImport, ComConversionLoss, TypeLibType(2), Guid("FE908797-76F7-48D1-9A02-AB732EB29ABC"), ClassInterface(ClassInterfaceType.None)]
-	public class PrenotazioneClass : _Prenotazione, Prenotazione
+	public partial class PrenotazioneClass : _Prenotazione, Prenotazione
 	{
 		/// <summary>
 		/// The id setter takes its argument by reference, as every setter here does, so a literal

@@ -14,7 +14,7 @@ namespace zennoLia
 	/// The class PrinterDeviceClass wraps the class for OLE server zennoLia.PrinterDevice
 	/// </summary>
 	[ComImport, ClassInterface(ClassInterfaceType.None), Guid("E2A06796-CFC4-4C94-935F-49D4B0887785"), TypeLibType(2), ComConversionLoss]
-	public class PrinterDeviceClass : _PrinterDevice, PrinterDevice
+	public partial class PrinterDeviceClass : _PrinterDevice, PrinterDevice
 	{
 		/// <summary>
 		/// The name setter passes the string as a BSTR by reference, so the server may replace the

@@ -20,7 +20,7 @@ namespace zennoLia
 	[TypeLibType(2)]
 	[Guid("C935EB35-2DC0-410C-8616-313BC2189A33")]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class Promozioni_CaratteristicheClass : _Promozioni_Caratteristiche, Promozioni_Caratteristiche
+	public partial class Promozioni_CaratteristicheClass : _Promozioni_Caratteristiche, Promozioni_Caratteristiche
 	{
 		/// <summary>
 		/// set_id and get_id share DispId 0x68030009 and form one property; because the setter

@@ -7,7 +7,7 @@ namespace zennoLia
 [ComImport]
 [ClassInterface(ClassInterfaceType.None)]
 [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-public class Promozioni_DettagliClass : _Promozioni_Dettagli, Promozioni_Dettagli
+public partial class Promozioni_DettagliClass : _Promozioni_Dettagli, Promozioni_Dettagli
 {
     [DispId(1745027087)]
     public extern virtual void set_id([In][Out] ref int p0);

@@ -7,7 +7,7 @@ namespace zennoLia
 [ComImport]
 [ClassInterface(ClassInterfaceType.None)]
 [TypeLibType(TypeLibTypeFlags.FCanCreate)]
-public class Promozioni_GruppiClass : _Promozioni_Gruppi, Promozioni_Gruppi
+public partial class Promozioni_GruppiClass : _Promozioni_Gruppi, Promozioni_Gruppi
 {
     [DispId(1745027079)]
     public extern virtual void set_id([In][Out] ref int p0);

@@ -8,7 +8,7 @@ namespace zennoLia {
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
     [System.Runtime.InteropServices.ComConversionLossAttribute()]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(2)))]
-    public class RigaComandaClass : _RigaComanda, RigaComanda {
+    public partial class RigaComandaClass : _RigaComanda, RigaComanda {
         
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(1745027141)]

@@ -5,16 +5,8 @@ using System.Runtime.InteropServices;
 using Utilities2bit;
 namespace zennoLia
 {
-    [Guid("AC791005-E31D-4F11-B959-48CB2BF0B938")]
-    public enum TipoPremioPietanza
-    {
-        TipoPremioPietanza_NO,
-        TipoPremioPietanza_SiPerc,
-        TipoPremioPietanza_SiVal,
-        TipoPremioPietanza_SiValLibero
-    }
     [ComImport, ComConversionLoss, Guid("765c8156-78ae-4b6b-8a27-daa7c888dc4b"), TypeLibType(2), ClassInterface(ClassInterfaceType.None)]
-    public class TavoloClass : _Tavolo, Tavolo
+    public partial class TavoloClass : _Tavolo, Tavolo
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1610809390)]
         public virtual extern void separaTavolo();
@@ -166,17 +158,5 @@ namespace zennoLia
         public virtual extern double get_ImportoComandaAssociata();
         [DispId(1745027073), SpecialName, MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
         public virtual extern void set_ImportoComandaAssociata([In, Out] ref double p0);
-    }
-    [Guid("C8163A79-1CA7-4413-A946-EDAB02CCA71D")]
-    public enum TipoRigaComanda
-    {
-        TRC_RigaComanda,
-        TRC_RigaComanda_Promo,
-        TRC_RigaComanda_Acconto,
-        TRC_RigaComanda_Premio,
-        TRC_RigaSconto_Manuale = 11,
-        TRC_RigaSconto_Fidelity = 12,
-        TRC_RigaSconto_Promo = 13,
-        TRC_RigaServizio = 20
     }
 }

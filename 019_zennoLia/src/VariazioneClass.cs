@@ -5,7 +5,7 @@ namespace zennoLia
     using stdole;
 
     [ComImport, ClassInterface(ClassInterfaceType.None), ComConversionLoss, Guid("BAE9AD39-BD1A-4E77-9F1D-4CD12BB23696"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class VariazioneClass : _Variazione, Variazione
+    public partial class VariazioneClass : _Variazione, Variazione
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x6003005D)]
         public virtual extern double GetPrezzoVariazioneFormatoPorzione([In, Out] ref short formato, [In, Out] ref double porzione, [In, Out] ref short idListino, [In, Out] ref bool isDiminuzione);

@@ -36,11 +36,11 @@ namespace zennoLia
         [DispId(0x60030025)]
         void SetListino([In, Out, MarshalAs(UnmanagedType.Interface)] ref ListinoPietanze Listino);
         [DispId(0x60030026)]
-        void loadExFromBackup([In, Out] ref int id, [In, Out] ref bool aggiornaStato, [Optional, In, Out, DefaultParameterValue((Enum) ordinamentoComanda.ordinamentoComanda_Crescente)] ref ordinamentoComanda tipoOrdinamentoComanda, [Optional, In, Out, DefaultParameterValue(false)] ref bool applicaCriteriOrdinamento, [Optional, In, Out, DefaultParameterValue((Enum) LinguaListino.lingua_Default)] ref LinguaListino LinguaComanda);
+        void loadExFromBackup([In, Out] ref int id, [In, Out] ref bool aggiornaStato, [Optional, In, Out, DefaultParameterValue(ordinamentoComanda.ordinamentoComanda_Crescente)] ref ordinamentoComanda tipoOrdinamentoComanda, [Optional, In, Out, DefaultParameterValue(false)] ref bool applicaCriteriOrdinamento, [Optional, In, Out, DefaultParameterValue(LinguaListino.lingua_Default)] ref LinguaListino LinguaComanda);
         [DispId(0x60030027)]
-        void loadExFromBackupAndConto([In, Out] ref int id, [In, Out] ref int idConto, [In, Out] ref bool aggiornaStato, [Optional, In, Out, DefaultParameterValue((Enum) ordinamentoComanda.ordinamentoComanda_Crescente)] ref ordinamentoComanda tipoOrdinamentoComanda, [Optional, In, Out, DefaultParameterValue(false)] ref bool applicaCriteriOrdinamento, [Optional, In, Out, DefaultParameterValue((Enum) LinguaListino.lingua_Default)] ref LinguaListino LinguaComanda);
+        void loadExFromBackupAndConto([In, Out] ref int id, [In, Out] ref int idConto, [In, Out] ref bool aggiornaStato, [Optional, In, Out, DefaultParameterValue(ordinamentoComanda.ordinamentoComanda_Crescente)] ref ordinamentoComanda tipoOrdinamentoComanda, [Optional, In, Out, DefaultParameterValue(false)] ref bool applicaCriteriOrdinamento, [Optional, In, Out, DefaultParameterValue(LinguaListino.lingua_Default)] ref LinguaListino LinguaComanda);
         [DispId(0x60030028)]
-        void loadEx([In, Out] ref int id, [In, Out] ref bool aggiornaStato, [Optional, In, Out, DefaultParameterValue((Enum) ordinamentoComanda.ordinamentoComanda_Crescente)] ref ordinamentoComanda tipoOrdinamentoComanda, [Optional, In, Out, DefaultParameterValue(false)] ref bool applicaCriteriOrdinamento, [Optional, In, Out, DefaultParameterValue((Enum) LinguaListino.lingua_Default)] ref LinguaListino LinguaComanda);
+        void loadEx([In, Out] ref int id, [In, Out] ref bool aggiornaStato, [Optional, In, Out, DefaultParameterValue(ordinamentoComanda.ordinamentoComanda_Crescente)] ref ordinamentoComanda tipoOrdinamentoComanda, [Optional, In, Out, DefaultParameterValue(false)] ref bool applicaCriteriOrdinamento, [Optional, In, Out, DefaultParameterValue(LinguaListino.lingua_Default)] ref LinguaListino LinguaComanda);
         [DispId(0x6003002A)]
         void riabilitaRiga([In, Out] ref int idRiga);
         [DispId(0x6003002B)]

@@ -538,12 +538,12 @@ namespace zennoLia
         }
 
         /// <summary>
-        /// Runs the instance's finalization logic directly, then tells the garbage collector not to
+        /// Releases the sinks directly, then tells the garbage collector not to
         /// call the finalizer for this object, so it does not run twice.
         /// </summary>
         public void Dispose()
         {
-            this.Finalize();
+            this.ReleaseSinks();
             GC.SuppressFinalize(this);
         }
     }

@@ -161,12 +161,12 @@ namespace zennoLia
         }
 
         /// <summary>
-        /// Runs the instance's finalization logic directly, then tells the garbage collector not to
+        /// Releases the sinks directly, then tells the garbage collector not to
         /// call the finalizer for this object.
         /// </summary>
         public void Dispose()
         {
-            this.Finalize();
+            this.ReleaseSinks();
             GC.SuppressFinalize(this);
         }
     }

@@ -11,7 +11,7 @@ namespace zennoLia
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComConversionLoss]
-	public class consegnaAsportoClass : _consegnaAsporto, consegnaAsporto
+	public partial class consegnaAsportoClass : _consegnaAsporto, consegnaAsporto
 	{
 		//
 		// Summary:

@@ -2,7 +2,7 @@
  * Lists four document kinds numbered 0 to 3 in declaration order, so docConto_ScontrinoFiscale is
  * 3.
  */
-namespace zennoLia
+namespace OptionManager
 {
     using System.Runtime.InteropServices;
 

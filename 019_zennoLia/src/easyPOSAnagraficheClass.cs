@@ -21,7 +21,7 @@ namespace zennoLia
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [ComImport]
-    public class easyPOSAnagraficheClass : _easyPOSAnagrafiche, easyPOSAnagrafiche, __easyPOSAnagrafiche_Event
+    public partial class easyPOSAnagraficheClass : _easyPOSAnagrafiche, easyPOSAnagrafiche, __easyPOSAnagrafiche_Event
     {
         // Methods
         [MethodImpl(MethodImplOptions.InternalCall)]

@@ -8,7 +8,7 @@ namespace zennoLia
     [TypeLibType((short)2)]
     [ComConversionLoss]
     [ClassInterface((short)0)]
-    public class VariazioneRigaComandaClass : _VariazioneRigaComanda, VariazioneRigaComanda
+    public partial class VariazioneRigaComandaClass : _VariazioneRigaComanda, VariazioneRigaComanda
     {
         [DispId(1745027090)]
         [MethodImpl(MethodImplOptions.InternalCall)]
@@ -157,7 +157,7 @@ namespace zennoLia
     [Guid("18ABC461-8114-4285-9839-95B8873826F9")]
     [ClassInterface((short)0)]
     [TypeLibType((short)2)]
-    public class ZonaConsegnaClass : _ZonaConsegna, ZonaConsegna
+    public partial class ZonaConsegnaClass : _ZonaConsegna, ZonaConsegna
     {
         [DispId(1610809349)]
         [MethodImpl(MethodImplOptions.InternalCall)]
@@ -213,118 +213,4 @@ namespace zennoLia
 
 namespace zennoLia
 {
-    [Guid("E4E70B00-8866-4A2F-AD8E-8CF014177E8E")]
-    [TypeLibType((short)4304)]
-    [ComImport]
-    public interface _AnagraficaSconti
-    {
-        [DispId(1610809347)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        bool AddNew([In] [Out] ref kTipoSconto TipoSconto, [In] [Out] ref double Valore, [In] [Out] ref int Posizione);
-
-        [DispId(1610809348)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        bool Modify([In] [Out] ref int id, [In] [Out] ref kTipoSconto TipoSconto, [In] [Out] ref double Valore, [In] [Out] ref int Posizione);
-
-        [DispId(1610809349)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        bool Delete([In] [Out] ref int id);
-    }
-
-    [Guid("C8DD7096-78EB-4785-BC7E-1F32D59D4A83")]
-    [TypeLibType((short)4304)]
-    [ComImport]
-    public interface _BancaCliente
-    {
-        [DispId(1610809353)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void init([In] [Out] ref int id, [In] [Out] ref int idCli);
-
-        [DispId(1610809354)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void nuovaBanca();
-
-        [DispId(1610809355)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void eliminaBanca();
-
-        [DispId(1745027080)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        int get_id();
-
-        [DispId(1745027080)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void set_id([In] [Out] ref int p0);
-
-        [DispId(1745027079)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string get_nome();
-
-        [DispId(1745027079)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void set_nome([In] [Out] [MarshalAs(UnmanagedType.BStr)] ref string p0);
-
-        [DispId(1745027078)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string get_filiale();
-
-        [DispId(1745027078)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void set_filiale([In] [Out] [MarshalAs(UnmanagedType.BStr)] ref string p0);
-
-        [DispId(1745027077)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        int get_idClienteBanca();
-
-        [DispId(1745027077)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void set_idClienteBanca([In] [Out] ref int p0);
-
-        [DispId(1745027076)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string get_ABI();
-
-        [DispId(1745027076)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void set_ABI([In] [Out] [MarshalAs(UnmanagedType.BStr)] ref string p0);
-
-        [DispId(1745027075)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string get_CAB();
-
-        [DispId(1745027075)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void set_CAB([In] [Out] [MarshalAs(UnmanagedType.BStr)] ref string p0);
-
-        [DispId(1745027074)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string get_CIN();
-
-        [DispId(1745027074)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void set_CIN([In] [Out] [MarshalAs(UnmanagedType.BStr)] ref string p0);
-
-        [DispId(1745027073)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string get_SIA();
-
-        [DispId(1745027073)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void set_SIA([In] [Out] [MarshalAs(UnmanagedType.BStr)] ref string p0);
-
-        [DispId(1745027072)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        [return: MarshalAs(UnmanagedType.BStr)]
-        string get_contoCorrente();
-
-        [DispId(1745027072)]
-        [MethodImpl(MethodImplOptions.InternalCall)]
-        void set_contoCorrente([In] [Out] [MarshalAs(UnmanagedType.BStr)] ref string p0);
-    }
 }

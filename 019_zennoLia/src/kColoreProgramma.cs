@@ -2,7 +2,7 @@
  * Four colour choices valued 0 to 3 in order, with kColoreProgramma_Nero at 3, so reordering
  * changes the integer each name carries across COM.
  */
-namespace zennoLia
+namespace OptionManager
 {
     using System.Runtime.InteropServices;
 

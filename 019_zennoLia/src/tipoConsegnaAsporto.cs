@@ -1,7 +1,7 @@
 /*
  * Three delivery modes numbered 0 to 2 in declaration order; consegna_ComandaAlBanco is 2.
  */
-namespace zennoLia
+namespace OptionManager
 {
     using System.Runtime.InteropServices;
 

@@ -9,7 +9,7 @@ namespace zennoLia
     [TypeLibType(2)]
     [Guid("13252C54-FC30-4EEA-ABAE-FB9DE5B71DB0")]
     [ClassInterface(ClassInterfaceType.None)]
-    public class Promozioni_TestateClass : _Promozioni_Testate, Promozioni_Testate
+    public partial class Promozioni_TestateClass : _Promozioni_Testate, Promozioni_Testate
     {
         [DispId(1745027076)]
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]

@@ -8,7 +8,7 @@ namespace zennoLia
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [ComImport()]
-    public class easyPOS_FideltyCardClass : _easyPOS_FideltyCard, easyPOS_FideltyCard
+    public partial class easyPOS_FideltyCardClass : _easyPOS_FideltyCard, easyPOS_FideltyCard
     {
         // Methods
         [MethodImpl(MethodImplOptions.InternalCall)]
@@ -54,7 +54,7 @@ namespace zennoLia
     [ComImport()]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [ComConversionLoss]
-    public class easyposDestinazioniClienteClass : _easyposDestinazioniCliente, easyposDestinazioniCliente
+    public partial class easyposDestinazioniClienteClass : _easyposDestinazioniCliente, easyposDestinazioniCliente
     {
         // Methods
         [MethodImpl(MethodImplOptions.InternalCall)]
@@ -131,65 +131,6 @@ namespace zennoLia
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68020001)]
         public virtual extern void set_telefono2([In, Out, MarshalAs(UnmanagedType.BStr)] ref string p0);
     }
-    
-    [StructLayout(LayoutKind.Sequential, Pack=4), Guid("16489CB2-7EAC-4E3B-9612-21DD9F23E8F9")]
-    public struct elementoMatch
-    {
-        // Fields
-        [MarshalAs(UnmanagedType.I4)]
-        public int idPietanza;
-        [MarshalAs(UnmanagedType.I4)]
-        public int idCategoria;
-    }
-    
-    [Guid("037EC610-F901-4A5B-99C9-05AD42994FAB")]
-    public enum formaTavolo
-    {
-        formaTavolo_Rettangolo = 0,
-        formaTavolo_Ovale = 1,
-        formaTavolo_L = 2
-    }
-    
-    [Guid("5E583B9C-A5CA-4EB7-BEF7-5E8D1ED5C925")]
-    public enum formatiPietanza
-    {
-        formato_Nessuno = -1,
-        formato_Mezza = 1,
-        formato_Quarto = 2,
-        formato_Terzo = 7,
-        formato_Personalizzato1 = 3,
-        formato_Personalizzato2 = 4,
-        formato_Personalizzato3 = 5,
-        formato_Personalizzato4 = 6,
-        formato_Rimuovi = 7
-    }
-    
-    [Guid("C1B67E83-92D2-45BE-9C38-0ADB3D21BB12")]
-    public enum funzioniPersonalizzate_GestioneTavolo
-    {
-        funzionePersonalizzata_NessunaFunzione = 0,
-        funzionePersonalizzata_CreaPreconto = 1,
-        funzionePersonalizzata_CreaPrecontoDefinitivo = 2,
-        funzionePersonalizzata_ApriCassetto = 3,
-        funzionePersonalizzata_StampaScontrinoFiscale = 4,
-        funzionePersonalizzata_apriStampaScontrinoFiscale = 5,
-        funzionePersonalizzata_CreaDocumento = 6,
-        funzionePersonalizzata_LeggiTessera = 7,
-        funzionePersonalizzata_CreaSospeso = 8,
-        funzionePersonalizzata_SelezioneCliente1 = 9,
-        funzionePersonalizzata_SelezioneCliente2 = 10,
-        funzionePersonalizzata_FatturaNonIntestata = 11,
-        funzionePersonalizzata_RicevutaNonIntestata = 12,
-        funzionePersonalizzata_FatturaVeloce = 13,
-        funzionePersonalizzata_RicevutaVeloce = 14,
-        funzionePersonalizzata_ScontrinoCreditoVeloce = 15,
-        funzionePersonalizzata_RistampaDocumento = 16,
-        funzionePersonalizzata_InterrogazioneSaldoFidelity = 17,
-        funzionePersonalizzata_VariazioneDescrittivaLibera = 18,
-        funzionePersonalizzata_StoricoComande = 19,
-        funzionePersonalizzata_StampaVeloceScontrinoBuoniPasto = 20,
-        funzionePersonalizzata_StampaVeloceRicevutaBuoniPasto = 21
-    }
 
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
@@ -204,17 +145,5 @@ namespace zennoLia
         public virtual extern OptionManager.coloriTavolo coloreStato([In, Out] ref statiTavolo idStato);
         [DispId(0x60030004), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern OptionManager.coloriTavolo coloreStatoByIndex([In, Out] ref int idIndex);
-    }
-    
-    [Guid("A25BF6F4-1DF4-4CEC-80B7-E2C66D134CA0"), StructLayout(LayoutKind.Sequential, Pack=4)]
-    public struct infoDocumento
-    {
-        // Fields
-        [MarshalAs(UnmanagedType.I4)]
-        public int m_idTestataDocumento;
-        [MarshalAs(UnmanagedType.I4)]
-        public OptionManager.documentoConto m_TipoDocumento;
-        [MarshalAs(UnmanagedType.BStr)]
-        public string m_connessioneP;
     }
 }

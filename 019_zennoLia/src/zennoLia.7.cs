@@ -9,7 +9,7 @@ namespace zennoLia
 	[ClassInterface(ClassInterfaceType.None)]
 	[Guid("7142414a-ba9a-4d3a-8702-b7e518419046")]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
-	public class CentroProduzioneClass : _CentroProduzione, CentroProduzione
+	public partial class CentroProduzioneClass : _CentroProduzione, CentroProduzione
 	{
 		[DispId(1610809363)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]

@@ -3,36 +3,13 @@ namespace zennoLia
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
 
-	[Guid("61E674B5-489B-414D-BE76-B370D66F7100")]
-	public enum KKDocumentoMagazzino
-	{
-        kMovimenti,
-        kOrdiniCliente,
-        kOrdiniFornitore,
-        kDdt,
-        kFattureCl,
-        kFattureforn,
-        kScadenziariocl,
-        kScadenziarioForn,
-        kPreventivo,
-        kScontrini,
-        kEstrattoconto,
-        KStatistica1,
-        KStatistica2,
-        KStatistica3,
-        kFax,
-        kCommessa,
-        kRicevuta,
-        kPrecontoDocumento
-    }
-
     [
         ClassInterface((short) 0),
         Guid("481CD1D3-2F5E-430A-8D06-1171BF56D793"),
         TypeLibType((short) 2), 
         ComImport
     ]
-    public class Easypos_SkinManagerClass : _Easypos_SkinManager, Easypos_SkinManager
+    public partial class Easypos_SkinManagerClass : _Easypos_SkinManager, Easypos_SkinManager
     {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(1610809363)]
@@ -249,7 +226,7 @@ namespace zennoLia
         TypeLibType((short) 2), 
         ComImport
     ]
-    public class IngredienteClass : _Ingrediente, Ingrediente
+    public partial class IngredienteClass : _Ingrediente, Ingrediente
     {
         [DispId(1610809347)]
         [MethodImpl(MethodImplOptions.InternalCall)]

@@ -17,7 +17,7 @@ namespace zennoLia
     }
 
     [ComImport, Guid("25781857-AEE9-43CD-9518-3A19E8AF10CA"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
-    public class BancaClienteClass : _BancaCliente, BancaCliente
+    public partial class BancaClienteClass : _BancaCliente, BancaCliente
     {
         [DispId(0x60050009)]
         public virtual extern void init([In, Out] ref int id, [In, Out] ref int idCli);
@@ -71,7 +71,7 @@ namespace zennoLia
     }
 
     [ComImport, ComConversionLoss, Guid("1834BCD2-AEB1-48CB-9358-996B29FF54C4"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
-    public class BuonoPastoClass : _BuonoPasto, BuonoPasto
+    public partial class BuonoPastoClass : _BuonoPasto, BuonoPasto
     {
         [DispId(0x60050008)]
         public virtual extern void load([In, Out] ref int id);

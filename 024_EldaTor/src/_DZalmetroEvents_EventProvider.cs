@@ -2730,16 +2730,16 @@ namespace EldaTor
         }
 
         /// <summary>
-        /// Runs Finalize now, on the calling thread. It then removes the object from the
-        /// finalization queue, so the same method does not run a second time during garbage
+        /// Releases the sinks now, on the calling thread. It then removes the object from the
+        /// finalization queue, so the same work does not run a second time during garbage
         /// collection.
         /// </summary>
         public void Dispose()
         {
-            // Finalize is called directly here, so its work happens at the point of disposal
-            // instead of whenever the garbage collector gets to the object.
-            Finalize();
-            // Called after Finalize has run, so a Finalize that throws leaves the object
+            // The finalizer's work happens here, at the point of disposal, instead of whenever
+            // the garbage collector gets to the object.
+            ReleaseSinks();
+            // Called after ReleaseSinks has run, so a release that throws leaves the object
             // registered for finalization.
             GC.SuppressFinalize(this);
         }

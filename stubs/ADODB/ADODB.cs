@@ -9,4 +9,8 @@ namespace ADODB
     public interface Field
     {
     }
+
+    public interface Connection
+    {
+    }
 }

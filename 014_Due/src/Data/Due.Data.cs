@@ -10,10 +10,16 @@ using Due.Sys;
 using Due.Utils;
 
 namespace Due.Data {
+  // Low and UnderAlertQty are the names other callers give to Warning, Excedeed and OutOfStorage the ones for Error.
+  // Order matters: ToString() must still give Ok, Warning and Error (the resource keys).
   public enum Due_StorageAlertLevel {
     Ok = 0,
+    Low = 1,
+    UnderAlertQty = 1,
     Warning = 1,
-    Error = 2
+    Excedeed = 2,
+    Error = 2,
+    OutOfStorage = 2
   }
 
   public interface Due_IDbConnectionProvider {
@@ -39,7 +45,11 @@ namespace Due.Data {
     OleDB = 1,
     [Due_ConnectionType(typeof(EntityConnection))]
     [Description("Entity Framework")]
-    EntityFramework = 2
+    EntityFramework = 2,
+    // the provider is named by the connection string ("Provider=..."), as OLE DB does
+    [Due_ConnectionType(typeof(OleDbConnection))]
+    [Description("Unknown (OLEDB provider)")]
+    UnknownDbConnection = 3
   }
 
   public interface Due_IConnectionManager : Due_IBaseManager, Due_INotConfigurableManager, Due_IHasSettingsCollection, Due_IDiagnosable, Due_ILocalizedStringProvider, Due_ISettingsRetriever, Due_IDbConnectionProvider {

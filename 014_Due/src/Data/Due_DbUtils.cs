@@ -92,7 +92,7 @@ namespace Due.Data
 			}
 			return text;
 		}
-		public static SqlConnection GetNewSqlConnection(IDbConnection conn)
+		public static SqlConnection GetNewSqlConnection(this IDbConnection conn)
 		{
 			if (conn == null)
 			{

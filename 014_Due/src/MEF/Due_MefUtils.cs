@@ -50,7 +50,7 @@ namespace Due.MEF
 		/// </summary>
 		/// <param name="metadataAttributes">An object's CustomAttributes containing the 'ExportMetadata' attributes</param>
 		/// <param name="key">The key of the metadata value to look for</param>
-		public static object GetMetadataValue(List<System.ComponentModel.Composition.ExportMetadataAttribute> metadataAttributes, string key)
+		public static object GetMetadataValue(this List<System.ComponentModel.Composition.ExportMetadataAttribute> metadataAttributes, string key)
 		{
 			if (metadataAttributes == null)
 			{
@@ -75,7 +75,7 @@ namespace Due.MEF
 		}
 
 
-		public static List<ExportMetadataAttribute> GetExportMetadataAttributes(object value)
+		public static List<ExportMetadataAttribute> GetExportMetadataAttributes(this object value)
 		{
 			if (value == null)
 			{

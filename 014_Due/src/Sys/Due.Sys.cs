@@ -1,6 +1,7 @@
 using System;
 using Due.Events;
 using System.Collections;
+using System.Collections.Specialized;
 using System.Reflection;
 using System.Xml.Serialization;
 using Due.Utils;
@@ -37,10 +38,16 @@ namespace Due.Sys {
 
   public delegate object Due_CommandDelegate(object caller, Due_GuiCommandDefinition commandDefinition, Hashtable parameters);
 
+  // Ok, Passed and Success are the names other callers give to Succeeded, None the one for NotExecuted.
+  // Order matters: ToString() must still give Succeeded, Failed and NotExecuted.
   public enum Due_DiagnosysResult {
-    Succeeded,
-    Failed,
-    NotExecuted
+    Ok = 0,
+    Passed = 0,
+    Success = 0,
+    Succeeded = 0,
+    Failed = 1,
+    NotExecuted = 2,
+    None = 2
   }
 
   public interface Due_IDiagnosysSummary {
@@ -123,6 +130,9 @@ namespace Due.Sys {
     T Value { get; set;  }
   }
 
+  public interface Due_IHasIdGet {
+  }
+
   public interface Due_IHasIdGet<T> {
 
     T Id { get; }
@@ -136,6 +146,13 @@ namespace Due.Sys {
     Overwrite,
     IgnoreAndDontAdd,
     Error
+  }
+
+  public interface Due_INotConfigurableManager {
+  }
+
+  public interface Due_IConfigurationManager {
+    NameValueCollection ManagerConfigurationSettings { get; }
   }
 
   public interface Due_IBaseManager : Due_INotConfigurableManager, Due_IHasSettingsCollection, Due_IDiagnosable, Due_ILocalizedStringProvider, Due_ISettingsRetriever {

@@ -64,6 +64,7 @@ namespace Due.Sys
 
          // Set the call for intercepting uncaught exceptions
          AppDomain.CurrentDomain.UnhandledException += new UnhandledExceptionEventHandler(CurrentDomain_UnhandledException);
+         Dispatcher.CurrentDispatcher.UnhandledException += App_DispatcherUnhandledException;
 
          Due_LogUtils.LogStartup();
 

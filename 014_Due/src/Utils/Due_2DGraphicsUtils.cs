@@ -192,7 +192,7 @@ namespace Due.Utils
         {
             Bitmap result = new Bitmap(nWidth, nHeight);
 
-            using (Graphics g = Graphics.FromImage(result))
+            using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(result))
                 g.DrawImage(b, 0, 0, nWidth, nHeight);
 
             return result;

@@ -52,7 +52,7 @@ namespace Due.Utils
             return retVal;
         }
 
-        public static T SafeGetByIndex<T>(IList coll, int index, T defaultValue)
+        public static T SafeGetByIndex<T>(this IList coll, int index, T defaultValue)
         {
             if (coll == null)
                 return defaultValue;

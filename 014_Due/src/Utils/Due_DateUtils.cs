@@ -6,7 +6,7 @@ using Due.Globalization;
 
 namespace Due.Utils
 {
-	public class Due_DateUtils
+	public static class Due_DateUtils
 	{
         public static string GetShortTime(DateTime dt)
         {
@@ -136,7 +136,7 @@ namespace Due.Utils
             return "yyyyMMddHHmmss";
         }
 
-    public static String GetCompactReverseDateTime(DateTime dateTime)
+    public static String GetCompactReverseDateTime(this DateTime dateTime)
     {
       String format = GetCompactReverseDateTimeFormat();
       return dateTime.ToString(format);

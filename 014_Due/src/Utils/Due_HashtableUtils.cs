@@ -5,7 +5,6 @@ using System.Reflection;
 using System.Text;
 
 using Due;
-using Due.Extensions.Logging;
 using Due.Utils;
 
 using log4net;
@@ -14,7 +13,7 @@ namespace Due.Utils
 {
   public static class Due_HashtableUtils
   {
-    public static T SafeGet<T>(Hashtable ht, string key, T defValue)
+    public static T SafeGet<T>(this Hashtable ht, string key, T defValue)
     {
       if (ht == null) return defValue;
       object o = ht[key];
@@ -22,7 +21,7 @@ namespace Due.Utils
       return Due_ReflectionUtils.ExecuteConvert<T>(o, defValue);
     }
 
-    public static Hashtable SafeSet<T>(Hashtable ht, string key, T val)
+    public static Hashtable SafeSet<T>(this Hashtable ht, string key, T val)
     {
       var result = ((ht == null) ? (new Hashtable()) : ht);
       result[key] = val;
@@ -37,7 +36,7 @@ namespace Due.Utils
       return SafeSet<T>(clone, key, val);
     }
 
-    public static Hashtable GetPublicPropertiesAndFields(object o)
+    public static Hashtable GetPublicPropertiesAndFields(this object o)
     {
       var result = new Hashtable();
       if (o == null) return result;

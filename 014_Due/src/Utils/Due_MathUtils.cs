@@ -1,12 +1,10 @@
 using System;
 using FenreTix;
 using System.Data;
-using FenreTix.Utils;
 using System.Windows;
 using Due.Globalization;
 using log4net;
 using System.Globalization;
-using Due.Resources;
 
 namespace Due.Utils
 {
@@ -192,7 +190,7 @@ namespace Due.Utils
 		/// <param name="id">la fonte</param>
 		/// <param name="def">il valore da assegnare se la fonte e' nulla o il dbnull</param>
 		/// <returns></returns>
-		public static int? ToInt32Nullable(object id, int? def)
+		public static int? ToInt32Nullable(this object id, int? def)
 		{
 			try
 			{
@@ -286,7 +284,7 @@ namespace Due.Utils
 
 		}
 
-		public static int ToInt32NotNullable(object id, int def)
+		public static int ToInt32NotNullable(this object id, int def)
 		{
 			try
 			{
@@ -395,7 +393,7 @@ namespace Due.Utils
 			}
 		}
 
-		public static bool? ToBoolNullable(object sourceVal, bool? def)
+		public static bool? ToBoolNullable(this object sourceVal, bool? def)
 		{
 			if (sourceVal == null)
 				return def;

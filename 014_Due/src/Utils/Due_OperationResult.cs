@@ -1,6 +1,5 @@
 using System;
 using Due.Sys;
-using Due.Resources;
 
 namespace Due.Utils
 {

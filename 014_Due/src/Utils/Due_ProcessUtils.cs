@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Diagnostics;
 using log4net;
-using Due.Resources;
 
 namespace Due.Utils
 {

@@ -7,7 +7,6 @@ using System.ComponentModel;
 using System.IO;
 using System.Data.SqlClient;
 using log4net;
-using QuariNex.Shared;
 using System.ComponentModel.Composition;
 
 namespace Due.Utils

@@ -5,6 +5,7 @@
  * same joining loop.
  */
 using System.Collections.Generic;
+using System.Linq;
 using System.Text;
 
 namespace Due.Sys
@@ -124,6 +125,30 @@ namespace Due.Sys
 
 				return sb.ToString();
 			}
+		}
+
+		/// <summary>
+		/// <see cref="Due_IDiagnosysSummary.NotExecutedCount"/>
+		/// </summary>
+		public int NotExecutedCount
+		{
+			get { return this.Count(d => d.Result == Due_DiagnosysResult.NotExecuted); }
+		}
+
+		/// <summary>
+		/// <see cref="Due_IDiagnosysSummary.FailedCount"/>
+		/// </summary>
+		public int FailedCount
+		{
+			get { return this.Count(d => d.Result == Due_DiagnosysResult.Failed); }
+		}
+
+		/// <summary>
+		/// <see cref="Due_IDiagnosysSummary.SucceededCount"/>
+		/// </summary>
+		public int SucceededCount
+		{
+			get { return this.Count(d => d.Result == Due_DiagnosysResult.Succeeded); }
 		}
 
 		#endregion

@@ -130,7 +130,7 @@ namespace Due.Utils
 
             return (null);
         }
-        public static string PadCenter(string src, int desiredLength, string paddingString, bool truncateIfLongerThanDesiredLength)
+        public static string PadCenter(this string src, int desiredLength, string paddingString, bool truncateIfLongerThanDesiredLength)
         {
             string result = PadCenter(src, desiredLength, paddingString);
 
@@ -230,7 +230,7 @@ namespace Due.Utils
 
             return (output);
         }
-        public static bool HasContent(string s)
+        public static bool HasContent(this string s)
         {
             if (s == null)
                 return (false);
@@ -302,7 +302,7 @@ namespace Due.Utils
             return output.Replace(" ", "&nbsp;").Replace("\r\n", "<br/>");
         }
 
-        public static string ToString(Object src, string defaultValIfNull)
+        public static string ToString(this Object src, string defaultValIfNull)
         {
             if (src == null)
             {
@@ -355,7 +355,7 @@ namespace Due.Utils
         {
             return (dt.ToShortDateString());
         }
-        public static StringBuilder ToCsv(object[] vals, string separator, bool appendSeparatorOnLasElement)
+        public static StringBuilder ToCsv(this object[] vals, string separator, bool appendSeparatorOnLasElement)
         {
             StringBuilder sb = new StringBuilder();
             if (vals == null)
@@ -378,12 +378,12 @@ namespace Due.Utils
 
             return (sb);
         }
-        public static StringBuilder ToCsv(object[] vals)
+        public static StringBuilder ToCsv(this object[] vals)
         {
             return (ToCsv(vals, Semicolon.ToString(), false));
         }
 
-        public static string PadInteger(int val, int numberLength)
+        public static string PadInteger(this int val, int numberLength)
         {
             return (val.ToString().PadLeft(numberLength, '0'));
         }
@@ -423,7 +423,7 @@ namespace Due.Utils
                     return (src);
             }
         }
-        public static string ToString(string src, string defaultValIfNull)
+        public static string ToString(this string src, string defaultValIfNull)
         {
             return ToString(src, defaultValIfNull, int.MaxValue);
         }
@@ -469,7 +469,7 @@ namespace Due.Utils
             }
             return (sVal.Trim().Replace("\r", string.Empty).Replace("\n", string.Empty).Replace("\t", string.Empty));
         }
-        public static string FromCamelCasingToPhrase(string srcStr)
+        public static string FromCamelCasingToPhrase(this string srcStr)
         {
             if (srcStr == null)
             {
@@ -542,7 +542,7 @@ namespace Due.Utils
         /// </summary>
         /// <param name="str"></param>
         /// <returns></returns>
-        public static bool AreAllValidNumericIntChars(string str)
+        public static bool AreAllValidNumericIntChars(this string str)
         {
             bool result = true;
 

@@ -61,6 +61,22 @@ namespace Due.Windows.Forms
 			}
 		}
 
+		public static void MakeWindowFullScreen(Form f, bool hideTaskBar)
+		{
+			if (f == null) return;
+			MakeWindowFullScreen(f);
+
+			try
+			{
+				if (hideTaskBar)
+					Due_TaskBarUtils.Hide();
+			}
+			catch (Exception ex)
+			{
+				_log.Error("MakeWindowFullScreen", ex);
+			}
+		}
+
 
 		#endregion
 	}
