@@ -4,6 +4,7 @@
 ' in source wins over the one in the referenced System.Data. File databases (Microsoft.Jet.OLEDB.*,
 ' Microsoft.ACE.OLEDB.*) are handed to SQLite (Mono.Data.Sqlite) on the file named by Data Source; like Jet, a missing
 ' file is an error.
+Imports System.Collections.Generic
 Imports System.ComponentModel
 Imports System.Data.Common
 Imports System.IO
@@ -23,7 +24,7 @@ Namespace Global.System.Data.OleDb
         IDispatch = 9
         [Error] = 10
         [Boolean] = 11
-        Variant = 12
+        [Variant] = 12
         IUnknown = 13
         [Decimal] = 14
         TinyInt = 16
@@ -186,7 +187,7 @@ Namespace Global.System.Data.OleDb
                             row("COLUMN_HASDEFAULT") = Not IsDBNull(r("dflt_value"))
                             If Not IsDBNull(r("dflt_value")) Then row("COLUMN_DEFAULT") = Convert.ToString(r("dflt_value"))
                             row("IS_NULLABLE") = Convert.ToInt64(r("notnull")) = 0
-                            row("DATA_TYPE") = CInt(TypeOf(Convert.ToString(r("type"))))
+                            row("DATA_TYPE") = CInt(JetType(Convert.ToString(r("type"))))
                             result.Rows.Add(row)
                         End While
                     End Using
@@ -201,7 +202,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         ' The OLE DB type Jet reports for a column of the declared type.
-        Private Shared Function TypeOf(ByVal declared As String) As OleDbType
+        Private Shared Function JetType(ByVal declared As String) As OleDbType
             Dim t As String = declared.ToUpperInvariant()
             If t.Contains("CHAR") OrElse t.Contains("TEXT") OrElse t.Contains("MEMO") OrElse t.Contains("CLOB") Then Return OleDbType.WChar
             If t.Contains("BIT") OrElse t.Contains("BOOL") OrElse t.Contains("YESNO") Then Return OleDbType.Boolean
