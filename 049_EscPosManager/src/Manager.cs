@@ -24,6 +24,7 @@ namespace EscPosManager
     [Guid("D72D9C25-5A9F-438B-8F26-E0F3B5A9A23C"), ComVisible(true), ComSourceInterfaces(typeof(EscPosManager.Entities.Interfaces.IManager))]
     public class Manager : EscPosManager.Entities.Interfaces.IManager
     {
+        private object isDebug = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\\Software\\SELVARIO\\DUE\\Options", "LoggerDebug", "0");
         PrinterTester tester = new PrinterTester();
         /// <summary>
         /// Results live only as long as this instance, so the client must read them from the same
@@ -97,6 +98,12 @@ namespace EscPosManager
             {
                 BackgroundWorker bg = (BackgroundWorker)sender;
                 JobPolicy policy = (JobPolicy)(e.Argument);
+                try
+                {
+                    Log("*** NUOVO JOB *** -> JobName: " + policy.JobName + ", printer: " + policy.Printer.Name);
+                }
+                catch (Exception)
+                { }
                 int ttl = policy.Ttl;
                 DateTime now = DateTime.Now;
                 DateTime end = (ttl > 0 ? now.AddSeconds(ttl) : now);
@@ -176,11 +183,16 @@ namespace EscPosManager
         }
 
         /// <summary>
-        /// Appends a timestamped entry to a fixed log file, opening and closing it on each call.
-        /// File.AppendText creates the file but throws if its folder does not exist.
+        /// When the registry value LoggerDebug is "1", appends a timestamped entry to a fixed log
+        /// file, opening and closing it on each call. File.AppendText creates the file but throws
+        /// if its folder does not exist.
         /// </summary>
         private void Log(string logMessage)
         {
+            if (!"1".Equals(isDebug))
+            {
+                return;
+            }
             using (StreamWriter w = File.AppendText("c:\\selvaRio\\EscPosManager.log"))
             {
                 w.Write("\r\nLog Entry : ");

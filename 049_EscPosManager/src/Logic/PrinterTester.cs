@@ -21,6 +21,8 @@ namespace EscPosManager.Logic
 {
     public class PrinterTester
     {
+        private object isDebug = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\\Software\\SELVARIO\\DUE\\Options", "LoggerDebug", "0");
+
         /// <summary>
         /// Runs a WMI query over Win32_Printer and copies six properties of each result into a
         /// SystemPrinter. Any failure, even partway through, is swallowed, so the caller gets
@@ -76,9 +78,10 @@ namespace EscPosManager.Logic
                     // Convert.ToInt16 throws for a non-numeric port or one above 32767, and
                     // nothing in this method catches it.
                     IAsyncResult socketResult = socket.BeginConnect(currentPrinter.IP, Convert.ToInt16(currentPrinter.Port), null, null);
-                    // WaitOne returns false when the connection has not completed within the wait,
-                    // and that attempt is then simply repeated.
-                    bool connected = socketResult.AsyncWaitHandle.WaitOne(sleepTime);
+                    // Not connected when the connection has not completed within the wait or was
+                    // refused, and that attempt is then simply repeated.
+                    bool connected = socketResult.AsyncWaitHandle.WaitOne(sleepTime) && socket.Connected;
+                    Log("returnFirstAvailablePrinter: aperto socket verso la stampante " + currentPrinter.Name);
                     if (connected)
                     {
                         Socket socketPrinter = socket.Client;
@@ -88,16 +91,31 @@ namespace EscPosManager.Logic
                         try
                         {
                             NetworkStream stream = socket.GetStream();
+                            stream.ReadTimeout = 2000;
                             Byte[] data = System.Text.Encoding.ASCII.GetBytes(command);
                             stream.Write(data, 0, data.Length);
                             stream.Flush();
                             Byte[] bytesRead = new Byte[10025];
                             // Only the first byte of the reply is inspected. If the read returns
                             // nothing, that byte stays zero and falls to the default branch.
-                            stream.Read(bytesRead, 0, Math.Min(bytesRead.Length, socket.ReceiveBufferSize));
+                            // A printer that does not answer in time is tried again.
+                            try
+                            {
+                                stream.Read(bytesRead, 0, Math.Min(bytesRead.Length, socket.ReceiveBufferSize));
+                            }
+                            catch (Exception er)
+                            {
+                                try
+                                {
+                                    stream.Close();
+                                }
+                                catch (Exception) { }
+                                continue;
+                            }
                             esitoRicezione = System.Text.Encoding.ASCII.GetString(bytesRead);
                             char carattere = Convert.ToChar(esitoRicezione.Substring(0, 1));
                             int esitoRealTime = (int)Convert.ToByte(carattere);
+                            Log("returnFirstAvailablePrinter: ricevuto status " + esitoRealTime + " dalla stampante " + currentPrinter.Name);
                             // Reply bytes 18 and 30 keep the attempt as a success. Any other byte
                             // clears esitoRicezione so the next attempt is made.
                             switch (esitoRealTime)
@@ -168,7 +186,7 @@ namespace EscPosManager.Logic
                     // exception leaves checkStatus.
                     Log("checkStatus -> connecting...");
                     IAsyncResult socketResult = socket.BeginConnect(currentPrinter.IP, Convert.ToInt16(currentPrinter.Port), null, null);
-                    bool connected = socketResult.AsyncWaitHandle.WaitOne(sleepTime);
+                    bool connected = socketResult.AsyncWaitHandle.WaitOne(sleepTime) && socket.Connected;
                     Log("checkStatus -> socket connected: " + connected);
                     if (!connected)
                     {
@@ -443,11 +461,16 @@ namespace EscPosManager.Logic
         }
 
         /// <summary>
-        /// Appends a timestamped entry to a fixed log file, opening and closing it on each call.
-        /// File.AppendText creates the file but throws if its folder does not exist.
+        /// When the registry value LoggerDebug is "1", appends a timestamped entry to a fixed log
+        /// file, opening and closing it on each call. File.AppendText creates the file but throws
+        /// if its folder does not exist.
         /// </summary>
         private void Log(string logMessage)
         {
+            if (!"1".Equals(isDebug))
+            {
+                return;
+            }
             using (StreamWriter w = File.AppendText("c:\\selvaRio\\EscPosManager.log"))
             {
                 w.Write("\r\nLog Entry : ");
