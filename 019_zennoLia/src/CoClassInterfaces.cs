@@ -47,6 +47,12 @@ namespace zennoLia
         int idCategoria { get; set; }
         LinguaListino lingua { get; set; }
         stdole.StdFont FontUser { get; set; }
+        string descrizione { get; set; }
+        string descrizionePulsante { get; set; }
+        bool EASYORDER_isMenuDelGiorno { get; set; }
+        int EASYORDER_idMenuDelGiorno { get; set; }
+        Collection idCategorieVariazioni { get; set; }
+        Collection pietanzeCategoria { get; set; }
     }
 
     public interface categoriaVariazioni : _categoriaVariazioni
@@ -57,6 +63,7 @@ namespace zennoLia
         int idIcon { get; set; }
         string descrizione { get; set; }
         stdole.StdFont FontUser { get; set; }
+        Collection variazioni { get; set; }
     }
 
     public interface centriProduzione : _centriProduzione
@@ -98,6 +105,12 @@ namespace zennoLia
         int idAcconto { get; set; }
         string oraConsegnaAsporto { get; set; }
         string noteAsporto { get; set; }
+        Collection Righe { get; set; }
+        Collection RigheEliminate { get; set; }
+        easyPOSCliente clienteAsporto { get; set; }
+        double importoComanda { get; set; }
+        Sala sala_comanda { get; set; }
+        Tavolo tavolo_comanda { get; set; }
     }
 
     public interface comandeSospesePDA : _comandeSospesePDA
@@ -311,6 +324,10 @@ namespace zennoLia
     public interface ListinoPietanze : _ListinoPietanze
     {
         LinguaListino lingua { get; set; }
+        Collection categorie { get; set; }
+        Collection pietanze { get; set; }
+        Collection CatVariazioni { get; set; }
+        Collection MenuDelGiorno { get; set; }
     }
 
     public interface MenuDelGiorno : _MenuDelGiorno
@@ -325,6 +342,8 @@ namespace zennoLia
         bool isUsaFormati { get; set; }
         kTipoGestioneMenu TipoGestioneMenu { get; set; }
         string TipoInserimentoPrezzi { get; set; }
+        string descrizione { get; set; }
+        Collection dettaglioPietanze { get; set; }
     }
 
     public interface MenuFisso : _MenuFisso
@@ -365,6 +384,9 @@ namespace zennoLia
         bool HasGiacenzaLight { get; set; }
         double SogliaSegnalazioneGiacenzaLight { get; set; }
         double GiacenzaLight { get; set; }
+        int id { get; set; }
+        string descrizione { get; set; }
+        int idCategoria { get; set; }
     }
 
     public interface Pietanze_DatiUlteriori : _Pietanze_DatiUlteriori
@@ -391,6 +413,7 @@ namespace zennoLia
 
     public interface Pizzeria : _Pizzeria
     {
+        Collection sale { get; set; }
     }
 
     public interface Pony : _Pony
@@ -537,6 +560,11 @@ namespace zennoLia
         short famiglia { get; set; }
         int idMenuDelGiorno { get; set; }
         int chiaveComposizione { get; set; }
+        double ImportoTotale_Riga { get; set; }
+        bool StampataAlmenoUnaVolta { get; set; }
+        string descrizioneCompleta { get; set; }
+        Pietanza pietanzaAssociata { get; set; }
+        Collection variazioni { get; set; }
     }
 
     public interface RistampaDoc : _RistampaDoc
@@ -556,6 +584,7 @@ namespace zennoLia
         int idMagazzino { get; set; }
         string pathImmagineSfondo { get; set; }
         bool inserimentoCoperti { get; set; }
+        Collection tavoli { get; set; }
     }
 
     public interface Sconto : _Sconto
@@ -614,6 +643,10 @@ namespace zennoLia
         double ImportoSpesaMinima { get; set; }
         double ImportoPagamenti { get; set; }
         double ImportoComandaAssociata { get; set; }
+        int IdTavoloMaster { get; set; }
+        bool IsTavoloMaster { get; set; }
+        Collection SottoTavoliAssociati { get; set; }
+        int idListinoAttivoFromDatabase { get; set; }
     }
 
     public interface Variazione : _Variazione
@@ -665,6 +698,14 @@ namespace zennoLia
         bool isVariazioneVeloce { get; set; }
         bool IsHidePlusOrMinusIcon { get; set; }
         StdFont FontUser { get; set; }
+        int id { get; set; }
+        int idCategoriaVariazioni { get; set; }
+        double prezzoA_MezzaDim { get; set; }
+        double prezzoA_QuartoDim { get; set; }
+        double prezzoB_MezzaDim { get; set; }
+        double prezzoB_QuartoDim { get; set; }
+        double prezzoC_MezzaDim { get; set; }
+        double prezzoC_QuartoDim { get; set; }
     }
 
     public interface VariazioneRigaComanda : _VariazioneRigaComanda

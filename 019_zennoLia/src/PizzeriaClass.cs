@@ -8,7 +8,7 @@ namespace zennoLia
 	[Guid("873724C4-6B6C-45C2-BDC1-AF2F8D8AC7DC")]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class PizzeriaClass : _Pizzeria, Pizzeria
+	public partial class PizzeriaClass : _Pizzeria, Pizzeria
 	{
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809344)]
