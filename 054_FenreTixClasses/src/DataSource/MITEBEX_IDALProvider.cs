@@ -7,5 +7,6 @@ namespace FenreTix.Classes.DataSource
     /// </summary>
     public interface MITEBEX_IDALProvider : MITEBEX_IService
     {
+        MITEBEX_IDAL GetItem(Codes.MITEBEX_ICode key, Security.MITEBEX_IIdentityProfile identity);
     }
 }

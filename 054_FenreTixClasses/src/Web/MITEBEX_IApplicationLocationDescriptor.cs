@@ -5,5 +5,10 @@ namespace FenreTix.Classes.Web
     /// </summary>
     public interface MITEBEX_IApplicationLocationDescriptor
     {
+        string ApplicationFolderPath { get; }
+
+        System.IO.DirectoryInfo ApplicationFolder { get; }
+
+        System.Uri ApplicationUrl { get; }
     }
 }

@@ -41,6 +41,7 @@ namespace FenreTix.Classes.Xml
       Assembly = ClassAssemblyQualifiedName,
       AssemblyQualifiedName = ClassAssemblyQualifiedName,
       AlwaysSerializeAnyway = ClassAssemblyQualifiedName,
+      OnlyTypeIdentification = ClassAssemblyQualifiedName,
       FullNode = ClassAssemblyQualifiedName,
       NodeObject = ClassAssemblyQualifiedName
     }

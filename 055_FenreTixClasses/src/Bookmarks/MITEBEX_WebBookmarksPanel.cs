@@ -199,7 +199,7 @@ public class MITEBEX_WebBookmarksPanel:Panel
 		
 		base.LoadViewState(state[i++]);
 		string buffer=(string)state[i++];
-		_ownedBookmarks.FromXmlString(buffer);
+		_ownedBookmarks.FromXmlString(buffer, MITEBEX_EncodingXml.None);
 		_openInNewWindow=(bool)state[i++];
 		_automaticallyLoadBookmarksFromPageInfo=(bool)state[i++];
 		_bookmarksCssClass=(string)state[i++];

@@ -782,6 +782,7 @@ public abstract class MITEBEX_IMConnector : MITEBEX_BaseBoxedWebControl
     EnableChat = true;
     EnableVoice = true;
     UserName = String.Empty;
+    Load += Page_Load;
   }
 
   #region BodyOverrides

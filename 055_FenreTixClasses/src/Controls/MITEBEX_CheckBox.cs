@@ -5,7 +5,6 @@ namespace FenreTix.Classes.Controls
     using System.Web;
     using System.Web.UI;
     using FenreTix.Classes.Codes;
-    using FenreTix.Classes.GenericDelegates;
     using FenreTix.Classes.GenericInterfaces;
     using FenreTix.Classes.Services;
     using FenreTix.Classes.SystemCore;

@@ -5,7 +5,6 @@ using System.Web.UI;
 using System.Web.UI.WebControls;
 using System.ComponentModel;
 using FenreTix.Classes;
-using FenreTix.Classes.WebUtils;
 using System.Collections.Specialized;
 using FenreTix.Classes.DataSource;
 using FenreTix.Classes.Security;

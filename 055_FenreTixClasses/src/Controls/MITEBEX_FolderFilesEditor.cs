@@ -155,7 +155,7 @@ namespace FenreTix.Classes.Controls
             object[] state = (object[])savedState;
             int ix= 0;
             base.LoadViewState(state[ix++]);
-            _fileNames.FromXmlString((string)state[ix++]);
+            _fileNames.FromXmlString((string)state[ix++], MITEBEX_EncodingXml.None);
             _editorsContainerCssClass = (string)state[ix++];
             _editorsCssClass = (string)state[ix++];
             _editorsTitleCssClass = (string)state[ix++];

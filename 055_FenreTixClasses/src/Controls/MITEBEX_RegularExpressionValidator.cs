@@ -7,7 +7,6 @@ using System.Web.UI.WebControls;
 using FenreTix.Classes;
 using FenreTix.Classes.Utils;
 using System.Text.RegularExpressions;
-using FenreTix.Classes.WebUtils;
 
 namespace FenreTix.Classes.Controls
 {

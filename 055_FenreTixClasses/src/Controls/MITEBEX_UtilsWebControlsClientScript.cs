@@ -66,7 +66,7 @@ namespace FenreTix.Classes.Controls
 			return ownerControl.Page.ClientScript.GetWebResourceUrl(discriminationType, resourceName);
         }
 		
-		public static string RegisterControlClientScript(Control ownerControl, string clientScriptFullNameSpace, bool mustBeStarted)
+		public static string RegisterControlClientScript(Control ownerControl, string clientScriptFullNameSpace, bool mustBeStarted = false)
 		{
 			if(ownerControl==null)
 			{

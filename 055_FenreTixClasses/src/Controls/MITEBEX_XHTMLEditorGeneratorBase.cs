@@ -1,6 +1,5 @@
 namespace FenreTix.Classes.Controls
 {
-    using FenreTix.Classes.ClientPlatform.Controls;
     using System;
     using System.ComponentModel;
     using System.Web.UI;

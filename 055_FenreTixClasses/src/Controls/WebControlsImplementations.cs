@@ -17,10 +17,7 @@ using System.Web.UI;
 using System.Web.UI.WebControls;
 using System.ComponentModel;
 
-using FenreTix.Classes.PlatformAccessors;
 using FenreTix.Classes.Utils;
-using FenreTix.Classes.Controllers.IOProcessors;
-using FenreTix.Classes.Models.IO_Elements;
 #endregion
 
 namespace FenreTix.Classes.Controls {

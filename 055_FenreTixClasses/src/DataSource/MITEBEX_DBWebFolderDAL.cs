@@ -6,8 +6,6 @@ using System.Web.Security;
 using System.Web.UI.WebControls.WebParts;
 using System.Xml;
 using FenreTix.Classes.Codes;
-using FenreTix.Classes.DataSource.SavingManager;
-using FenreTix.Classes.DataSource.SearchHandlers;
 using FenreTix.Classes.GenericInterfaces;
 using FenreTix.Classes.Security;
 using FenreTix.Classes.Services;

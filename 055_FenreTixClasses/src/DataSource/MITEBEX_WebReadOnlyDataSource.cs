@@ -44,7 +44,7 @@ namespace FenreTix.Classes.DataSource
             String sOut = sr.ReadToEnd();
             s.Close();
             sr.Close();
-            return sOut.GetDocumentElementFromXmlString();
+            return MITEBEX_UtilsXml.GetDocumentElementFromXmlString(sOut);
         }
         /// <summary>
         /// Any call that asks this source for an authorization manager fails, because it has none.

@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Web.Configuration;
 using System.Xml;
-using Microformats;
 using FenreTix.Classes.Codes;
 using FenreTix.Classes.Utils;
 

@@ -9,18 +9,10 @@ using System.Web.SessionState;
 
 using log4net;
 
-using FenreTix.Classes.AutoDaoDb;
-using FenreTix.Classes.Cache;
 using FenreTix.Classes.Codes;
-using FenreTix.Classes.CommunicationProtocols;
-using FenreTix.Classes.Configuration;
-using FenreTix.Classes.DataDriven;
 using FenreTix.Classes.DataSource;
 using FenreTix.Classes.Globalization;
-using FenreTix.Classes.HealthMonitoring;
-using FenreTix.Classes.HttpContextDataCapsule;
 using FenreTix.Classes.Membership;
-using FenreTix.Classes.Modules;
 using FenreTix.Classes.Security;
 using FenreTix.Classes.Services;
 using FenreTix.Classes.Utils;

@@ -36,7 +36,7 @@ namespace FenreTix.Classes.SystemCore
 		#region MITEBEX_IMasterWithSystemCore Members
 
 		/// <summary>This member follow the standard logged component interface. Never forget it !</summary>
-		public MITEBEX_IWebSystemCore SystemCore { get { return MITEBEX_SystemCoreHost.SystemCore; } }
+		public MITEBEX_IWebSystemCore SystemCore { get { return (MITEBEX_IWebSystemCore)MITEBEX_SystemCoreHost.SystemCore; } }
 
 		/// <summary>Provides access to the identity profile of the current request's user, created on first access</summary>
 		public MITEBEX_IIdentityProfile Identity

@@ -6,23 +6,18 @@ using FenreTix.Classes.Services;
 using FenreTix.Classes.Xml;
 using FenreTix.Classes.Web;
 using System.Web;
-using FenreTix.Classes.Collections;
 using FenreTix.Classes.GenericInterfaces;
 using FenreTix.Classes.Controls;
 using FenreTix.Classes.Utils;
 using FenreTix.Classes.Codes;
 using System.Web.UI;
 using System.Data.SqlClient;
-using FenreTix.Classes.UI;
 using System.Configuration;
 using FenreTix.Classes.Security;
 using FenreTix.Classes.Business;
 using FenreTix.Classes.Plugins;
-using FenreTix.Classes.Environment;
-using FenreTix.Classes.Sql;
 using System.Web.Security;
 using log4net;
-using FenreTix.Classes.Threading;
 using System.ComponentModel;
 
 namespace FenreTix.Classes.SystemCore

@@ -15,15 +15,11 @@ using System.Web.UI.WebControls;
 using FenreTix.Classes.Business;
 using FenreTix.Classes.Controls;
 using FenreTix.Classes.DataSource;
-using FenreTix.Classes.DevelopmentInfo;
-using FenreTix.Classes.SuperChart;
-using FenreTix.Classes.HardCodedData;
 using FenreTix.Classes.Reflection;
 using FenreTix.Classes.Security;
 using FenreTix.Classes.Utils;
 using FenreTix.Classes.Messaging;
 using FenreTix.Classes.Services;
-using FenreTix.Classes.Infrastructure;
 
 namespace FenreTix.Classes.Web
 {
@@ -177,6 +173,30 @@ namespace FenreTix.Classes.Web
 		protected abstract void AllowEntities(IEnumerable<string> entities);
 
 		#region UI form's event-handlers subroutines
+		/// <summary>Joins the handlers below to the derived control's UI, found by the IDs their names carry</summary>
+		protected override void OnInit(EventArgs e)
+		{
+			base.OnInit(e);
+			IButtonControl button;
+			if ((button = FindControl("InitializationBTN") as IButtonControl) != null) button.Click += InitializationBTN_Click;
+			if ((button = FindControl("AllowAllBTN") as IButtonControl) != null) button.Click += AllowAllBTN_Click;
+			if ((button = FindControl("AddNewEntityBTN") as IButtonControl) != null) button.Click += AddNewEntityBTN_Click;
+			GridView grid = FindControl("GridView") as GridView;
+			if (grid != null) {
+				grid.RowCommand += GridView_RowCommand;
+				grid.RowCreated += delegate(object sender, GridViewRowEventArgs args) {
+					Control c;
+					if ((c = args.Row.FindControl("AuthorizationActionLBL")) != null) c.DataBinding += AuthorizationActionLBL_DataBinding;
+					if ((c = args.Row.FindControl("AuthorizationActionRBL")) != null) c.DataBinding += AuthorizationActionRBL_DataBinding;
+				};
+			}
+			ObjectDataSource dataSource = FindControl("ObjectDataSource") as ObjectDataSource;
+			if (dataSource != null) {
+				dataSource.ObjectCreating += ObjectDataSource_ObjectCreating;
+				dataSource.ObjectDisposing += ObjectDataSource_ObjectDisposing;
+			}
+		}
+
 		protected void ObjectDataSource_ObjectCreating(object sender, ObjectDataSourceEventArgs e)
 		{
 			// Hands the data source the derived class's list instead of letting it construct its

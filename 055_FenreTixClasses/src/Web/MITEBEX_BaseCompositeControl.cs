@@ -5,9 +5,6 @@ namespace FenreTix.Classes.Web
   using System.Web.UI.WebControls;
 
   using FenreTix.Classes.Codes;
-  using FenreTix.Classes.Connection;
-  using FenreTix.Classes.Globalisation;
-  using FenreTix.Classes.Platform;
   using FenreTix.Classes.Security;
   using FenreTix.Classes.Services;
   using FenreTix.Classes.SystemCore;

@@ -5,7 +5,6 @@
  */
 using System;
 using System.Web.UI;
-using FenreTix.Classes.Infrastructure;
 using FenreTix.Classes.Security;
 using FenreTix.Classes.SystemCore;
 
@@ -23,7 +22,7 @@ namespace FenreTix.Classes.Web
 
 		/// <summary>Gives access to the system core instance to discover all of the attached services</summary>
 		/// <remarks>Review the content of the singleton SystemCore Static Object</remarks>
-		public MITEBEX_IWebSystemCore SystemCore { get { return MITEBEX_SystemCoreHost.SystemCore; } }
+		public MITEBEX_IWebSystemCore SystemCore { get { return (MITEBEX_IWebSystemCore)MITEBEX_SystemCoreHost.SystemCore; } }
 
 		#endregion
 

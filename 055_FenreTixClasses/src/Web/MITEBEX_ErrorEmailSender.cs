@@ -9,14 +9,11 @@ using System.Linq;
 using System.Web;
 using FenreTix.Classes.Codes;
 using FenreTix.Classes.Diagnostics;
-using FenreTix.Classes.Exceptions;
 using FenreTix.Classes.Messaging;
 using FenreTix.Classes.Plugins;
 using FenreTix.Classes.Security;
-using FenreTix.Classes.DevelopmentInfo;
 using FenreTix.Classes.SystemCore;
 using FenreTix.Classes.Utils;
-using FenreTix.Classes.Infrastructure;
 
 namespace FenreTix.Classes.Web
 {

@@ -3,7 +3,6 @@
  * security exception 1161, so derived controls can rely on Identity being set once the check
  * passes.
  */
-using FenreTix.Classes.Exceptions;
 using FenreTix.Classes.SystemCore;
 using FenreTix.Classes.Security;
 

@@ -2,8 +2,6 @@
  * Restricts a control to top administrators by chaining onto the logged-in check, which guarantees
  * a non-null Identity before the role test reads it.
  */
-using FenreTix.Classes.PhisycalFiles;
-using FenreTix.Classes.Exceptions;
 using FenreTix.Classes.SystemCore;
 using FenreTix.Classes.Utils;
 using FenreTix.Classes.Security;

@@ -447,7 +447,7 @@ namespace FenreTix.Classes.Controls.Rating
         {
             string ratesStr = settings.TotalRates.ToString();
             string avgStr = double.IsNaN(settings.Average)
-                ? "N.A." : Math.Round(settings.Average, 2).ToString();
+                ? "N.A." : System.Math.Round(settings.Average, 2).ToString();
 
             string statsTxt = string.Format(@"Rates:{0} Avg:{1}", ratesStr, avgStr);
             TableRow statsRow = new TableRow();

@@ -1,0 +1,23 @@
+using System.Web.UI;
+
+// The scripts and images that the controls hand to the browser through WebResource.axd
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_Ajax.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_Cookies.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_DebugUtils.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_FontSizeChanger.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_GridView.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_RadialMenu.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_RadialMenuAdapter.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_RealTimeClock.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_RegularExpressionValidator.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_SVG.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_StringUtils.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_WindowsUtils.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_XHTMLEditorsGeneratorEngine.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_XHTMLEditorsGeneratorEngine_BasicToolbars.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_XHTMLEditorsGeneratorEngine_StartupSequence.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_XHTMLUtils.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Resources.JS.MITEBEX_XmlUtils.js", "text/javascript")]
+[assembly: WebResource("FenbeLix.FenreTix.Classes.Controls.Rating.OneStar.gif", "image/gif")]
+[assembly: WebResource("FenbeLix.FenreTix.Classes.Controls.Rating.HalfStar.gif", "image/gif")]
+[assembly: WebResource("FenbeLix.FenreTix.Classes.Controls.Rating.OneStarDisabled.gif", "image/gif")]

@@ -1,0 +1,111 @@
+using System;
+using System.Linq;
+using System.Net;
+using System.Net.Http;
+using System.Text;
+using System.Text.RegularExpressions;
+using System.Xml;
+using Xunit;
+
+public class WebLayerTests : IClassFixture<WebSite>
+{
+    private readonly WebSite _site;
+
+    public WebLayerTests(WebSite site)
+    {
+        _site = site;
+    }
+
+    private static string Get(HttpClient browser, string path, out HttpResponseMessage response)
+    {
+        response = browser.GetAsync(path).Result;
+        return response.Content.ReadAsStringAsync().Result;
+    }
+
+    [Fact]
+    public void ExamplePageIsServedOnTheBasePageWithItsControlsScriptsAndModule()
+    {
+        HttpResponseMessage response;
+        string html = Get(_site.NewBrowser(), "Default.aspx", out response);
+
+        Assert.Equal(HttpStatusCode.OK, response.StatusCode);
+        Assert.Contains(">Sala<", html);                       // the web system core behind the page
+        Assert.Contains("Welcome", html);                       // a boxed control
+        Assert.Contains("msnim:chat?contact=waiter@example.org", html);
+        Assert.DoesNotContain("msnim:chat?contact=\"", html);   // the IM box without a user hides itself on load
+        Assert.Contains("webBonesEnvironment.pageDebugMode=false;", html);
+        Assert.Contains("MITEBEX_RealTimeClock_start();", html);
+        Assert.True(response.Headers.Contains("TimeSpan"));     // the begin/end request module
+        Assert.Contains("<!-- EndRequest (timespan=", html);
+
+        // each embedded script the page names is served by WebResource.axd
+        var scripts = Regex.Matches(html, "<script src=\"([^\"]*WebResource\\.axd[^\"]*)\"").Cast<Match>()
+                           .Select(m => WebUtility.HtmlDecode(m.Groups[1].Value)).ToList();
+        Assert.Equal(9, scripts.Count);
+        var browser = _site.NewBrowser();
+        string all = string.Concat(scripts.Select(s => browser.GetStringAsync(s).Result));
+        Assert.Contains("function MITEBEX_RealTimeClock_start()", all);
+        Assert.Contains("function UrlDownloader(url, callback)", all);
+        Assert.Contains("function getCookie(name)", all);
+    }
+
+    [Fact]
+    public void RepositoryHandlerServesOnceWhatThePageLeftThere()
+    {
+        var browser = _site.NewBrowser();
+        HttpResponseMessage response;
+        Get(browser, "Default.aspx", out response);
+
+        string first = Get(browser, "repository.html?CodeString=greeting", out response);
+        Assert.Equal("text/html", response.Content.Headers.ContentType.MediaType);
+        Assert.Equal("<p>Hello from Sala</p>", first);
+
+        // taken: the repository has no such item any more
+        string second = Get(browser, "repository.html?CodeString=greeting", out response);
+        Assert.Equal("text/plain", response.Content.Headers.ContentType.MediaType);
+        Assert.Contains("'greeting'", second);
+    }
+
+    [Fact]
+    public void BaseHandlerTakesTheCultureFromTheQueryAndKeepsItInTheSession()
+    {
+        var browser = _site.NewBrowser();
+        HttpResponseMessage response;
+
+        Assert.Equal("it-IT;?", Get(browser, "Culture.ashx", out response));
+        Assert.Equal("en-US", Get(browser, "Culture.ashx?CultureName=en-US", out response).Split(';')[0]);
+        Assert.Equal("en-US", Get(browser, "Culture.ashx", out response).Split(';')[0]);
+        Assert.Equal("it-IT", Get(browser, "Culture.ashx?CultureName=Auto", out response).Split(';')[0]);
+    }
+
+    private static string Soap(HttpClient browser, string method, string body)
+    {
+        string envelope = "<?xml version=\"1.0\" encoding=\"utf-8\"?>"
+            + "<soap:Envelope xmlns:soap=\"http://schemas.xmlsoap.org/soap/envelope/\"><soap:Body>"
+            + "<" + method + " xmlns=\"http://example.org/fenretix/\">" + body + "</" + method + ">"
+            + "</soap:Body></soap:Envelope>";
+        var request = new HttpRequestMessage(HttpMethod.Post, "Service.asmx");
+        request.Content = new StringContent(envelope, Encoding.UTF8, "text/xml");
+        request.Headers.Add("SOAPAction", "\"http://example.org/fenretix/" + method + "\"");
+        var response = browser.SendAsync(request).Result;
+        string xml = response.Content.ReadAsStringAsync().Result;
+        var dom = new XmlDocument();
+        dom.LoadXml(xml);
+        var result = dom.GetElementsByTagName(method + "Result");
+        Assert.True(result.Count == 1, xml);
+        return result[0].InnerText;
+    }
+
+    [Fact]
+    public void WebServiceLogsInAgainstTheSiteMembershipAndKnowsTheUserAfterwards()
+    {
+        var browser = _site.NewBrowser();
+
+        Assert.Equal("status true", "status " + Soap(browser, "CheckServiceStatus", ""));
+        Assert.Equal("anonymous false", "anonymous " + Soap(browser, "IsAuthenticated", ""));
+        Assert.Equal("wrong password false", "wrong password " + Soap(browser, "Login", "<username>anna</username><password>wrong</password>"));
+        Assert.Equal("still anonymous false", "still anonymous " + Soap(browser, "IsAuthenticated", ""));
+        Assert.Equal("login true", "login " + Soap(browser, "Login", "<username>anna</username><password>pw1</password>"));
+        Assert.Equal("known true", "known " + Soap(browser, "IsAuthenticated", ""));
+    }
+}
