@@ -4,8 +4,6 @@
  */
 using System.Drawing;
 using Due.Utils;
-using Due.CF.Gui;
-using Due.Com;
 
 namespace Due.CF.Components
 {

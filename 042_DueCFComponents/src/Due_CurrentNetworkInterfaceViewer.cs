@@ -12,8 +12,6 @@ using System.Security.Cryptography;
 using Due.Sys;
 using Due.Utils;
 using System.Windows.Forms;
-using Due.CF.Gui;
-using Due.NET;
 using EasyPDA_NET.Due.NET;
 using OpenNETCF.Net;
 using log4net;

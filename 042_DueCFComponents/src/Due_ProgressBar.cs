@@ -172,7 +172,7 @@ namespace Due.CF.Components
         {
             base.OnPaint(e);
 
-            Graphics gfx = e.Graphics;
+            System.Drawing.Graphics gfx = e.Graphics;
 
             if (gfx == null)
             {

@@ -9,11 +9,7 @@ using System.Security.Cryptography;
 using Due.Sys;
 using Due.Utils;
 using System.Windows.Forms;
-using Due.CF.Gui;
-using Due.NET;
-using Due.CF.Form;
 using OpenNETCF.Net;
-using Due.Com;
 
 namespace Due.CF.Components
 {

@@ -12,8 +12,6 @@ using System.Diagnostics;
 using Due.Sys;
 using Due.Utils;
 using System.Windows.Forms;
-using Due.CF.Gui;
-using Due.NET;
 using log4net;
 
 namespace Due.CF.Components

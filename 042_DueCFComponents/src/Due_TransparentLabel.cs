@@ -15,7 +15,7 @@ namespace Due.CF.Components
 
         protected override void OnPaint(PaintEventArgs e)
         {
-            Graphics gfx = e.Graphics;
+            System.Drawing.Graphics gfx = e.Graphics;
             // Only the three top alignments are drawn; any other TextAlign value leaves the label
             // blank.
             switch (TextAlign)

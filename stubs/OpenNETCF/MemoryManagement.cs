@@ -7,29 +7,38 @@ namespace OpenNETCF.WindowsCE
 {
     public static class MemoryManagement
     {
-        /// <summary>Total physical memory, in bytes (at most int.MaxValue, as on the device)</summary>
-        public static int TotalPhysicalMemory { get { return Read("MemTotal:"); } }
+        /// <summary>Total physical memory, in bytes (see Scaled)</summary>
+        public static int TotalPhysicalMemory { get { return Scaled("MemTotal:", "MemTotal:"); } }
 
-        /// <summary>Free physical memory, in bytes</summary>
-        public static int AvailablePhysicalMemory { get { return Read("MemAvailable:"); } }
+        /// <summary>Free physical memory, in bytes (see Scaled)</summary>
+        public static int AvailablePhysicalMemory { get { return Scaled("MemAvailable:", "MemTotal:"); } }
 
-        /// <summary>Total swap, in bytes</summary>
-        public static int TotalVirtualMemory { get { return Read("SwapTotal:"); } }
+        /// <summary>Total swap, in bytes (see Scaled)</summary>
+        public static int TotalVirtualMemory { get { return Scaled("SwapTotal:", "SwapTotal:"); } }
 
-        /// <summary>Free swap, in bytes</summary>
-        public static int AvailableVirtualMemory { get { return Read("SwapFree:"); } }
+        /// <summary>Free swap, in bytes (see Scaled)</summary>
+        public static int AvailableVirtualMemory { get { return Scaled("SwapFree:", "SwapTotal:"); } }
 
-        // /proc/meminfo lines read "MemTotal:       16314000 kB". The figures are kept within half of int.MaxValue so
-        // that the callers' sums of two of them still fit an int.
-        private static int Read(string key)
+        // The device answers in an int of bytes, and the callers add two figures. A machine with more memory than
+        // half of int.MaxValue has its figures divided by the one factor that brings the total (the second key)
+        // under that limit, so that free and total keep their ratio.
+        private static int Scaled(string key, string totalKey)
+        {
+            long value = Read(key), total = Read(totalKey);
+            long limit = int.MaxValue / 2;
+            long factor = total > limit ? (total + limit - 1) / limit : 1;
+            return (int)(value / factor);
+        }
+
+        // /proc/meminfo lines read "MemTotal:       16314000 kB".
+        private static long Read(string key)
         {
             foreach (string line in File.ReadAllLines("/proc/meminfo"))
             {
                 if (line.StartsWith(key, StringComparison.Ordinal))
                 {
                     string[] parts = line.Substring(key.Length).Trim().Split(' ');
-                    long bytes = long.Parse(parts[0]) * 1024L;
-                    return (int)Math.Min(bytes, int.MaxValue / 2);
+                    return long.Parse(parts[0]) * 1024L;
                 }
             }
             return 0;

@@ -32,7 +32,7 @@ namespace System.Data.SqlServerCe
             Transaction = transaction;
         }
 
-        public override string CommandText { get { return _inner.CommandText; } set { _inner.CommandText = value; } }
+        public override string CommandText { get; set; }
 
         public override int CommandTimeout { get { return _inner.CommandTimeout; } set { _inner.CommandTimeout = value; } }
 
@@ -115,13 +115,26 @@ namespace System.Data.SqlServerCe
             return ExecuteReader(behavior);
         }
 
-        // The parameters are handed to SQLite, which takes '@name' as SQL Server Compact does.
+        /// <summary>
+        /// Opens the table named by CommandText (CommandType.TableDirect) for inserting rows.
+        /// </summary>
+        public SqlCeResultSet ExecuteResultSet(ResultSetOptions options)
+        {
+            if (CommandType != CommandType.TableDirect)
+                throw new SqlCeException("Only TableDirect result sets are supported", null);
+            return new SqlCeResultSet(this, CommandText);
+        }
+
+        // The statement goes to SQLite in its dialect (see SqlCeDialect); the parameters are handed over as they
+        // are, SQLite takes '@name' as SQL Server Compact does. A parameter whose type was never set goes with the
+        // type of its value.
         private void Prepare(SqliteCommand inner)
         {
+            inner.CommandText = SqlCeDialect.ToSqlite(CommandText);
             inner.Parameters.Clear();
             foreach (SqlCeParameter p in _parameters)
             {
-                var sp = new SqliteParameter(p.ParameterName, p.DbType) { Value = p.Value ?? DBNull.Value, Direction = p.Direction };
+                var sp = new SqliteParameter(p.ParameterName, p.DbTypeSet ? p.DbType : DbType.Object) { Value = p.Value ?? DBNull.Value, Direction = p.Direction };
                 inner.Parameters.Add(sp);
             }
         }
@@ -135,7 +148,9 @@ namespace System.Data.SqlServerCe
 
     public sealed class SqlCeParameter : DbParameter
     {
-        public SqlCeParameter() { DbType = DbType.String; Direction = ParameterDirection.Input; }
+        private DbType _dbType = DbType.String;
+
+        public SqlCeParameter() { Direction = ParameterDirection.Input; }
 
         public SqlCeParameter(string parameterName, object value) : this()
         {
@@ -149,7 +164,35 @@ namespace System.Data.SqlServerCe
             DbType = dbType;
         }
 
-        public override DbType DbType { get; set; }
+        public SqlCeParameter(string parameterName, SqlDbType sqlDbType) : this()
+        {
+            ParameterName = parameterName;
+            DbType = ToDbType(sqlDbType);
+        }
+
+        public override DbType DbType { get { return _dbType; } set { _dbType = value; DbTypeSet = true; } }
+
+        /// <summary>Whether a type was given; else the value's own type is used</summary>
+        internal bool DbTypeSet { get; private set; }
+
+        private static DbType ToDbType(SqlDbType t)
+        {
+            switch (t)
+            {
+                case SqlDbType.BigInt: return DbType.Int64;
+                case SqlDbType.Int: return DbType.Int32;
+                case SqlDbType.SmallInt: return DbType.Int16;
+                case SqlDbType.TinyInt: return DbType.Byte;
+                case SqlDbType.Bit: return DbType.Boolean;
+                case SqlDbType.Float: return DbType.Double;
+                case SqlDbType.Real: return DbType.Single;
+                case SqlDbType.Decimal: case SqlDbType.Money: case SqlDbType.SmallMoney: return DbType.Decimal;
+                case SqlDbType.DateTime: case SqlDbType.SmallDateTime: case SqlDbType.DateTime2: case SqlDbType.Date: return DbType.DateTime;
+                case SqlDbType.UniqueIdentifier: return DbType.Guid;
+                case SqlDbType.Binary: case SqlDbType.VarBinary: case SqlDbType.Image: case SqlDbType.Timestamp: return DbType.Binary;
+                default: return DbType.String;
+            }
+        }
         public override ParameterDirection Direction { get; set; }
         public override bool IsNullable { get; set; }
         public override string ParameterName { get; set; }
@@ -159,7 +202,7 @@ namespace System.Data.SqlServerCe
         public override DataRowVersion SourceVersion { get; set; }
         public override object Value { get; set; }
 
-        public override void ResetDbType() { DbType = DbType.String; }
+        public override void ResetDbType() { _dbType = DbType.String; DbTypeSet = false; }
     }
 
     public sealed class SqlCeParameterCollection : DbParameterCollection
@@ -171,6 +214,7 @@ namespace System.Data.SqlServerCe
 
         public SqlCeParameter Add(SqlCeParameter value) { _items.Add(value); return value; }
         public SqlCeParameter Add(string parameterName, object value) { return Add(new SqlCeParameter(parameterName, value)); }
+        public SqlCeParameter Add(string parameterName, SqlDbType type) { return Add(new SqlCeParameter(parameterName, type)); }
         public SqlCeParameter AddWithValue(string parameterName, object value) { return Add(parameterName, value); }
 
         public override int Add(object value) { _items.Add((SqlCeParameter)value); return _items.Count - 1; }

@@ -10,7 +10,10 @@ namespace System.Data.SqlServerCe
     public sealed class SqlCeConnection : DbConnection
     {
         private string _connectionString = string.Empty;
+        private string _dataSource = string.Empty;
         internal readonly SqliteConnection Inner = new SqliteConnection();
+
+        static SqlCeConnection() { SqlCeDialect.Register(); }
 
         public SqlCeConnection() { }
 
@@ -27,15 +30,19 @@ namespace System.Data.SqlServerCe
                 _connectionString = value ?? string.Empty;
                 var ce = new DbConnectionStringBuilder { ConnectionString = _connectionString };
                 object dataSource;
-                Inner.ConnectionString = ce.TryGetValue("Data Source", out dataSource)
-                    ? "Data Source=" + dataSource
+                // A Windows path (backslashes) is given to SQLite with the separators of this system.
+                _dataSource = ce.TryGetValue("Data Source", out dataSource)
+                    ? ((string)dataSource).Replace('\\', IO.Path.DirectorySeparatorChar)
                     : string.Empty;
+                // A missing file is an error, as in SQL Server Compact: SqlCeEngine.CreateDatabase makes it.
+                Inner.ConnectionString = _dataSource.Length > 0 ? "Data Source=" + _dataSource + ";FailIfMissing=True" : string.Empty;
             }
         }
 
         public override string Database { get { return Inner.Database; } }
 
-        public override string DataSource { get { return Inner.DataSource; } }
+        /// <summary>The database file</summary>
+        public override string DataSource { get { return _dataSource; } }
 
         public override string ServerVersion { get { return Inner.ServerVersion; } }
 

@@ -978,6 +978,10 @@ namespace Due.Data
 			IDbConnection newConnection = Due_DbUtils.GetNewConnection(connectionString, connectionType);
 			Due_DbUtils.CheckConnection(newConnection);
 		}
+		public static T ExecuteScalar<T>(string command, IDbConnection conn)
+		{
+			return ExecuteScalar<T>(command, conn, default(T));
+		}
 		public static T ExecuteScalar<T>(string command, IDbConnection conn, T defaultValue)
 		{
 			if (!Due_StringUtils.HasContent(command))

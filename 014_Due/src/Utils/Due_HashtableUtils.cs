@@ -21,6 +21,11 @@ namespace Due.Utils
       return Due_ReflectionUtils.ExecuteConvert<T>(o, defValue);
     }
 
+    public static T SafeGet<T>(this Hashtable ht, string key)
+    {
+      return SafeGet<T>(ht, key, default(T));
+    }
+
     public static Hashtable SafeSet<T>(this Hashtable ht, string key, T val)
     {
       var result = ((ht == null) ? (new Hashtable()) : ht);

@@ -1,0 +1,96 @@
+using System.Drawing;
+using System.Linq;
+using Due.CF.Components;
+using Due.Utils;
+using Xunit;
+
+namespace DueCFComponents.Tests
+{
+    public class BarsTests
+    {
+        [Fact]
+        public void ProgressBarCaptionFollowsValueAndText()
+        {
+            var bar = new Due_ProgressBar { Minimum = 0, Maximum = 200 };
+            bar.Value = 51;
+            Assert.Equal("26%", bar.RenderedText); // 25.5 rounded up
+
+            bar.Text = "Sync";
+            Assert.Equal("Sync [26%]", bar.RenderedText);
+
+            bar.ShowPercentage = false;
+            Assert.Equal("Sync", bar.RenderedText);
+        }
+
+        [Theory]
+        [InlineData(85, "LightGreen")]
+        [InlineData(70, "LightGreen")]
+        [InlineData(50, "Yellow")]
+        [InlineData(30, "Red")]
+        public void HigherIsBetterColours(int value, string colour)
+        {
+            var bar = new Due_ProgressBar { Maximum = 100, Value = value };
+            Due_BarUtils.SetBarColorHigherIsBetter(bar, 30, 70);
+            Assert.Equal(Color.FromName(colour), bar.ForeColor);
+        }
+
+        [Theory]
+        [InlineData(96, "Red")]
+        [InlineData(90, "Yellow")]
+        [InlineData(80, "LightGreen")]
+        public void LowerIsBetterColours(int value, string colour)
+        {
+            var bar = new Due_ProgressBar { Maximum = 100, Value = value };
+            Due_BarUtils.SetBarColorLowerIsBetter(bar, 80, 95);
+            Assert.Equal(Color.FromName(colour), bar.ForeColor);
+        }
+
+        [Fact]
+        public void ZeroBetweenTheLimitsFillsTheBar()
+        {
+            var bar = new Due_ProgressBar { Maximum = 100, Value = 0 };
+            Due_BarUtils.SetBarColorHigherIsBetter(bar, -10, 70);
+            Assert.Equal(100, bar.Value);
+        }
+
+        [Fact]
+        public void MemoryBarShowsTheMachinesMemory()
+        {
+            var memoryBar = new Due_MemoryBar();
+            memoryBar.SetupGui();
+            var pb = memoryBar.Controls.OfType<Due_ProgressBar>().Single();
+
+            int total, used, usedPerc, free, freePerc;
+            Due_MemoryUtils.GetMemoryInfoMB(out total, out used, out usedPerc, out free, out freePerc);
+            Assert.True(total > 0);
+            Assert.Equal(usedPerc, pb.Value);
+            Assert.Equal(used + "/" + total + " MB", pb.RenderedText);
+            Assert.InRange(usedPerc, 1, 99);
+        }
+    
+
+        [Fact]
+        public void BatteryBarShowsTheChargeOrNDWithoutABattery()
+        {
+            var batteryBar = new Due_BatteryBar();
+            batteryBar.SetupGui();
+            var pb = batteryBar.Controls.OfType<Due_ProgressBar>().Single();
+
+            string capacity = System.IO.Directory.Exists("/sys/class/power_supply")
+                ? System.IO.Directory.GetDirectories("/sys/class/power_supply")
+                    .Where(d => System.IO.File.Exists(d + "/capacity") && System.IO.File.ReadAllText(d + "/type").Trim() == "Battery")
+                    .Select(d => System.IO.File.ReadAllText(d + "/capacity").Trim()).FirstOrDefault()
+                : null;
+            if (capacity == null)
+            {
+                Assert.Equal("N.D.", pb.RenderedText);
+                Assert.Equal(0, pb.Value);
+                Assert.Equal(Color.Red, pb.ForeColor);
+            }
+            else
+            {
+                Assert.Equal(capacity + "%", pb.RenderedText);
+            }
+        }
+    }
+}
