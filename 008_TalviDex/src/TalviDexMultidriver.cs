@@ -426,6 +426,7 @@ return -1;
                     return false;
                 }
             }
+            scontrino = null;
             return true;
         }
 

@@ -1479,7 +1479,7 @@ namespace CalvaViaUploader
             try
             {
                 using (WebClient client = new WebClient())
-                using (client.OpenRead("http://www.google.com"))
+                using (client.OpenRead(ConfigurationManager.AppSettings["internetCheckUrl"] ?? "http://www.google.com"))
                 {
                     return true;
                 }
@@ -1549,7 +1549,7 @@ namespace CalvaViaUploader
             try
             {
                 RestClient client = new RestClient(Host);
-                client.Authenticator = new RestSharp.HttpBasicAuthenticator(APIKey, string.Empty);
+                client.Authenticator = new RestSharp.Authenticators.HttpBasicAuthenticator(APIKey, string.Empty);
                 RestRequest request = new RestRequest(Method.HEAD);
                 IRestResponse response = client.Execute(request);
 

@@ -160,7 +160,7 @@ namespace RalleTo
                         if (b2b == null || b2b == "false" || !customerExists)
                         {
                             int? OurReferenceToTheCustomerFromHimself = Util_AssKey.GetLocalIDFromRemoteID_orNull(customer.id, Util_AssKey.EntityType.Customer, this.ConnectionStringDB);
-                            db.setCliente(ref localCustomerIDy, string.Format("{0} {1}", customer.firstname, customer.lastname), customer.company, invoiceAddress_.address1, invoiceAddress_.postcode, invoiceAddress_.city, invoiceState != null ? invoiceState.iso_code : null, countryIInname, invoiceAddress_.vat_number, invoiceAddress_.dni, null, invoiceAddress_.phone, invoiceAddress_.phone_mobile, customer.email, customer.website, customer.note, null, null, null, string.Empty, null, null, null);
+                            db.setCliente(ref localCustomerIDy, string.Format("{0} {1}", customer.firstname, customer.lastname), customer.company, invoiceAddress_.address1, invoiceAddress_.postcode, invoiceAddress_.city, invoiceState != null ? invoiceState.iso_code : null, countryIInname, invoiceAddress_.vat_number, invoiceAddress_.dni, null, invoiceAddress_.phone, invoiceAddress_.phone_mobile, customer.email, customer.website, customer.note, null, null, null, string.Empty);
                             Util_AssKey.CreateAssociation(customer.id, localCustomerIDy, Util_AssKey.EntityType.Customer, this.ConnectionStringDB);
                         }
                     }

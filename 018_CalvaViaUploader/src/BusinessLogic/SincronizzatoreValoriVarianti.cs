@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using CalvaViaUploader.Repository;
 using PrestaSharp.Entities;
 using PrestaSharp.Entities.AuxEntities;
+using language = PrestaSharp.Entities.AuxEntities.language;
 using PrestaSharp.Factories;
 using log4net;
 

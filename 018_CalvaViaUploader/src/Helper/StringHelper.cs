@@ -318,7 +318,7 @@ namespace CalvaViaUploader.Helper
         /// </summary>
         /// <param name="name">Stringa contenente il nome della combinazione.</param>
         /// <returns>Stringa adatta ad essere utilizzata come Nome di una Combinazione su PrestaShop.</returns>
-        public static string ToOptionName(string name)
+        public static string ToOptionName(this string name)
         {
             string output = string.Empty;
 

@@ -1,5 +1,6 @@
 using PrestaSharp.Entities;
 using PrestaSharp.Entities.AuxEntities;
+using language = PrestaSharp.Entities.AuxEntities.language;
 using PrestaSharp.Factories;
 using Prestashop.Net.Api.Dal;
 using Prestashop.Net.Api.Helper;

@@ -4,6 +4,7 @@ using System.Data;
 using System.Data.SqlClient;
 using PrestaSharp.Entities;
 using PrestaSharp.Entities.AuxEntities;
+using language = PrestaSharp.Entities.AuxEntities.language;
 using PrestaSharp.Factories;
 using CalvaViaUploader.Helper;
 using System.Threading;

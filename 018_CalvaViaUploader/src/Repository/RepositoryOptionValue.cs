@@ -2,6 +2,7 @@ using CalvaViaUploader.Helper;
 using log4net;
 using PrestaSharp.Entities;
 using PrestaSharp.Entities.AuxEntities;
+using language = PrestaSharp.Entities.AuxEntities.language;
 using PrestaSharp.Factories;
 using System;
 using System.Collections.Generic;

@@ -11,6 +11,7 @@ using System.Collections.Generic;
 using Prestashop.Net.Api.Model;
 using Prestashop.Net.Api.Net;
 using RestSharp;
+using RestSharp.Authenticators;
 using System.IO;
 using log4net;
 using System.Xml.Serialization;

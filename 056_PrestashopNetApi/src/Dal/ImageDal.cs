@@ -13,6 +13,7 @@ using Prestashop.Net.Api.Extension;
 using Prestashop.Net.Api.Helper;
 using Prestashop.Net.Api.Net;
 using RestSharp;
+using RestSharp.Authenticators;
 using System;
 using System.Collections.Generic;
 using System.Drawing;

@@ -17,6 +17,8 @@ namespace Prestashop.Net.Api.Dal
         [EnumStringValue("manufacturers")]
         Manufacturer,
         [EnumStringValue("suppliers")]
-        Supplier
+        Supplier,
+        [EnumStringValue("small")]
+        Small
     }
 }

@@ -10,6 +10,7 @@ using System.Collections.Generic;
 using Prestashop.Net.Api.Model;
 using Prestashop.Net.Api.Net;
 using RestSharp;
+using RestSharp.Authenticators;
 using System.IO;
 using System.Xml;
 using System.Xml.Serialization;

@@ -58,7 +58,7 @@ namespace Prestashop.Net.Api.Helper
             serializer.WriteObject(writer, graph);
         }
 
-        internal static DateTime ParseDate(string value)
+        internal static DateTime ParseDate(this string value)
         {
             return DateTime.ParseExact(value, DateFormat, CultureInfo.InvariantCulture);
         }
@@ -74,7 +74,7 @@ namespace Prestashop.Net.Api.Helper
             return null;
         }
 
-        internal static DateTime? TryParseBirthdayDate(string value)
+        internal static DateTime? TryParseBirthdayDate(this string value)
         {
             DateTime date;
 
@@ -90,7 +90,7 @@ namespace Prestashop.Net.Api.Helper
             return value.ToString(DateFormat);
         }
 
-        internal static string BirthdayToString(DateTime value)
+        internal static string BirthdayToString(this DateTime value)
         {
             return value.ToString(BirthdayFormat);
         }

@@ -3,7 +3,7 @@ namespace Prestashop.Net.Api.Net
     /// <summary>
     /// Provides a way to represent a DELETE deletion request to the API
     /// </summary>
-    public sealed class DeleteRequest : Request
+    public sealed class DeleteRequest : ApiRequest
     {
         #region Constructor
 

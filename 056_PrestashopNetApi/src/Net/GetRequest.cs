@@ -6,7 +6,7 @@ namespace Prestashop.Net.Api.Net
     /// <summary>
     /// Provides a way to represent a GET content request to the API
     /// </summary>
-    public sealed class GetRequest : Request
+    public sealed class GetRequest : ApiRequest
     {
 	    #region Properties
 

@@ -5,7 +5,7 @@ namespace Prestashop.Net.Api.Net
     /// <summary>
     /// Provides a way to represent a request for the API
     /// </summary>
-    public abstract class ImageRequest : Request
+    public abstract class ImageRequest : ApiRequest
     {
         #region Properties
 

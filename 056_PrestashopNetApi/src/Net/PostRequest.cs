@@ -3,7 +3,7 @@ namespace Prestashop.Net.Api.Net
     /// <summary>
     /// Provides a way to represent a POST creation request to the API
     /// </summary>
-    public sealed class PostRequest : Request
+    public sealed class PostRequest : ApiRequest
     {
         #region Properties
 

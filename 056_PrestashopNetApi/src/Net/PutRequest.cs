@@ -3,7 +3,7 @@ namespace Prestashop.Net.Api.Net
     /// <summary>
     /// Provides a way to represent a PUT update request to the API
     /// </summary>
-    public sealed class PutRequest : Request
+    public sealed class PutRequest : ApiRequest
     {
         #region Properties
 

@@ -3,7 +3,7 @@ namespace Prestashop.Net.Api.Net
     /// <summary>
     /// Provides a way to represent a request for the API
     /// </summary>
-    public abstract class Request
+    public abstract class ApiRequest
     {
         #region Properties
 
@@ -20,7 +20,7 @@ namespace Prestashop.Net.Api.Net
         /// Initializes a new instance of the request
         /// </summary>
         /// <param name="path">The requested path</param>
-        internal Request(string path)
+        internal ApiRequest(string path)
         {
             Path = path;
         }

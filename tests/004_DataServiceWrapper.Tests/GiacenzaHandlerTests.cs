@@ -1,0 +1,95 @@
+using System;
+using System.Collections.Generic;
+using System.Data.SqlClient;
+using DataServiceWrapper;
+using DataServiceWrapper.Interfaces;
+using StockServiceStandIn;
+using Xunit;
+
+namespace DataServiceWrapper.Tests
+{
+    /// <summary>Pulls stock from the stock-service stand-in into tabGiacenze of database DUE_GIACENZE on the SQL Server stand-in.</summary>
+    public class GiacenzaHandlerTests : IDisposable
+    {
+        readonly StockServer service;
+        readonly string connectionString;
+
+        public GiacenzaHandlerTests()
+        {
+            var server = Environment.GetEnvironmentVariable("DUE_SQLSERVER");
+            if (string.IsNullOrEmpty(server))
+                throw new InvalidOperationException("DUE_SQLSERVER is not set: start the SQL Server stand-in (see README).");
+            connectionString = "Data Source=" + server + ";Initial Catalog=DUE_GIACENZE;User ID=sa;Password=sa";
+            service = new StockServer(0, "user", "secret");
+            service.Sets["tabGiacenze"].Add(Row(1, "800000000001", 10, 5));
+            service.Sets["tabGiacenze"].Add(Row(1, "800000000002", 11, 7.5));
+            service.Sets["tabGiacenze"].Add(Row(2, "800000000001", 10, 3));
+            service.Start();
+            Sql("DELETE FROM tabGiacenze; DELETE FROM tabBarcode; INSERT INTO tabBarcode (idArticolo, Barcode, Annullato) VALUES (10, '800000000001', 0);" +
+                "INSERT INTO tabGiacenze (IdMagazzino, Barcode, IdArticolo, Giacenza) VALUES (1, '800000000001', 10, 99)");
+        }
+
+        static Dictionary<string, object> Row(int magazzino, string barcode, int articolo, double giacenza)
+        {
+            return new Dictionary<string, object>
+            {
+                { "IdGiacenza", 0 }, { "IdMagazzino", magazzino }, { "Barcode", barcode }, { "IdArticolo", articolo },
+                { "Giacenza", giacenza }, { "Ordinato", 0 }, { "Arrivato", 0 }, { "Impegnato", 0 }, { "Disponibile", giacenza }, { "ScortaMinima", 0 }
+            };
+        }
+
+        public void Dispose()
+        {
+            service.Stop();
+        }
+
+        object Sql(string sql)
+        {
+            using (var connection = new SqlConnection(connectionString))
+            {
+                connection.Open();
+                using (var command = connection.CreateCommand())
+                {
+                    command.CommandText = sql;
+                    return command.ExecuteScalar();
+                }
+            }
+        }
+
+        IGiacenzaHandler Handler(string password = "secret")
+        {
+            var configurator = new WrapperConfigurator();
+            configurator.Configure(connectionString, service.BaseUrl, "user", password);
+            return (IGiacenzaHandler)configurator.BuildHandler(HandlerTypes.GIACENZA_HANDLER);
+        }
+
+        [Fact]
+        public void ByBarcodeReplacesTheStockOfTheGivenBarcodesAndWarehouses()
+        {
+            var result = Handler().GetGiacenzaArticoliByBarcode(new List<string> { "800000000001" }, new List<string> { "1" }, false);
+
+            Assert.True(string.IsNullOrEmpty(result), result);
+            Assert.Equal(1L, Convert.ToInt64(Sql("SELECT COUNT(*) FROM tabGiacenze")));
+            Assert.Equal(5.0, Convert.ToDouble(Sql("SELECT Giacenza FROM tabGiacenze WHERE IdMagazzino = 1 AND Barcode = '800000000001'")));
+        }
+
+        [Fact]
+        public void ByWarehouseUpdatesKnownRowsAndSkipsBarcodesNotInTheCatalogue()
+        {
+            var result = Handler().GetGiacenza(new List<int> { 1 }, true, false);
+
+            Assert.True(string.IsNullOrEmpty(result), result);
+            Assert.Equal(5.0, Convert.ToDouble(Sql("SELECT Giacenza FROM tabGiacenze WHERE IdMagazzino = 1 AND Barcode = '800000000001'")));
+            Assert.Equal(0L, Convert.ToInt64(Sql("SELECT COUNT(*) FROM tabGiacenze WHERE Barcode = '800000000002'")));
+        }
+
+        [Fact]
+        public void WrongPasswordGivesAnErrorAndLeavesTheStock()
+        {
+            var result = Handler("wrong").GetGiacenza(new List<int> { 1 }, false, false);
+
+            Assert.False(string.IsNullOrEmpty(result));
+            Assert.Equal(99.0, Convert.ToDouble(Sql("SELECT Giacenza FROM tabGiacenze WHERE IdMagazzino = 1")));
+        }
+    }
+}
