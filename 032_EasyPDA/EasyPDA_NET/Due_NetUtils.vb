@@ -1,7 +1,10 @@
-' Stands in for Due_NetUtils of the handheld's network library EasyPDA_NET (missing from the repository): the
-' state of the network interface the device works through, read from this machine's own interfaces
-' (OpenNETCF stand-in) and, for a wireless adapter, from /proc/net/wireless.
+' The handheld app's network library EasyPDA_NET (missing from the repository): the state of the network interface
+' the device works through, read from this machine's own interfaces (OpenNETCF stand-in) and, for a wireless
+' adapter, from /proc/net/wireless; the reachability check of the restaurant server (ICMP ping of the setting
+' IpServerPing).
 Imports System.Net
+Imports log4net
+Imports EasyPDA_Settings
 Imports OpenNETCF.Net
 Imports OpenNETCF.Net.NetworkInformation
 
@@ -9,7 +12,51 @@ Namespace Due.NET
 
     Public NotInheritable Class Due_NetUtils
 
+        Private Shared _log As ILog = LogManager.GetLogger(GetType(Due_NetUtils))
+
         Private Sub New()
+        End Sub
+
+        ''' <summary>
+        ''' True when the server answers a ping. The address is the setting IpServerPing (the server's IpAddress
+        ''' when that is empty); each attempt waits PingTimeout seconds, and PingMaxFail attempts are made before
+        ''' giving up (at least one). With logFailure a failure is logged under the caller's name.
+        ''' </summary>
+        Public Shared Function PingServer(ByVal caller As String, ByVal logFailure As Boolean) As Boolean
+            Dim address As String = SettingsHandler.Settings.GetString("IpServerPing").Trim()
+            If address = "" Then address = SettingsHandler.Settings.GetString("IpAddress").Trim()
+            Dim timeout As Integer = SettingsHandler.Settings.GetInt("PingTimeout") * 1000
+            Dim attempts As Integer = Math.Max(1, SettingsHandler.Settings.GetInt("PingMaxFail"))
+            Dim lastError As String = String.Empty
+
+            Using pinger As New Global.System.Net.NetworkInformation.Ping()
+                For attempt As Integer = 1 To attempts
+                    Try
+                        Dim reply As Global.System.Net.NetworkInformation.PingReply = pinger.Send(address, timeout)
+                        If reply.Status = Global.System.Net.NetworkInformation.IPStatus.Success Then Return True
+                        lastError = reply.Status.ToString()
+                    Catch ex As Exception
+                        lastError = ex.Message
+                    End Try
+                Next
+            End Using
+
+            If logFailure Then
+                _log.Warn(caller & ": server " & address & " not reachable after " & attempts & " attempts (" & lastError & ")")
+            End If
+            Return False
+        End Function
+
+        ''' <summary>
+        ''' Sets the device up to work through the interface. The interfaces of this machine are configured by its
+        ''' system, so this checks that the interface is connected and has an address, and fails when it has not.
+        ''' </summary>
+        Public Shared Sub Setup(ByVal networkInterface As INetworkInterface)
+            If networkInterface Is Nothing Then Throw New ArgumentNullException("networkInterface")
+            If networkInterface.OperationalStatus <> OperationalStatus.Up OrElse networkInterface.CurrentIpAddress.Equals(IPAddress.None) Then
+                Throw New InvalidOperationException("The network interface " & networkInterface.Name & " is not connected")
+            End If
+            _log.Info("Setup: " & networkInterface.Name & " " & networkInterface.CurrentIpAddress.ToString() & "/" & networkInterface.CurrentSubnetMask.ToString())
         End Sub
 
         ''' <summary>
