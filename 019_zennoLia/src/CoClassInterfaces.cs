@@ -62,6 +62,7 @@ namespace zennoLia
         int id { get; set; }
         int idIcon { get; set; }
         string descrizione { get; set; }
+        string descrizionePulsante { get; set; }
         stdole.StdFont FontUser { get; set; }
         Collection variazioni { get; set; }
     }
@@ -386,6 +387,7 @@ namespace zennoLia
         double GiacenzaLight { get; set; }
         int id { get; set; }
         string descrizione { get; set; }
+        string descrizionePulsante { get; set; }
         int idCategoria { get; set; }
     }
 
@@ -521,6 +523,7 @@ namespace zennoLia
         int idAcconto { get; set; }
         int numeroComanda { get; set; }
         int idUtente { get; set; }
+        int idRiga { get; set; }
         double quantitaPreModifica { get; set; }
         bool segnalazione { get; set; }
         bool isMenuFisso { get; set; }
@@ -646,6 +649,7 @@ namespace zennoLia
         int IdTavoloMaster { get; set; }
         bool IsTavoloMaster { get; set; }
         Collection SottoTavoliAssociati { get; set; }
+        string GetIdSottoTavoliAssociati { get; }
         int idListinoAttivoFromDatabase { get; set; }
     }
 

@@ -164,6 +164,8 @@ namespace zennoLia {
     [System.Runtime.InteropServices.Guid("D8CDB798-B4E2-488D-B367-4452C0A2CEB5")]
     [System.Runtime.InteropServices.TypeLibType((short)4304)]
     public interface _centriProduzione {
+        VBA.Collection centriProduzione { get; set; }
+
         [System.Runtime.InteropServices.DispId(1610809344)]
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         void load();

@@ -59,6 +59,8 @@ namespace zennoLia
     [ComImport, Guid("A9356CCD-D6BF-4B7C-92EB-CDAEFF547CAC"), ClassInterface((short) 0), TypeLibType((short) 2)]
     public class centriProduzioneClass : _centriProduzione, centriProduzione
     {
+        public virtual extern VBA.Collection centriProduzione { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030000)]
         public virtual extern void load();
 

@@ -3,7 +3,6 @@ using System.Data;
 using System.Data.SqlClient;
 
 using Due.Data;
-using Due.Data.Exceptions;
 using Due.Sys;
 using Due.Security;
 

@@ -15,7 +15,8 @@ namespace SqlServerStandIn
         public static readonly string[] SystemDatabases = { "master", "tempdb", "model", "msdb" };
 
         public readonly string DataDir;
-        readonly Dictionary<string, string> _schemas = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
+        // A database may have several schema files of the same name (parts sharing one database): all are run, in path order.
+        readonly Dictionary<string, List<string>> _schemas = new Dictionary<string, List<string>>(StringComparer.OrdinalIgnoreCase);
         public readonly object Lock = new object();
 
         public Catalog(string dataDir, IEnumerable<string> schemaDirs)
@@ -32,7 +33,8 @@ namespace SqlServerStandIn
             {
                 string name = Path.GetFileName(f);
                 name = name.Substring(0, name.Length - ".schema.sql".Length);
-                if (!_schemas.ContainsKey(name)) _schemas[name] = f;
+                if (!_schemas.ContainsKey(name)) _schemas[name] = new List<string>();
+                if (!_schemas[name].Contains(f)) { _schemas[name].Add(f); _schemas[name].Sort(StringComparer.Ordinal); }
             }
             foreach (var d in Directory.GetDirectories(dir))
             {
@@ -129,8 +131,9 @@ namespace SqlServerStandIn
         {
             string file = Path.Combine(DataDir, name + ".sqlite");
             var db = new SqliteDb(file);
-            string schema;
-            if (_schemas.TryGetValue(name, out schema))
+            List<string> schemas;
+            if (_schemas.TryGetValue(name, out schemas))
+            foreach (var schema in schemas)
             {
                 try
                 {

@@ -21,7 +21,7 @@ namespace zennoLia
         public void loadEx()
         {
             var piet = BackOffice.Rows("SELECT idPietanza, idCategoria, descrizione, isMenuGiorno FROM PIZ_tabPietanze ORDER BY idPietanza")
-                .Select(r => (Pietanza)new PietanzaClass { id = BackOffice.I(r[0]), idCategoria = BackOffice.I(r[1]), descrizione = BackOffice.S(r[2]), IsMenuGiorno = BackOffice.B(r[3]) }).ToList();
+                .Select(r => (Pietanza)new PietanzaClass { id = BackOffice.I(r[0]), idCategoria = BackOffice.I(r[1]), descrizione = BackOffice.S(r[2]), descrizionePulsante = BackOffice.S(r[2]), IsMenuGiorno = BackOffice.B(r[3]) }).ToList();
             pietanze = BackOffice.Collection(piet);
             var links = BackOffice.Rows("SELECT idCategoria, idCategoriaVariazioni FROM PIZ_tabCategorieCatVariazioni");
             categorie = BackOffice.Collection(BackOffice.Rows("SELECT idCategoria, descrizione, descrizionePulsante FROM PIZ_tabCategorie ORDER BY idCategoria")
@@ -35,13 +35,17 @@ namespace zennoLia
                 }));
             var vars = BackOffice.Rows("SELECT idVariazione, idCategoriaVariazioni, descrizione, prezzoA, prezzoB, prezzoC, prezzoDim FROM PIZ_tabVariazioni ORDER BY idVariazione")
                 .Select(r => (Variazione)VariazioneClass.From(r)).ToList();
-            CatVariazioni = BackOffice.Collection(BackOffice.Rows("SELECT idCategoriaVariazioni, descrizione FROM PIZ_tabCategorieVariazioni ORDER BY idCategoriaVariazioni")
-                .Select(r => (categoriaVariazioni)new categoriaVariazioniClass
+            // The variation categories are keyed "C_<id>", as the back office keys them.
+            var catVariazioni = new CollectionClass();
+            foreach (var r in BackOffice.Rows("SELECT idCategoriaVariazioni, descrizione FROM PIZ_tabCategorieVariazioni ORDER BY idCategoriaVariazioni"))
+                catVariazioni.Add(new categoriaVariazioniClass
                 {
                     id = BackOffice.I(r[0]),
                     descrizione = BackOffice.S(r[1]),
+                    descrizionePulsante = BackOffice.S(r[1]),
                     variazioni = BackOffice.Collection(vars.Where(v => v.idCategoriaVariazioni == BackOffice.I(r[0])))
-                }));
+                }, "C_" + BackOffice.I(r[0]));
+            CatVariazioni = catVariazioni;
             var menuDishes = BackOffice.Rows("SELECT idMenu, idPietanza FROM PIZ_tabMenuDelGiornoPietanze");
             MenuDelGiorno = BackOffice.Collection(BackOffice.Rows("SELECT idMenu, descrizione FROM PIZ_tabMenuDelGiorno ORDER BY idMenu")
                 .Select(r => (MenuDelGiorno)new MenuDelGiornoClass
@@ -69,7 +73,9 @@ namespace zennoLia
         public bool EsisteCategoriaVariazioni(string codice_categoria_variazioni)
         {
             int id;
-            return int.TryParse(codice_categoria_variazioni, out id)
+            string codice = codice_categoria_variazioni ?? string.Empty;
+            if (codice.StartsWith("C_")) codice = codice.Substring(2);
+            return int.TryParse(codice, out id)
                 && BackOffice.Scalar("SELECT COUNT(*) FROM PIZ_tabCategorieVariazioni WHERE idCategoriaVariazioni = @id", "@id", id) is int n && n > 0;
         }
     }
@@ -105,6 +111,7 @@ namespace zennoLia
         public string descrizione { get; set; }
         public int idCategoria { get; set; }
         public bool IsMenuGiorno { get; set; }
+        public string descrizionePulsante { get; set; }
 
         internal double Prezzo()
         {
@@ -116,6 +123,7 @@ namespace zennoLia
     {
         public int id { get; set; }
         public string descrizione { get; set; }
+        public string descrizionePulsante { get; set; }
         public Collection variazioni { get; set; }
     }
 
@@ -169,6 +177,12 @@ namespace zennoLia
     {
         public Collection Centri { get; private set; }
 
+        public Collection centriProduzione
+        {
+            get { return Centri; }
+            set { Centri = value; }
+        }
+
         public void load()
         {
             Centri = BackOffice.Collection(BackOffice.Rows("SELECT idCentro, descrizione FROM PIZ_tabCentriProduzione ORDER BY idCentro")
@@ -180,6 +194,22 @@ namespace zennoLia
     {
         public int id { get; set; }
         public string descrizione { get; set; }
+
+        public Collection GetEmptyCollectionFaxOrderman()
+        {
+            return new CollectionClass();
+        }
+
+        /// <summary>Queues a handwritten fax (the image's bytes) for the centre, with the order's room and table.</summary>
+        public bool SendFaxOrderman(ref Comanda ComandaToPrint, ref Collection Faxdata)
+        {
+            byte[] data = Faxdata.Cast<object>().Select(Convert.ToByte).ToArray();
+            Tavolo t = ComandaToPrint == null ? null : ComandaToPrint.tavolo_comanda;
+            Sala s = ComandaToPrint == null ? null : ComandaToPrint.sala_comanda;
+            BackOffice.Execute("INSERT INTO PIZ_tabFaxCentriProduzione (idCentro, idSala, idTavolo, dati) VALUES (@idCentro, @idSala, @idTavolo, @dati)",
+                "@idCentro", id, "@idSala", s == null ? 0 : s.id, "@idTavolo", t == null ? 0 : t.id, "@dati", data);
+            return true;
+        }
     }
 
     public partial class easyPOSClienteClass : easyPOSCliente

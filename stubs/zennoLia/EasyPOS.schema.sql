@@ -12,7 +12,7 @@ CREATE TABLE [dbo].[PIZ_tabTavoli] (
     [descrizione] [nvarchar](50) NOT NULL,
     [stato] [int] NOT NULL DEFAULT (1),
     [numeroCoperti] [int] NOT NULL DEFAULT (0),
-    [bloccato] [bit] NOT NULL DEFAULT (0),
+    [onworking] [bit] NOT NULL DEFAULT (0),
     [hasPreordine] [bit] NOT NULL DEFAULT (0),
     [idTavoloMaster] [int] NOT NULL DEFAULT (0),
     [sottoTavoliAttivi] [bit] NOT NULL DEFAULT (0),
@@ -111,5 +111,13 @@ GO
 CREATE TABLE [dbo].[PIZ_tabClienti] (
     [idCliente] [int] NOT NULL PRIMARY KEY,
     [ragioneSociale] [nvarchar](100) NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PIZ_tabFaxCentriProduzione] (
+    [idFax] [int] IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [idCentro] [int] NOT NULL,
+    [idSala] [int] NOT NULL,
+    [idTavolo] [int] NOT NULL,
+    [dati] [varbinary](max) NOT NULL
 )
 GO

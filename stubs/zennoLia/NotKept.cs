@@ -39,9 +39,7 @@ namespace zennoLia
         void global::zennoLia._Sala.set_idMagazzino(ref int p0) { throw BackOffice.NotKept("set_idMagazzino"); }
         bool global::zennoLia._Sala.eliminaSala() { throw BackOffice.NotKept("eliminaSala"); }
         int global::zennoLia._Sala.creaSala() { throw BackOffice.NotKept("creaSala"); }
-        void global::zennoLia._Sala.refreshStatoSala(ref bool refreshStatoTavolo) { throw BackOffice.NotKept("refreshStatoSala"); }
         void global::zennoLia._Sala.refreshStatoSala_ForcePrenot(ref bool refreshStatoTavolo) { throw BackOffice.NotKept("refreshStatoSala_ForcePrenot"); }
-        void global::zennoLia._Sala.refreshStatoSalaListaIdTavoliSpecificati(ref string idTavoliDaAggiornare) { throw BackOffice.NotKept("refreshStatoSalaListaIdTavoliSpecificati"); }
         void global::zennoLia._Sala.refreshStatoSalaTavoliSpecificati(ref global::System.Array idTavoliDaAggiornare) { throw BackOffice.NotKept("refreshStatoSalaTavoliSpecificati"); }
         void global::zennoLia._Sala.set_pathImmagineSfondo(ref string p0) { throw BackOffice.NotKept("set_pathImmagineSfondo"); }
         string global::zennoLia._Sala.get_pathImmagineSfondo() { throw BackOffice.NotKept("get_pathImmagineSfondo"); }
@@ -167,7 +165,6 @@ namespace zennoLia
         int global::zennoLia._Comanda.get_idAcconto() { throw BackOffice.NotKept("get_idAcconto"); }
         void global::zennoLia._Comanda.set_idAcconto(ref int p0) { throw BackOffice.NotKept("set_idAcconto"); }
         int global::zennoLia._Comanda.get_numeroComanda() { throw BackOffice.NotKept("get_numeroComanda"); }
-        void global::zennoLia._Comanda.eliminaComanda() { throw BackOffice.NotKept("eliminaComanda"); }
         void global::zennoLia._Comanda.loadExFromBackup(ref int id, ref bool aggiornaStato, ref global::zennoLia.ordinamentoComanda tipoOrdinamentoComanda, ref bool applicaCriteriOrdinamento, ref global::zennoLia.LinguaListino LinguaComanda) { throw BackOffice.NotKept("loadExFromBackup"); }
         void global::zennoLia._Comanda.loadExFromBackupAndConto(ref int id, ref int idConto, ref bool aggiornaStato, ref global::zennoLia.ordinamentoComanda tipoOrdinamentoComanda, ref bool applicaCriteriOrdinamento, ref global::zennoLia.LinguaListino LinguaComanda) { throw BackOffice.NotKept("loadExFromBackupAndConto"); }
         void global::zennoLia._Comanda.riabilitaRiga(ref int idRiga) { throw BackOffice.NotKept("riabilitaRiga"); }
@@ -238,7 +235,6 @@ namespace zennoLia
         bool global::zennoLia.RigaComanda.isMenuFisso_Ex { get { throw BackOffice.NotKept("isMenuFisso_Ex"); } set { throw BackOffice.NotKept("isMenuFisso_Ex"); } }
         int global::zennoLia.RigaComanda.menuFissoAssociato { get { throw BackOffice.NotKept("menuFissoAssociato"); } set { throw BackOffice.NotKept("menuFissoAssociato"); } }
         int global::zennoLia.RigaComanda.idConto { get { throw BackOffice.NotKept("idConto"); } set { throw BackOffice.NotKept("idConto"); } }
-        global::zennoLia.formatiPietanza global::zennoLia.RigaComanda.formatoRiga { get { throw BackOffice.NotKept("formatoRiga"); } set { throw BackOffice.NotKept("formatoRiga"); } }
         global::zennoLia.LinguaListino global::zennoLia.RigaComanda.lingua { get { throw BackOffice.NotKept("lingua"); } set { throw BackOffice.NotKept("lingua"); } }
         double global::zennoLia.RigaComanda.aliquotaIva { get { throw BackOffice.NotKept("aliquotaIva"); } set { throw BackOffice.NotKept("aliquotaIva"); } }
         bool global::zennoLia.RigaComanda.Stampata { get { throw BackOffice.NotKept("Stampata"); } set { throw BackOffice.NotKept("Stampata"); } }
@@ -310,7 +306,6 @@ namespace zennoLia
         void global::zennoLia._RigaComanda.set_aliquotaIva(ref double p0) { throw BackOffice.NotKept("set_aliquotaIva"); }
         double global::zennoLia._RigaComanda.get_aliquotaIva() { throw BackOffice.NotKept("get_aliquotaIva"); }
         void global::zennoLia._RigaComanda.UpdateDescrizioniLingue(ref string descrizione_Lingua1, ref string descrizione_Lingua2, ref string descrizione_Lingua3, ref string descrizione_Lingua4) { throw BackOffice.NotKept("UpdateDescrizioniLingue"); }
-        void global::zennoLia._RigaComanda.UpdateDescrizioniRiga_Formato(ref string prefisso) { throw BackOffice.NotKept("UpdateDescrizioniRiga_Formato"); }
         string global::zennoLia._RigaComanda.get_descrizione() { throw BackOffice.NotKept("get_descrizione"); }
         string global::zennoLia._RigaComanda.descrizione_Lingua(ref global::zennoLia.LinguaListino linguaToGet) { throw BackOffice.NotKept("descrizione_Lingua"); }
         void global::zennoLia._RigaComanda.descrizione_Lingua_Set(ref global::zennoLia.LinguaListino linguaToSet, ref string value) { throw BackOffice.NotKept("descrizione_Lingua_Set"); }
@@ -695,7 +690,6 @@ namespace zennoLia
         global::VBA.Collection global::zennoLia._VariazioneRigaComanda.get_Faxdata() { throw BackOffice.NotKept("get_Faxdata"); }
         void global::zennoLia._VariazioneRigaComanda.set_Faxdata(ref global::VBA.Collection p0) { throw BackOffice.NotKept("set_Faxdata"); }
         void global::zennoLia._VariazioneRigaComanda.loadCdp() { throw BackOffice.NotKept("loadCdp"); }
-        void global::zennoLia._VariazioneRigaComanda.eliminaVariazioneRigaComanda() { throw BackOffice.NotKept("eliminaVariazioneRigaComanda"); }
         void global::zennoLia._VariazioneRigaComanda.nuovaVariazioneRigaComanda_bis(ref global::zennoLia.LinguaListino lingua, ref int idRiga, ref int idTavolo, ref int idSala, ref int idComandaAdd, ref global::zennoLia.tipoComanda typeComanda, ref global::zennoLia.kTipoVariazione tipoVar, ref global::zennoLia.formatiPietanza formatoRigaMaster, ref global::zennoLia.Variazione var, ref short idPrezzo, ref int turno, ref int idRigaMaster_Composta, ref double qta, ref short nrFamiglia, ref int m_idMenuDelGiorno, ref int countVariazioniGiaEsistentiPerRigaComanda, ref int m_ChiaveComposizione) { throw BackOffice.NotKept("nuovaVariazioneRigaComanda_bis"); }
         void global::zennoLia._VariazioneRigaComanda.nuovaVariazioneRigaComanda(ref global::zennoLia.LinguaListino lingua, ref int idRiga, ref int idTavolo, ref int idSala, ref int idComandaAdd, ref global::zennoLia.tipoComanda typeComanda, ref global::zennoLia.kTipoVariazione tipoVar, ref global::zennoLia.formatiPietanza formatoRigaMaster, ref global::zennoLia.Variazione var, ref short idPrezzo, ref int turno, ref int idRigaMaster_Composta, ref double qta, ref short nrFamiglia, ref int m_idMenuDelGiorno) { throw BackOffice.NotKept("nuovaVariazioneRigaComanda"); }
         void global::zennoLia._VariazioneRigaComanda.load(ref int idRiga, ref int idComanda_load, ref global::zennoLia.LinguaListino lingua) { throw BackOffice.NotKept("load"); }
@@ -792,8 +786,6 @@ namespace zennoLia
         void global::zennoLia._CentroProduzione.set_indexStampante(ref int p0) { throw BackOffice.NotKept("set_indexStampante"); }
         int global::zennoLia._CentroProduzione.get_indexStampante() { throw BackOffice.NotKept("get_indexStampante"); }
         void global::zennoLia._CentroProduzione.RestoreStampanteDefault() { throw BackOffice.NotKept("RestoreStampanteDefault"); }
-        global::VBA.Collection global::zennoLia._CentroProduzione.GetEmptyCollectionFaxOrderman() { throw BackOffice.NotKept("GetEmptyCollectionFaxOrderman"); }
-        bool global::zennoLia._CentroProduzione.SendFaxOrderman(ref global::zennoLia.Comanda ComandaToPrint, ref global::VBA.Collection Faxdata) { throw BackOffice.NotKept("SendFaxOrderman"); }
         global::zennoLia.prn_tipoStampante global::zennoLia._CentroProduzione.get_TipoStampante_Attiva() { throw BackOffice.NotKept("get_TipoStampante_Attiva"); }
         void global::zennoLia._CentroProduzione.set_TipoStampante_Attiva(ref global::zennoLia.prn_tipoStampante p0) { throw BackOffice.NotKept("set_TipoStampante_Attiva"); }
         void global::zennoLia._CentroProduzione.set_Stampante_attiva(ref string p0) { throw BackOffice.NotKept("set_Stampante_attiva"); }

@@ -55,6 +55,25 @@ namespace zennoLia
             }));
             return true;
         }
+
+        /// <summary>Reloads the room and its tables from the database.</summary>
+        public void refreshStatoSala(ref bool refreshStatoTavolo)
+        {
+            int id = this.id;
+            load(ref id);
+        }
+
+        /// <summary>Reloads the tables of the room whose ids the comma-separated list names.</summary>
+        public void refreshStatoSalaListaIdTavoliSpecificati(ref string idTavoliDaAggiornare)
+        {
+            var ids = (idTavoliDaAggiornare ?? string.Empty).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries).Select(x => int.Parse(x.Trim())).ToList();
+            foreach (Tavolo t in tavoli)
+            {
+                if (!ids.Contains(t.id)) continue;
+                int idTavolo = t.id;
+                ((TavoloClass)t).load(ref idTavolo);
+            }
+        }
     }
 
     public partial class TavoloClass : Tavolo
@@ -73,9 +92,15 @@ namespace zennoLia
         public int idListinoAttivoFromDatabase { get; set; }
         public short IndiceUltimoTurnoStampato { get; set; }
 
+        /// <summary>The ids of the table's sub-tables, comma separated.</summary>
+        public string GetIdSottoTavoliAssociati
+        {
+            get { return SottoTavoliAssociati == null ? string.Empty : string.Join(",", SottoTavoliAssociati.Cast<object>()); }
+        }
+
         public bool load(ref int id)
         {
-            var rows = BackOffice.Rows("SELECT idTavolo, idSala, descrizione, stato, numeroCoperti, bloccato, hasPreordine, idTavoloMaster, sottoTavoliAttivi, idListino FROM PIZ_tabTavoli WHERE idTavolo = @id", "@id", id);
+            var rows = BackOffice.Rows("SELECT idTavolo, idSala, descrizione, stato, numeroCoperti, onworking, hasPreordine, idTavoloMaster, sottoTavoliAttivi, idListino FROM PIZ_tabTavoli WHERE idTavolo = @id", "@id", id);
             if (rows.Count == 0) return false;
             object[] r = rows[0];
             this.id = id;
@@ -238,6 +263,21 @@ namespace zennoLia
             return true;
         }
 
+        /// <summary>Deletes the order with its rows and variations; its table is free again.</summary>
+        public void eliminaComanda()
+        {
+            if (id <= 0) throw new InvalidOperationException("The order has not been created or loaded");
+            BackOffice.Execute("DELETE FROM PIZ_tabVariazioniRigheComanda WHERE idRiga IN (SELECT idRiga FROM PIZ_tabRigheComanda WHERE idComanda = @id)", "@id", id);
+            BackOffice.Execute("DELETE FROM PIZ_tabRigheComanda WHERE idComanda = @id", "@id", id);
+            object idTavolo = BackOffice.Scalar("SELECT idTavolo FROM PIZ_tabComande WHERE idComanda = @id", "@id", id);
+            BackOffice.Execute("DELETE FROM PIZ_tabComande WHERE idComanda = @id", "@id", id);
+            if (idTavolo != null)
+                BackOffice.Execute("UPDATE PIZ_tabTavoli SET stato = @stato WHERE idTavolo = @idTavolo", "@stato", (int)statiTavolo.stato_libero, "@idTavolo", BackOffice.I(idTavolo));
+            Righe = new CollectionClass();
+            RigheEliminate = new CollectionClass();
+            id = 0;
+        }
+
         private void Attach(int idTavolo, int idSala)
         {
             var t = new TavoloClass();
@@ -251,13 +291,26 @@ namespace zennoLia
     {
         internal int IdRiga { get; private set; }
 
-        public string descrizione { get; set; }
-        public double qta { get; set; }
-        public double prezzo { get; set; }
+        private string _descrizione;
+        private double _qta;
+        private double _prezzo;
+        private bool _modificata;
+
+        public int idRiga
+        {
+            get { return IdRiga; }
+            set { throw BackOffice.NotKept("idRiga (set)"); }
+        }
+
+        // The row's description, quantity, price and modified flag are kept in the database as they are set.
+        public string descrizione { get { return _descrizione; } set { _descrizione = value; Save("descrizione", value); } }
+        public double qta { get { return _qta; } set { _qta = value; Save("qta", value); } }
+        public double prezzo { get { return _prezzo; } set { _prezzo = value; Save("prezzo", value); } }
+        public bool modificata { get { return _modificata; } set { _modificata = value; Save("modificata", value); } }
+        public formatiPietanza formatoRiga { get; set; }
         public int turno { get; set; }
         public short famiglia { get; set; }
         public bool stampabile { get; set; }
-        public bool modificata { get; set; }
         public bool bloccata { get; set; }
         public int idMenuDelGiorno { get; set; }
         public bool StampataAlmenoUnaVolta { get; set; }
@@ -284,37 +337,51 @@ namespace zennoLia
             bool aggiunta = TipoVariazione == kTipoVariazione.k_Aggiunta;
             double p = aggiunta ? (idPrezzo == 2 ? var.prezzoB : idPrezzo == 3 ? var.prezzoC : var.prezzoA) : -(var is VariazioneClass ? ((VariazioneClass)var).PrezzoDim : 0d);
             string d = (aggiunta ? "+" : "-") + var.descrizione;
-            BackOffice.Execute("INSERT INTO PIZ_tabVariazioniRigheComanda (idRiga, idVariazione, descrizione, tipo, prezzo, turno) VALUES (@idRiga, @idVariazione, @descrizione, @tipo, @prezzo, @turno)",
-                "@idRiga", IdRiga, "@idVariazione", var.id, "@descrizione", d, "@tipo", (int)TipoVariazione, "@prezzo", p, "@turno", turno);
-            if (StampataAlmenoUnaVolta)
-            {
-                modificata = true;
-                BackOffice.Execute("UPDATE PIZ_tabRigheComanda SET modificata = 1 WHERE idRiga = @id", "@id", IdRiga);
-            }
-            object item = new VariazioneRigaComandaClass { descrizione = d, qta = 1, Prezzo = p }, key = null, before = null, after = null;
+            int idVariazioneRiga;
+            using (var conn = BackOffice.Open())
+            using (var cmd = BackOffice.Command(conn, "INSERT INTO PIZ_tabVariazioniRigheComanda (idRiga, idVariazione, descrizione, tipo, prezzo, turno) VALUES (@idRiga, @idVariazione, @descrizione, @tipo, @prezzo, @turno); SELECT SCOPE_IDENTITY()",
+                "@idRiga", IdRiga, "@idVariazione", var.id, "@descrizione", d, "@tipo", (int)TipoVariazione, "@prezzo", p, "@turno", turno))
+                idVariazioneRiga = BackOffice.I(cmd.ExecuteScalar());
+            if (StampataAlmenoUnaVolta) modificata = true;
+            object item = new VariazioneRigaComandaClass { descrizione = d, qta = 1, Prezzo = p, IdVariazioneRiga = idVariazioneRiga, Riga = this }, key = null, before = null, after = null;
             variazioni.Add(ref item, ref key, ref before, ref after);
+        }
+
+        private void Save(string column, object value)
+        {
+            if (IdRiga > 0) BackOffice.Execute("UPDATE PIZ_tabRigheComanda SET " + column + " = @v WHERE idRiga = @id", "@v", value, "@id", IdRiga);
+        }
+
+        /// <summary>The row of a dish in a format: the prefix before the dish's name, a half or a quarter of its price.</summary>
+        public void UpdateDescrizioniRiga_Formato(ref string prefisso)
+        {
+            descrizione = (string.IsNullOrEmpty(prefisso) ? string.Empty : prefisso + " ") + pietanzaAssociata.descrizione;
+            double listino = ((PietanzaClass)pietanzaAssociata).Prezzo();
+            if (formatoRiga == formatiPietanza.formato_Mezza) prezzo = listino / 2;
+            else if (formatoRiga == formatiPietanza.formato_Quarto) prezzo = listino / 4;
         }
 
         internal static RigaComandaClass Load(int idRiga, ComandaClass comanda)
         {
             var r = BackOffice.Rows("SELECT r.idPietanza, r.descrizione, r.qta, r.prezzo, r.turno, r.famiglia, r.stampabile, r.stampata, r.modificata, r.bloccata, r.idMenuDelGiorno, p.idCategoria, p.isMenuGiorno FROM PIZ_tabRigheComanda r LEFT JOIN PIZ_tabPietanze p ON p.idPietanza = r.idPietanza WHERE r.idRiga = @id", "@id", idRiga)[0];
-            return new RigaComandaClass
+            var riga = new RigaComandaClass
             {
-                IdRiga = idRiga,
                 pietanzaAssociata = new PietanzaClass { id = BackOffice.I(r[0]), descrizione = BackOffice.S(r[1]), idCategoria = BackOffice.I(r[11]), IsMenuGiorno = BackOffice.B(r[12]) },
-                descrizione = BackOffice.S(r[1]),
-                qta = BackOffice.D(r[2]),
-                prezzo = BackOffice.D(r[3]),
+                _descrizione = BackOffice.S(r[1]),
+                _qta = BackOffice.D(r[2]),
+                _prezzo = BackOffice.D(r[3]),
                 turno = BackOffice.I(r[4]),
                 famiglia = (short)BackOffice.I(r[5]),
                 stampabile = BackOffice.B(r[6]),
                 StampataAlmenoUnaVolta = BackOffice.B(r[7]),
-                modificata = BackOffice.B(r[8]),
+                _modificata = BackOffice.B(r[8]),
                 bloccata = BackOffice.B(r[9]),
                 idMenuDelGiorno = BackOffice.I(r[10]),
-                variazioni = BackOffice.Collection(BackOffice.Rows("SELECT descrizione, prezzo FROM PIZ_tabVariazioniRigheComanda WHERE idRiga = @id ORDER BY idVariazioneRiga", "@id", idRiga)
-                    .Select(v => (VariazioneRigaComanda)new VariazioneRigaComandaClass { descrizione = BackOffice.S(v[0]), qta = 1, Prezzo = BackOffice.D(v[1]) }))
             };
+            riga.variazioni = BackOffice.Collection(BackOffice.Rows("SELECT descrizione, prezzo, idVariazioneRiga FROM PIZ_tabVariazioniRigheComanda WHERE idRiga = @id ORDER BY idVariazioneRiga", "@id", idRiga)
+                .Select(v => (VariazioneRigaComanda)new VariazioneRigaComandaClass { descrizione = BackOffice.S(v[0]), qta = 1, Prezzo = BackOffice.D(v[1]), IdVariazioneRiga = BackOffice.I(v[2]), Riga = riga }));
+            riga.IdRiga = idRiga;
+            return riga;
         }
     }
 
@@ -323,5 +390,21 @@ namespace zennoLia
         public string descrizione { get; set; }
         public double qta { get; set; }
         internal double Prezzo { get; set; }
+        internal int IdVariazioneRiga { get; set; }
+        internal RigaComandaClass Riga { get; set; }
+
+        /// <summary>Removes the variation from its row; a printed row is marked modified.</summary>
+        public void eliminaVariazioneRigaComanda()
+        {
+            BackOffice.Execute("DELETE FROM PIZ_tabVariazioniRigheComanda WHERE idVariazioneRiga = @id", "@id", IdVariazioneRiga);
+            if (Riga == null) return;
+            int position = Riga.variazioni.Cast<object>().ToList().IndexOf(this) + 1;
+            if (position > 0)
+            {
+                object index = position;
+                Riga.variazioni.Remove(ref index);
+            }
+            if (Riga.StampataAlmenoUnaVolta) Riga.modificata = true;
+        }
     }
 }

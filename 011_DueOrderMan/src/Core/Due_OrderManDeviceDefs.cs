@@ -1,8 +1,6 @@
 using System;
 using Due.OrderMan.Core.Entities;
 using Due.Utils;
-using Due.Drivers;
-using Due.Messages;
 using Due.Sys;
 using Due.Globalization;
 using Due.OrderMan.Core.DAL;
@@ -181,9 +179,6 @@ namespace Due.OrderMan.Core
     #endregion
 
     #region OrderManManager
-    #region OrderManDeviceList
-    public delegate void Due_OrderManDevicesListEvent(object sender, Due_OrderManDevicesListEventArgs args);
-    #endregion
     public delegate void Due_OrderManFunction(Due_OrderManDevice device, object originalEventArgs, Hashtable parameters, string callingContext, bool isError);
     #endregion
 }

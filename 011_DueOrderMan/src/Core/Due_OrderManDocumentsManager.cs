@@ -9,7 +9,6 @@ using Due.OrderMan.Core.Entities;
 using Due.OrderMan.Core.Payments;
 using Due.OrderMan.DAL;
 using Due.Security;
-using Due.Security.Entities;
 using Due.Sys;
 using Due.Utils;
 using Due.VisualBasic;

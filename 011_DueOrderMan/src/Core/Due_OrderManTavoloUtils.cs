@@ -97,7 +97,7 @@ namespace Due.OrderMan.Core {
         /// <summary>
         /// Gets a value that tells if the given table is blocked
         /// </summary>
-        public static bool IsBloccato( Tavolo tavolo ) {
+        public static bool IsBloccato( this Tavolo tavolo ) {
             if ( tavolo == null ) {
                 throw new ArgumentNullException( "tavolo" );
             }

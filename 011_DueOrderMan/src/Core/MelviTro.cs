@@ -24,7 +24,7 @@ namespace Due.OrderMan.Core
 		/// </summary>
 		/// <param name="args">Gli argomenti</param>
         /// <returns>Restituisce la stringa binaria PolyPrint</returns> 
-		public static string ToPolyString(int[] args)
+		public static string ToPolyString(this int[] args)
 		{
 			// Due_ByteUtils.ToBytes decides how each integer maps to bytes. The result then goes
 			// through the byte[] overload below.
@@ -37,7 +37,7 @@ namespace Due.OrderMan.Core
 		/// </summary>
 		/// <param name="args">Gli argomenti</param>
         /// <returns>Restituisce la stringa binaria PolyPrint</returns> 
-		public static string ToPolyString(byte[] args)
+		public static string ToPolyString(this byte[] args)
 		{
 			// On .NET Framework, Encoding.Default is the machine's ANSI code page, so byte values
 			// above 127 turn into characters that depend on the system settings. The whole array

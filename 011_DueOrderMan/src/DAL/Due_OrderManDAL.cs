@@ -93,6 +93,18 @@ namespace Due.OrderMan.DAL
         {
         }
 
+        /// <summary>
+        /// Loads the back office's rooms and price list once, at start-up (the price list also checks the EasyPOS version)
+        /// </summary>
+        public void Initialize()
+        {
+            GetSale(false);
+            if (Listino == null)
+            {
+                throw new InvalidOperationException("Cannot load the price list of the back office");
+            }
+        }
+
         #endregion
 
         #region Version members
@@ -172,6 +184,34 @@ namespace Due.OrderMan.DAL
             AddVariazione(device, riga, var, tipo, 0);
         }
 
+        public void AddVariazione(Due_OrderManDevice device, RigaComanda riga, Variazione var, kTipoVariazione tipo, int overriddenQuantity)
+        {
+            if (riga == null || var == null)
+            {
+                throw new Due_OrderManException(GetLocalizedString("AddVariazione.Error1"));
+            }
+
+            short idPrezzo = (short)(device != null && device.Tavolo != null ? device.Tavolo.GetIdListinoAttivoFromDatabase() : 1);
+            int turno = riga.turno;
+            riga.nuovaVariazione(ref tipo, ref var, ref idPrezzo, ref turno);
+
+            if (overriddenQuantity > 0 && riga.variazioni.Count() > 0)
+            {
+                object last = riga.variazioni.Count();
+                ((VariazioneRigaComanda)riga.variazioni.Item(ref last)).qta = overriddenQuantity;
+            }
+            if (ForceMaxPriceForRowAfterAddVariazione && riga.PrezzoMassimo > riga.prezzo)
+            {
+                riga.prezzo = riga.PrezzoMassimo;
+            }
+            if (device != null && ResetLastAddedPietanzaAfterAddVariazione)
+            {
+                device.LastAddedPietanza = null;
+            }
+
+            NotifyClients();
+        }
+
         /// <summary>
         /// Allows to check if a variazione can be added to the riga or not
         /// </summary>
@@ -243,7 +283,7 @@ namespace Due.OrderMan.DAL
 
             Tavolo tav = device.Comanda.GetTavolo();
             var idSala = device.Comanda.GetSala().id;
-            var idTavolo = ((_Tavolo)tav).id;
+            var idTavolo = tav.id;
             string deviceSerialNumber = device.SerialNumber.ToString();
 
             ServerMessagesSpooler.SendMessageToServerNoWaitMessageProcessing(idTavolo, idSala,
@@ -397,6 +437,14 @@ namespace Due.OrderMan.DAL
                 }
                 return _lazyUseWindowsMessagesQueue.Value;
             }
+        }
+
+        /// <summary>
+        /// The address the front-office clients are notified at (by default the broadcast address)
+        /// </summary>
+        public string UdpNotificationAddress
+        {
+            get { return GetAbsoluteSetting("UdpNotificationAddress", "255.255.255.255"); }
         }
 
         public TimeSpan UdpMaxRetriesTime
@@ -841,7 +889,7 @@ namespace Due.OrderMan.DAL
             {
                 message = Due_PrinterServerMessages.MODIFIED_TAV_STATE + "$%$" + Due_NetUtils.GetFirstLocalIpAddress().ToString("0.0.0.0");
                 if (_log.IsInfoEnabled) { _log.Info("NotifyClients: EasyOrder UDP Sender -> " + message); }
-                UdpMessagesManager.SendMessage("255.255.255.255", 6342, message, true, true, false, UdpMaxRetriesTime);
+                UdpMessagesManager.SendMessage(UdpNotificationAddress, 6342, message, true, true, false, UdpMaxRetriesTime);
             }
 
             // 3) Windows messages queue
@@ -1159,6 +1207,30 @@ namespace Due.OrderMan.DAL
                 return;
             }
             BloccaTavolo(comanda.GetTavolo());
+        }
+
+        public void SbloccaTavolo(Tavolo tavolo)
+        {
+            SetTavoloOnWorking(tavolo, false);
+        }
+
+        public void BloccaTavolo(Tavolo tavolo)
+        {
+            SetTavoloOnWorking(tavolo, true);
+        }
+
+        private void SetTavoloOnWorking(Tavolo tavolo, bool onWorking)
+        {
+            if (tavolo == null)
+            {
+                return;
+            }
+            using (IDbConnection connection = GetNewConnection())
+            {
+                Due_OrderManTavoloUtils.AggiornaStatoTavolo(tavolo.idSala, tavolo.id, onWorking ? 1 : 0, -1, connection);
+            }
+            tavolo.bloccato = onWorking;
+            NotifyClients();
         }
 
         public bool HasValidTavoloComanda(Due_OrderManDevice device)

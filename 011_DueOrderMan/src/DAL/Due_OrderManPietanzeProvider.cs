@@ -7,7 +7,6 @@ using Due.Data;
 using System.Data.SqlClient;
 using System.Data.Common;
 using Microsoft.SqlServer.Server;
-using Due.OrderMan.Core.Values;
 using Due.Sys;
 using Due.Utils;
 

@@ -43,6 +43,10 @@ namespace Due.Data {
     [Due_ConnectionType(typeof(OleDbConnection))]
     [Description("Access (OLEDB)")]
     OleDB = 1,
+    // OleDb is the name other callers give to OleDB
+    [Due_ConnectionType(typeof(OleDbConnection))]
+    [Description("Access (OLEDB)")]
+    OleDb = 1,
     [Due_ConnectionType(typeof(EntityConnection))]
     [Description("Entity Framework")]
     EntityFramework = 2,

@@ -49,7 +49,8 @@ namespace Due.Net
             l.Started -= new Due_ValueEvent<IPEndPoint>(l_Started);
             l.Stopped -= new Due_ValueEvent<IPEndPoint>(l_Stopped);
 
-            l.Stop();
+            // the listener stops by itself after each message (and is started again): it may be between the two
+            if (l.IsWorking) l.Stop();
         }
 
         void l_Stopped(object sender, Due_ValueEventArgs<IPEndPoint> args)

@@ -54,6 +54,7 @@ namespace zennoLia
 
     public partial class categoriaVariazioniClass
     {
+        extern string categoriaVariazioni.descrizionePulsante { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         extern LinguaListino categoriaVariazioni.lingua { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         extern int categoriaVariazioni.idIcona { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         extern int categoriaVariazioni.id { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
@@ -364,6 +365,7 @@ namespace zennoLia
 
     public partial class PietanzaClass
     {
+        extern string Pietanza.descrizionePulsante { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         extern LinguaListino Pietanza.lingua { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         extern bool Pietanza.SpesaTrasporto { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         extern StdFont Pietanza.FontUser { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
@@ -503,6 +505,7 @@ namespace zennoLia
 
     public partial class RigaComandaClass
     {
+        extern int RigaComanda.idRiga { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         extern string RigaComanda.oraOrdinazione { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         extern bool RigaComanda.isRigaServizio { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         extern int RigaComanda.idTesseraFidelity { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
@@ -585,6 +588,7 @@ namespace zennoLia
 
     public partial class TavoloClass
     {
+        extern string Tavolo.GetIdSottoTavoliAssociati { [MethodImpl(MethodImplOptions.InternalCall)] get; }
         extern bool Tavolo.StatoPreOrdine { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         extern bool Tavolo.HasPrenotazione { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         extern bool Tavolo.IsTavoloBanco { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }

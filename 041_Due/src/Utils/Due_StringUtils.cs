@@ -302,6 +302,11 @@ namespace Due.Utils
             return output.Replace(" ", "&nbsp;").Replace("\r\n", "<br/>");
         }
 
+        public static string ToString(Object src)
+        {
+            return ToString(src, null);
+        }
+
         public static string ToString(this Object src, string defaultValIfNull)
         {
             if (src == null)

@@ -2,7 +2,6 @@ using Due.Sys;
 using Due.Globalization;
 using System.Xml.Serialization;
 using Due.OrderMan.Core;
-using Libs.Num;
 using System.Data.Common;
 using Microsoft.SqlServer.Server;
 using zennoLia;

@@ -431,7 +431,7 @@ namespace Due.OrderMan.Core.Entities
 		/// </summary>
 		/// <param name="riga">riga comanda da cui ottenere la descrizione</param>
 		/// <returns>descrizione della riga</returns>
-		public static string GetDescrizione(zennoLia.RigaComanda riga)
+		public static string GetDescrizione(this zennoLia.RigaComanda riga)
 		{
 			if (riga == null)
 				throw new ArgumentNullException("riga");

@@ -72,7 +72,7 @@ namespace Due.OrderMan.Core.Entities
             {
                 _log.DebugFormat(
                     "FAX DATA (CENTRO PRODUZIONE '{0}') = {1}",
-                    ((_CentroProduzione)(centroProduzione)).descrizione,
+                    centroProduzione.descrizione,
                     faxData.Cast<Object>().ToArray().ToCsv(",", false).ToString());
             }
 

@@ -2,14 +2,10 @@ using Due.Sys;
 using zennoLia;
 using System.Data.SqlClient;
 using Due.Data;
-using Libs.Num;
-using Due.Messages;
-using Due.Drivers;
 using Due.Windows.Forms;
 using QuariNex;
 using Due.Utils;
 using Due.OrderMan.Core.DAL;
-using Server = zennoLia.Server;
 
 namespace Due.OrderMan.Core.Entities
 {

@@ -1,9 +1,7 @@
 using Due.OrderMan.Core.Entities;
 using Due.Utils;
 using Due.Data;
-using Libs.Num;
 using zennoLia;
-using Due.Drivers;
 using Due.Windows.Forms;
 using System.Data.SqlClient;
 

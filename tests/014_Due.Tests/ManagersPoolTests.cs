@@ -1,0 +1,48 @@
+using System;
+using Due.Compression;
+using Due.Net;
+using Due.Sys;
+using Xunit;
+
+namespace Due.Tests
+{
+    public class ManagersPoolTests : IDisposable
+    {
+        public ManagersPoolTests() { Due_ManagersPool.Clear(); }
+        public void Dispose() { Due_ManagersPool.Clear(); }
+
+        [Due_ManagerPoolability(false)]
+        private class NotPoolableManager : Due_BaseManager { }
+
+        [Fact]
+        public void RegisteredManagerIsFoundByTypeAndByKey()
+        {
+            var compression = new Due_CompressionManager();
+            Due_ManagersPool.AddManager(compression);
+
+            Assert.Same(compression, Due_ManagersPool.GetManager<Due_CompressionManager>());
+            Assert.Same(compression, Due_ManagersPool.GetManager(typeof(Due_CompressionManager).FullName));
+            Assert.Same(compression, Due_ManagersPool.GetManagerByInterface<Due_ICompressionManager>());
+            Assert.Null(Due_ManagersPool.GetManager<Due_UdpMessagesManager>());
+        }
+
+        [Fact]
+        public void SecondManagerWithSameKeyFollowsTheInsertBehaviour()
+        {
+            var first = Due_ManagersPool.AddManager(new Due_CompressionManager());
+            var second = new Due_CompressionManager();
+
+            Assert.Throws<ArgumentException>(() => Due_ManagersPool.AddManager(second));
+            Assert.Same(first, Due_ManagersPool.AddManager(second, Due_ManagersPoolBehaviourOnInsert.IgnoreAndDontAdd));
+            Assert.Same(second, Due_ManagersPool.AddManager(second, Due_ManagersPoolBehaviourOnInsert.Overwrite));
+            Assert.Same(second, Due_ManagersPool.GetManager<Due_CompressionManager>());
+        }
+
+        [Fact]
+        public void ManagerMarkedNotPoolableIsRefused()
+        {
+            Assert.Throws<ArgumentException>(() => Due_ManagersPool.AddManager(new NotPoolableManager()));
+            Assert.False(Due_ManagersPool.ContainsManager<NotPoolableManager>());
+        }
+    }
+}
