@@ -12,7 +12,7 @@ namespace Due.Data {
 
 		private static ILog _log = LogManager.GetLogger(typeof(Due_SmoUtils));
 
-		public static Database FindDatabaseByName(SqlConnection conn, String dbName) {
+		public static Database FindDatabaseByName(this SqlConnection conn, String dbName) {
 			if (conn == null) {
 				throw new ArgumentNullException("conn", "Cannot use a null connection");
 			}
@@ -37,7 +37,7 @@ namespace Due.Data {
 
 		/// <summary> Check if database exists and drop it </summary>
 		/// <returns> Whether database was dropped</returns>
-		public static Boolean DropDatabaseIfExists(SqlConnection conn, String dbName) {
+		public static Boolean DropDatabaseIfExists(this SqlConnection conn, String dbName) {
 
 			Database db = FindDatabaseByName(conn, dbName);
 			if (db == null) { // db doesn't exist

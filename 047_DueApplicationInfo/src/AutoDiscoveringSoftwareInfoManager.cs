@@ -9,7 +9,6 @@ using System.IO;
 using Due.Crypto;
 using Due.Data;
 using Due.Sys;
-using Due.Sys.Windows.ExceptionUtils;
 using Due.Utils;
 using Due_Utils.Due.Environment;
 using log4net;
