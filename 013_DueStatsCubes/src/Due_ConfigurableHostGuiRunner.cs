@@ -9,10 +9,8 @@ using RadarSoft.CommonChart;
 using RadarSoft.WinForms;
 using RadarSoft.WinForms.Desktop;
 using RadarSoft.WinForms.GridChart;
-using FenreTix.Classes.Logging;
 using FenreTix.Classes.Utils;
 using System.IO;
-using FenreTix.PlatformDefs.DataStructures;
 using Due.Utils;
 
 namespace Due.Stats.Cubes
@@ -315,6 +313,7 @@ namespace Due.Stats.Cubes
                 LoadGridState(configurationVariantName);
             }
 
+            this.GuiWindow.CurrentConfigurationVariantName = configurationVariantName;
             this.GuiWindow.LoadConfigurationVariantNames(GetConfigurationVariantsNames());
 
             if (this.GuiOpensAsModal)
