@@ -82,6 +82,10 @@ namespace Due.OrderMan.Max.Implementors.Rendering
             _ctrHost.Ctrl.NumpadClosed += new AxEldaTor._DOmanEvents_NumpadClosedEventHandler(NumpadClosed);
             _ctrHost.Ctrl.LEO2PowerOn += new AxEldaTor._DOmanEvents_LEO2PowerOnEventHandler(LEO2PowerOn);
             _ctrHost.Ctrl.MAXStatusParams += new AxEldaTor._DOmanEvents_MAXStatusParamsEventHandler(MAXStatusParams);
+            _ctrHost.Ctrl.OMTKeyRemoved += new AxEldaTor._DOmanEvents_OMTKeyRemovedEventHandler(OMTKeyRemoved);
+            _ctrHost.Ctrl.OrderCardRead += new AxEldaTor._DOmanEvents_OrderCardReadEventHandler(OrderCardRead);
+            _ctrHost.Ctrl.receivedtelegram += new AxEldaTor._DOmanEvents_receivedtelegramEventHandler(receivedtelegram);
+            _ctrHost.Ctrl.TelegramSent += new AxEldaTor._DOmanEvents_TelegramSentEventHandler(TelegramSent);
         }
 
         /// <summary>

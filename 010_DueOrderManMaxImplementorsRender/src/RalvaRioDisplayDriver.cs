@@ -8,15 +8,9 @@ using System.Collections;
 using System.Reflection;
 using System.IO;
 using Due.OrderMan.Core.Entities;
-using Due.OrderMan.Core.ComandaRules;
-using Due.OrderMan.Core.DuePrint;
 using Due.OrderMan.Core;
-using Due.OrderMan.Core.Entities.Configurations;
-using Due.ComTypedWrappers;
 using Due.Sys;
-using Due.Entities;
 using Due.Utils;
-using Due.OrderMan.Core.Entities.FenreTix;
 
 namespace Due.OrderMan.Max.Implementors.Rendering
 {
@@ -435,7 +429,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering
             }
         }
 
-        public void AddButton(int windowWidth, int key, string text, string listName, int xButtonOffset, int yButtonOffset, int dividerYOffset)
+        public void AddButton(int windowWidth, int key, string text, string listName, int xButtonOffset, int yButtonOffset, int dividerYOffset = 0)
         {
             SetGraphicLocation(xButtonOffset, yButtonOffset);
             const int properties = 0x03; // TOUCH_MODE_VALIDATION + TOUCH_MODE_RESPONDS
@@ -447,7 +441,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering
             }
         }
 
-        public void AddButton(int windowWidth, int key, string text, int xButtonOffset, int yButtonOffset, int dividerYOffset)
+        public void AddButton(int windowWidth, int key, string text, int xButtonOffset, int yButtonOffset, int dividerYOffset = 0)
         {
             SetGraphicLocation(xButtonOffset, yButtonOffset);
             const int properties = 0x03; // TOUCH_MODE_VALIDATION + TOUCH_MODE_RESPONDS
@@ -529,12 +523,12 @@ namespace Due.OrderMan.Max.Implementors.Rendering
 
         public void RenderTouchPersistentComponent(Due_OrderManDevice device, string componentName, Hashtable parameters, string message, ref bool rendered)
         {
-            RenderComponent(device, componentName, parameters, message, Due_RefreshPendingMode.Persistent, ref rendered);
+            RenderComponent(device, componentName, parameters, message, Due_RefreshPendingMode.RenderOnlyTouchDefinitions, ref rendered);
         }
 
         public void RenderComponent(Due_OrderManDevice device, string componentName, Hashtable parameters, string message, ref bool rendered)
         {
-            RenderComponent(device, componentName, parameters, message, Due_RefreshPendingMode.None, ref rendered);
+            RenderComponent(device, componentName, parameters, message, Due_RefreshPendingMode.DontRender, ref rendered);
         }
 
         public void RenderComponent(Due_OrderManDevice device, string componentName, Hashtable parameters, string message, Due_RefreshPendingMode refreshModeAfterRendering, ref bool rendered)
@@ -566,7 +560,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering
                 if (component.RenderingEngine != null)
                 {
                     Due_RefreshPendingMode mode = device.GetGuiRefreshPendingMode(component.RenderingEngine);
-                    mode |= Due_RefreshPendingMode.Forced;
+                    mode |= Due_RefreshPendingMode.RequestedBySelf;
                     device.SetGuiRefreshPendingMode(component.RenderingEngine, mode);
                 }
                 handled = true;

@@ -4,16 +4,25 @@ using zennoLia;
 using log4net;
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.Core;
-using Due.ComTypedWrappers;
 using Due.Sys;
 using Due.Utils;
-using Due.OrderMan.Core.Entities.FenreTix;
 
 namespace Due.OrderMan.Max.Implementors.Rendering
 {
     public static class RalvaRioRenderingUtils
     {
         private static ILog _log = LogManager.GetLogger(typeof(RalvaRioRenderingUtils));
+
+        /// <summary>
+        /// The text (or defaultIfNull) cut to length and padded with padChar: alignment 0 on the left, otherwise on the right.
+        /// </summary>
+        public static string ToString(this string src, string defaultIfNull, int length, int alignment, char padChar)
+        {
+            string text = src ?? defaultIfNull ?? string.Empty;
+            if (text.Length > length)
+                text = text.Substring(0, length);
+            return alignment == 0 ? text.PadRight(length, padChar) : text.PadLeft(length, padChar);
+        }
 
         public static class FontMode1
         {

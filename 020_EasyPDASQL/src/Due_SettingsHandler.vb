@@ -38,7 +38,7 @@ Public Class Due_SettingsHandler
     ''' Returns the first matching row's valore; the default covers no row, a null value, or any
     ''' error, which is logged.
     ''' </summary>
-    Public Function GetValore(ByVal nomeImpostazione As String, ByVal defaultValue) As Object
+    Public Function GetValore(ByVal nomeImpostazione As String, ByVal defaultValue As Object) As Object
         Try
             ' carichiamo il valore in memoria
             Dim StrSQLselect As String = _

@@ -11,6 +11,7 @@ Public NotInheritable Class Registry
         CurrentUser = &H80000001
         LocalMachine = &H80000002
         Users = &H80000003
+        HKeyLocalMachine = LocalMachine
     End Enum
 
     Public Class WinApi

@@ -11,7 +11,7 @@ Public NotInheritable Class Due_RescoGridUtils
     ''' grd.Width as the total. Zero columns makes the conversion overflow, which is only
     ''' logged.
     ''' </summary>
-    Public Shared Sub CreateColumns(ByVal grd As Due_MobileGrid, ByVal numeroColonne As Integer, ByVal customizeCells As Boolean, Optional ByVal contentAlignment As Resco.Controls.SmartGrid.Alignment = CType(0, Resco.Controls.SmartGrid.Alignment), Optional ByVal forcedWidth As Integer = 0)
+    Public Shared Sub CreateColumns(ByVal grd As Due_MobileGrid, ByVal numeroColonne As Integer, Optional ByVal customizeCells As Boolean = False, Optional ByVal contentAlignment As Resco.Controls.SmartGrid.Alignment = CType(0, Resco.Controls.SmartGrid.Alignment), Optional ByVal forcedWidth As Integer = 0)
         Try
             Dim colwidth As Integer
             Dim totwidth As Integer

@@ -23,7 +23,7 @@ Partial Public Class FormComanda
 
 #Region "Fields"
 
-    Private Shared _log As ILog
+    Private Shared _log As ILog = LogManager.GetLogger(GetType(FormComanda))
 
 #End Region
 
@@ -217,7 +217,7 @@ Partial Public Class FormComanda
 #End Region
 
 #Region "Menu"
-    Private Sub MenuSvuota_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuSvuota_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuSvuota.Click
         Try
             If Not Due_NetUtils.PingServer("MenuSvuota_Click_1", True) Then Exit Sub
             If Not Due_PermessiHandler.CanExecute(Due_Operazione.EliminazioneComanda) Then
@@ -233,7 +233,7 @@ Partial Public Class FormComanda
     End Sub
 
 
-    Private Sub mnuPrintPers_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrintPers_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintPers.Click
         Try
             If Not Due_NetUtils.PingServer("mnuPrintPers_Click_1", True) Then Exit Sub
             If Not Due_PermessiHandler.CanExecute(Due_Operazione.StampaPersonalizzata) Then
@@ -278,7 +278,7 @@ Partial Public Class FormComanda
         End Try
     End Sub
 
-    Private Sub mnuPrintAll_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrintAll_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintAll.Click
         Try
             If Not Due_NetUtils.PingServer("mnuPrintAll_Click_1", True) Then Exit Sub
             ' Adds only the server ping in front of the normal print button handler.

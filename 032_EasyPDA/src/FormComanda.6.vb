@@ -13,57 +13,6 @@ Imports EasyPDA_SQL.Due.EasyPDA.Data
 Partial Public Class FormComanda
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents txtVisoreBold As System.Windows.Forms.TextBox
-    Friend WithEvents txtVisoreIngredienti As System.Windows.Forms.TextBox
-#If PocketPC Then
-    Private WithEvents grdPietanze As Due.CF.Components.Due_MobileGrid
-#End If
-
-    ''' <summary>
-    ''' Vettore degli articoli prodotto del menu delle pizze
-    ''' </summary>
-    ''' <remarks></remarks>
-    Private _vettArticoli As List(Of Pietanza)
-
-    ''' <summary>
-    ''' indica il turno attivo su cui si stanno inserendo le pizze
-    ''' <remarks>I turni sono definiti nella tabella di lookup PIZ_TabTurni</remarks>
-    ''' </summary>
-    ''' <remarks></remarks>
-    Private _idTurnoAttivo As Integer
-
-    ''' <summary>
-    ''' indica il menu del giorno attivo su cui si stanno inserendo le pizze
-    ''' </summary>
-    ''' <remarks></remarks>
-    Private _indexMenuGiornoAttivo As Integer
-
-    ''' <summary>
-    ''' memorizza l'ultimo prodotto aggiunto in comanda
-    ''' </summary>
-    ''' <remarks></remarks>
-    Private _ultimaPietanzaInserita As String
-
-    Private _listArticoliIndexStored As Integer
-
-    ''' <summary>
-    ''' memorizza la categoria della variazione utilizzata per l'ultimo aggiunta (per la gestione delle opzioni quando torno nella categoria della pietanza)
-    ''' </summary>
-    ''' <remarks></remarks>
-    Private _currentCategoriaForVariazione As Integer
-
-    Private _idtavolo As Integer
-    Private _idsala As Integer
-    Private _idcomanda As Integer
-    Private _idriga As Integer
-    Private _qta As Double
-    Private _idListinoTavolo As Integer
-
-    Private _nonStampare As Boolean
-
-    Private _hashIndici As Collection
-
-    Private Shared _log As log4net.ILog
 
     ''' <summary>
     ''' Only indexes 1 and 2 refer to a daily menu; any other value means the daily-menu rule does
@@ -105,7 +54,6 @@ Partial Public Class FormComanda
         Return Due_DataContext.MenuDelGiorno.ApplicaPrezzoAVariazione_Diminuzione(indiceMenuDelGiorno - 1)
     End Function
 
-#If PocketPC Then
 
     ''' <summary>
     ''' Adds the dish under the selected grid cell to the current table's order as one new row,
@@ -390,6 +338,5 @@ Partial Public Class FormComanda
 
     End Sub
 
-#End If
 
 End Class

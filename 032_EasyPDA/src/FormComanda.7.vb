@@ -88,7 +88,7 @@ Partial Public Class FormComanda
             Dim pietDescr As String = pietanza.getDescrizione
 
             For i = 0 To 3
-                vetDescrizioneLingua(i) = pietanza.get_descrizioneLingua(i)
+                vetDescrizioneLingua(i) = pietanza.descrizioneLingua(i)
             Next
             ' Price and taxable amount depend on the price list linked to the table.
             Dim pietPrezzo As Double = pietanza.getPrezzo(Me._idListinoTavolo)

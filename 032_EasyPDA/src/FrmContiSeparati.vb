@@ -516,7 +516,7 @@ Public Class FrmContiSeparati
 
             ' Locked rows are checked on the server comanda, not through m_Bloccata.
             If (Due_OrderManDAL.HasComandaRigheBloccate(m_idComanda)) Then
-                MessageBox.Show("Impossibile generare il conto. Esistono righe bloccate per questa comanda.", 0)
+                MsgBox("Impossibile generare il conto. Esistono righe bloccate per questa comanda.", 0)
                 Exit Sub
             End If
             ' AccessoRapido "1" skips the confirmation. The default button is No, and 7 is the No

@@ -120,7 +120,7 @@ Public Class FrmNuovoMessaggio
 
             ' The button is disabled only after the checks pass and the server answers, so a
             ' second tap cannot send twice. The catch re-enables it if sending fails.
-            If Not Due.NET.Due_NetUtils.PingServer("cmdInviaMessaggio_Click", True) Then Exit Sub
+            If Not Due_NetUtils.PingServer("cmdInviaMessaggio_Click", True) Then Exit Sub
             cmdInviaMessaggio.Enabled = False
 
             Dim conn As SqlClient.SqlConnection = Due_OrderManDAL.GetNewOpenedRemoteServerConnection

@@ -252,7 +252,7 @@ Public Class OptionsForm
         End Try
     End Sub
 
-    Private Sub cmdImpostaRete_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdImpostaRete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdImpostaRete1.Click
         Try
             If Not EasyPDA_NET.Due.NET.Due_NetUtils.CurrentNetworkInterface Is Nothing Then
                 EasyPDA_NET.Due.NET.Due_NetUtils.Setup(EasyPDA_NET.Due.NET.Due_NetUtils.CurrentNetworkInterface)

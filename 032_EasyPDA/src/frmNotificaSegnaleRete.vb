@@ -1,5 +1,5 @@
 Imports Due
-Imports Due.NET
+Imports EasyPDA_NET.Due.NET
 Imports Due.Utils
 Imports Due.Windows.Forms
 Imports Due.EasyPDA.Data

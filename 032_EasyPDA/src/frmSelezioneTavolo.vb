@@ -289,7 +289,7 @@ Public Class frmSelezioneTavolo
 
 #Region " MenuFunzioni "
 
-    Private Sub MenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuImpostazioni.Click
         'Apri form impostazione
         If Me.IsDisposed Then Exit Sub
         Try

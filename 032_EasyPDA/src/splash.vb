@@ -431,7 +431,7 @@ Public Class splash
     Private Sub cmdEsci_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdEsci.Click
         Try
             If MsgBox("Sei sicuro di volere uscire ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
-                Application.Exit()
+                MenuEsci_Click(sender, e)
             End If
         Catch ex As Exception
             _log.Error("cmdEsci_Click: " & Due_ReflectionUtils.GetExtendedDescription(ex), ex)

@@ -3,8 +3,9 @@ Imports System.Data.SqlServerCe
 Imports log4net
 
 ''' <summary>
-''' CanExecute turns each value into a list position by subtracting 30, so the values must stay
-''' consecutive. Inserting a member in the middle shifts every later value.
+''' Each value is the code of its permission row less 90000 (UnioneTavoli, 30, is row 90030); CanExecute
+''' looks the row up by that code. The second block names the same operations as the handheld's screens
+''' call them.
 ''' </summary>
 Public Enum Due_Operazione
     UnioneTavoli = 30
@@ -28,6 +29,24 @@ Public Enum Due_Operazione
     Vuoto
     AttivazioneSottoTavoli
     ModificaPietanza
+    COMANDE_APPLICA_SCONTO
+
+    UNISCI_TAVOLI = UnioneTavoli
+    SEPARA_TAVOLI = SeparazioneTavoli
+    SPOSTA_TAVOLO = SpostareComanda
+    GestioneMessaggiConTavoliInGestione = MessaggiPerCentriProduzione
+    NuovoMessaggio = MessaggiPerCamerieri
+    DiminuzioneQuantitaPietanzaStampata = DiminuisciRiga
+    EliminazionePietanzaStampata = EliminaRiga
+    EliminazioneComanda = EliminaComanda
+    RichiestaConto = RichiestaContoTavolo
+    Stampa_PRECONTO_Conto = CreaPreconto
+    Stampa_PRECONTO_DEFINITIVO_Conto = CreaPrecontoDefinitivo
+    Stampa_RICEVUTA_Conto = CreaRicevuta
+    Stampa_FATTURA_Conto = CreaFattura
+    Stampa_SCONTRINO_FISCALE_Conto = CreaScontrinoFiscale
+    COMANDE_MODIFICA_PREZZO_VENDITA = ModificaPrezzoRiga
+    RISTORNO_PRODOTTI = AttivazioneSottoTavoli
 End Enum
 
 Public Structure Due_Permesso
@@ -38,21 +57,18 @@ End Structure
 Public NotInheritable Class Due_PermessiHandler
 
     ''' <summary>
-    ''' This list is shared by all callers. Only Load fills it, and Load appends without clearing it
-    ''' first.
+    ''' This list is shared by all callers. Only Load fills it, with the rows of the user who logged in.
     ''' </summary>
     Private Shared _permessi As New List(Of Due_Permesso)
     Private Shared _log As ILog = LogManager.GetLogger(GetType(Due_PermessiHandler))
 
     Public Shared Function CanExecute(ByVal codicePermesso As Due_Operazione) As Boolean
         Try
-            ' The lookup is by position, so it relies on Load's ascending order with one row per
-            ' code and no gaps from 90030. For example, CreaRicevuta (43) gives index 13, the
-            ' fourteenth row. An index past the loaded rows throws, and the catch below refuses
-            ' the operation.
-            Dim index As Integer = codicePermesso - 30
-            _log.Debug(index)
-            Return _permessi(index).valore
+            ' The row is found by its code, 90000 + the operation's value: CreaRicevuta (43) reads
+            ' row 90043. An operation with no row throws, and the catch below refuses it.
+            Dim chiave As Integer = 90000 + codicePermesso
+            _log.Debug(chiave)
+            Return _permessi.First(Function(p) p.chiavePermesso = chiave).valore
         Catch ex As Exception
             _log.Error("CanExecute: " & Due_ReflectionUtils.GetExtendedDescription(ex), (ex))
             Return False
@@ -60,7 +76,7 @@ Public NotInheritable Class Due_PermessiHandler
     End Function
 
     Public Shared Sub Load(ByVal conn As SqlCeConnection)
-        ' CanExecute's positional lookup depends on this ascending ORDER BY.
+        _permessi.Clear()
         Dim ricercaPermessi As String = "SELECT tabPermessi.CodiceOperazione, tabPermessi.Abilita FROM tabUtenti INNER JOIN tabPermessi ON tabUtenti.Gruppo = tabPermessi.IdGruppo WHERE idUtente=@idUtente AND (codiceOperazione>=90030 and codiceOperazione<=90060) order by tabPermessi.codiceOperazione asc"
         Using cmdPermesso As New SqlCeCommand(ricercaPermessi, conn)
             cmdPermesso.Parameters.AddWithValue("@idUtente", EasyPDA_Environment.EasyPDAGlobal.idUtenteGlobal)

@@ -125,7 +125,7 @@ accoda:
             ' tempLista conterrà tutte le lista di variazioni delle tipologie associate alla Categoria corrente
             toReturn = tempLista
         Catch ex As Exception
-            _log.Error("getVariazioniAssociate: " + Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
+            _log.Error("getVariazioniAssociate: " + Global.Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
         End Try
 
         Return toReturn
@@ -159,7 +159,7 @@ accoda:
                 End If
             Next
         Catch ex As Exception
-            _log.Error("getListaVariazioniAssociate: " + Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
+            _log.Error("getListaVariazioniAssociate: " + Global.Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
         End Try
 
         Return toReturn

@@ -67,7 +67,7 @@ Public Class Pietanza
             _dataRow_Pietanza = articoloDR
 
         Catch ex As Exception
-            _log.Error("New: " + Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
+            _log.Error("New: " + Global.Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
         End Try
     End Sub
 
@@ -541,7 +541,7 @@ Public Class Pietanza
             Dim tempImponibile As Double = tempPrezzo / (1 + (getIva() / 100))
             Return tempImponibile
         Catch ex As Exception
-            _log.Error("getImponibile: " + Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
+            _log.Error("getImponibile: " + Global.Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
         End Try
     End Function
 

@@ -83,7 +83,7 @@ Public Class PietanzaPreferita
         Try
             toReturn = MyBase.getImponibile(index)
         Catch ex As Exception
-            _log.Error("preferito_getImponibile: " + Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
+            _log.Error("preferito_getImponibile: " + Global.Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
         End Try
 
         Return toReturn

@@ -9,11 +9,21 @@ Public Class Variazione
 
     ''' <summary>
     ''' The getPrezzo functions test only for k_aggiunta. Any other value, including an undefined
-    ''' one, reads the removal price column.
+    ''' one, reads the removal price column. Neutra is a variation neither added nor removed. The
+    ''' second block names the same types as the handheld's order screen calls them.
     ''' </summary>
     Public Enum kTipoVariazione As Integer
         k_aggiunta = 1
         k_Diminuzione = -1
+        Neutra = 0
+
+        Aggiunta = k_aggiunta
+        Diminuzione = k_Diminuzione
+        Ass_Variazione_Aggiunta = k_aggiunta
+        Ass_Variazione_Diminuzione = k_Diminuzione
+        Segnalazione = k_aggiunta
+        Variazione = k_Diminuzione
+        kListaVariazioni = k_Diminuzione
     End Enum
 
 #Region "INIT"

@@ -10,6 +10,7 @@ namespace Resco.Controls.SmartGrid
         MiddleCenter = 2,
         Far = 3,
         Fill = 4,
+        Near = AlignLeft,
     }
 
     /// <summary>Which cells raise CustomizeCell when drawn: those of columns with CustomizeCells set

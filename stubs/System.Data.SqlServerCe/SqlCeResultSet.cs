@@ -33,7 +33,7 @@ namespace System.Data.SqlServerCe
                 throw new SqlCeException("The specified table does not exist. [ " + table + " ]", null);
         }
 
-        /// <summary>A new record with one field per column of the table, all NULL</summary>
+        /// <summary>A new record with one field per column of the table, all NULL; a field left unset takes the column's default on Insert</summary>
         public SqlCeUpdatableRecord CreateRecord() { return new SqlCeUpdatableRecord(_columns); }
 
         /// <summary>Adds the record to the table</summary>
@@ -45,11 +45,13 @@ namespace System.Data.SqlServerCe
             {
                 for (int i = 0; i < _columns.Count; i++)
                 {
+                    if (!record.IsSet(i)) continue;
                     names.Add("\"" + _columns[i].Replace("\"", "\"\"") + "\"");
                     values.Add("@p" + i);
                     insert.Parameters.Add(new SqlCeParameter("@p" + i, record[i] ?? DBNull.Value));
                 }
-                insert.CommandText = "INSERT INTO \"" + _table.Replace("\"", "\"\"") + "\" (" + string.Join(", ", names) + ") VALUES (" + string.Join(", ", values) + ")";
+                insert.CommandText = "INSERT INTO \"" + _table.Replace("\"", "\"\"") + "\"" + (names.Count == 0 ? " DEFAULT VALUES"
+                    : " (" + string.Join(", ", names) + ") VALUES (" + string.Join(", ", values) + ")");
                 insert.ExecuteNonQuery();
             }
         }
@@ -61,21 +63,25 @@ namespace System.Data.SqlServerCe
     {
         private readonly List<string> _columns;
         private readonly object[] _values;
+        private readonly bool[] _set;
 
         internal SqlCeUpdatableRecord(List<string> columns)
         {
             _columns = columns;
             _values = new object[columns.Count];
+            _set = new bool[columns.Count];
             for (int i = 0; i < _values.Length; i++) _values[i] = DBNull.Value;
         }
 
         public int FieldCount { get { return _values.Length; } }
 
-        public object this[int ordinal] { get { return _values[ordinal]; } set { _values[ordinal] = value; } }
+        public object this[int ordinal] { get { return _values[ordinal]; } set { SetValue(ordinal, value); } }
 
-        public object this[string name] { get { return _values[GetOrdinal(name)]; } set { _values[GetOrdinal(name)] = value; } }
+        public object this[string name] { get { return _values[GetOrdinal(name)]; } set { SetValue(GetOrdinal(name), value); } }
 
-        public void SetValue(int ordinal, object value) { _values[ordinal] = value ?? DBNull.Value; }
+        public void SetValue(int ordinal, object value) { _values[ordinal] = value ?? DBNull.Value; _set[ordinal] = true; }
+
+        internal bool IsSet(int ordinal) { return _set[ordinal]; }
 
         public int GetOrdinal(string name)
         {

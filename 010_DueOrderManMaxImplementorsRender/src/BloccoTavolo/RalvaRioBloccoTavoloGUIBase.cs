@@ -3,15 +3,10 @@ using Due.Utils;
 using Due.OrderMan.DAL;
 using Due.OrderMan.Core;
 using Due.OrderMan.Core.Entities;
-using Due.OrderMan.Customers.Work;
-using Due.OrderMan.Customers.Loading;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
-using Due.OrderMan.Max.Implementors.Rendering.Carrello;
 using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
 using Due.OrderMan.Max.Implementors.Rendering.ComandaTotale;
 using Due.OrderMan.Max.Implementors.Rendering.MenuCard;
-using Due.OrderMan.Max.Implementors.Rendering.AppRestartFacade;
-using Due.OrderMan.Max.Implementors.Rendering.RestartTables;
 using zennoLia;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.BloccoTavolo

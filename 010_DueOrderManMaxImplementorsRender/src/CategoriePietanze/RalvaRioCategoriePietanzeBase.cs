@@ -4,14 +4,10 @@ using Due.OrderMan.DAL;
 using Due.OrderMan.Core;
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.Core.DAL;
-using Due.OrderMan.Core.Clients;
 using Due.Sys;
 using Due.Utils;
 using Due.VisualBasic;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
-using Due.OrderMan.Max.Implementors.Rendering.Carrello;
-using Due.OrderMan.Max.Implementors.Rendering.Rifiuti;
-using Due.OrderMan.Max.Implementors.Rendering.Menu;
 using System.Linq;
 using zennoLia;
 

@@ -6,7 +6,6 @@ using Due.OrderMan.DAL;
 using Due.OrderMan.Core;
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.Core.DAL;
-using Due.OrderMan.Core.Clients;
 using Due.Sys;
 using Due.Utils;
 using Due.VisualBasic;

@@ -1,10 +1,8 @@
 using Due.OrderMan.Core;
 using Due.OrderMan.Core.Entities;
-using Due.OrderMan.Core.Clients.Extensions;
 using Due.Utils;
 using EldaTor;
 using Due.OrderMan.Core.DAL;
-using Due.OrderMan.Core.Clients;
 using Due.OrderMan.DAL;
 using Due.Sys;
 using Due.VisualBasic;

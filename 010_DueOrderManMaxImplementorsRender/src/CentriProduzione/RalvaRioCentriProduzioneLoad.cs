@@ -1,11 +1,9 @@
 using System;
 using System.Collections;
 using Due.OrderMan.Core;
-using Due.OrderMan.Core.Clients.Extensions;
 using Due.Utils;
 using EldaTor;
 using Due.OrderMan.Core.DAL;
-using Due.OrderMan.Core.Clients;
 using Due.OrderMan.DAL;
 using Due.Sys;
 using Due.VisualBasic;

@@ -1,6 +1,4 @@
 using Due.OrderMan.Core;
-using Due.OrderMan.Clienti.Search.Entities;
-using Due.OrderMan.Clienti.Fisicologici;
 using Due.OrderMan.Clienti;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.Clienti

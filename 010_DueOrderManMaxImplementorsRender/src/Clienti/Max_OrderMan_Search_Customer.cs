@@ -4,7 +4,6 @@ using EldaTor;
 using Due.Sys;
 using Due.OrderMan.Clienti;
 using Due.OrderMan.Core;
-using Due.OrderMan.Core.Logging;
 using Due.Utils;
 namespace Due.OrderMan.Max.Implementors.Rendering.Clienti
 {

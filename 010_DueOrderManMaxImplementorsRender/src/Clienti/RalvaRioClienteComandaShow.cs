@@ -3,7 +3,6 @@ using EldaTor;
 using Due.Sys;
 using Due.OrderMan.Clienti;
 using Due.OrderMan.Core;
-using Due.OrderMan.Families;
 using Due.Utils;
 namespace Due.OrderMan.Max.Implementors.Rendering.Clienti
 {

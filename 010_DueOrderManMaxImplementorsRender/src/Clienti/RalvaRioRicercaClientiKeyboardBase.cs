@@ -1,9 +1,6 @@
 using Due.Utils;
 using Due.OrderMan.Core;
-using Due.OrderMan.Max.Implementors.Rendering.Carrello;
 using Due.OrderMan.Max.Implementors.Rendering.CategoriePietanze;
-using Due.OrderMan.Max.Implementors.Rendering.Menu;
-using Due.OrderMan.Max.Implementors.Rendering.Rifiuti;
 using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
 using Due.OrderMan.Max.Implementors.Rendering.ComandaTotale;
 

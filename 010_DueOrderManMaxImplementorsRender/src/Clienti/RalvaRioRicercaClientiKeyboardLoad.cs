@@ -4,7 +4,6 @@ using log4net;
 using EldaTor;
 using Due.Sys;
 using Due.OrderMan.Core;
-using Due.OrderMan.Scrittore;
 using Due.Utils;
 namespace Due.OrderMan.Max.Implementors.Rendering.Clienti
 {

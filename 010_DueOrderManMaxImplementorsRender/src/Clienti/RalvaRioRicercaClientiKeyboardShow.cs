@@ -4,9 +4,7 @@ using EldaTor;
 using Due.Sys;
 using Due.OrderMan.Clienti;
 using Due.OrderMan.Core;
-using Due.OrderMan.Families;
 using Due.Utils;
-using Due.OrderMan.Core.Input;
 namespace Due.OrderMan.Max.Implementors.Rendering.Clienti
 {
     public sealed class RalvaRioRicercaClientiKeyboardShow : RalvaRioRicercaClientiKeyboardBase

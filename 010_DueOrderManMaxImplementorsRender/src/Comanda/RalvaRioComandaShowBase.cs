@@ -4,10 +4,8 @@ using Due.OrderMan.Core;
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.DAL;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda.EngineDriver;
-using Due.OrderMan.Max.RenderingHelper;
 using Due.Sys;
 using Due.Utils;
-using Due.Utils.Gui;
 using zennoLia;
 using EldaTor;
 

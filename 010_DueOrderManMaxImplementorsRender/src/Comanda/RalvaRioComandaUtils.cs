@@ -163,7 +163,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda
 
             device.CurrentProductCode += newCodeFragment;
 
-            Due_ManagersPool.GetManager<RalvaRioDisplayDriver>().DeviceWaitsForInput(device, force: true);
+            Due_ManagersPool.GetManager<RalvaRioDisplayDriver>().DeviceWaitsForInput(device, true);
         }
 
         [Due_OrderManDeviceCommand("ClearPendingProductCode_Name", "ClearPendingProductCode_Description")]
@@ -184,7 +184,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda
 
             device.CurrentProductCode = string.Empty;
 
-            Due_ManagersPool.GetManager<RalvaRioDisplayDriver>().DeviceWaitsForInput(device, force: true);
+            Due_ManagersPool.GetManager<RalvaRioDisplayDriver>().DeviceWaitsForInput(device, true);
         }
 
         [Due_OrderManDeviceCommand("SubmitPendingProductCode_Name", "SubmitPendingProductCode_Description")]

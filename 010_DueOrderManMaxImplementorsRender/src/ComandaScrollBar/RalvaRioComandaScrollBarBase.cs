@@ -1,13 +1,9 @@
 using log4net;
-using Due.OrderMan.ComandaItems;
-using Due.OrderMan.Logging;
 using Due.OrderMan.Core;
 using Due.Sys;
 using EldaTor;
 using Due.Utils;
 using Due.OrderMan.Turni;
-using Due.OrderMan.WorkSession;
-using Due.OrderMan.WorkSession.Managers;
 namespace Due.OrderMan.Max.Implementors.Rendering.ComandaScrollBar
 {
     public abstract class RalvaRioComandaScrollBarBase : RalvaRioCommandBase

@@ -1,13 +1,9 @@
 using log4net;
-using Due.OrderMan.ComandaItems;
-using Due.OrderMan.Logging;
 using Due.OrderMan.Core;
 using Due.Utils;
 using Due.OrderMan.Turni;
 using EldaTor;
 using Due.Sys;
-using Due.OrderMan.WorkSession;
-using Due.OrderMan.WorkSession.Managers;
 using System.Runtime.CompilerServices;
 namespace Due.OrderMan.Max.Implementors.Rendering.ComandaScrollBar
 {

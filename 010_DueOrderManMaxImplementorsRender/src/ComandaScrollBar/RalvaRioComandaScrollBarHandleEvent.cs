@@ -1,7 +1,5 @@
 using System.Collections;
 using log4net;
-using Due.OrderMan.ComandaItems;
-using Due.OrderMan.Logging;
 using Due.OrderMan.Core;
 using Due.Sys;
 using Due.Utils;

@@ -1,13 +1,10 @@
 using System.Collections;
 using log4net;
-using Due.OrderMan.ComandaItems;
-using Due.OrderMan.Logging;
 using Due.OrderMan.Core;
 using Due.Sys;
 using Due.OrderMan.Turni;
 using Due.Utils;
 using EldaTor;
-using Due.OrderMan.WorkSession.Managers;
 using System.Runtime.CompilerServices;
 namespace Due.OrderMan.Max.Implementors.Rendering.ComandaScrollBar
 {

@@ -1,15 +1,10 @@
 using System.Collections;
 using log4net;
-using Due.OrderMan.ComandaItems;
-using Due.OrderMan.Logging;
 using Due.OrderMan.Core;
-using Due.OrderMan.Core.Input;
 using Due.Sys;
 using Due.Utils;
 using Due.OrderMan.Turni;
 using EldaTor;
-using Due.OrderMan.WorkSession;
-using Due.OrderMan.WorkSession.Managers;
 using Due.OrderMan.Max;
 using System.Runtime.CompilerServices;
 namespace Due.OrderMan.Max.Implementors.Rendering.ComandaScrollBar

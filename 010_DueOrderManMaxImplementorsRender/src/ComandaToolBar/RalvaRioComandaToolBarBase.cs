@@ -3,8 +3,6 @@ using EldaTor;
 using Due.Sys;
 using Due.OrderMan.Core;
 using Due.OrderMan.Max;
-using Due.OrderMan.Prices;
-using Due.OrderMan.WorkSession.Managers;
 using System.Runtime.CompilerServices;
 using Due.OrderMan.Turni;
 namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar

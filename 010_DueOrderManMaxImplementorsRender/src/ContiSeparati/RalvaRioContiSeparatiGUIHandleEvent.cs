@@ -68,7 +68,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ContiSeparati
 
         private void AddRiga(Due_OrderManDevice device, int oneBasedIndex, int multiplier)
         {
-            Due_OrderManSubOrderRows contoSeparato = ContiSeparatiManager.GetPendingSubOrder(device, createNew: true, attachToTavolo: false);
+            Due_OrderManSubOrderRows contoSeparato = ContiSeparatiManager.GetPendingSubOrder(device, createIfNotExists: true, updateIfExists: false);
 
             RigaComanda[] righeDisponibili = contoSeparato.GetRigheDisponibili();
             RigaComanda rigaSelezionata = righeDisponibili[oneBasedIndex - 1];

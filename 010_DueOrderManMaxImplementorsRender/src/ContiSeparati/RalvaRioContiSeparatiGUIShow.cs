@@ -4,7 +4,6 @@ using Due.OrderMan.Max.Implementors.Rendering.ComandaTotale;
 using Due.Sys;
 using Due.Utils;
 using zennoLia;
-using FenreTix.PlatformDefs.Core;
 using System.Collections;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.ContiSeparati
@@ -35,7 +34,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ContiSeparati
             RalvaRioComandaTotaleShow.SetLastRenderedOrderTotal(device, string.Empty);
 
             // contiene le righe del conto separato
-            Due_OrderManSubOrderRows contoSeparato = ContiSeparatiManager.GetPendingSubOrder(device, createNew: true, attachToTavolo: true);
+            Due_OrderManSubOrderRows contoSeparato = ContiSeparatiManager.GetPendingSubOrder(device, createIfNotExists: true, updateIfExists: true);
 
             RigaComanda[] righeDisponibili = contoSeparato.GetRigheDisponibili();
             bool showPriceOnRows = ShowPriceOnRows;
@@ -57,7 +56,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ContiSeparati
             int spaziBianchi;
             foreach (RigaComanda riga in righeDisponibili)
             {
-                Display.SetEntryType(3, 0, riga.qta, 0);
+                Display.SetEntryType(3, 0, (int)riga.qta, 0);
                 rigaStr = riga.qta + " " + riga.descrizioneCompleta;
 
                 if (showPriceOnRows)

@@ -1,5 +1,4 @@
 using Due.OrderMan.Core;
-using Due.OrderMan.Mappings;
 using log4net;
 using zennoLia;
 

@@ -2,10 +2,8 @@ using System;
 using System.Collections;
 using Due.Fidelity;
 using Due.OrderMan.Core;
-using Due.OrderMan.Mappings;
 using Due.Sys;
 using log4net;
-using easyPOSOMIf;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.CreazioneFidelityCodice {
     ///<summary>

@@ -1,7 +1,6 @@
 using System;
 using System.Collections;
 using Due.OrderMan.Core;
-using Due.OrderMan.Mappings;
 using log4net;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.CreazioneFidelityCodice {

@@ -5,10 +5,8 @@ using System.Globalization;
 using Due.Fidelity;
 using Due.Globalization;
 using Due.OrderMan.Core;
-using Due.OrderMan.Mappings;
 using Due.Sys;
 using log4net;
-using easyPOSOMIf;
 using Due.OrderMan.Clienti;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.CreazioneFidelityValore {

@@ -2,8 +2,6 @@ using System;
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
 using Due.Sys;
-using Due.OrderMan.Mappings;
-using easyPOSOMIf;
 using Due.OrderMan.Core;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.DeleteOrder {

@@ -1,5 +1,4 @@
 using Due.OrderMan.Core;
-using Due.OrderMan.Mappings;
 using zennoLia;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.DeleteOrder {

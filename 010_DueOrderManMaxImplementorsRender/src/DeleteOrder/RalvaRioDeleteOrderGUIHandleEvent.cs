@@ -5,8 +5,6 @@ using Due.OrderMan.Core.Entities;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
 using Due.Sys;
 using Due.Utils;
-using Due.Log;
-using easyPOSOMIf;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.DeleteOrder {
     ///<summary>

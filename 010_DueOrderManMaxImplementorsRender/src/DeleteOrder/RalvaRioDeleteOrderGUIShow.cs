@@ -2,7 +2,6 @@ using System;
 using System.Collections;
 using Due.OrderMan.Core;
 using Due.OrderMan.Core.Entities;
-using Due.OrderMan.Mappings;
 using Due.Sys;
 using Due.Utils;
 

@@ -1,5 +1,4 @@
 using Due.OrderMan.Core;
-using Due.OrderMan.Max.Implementors.Rendering.Cassiere;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
 using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
 using zennoLia;

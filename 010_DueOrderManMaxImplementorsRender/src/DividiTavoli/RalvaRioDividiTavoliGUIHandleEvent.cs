@@ -1,6 +1,5 @@
 using System.Collections;
 using Due.OrderMan.Core;
-using Due.OrderMan.Max.Implementors.Rendering.Cassiere;
 using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
 using Due.Utils;
 using zennoLia;
@@ -65,7 +64,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.DividiTavoli
 						device.ResetGuiRefreshPendingMode();
 					}
 
-					device.State = State.RENDER_DIVIDI_TAVOLI_INPUT;
+					device.State = Due_OrderManDeviceStates.RENDER_DIVIDI_TAVOLI_INPUT;
 
 					return true;
 				}
@@ -76,8 +75,8 @@ namespace Due.OrderMan.Max.Implementors.Rendering.DividiTavoli
 			switch ( device.LastKeyCode )
 			{
 				case BUTTON_1_KEY:
-					device.LastResumableState = State.RENDER_DIVIDI_TAVOLI_INPUT;
-					device.State = State.WAITING_ACTION_ON_DIVIDI_TAVOLI_GUI;
+					device.LastResumableState = Due_OrderManDeviceStates.RENDER_DIVIDI_TAVOLI_INPUT;
+					device.State = Due_OrderManDeviceStates.WAITING_ACTION_ON_DIVIDI_TAVOLI_GUI;
 					return true;
 
 				case BUTTON_OK_KEY:
@@ -87,34 +86,34 @@ namespace Due.OrderMan.Max.Implementors.Rendering.DividiTavoli
 
 						if ( device.Comanda != null && device.Tavolo != null )
 						{
-							device.LastResumableState = State.RENDER_MAIN;
-							device.State = State.RENDER_MAIN;
+							device.LastResumableState = Due_OrderManDeviceStates.RENDER_MAIN;
+							device.State = Due_OrderManDeviceStates.RENDER_MAIN;
 						}
 						else
 						{
 							device.Comanda = null;
 							device.Tavolo = null;
 
-							device.LastResumableState = State.RENDER_OPZIONI_GUI;
-							device.State = State.RENDER_OPZIONI_GUI;
+							device.LastResumableState = Due_OrderManDeviceStates.RENDER_OPZIONI_GUI;
+							device.State = Due_OrderManDeviceStates.RENDER_OPZIONI_GUI;
 						}
 					}
 					catch ( Due_OrderManException exc )
 					{
 						Display.MessageBox( GetLocalizedString( "ErrorTitle" ), exc.Message );
-						device.LastResumableState = State.RENDER_DIVIDI_TAVOLI_INPUT;
-						device.State = State.RENDER_DIVIDI_TAVOLI_INPUT;
+						device.LastResumableState = Due_OrderManDeviceStates.RENDER_DIVIDI_TAVOLI_INPUT;
+						device.State = Due_OrderManDeviceStates.RENDER_DIVIDI_TAVOLI_INPUT;
 					}
 
 					return true;
 
 				case BUTTON_BACK_TO_OPZIONI_KEY:
-					device.LastResumableState = State.RENDER_OPZIONI_GUI;
-					device.State = State.RENDER_OPZIONI_GUI;
+					device.LastResumableState = Due_OrderManDeviceStates.RENDER_OPZIONI_GUI;
+					device.State = Due_OrderManDeviceStates.RENDER_OPZIONI_GUI;
 					return true;
 
 				case -1:
-					return Display.HandleUnsupportedKeyCode( device, device.LastKeyCode, State.RENDER_OPZIONI_GUI );
+					return Display.HandleUnsupportedKeyCode( device, device.LastKeyCode, Due_OrderManDeviceStates.RENDER_OPZIONI_GUI );
 
 				default:
 					return Display.HandleDoubleClick( device, device.LastKeyCode );

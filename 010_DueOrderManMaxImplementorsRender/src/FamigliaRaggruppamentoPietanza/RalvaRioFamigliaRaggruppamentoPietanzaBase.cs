@@ -1,7 +1,6 @@
 using System;
 using Due.OrderMan.Core;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
-using Due.OrderMan.Mappings;
 using Due.Sys;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.FamigliaRaggruppamentoPietanza {

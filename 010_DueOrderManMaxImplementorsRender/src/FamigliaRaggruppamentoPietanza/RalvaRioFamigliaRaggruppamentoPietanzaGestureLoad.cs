@@ -1,7 +1,6 @@
 using System;
 using System.Collections;
 using Due.OrderMan.Core;
-using easyPOSOMIf;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.FamigliaRaggruppamentoPietanza {
     /// <summary>

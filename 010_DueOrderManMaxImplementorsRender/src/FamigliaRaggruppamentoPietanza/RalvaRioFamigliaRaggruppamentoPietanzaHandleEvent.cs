@@ -2,7 +2,6 @@ using System.Collections;
 using Due.OrderMan.Core;
 using Due.OrderMan.Core.Entities;
 using Due.Utils;
-using Due.Log;
 using zennoLia;
 using EldaTor;
 

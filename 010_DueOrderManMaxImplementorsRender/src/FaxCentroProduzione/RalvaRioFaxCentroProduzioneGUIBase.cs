@@ -3,13 +3,9 @@ using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
 using Due.OrderMan.Max.Implementors.Rendering.CentriProduzione;
 using log4net;
 using Due.OrderMan.Core;
-using Due.ComTypedWrappers;
 using Due.Sys;
-using Due.Entities;
 using Due.Utils;
 using Due.OrderMan.Core.Entities;
-using Due.Collections;
-using Due.OrderMan.Core.Entities.FenreTix;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.FaxCentroProduzione
 {

@@ -1,11 +1,7 @@
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.Core;
-using Due.ComTypedWrappers;
 using Due.Sys;
 using Due.Utils;
-using Due.Entities;
-using Due.Collections;
-using Due.OrderMan.Core.Entities.FenreTix;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.FaxRiga
 {

@@ -1,5 +1,4 @@
 using Due.OrderMan.Core;
-using Due.Xa;
 
 using Due.OrderMan.Max.Implementors.Rendering.FaxRiga;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;

@@ -9,7 +9,6 @@ using Due.Graphics;
 using Due.OrderMan.Core;
 using Due.Utils;
 
-using Due.OrderMan.Max.Implementors.Rendering.Labels;
 using Due.OrderMan.Max.Implementors.Rendering.Fax;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
 

@@ -1,6 +1,5 @@
 using System;
 using Due.OrderMan.Core;
-using easyPOSOMIf;
 using log4net;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.Keyboards {

@@ -60,8 +60,8 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Keyboards
          this.Channel.AddMacro (device, this);
 
          int firstSeparatorY = 20;
-         this.Display.poly (1, MelviTro.ToPolyString (0, firstSeparatorY, windowWidth, firstSeparatorY));
-         this.Display.poly (1, MelviTro.ToPolyString (0, firstSeparatorY + 2, windowWidth, firstSeparatorY + 2));
+         this.Display.poly (1, MelviTro.ToPolyString(new[] { 0, firstSeparatorY, windowWidth, firstSeparatorY }));
+         this.Display.poly (1, MelviTro.ToPolyString(new[] { 0, firstSeparatorY + 2, windowWidth, firstSeparatorY + 2 }));
          this.Display.TouchReset ();
 
          int fieldY = 24;

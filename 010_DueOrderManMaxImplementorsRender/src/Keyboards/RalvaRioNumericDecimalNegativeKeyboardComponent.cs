@@ -1,7 +1,5 @@
 using Due.OrderMan.Core;
-using Due.OrderMan.Mappings;
 using log4net;
-using easyPOSOMIf;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.Keyboards {
     ///<summary>

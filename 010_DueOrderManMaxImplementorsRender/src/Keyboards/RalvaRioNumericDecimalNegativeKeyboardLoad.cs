@@ -57,8 +57,8 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Keyboards {
             //Definizione degli offset
             int currentY = 20;
 
-            Display.poly((Int32)enu_POLY_LINES_COLOR.cl_Black, MelviTro.ToPolyString(0, currentY, screenWidth, currentY));
-            Display.poly((Int32)enu_POLY_LINES_COLOR.cl_Black, MelviTro.ToPolyString(0, currentY + 2, screenWidth, currentY + 2));
+            Display.poly((Int32)enu_POLY_LINES_COLOR.cl_Black, MelviTro.ToPolyString(new[] { 0, currentY, screenWidth, currentY }));
+            Display.poly((Int32)enu_POLY_LINES_COLOR.cl_Black, MelviTro.ToPolyString(new[] { 0, currentY + 2, screenWidth, currentY + 2 }));
             //Reset dello stato
             Display.TouchReset();
             currentY = 24;

@@ -7,7 +7,6 @@ using zennoLia;
 using Due.Globalization;
 using Due.Utils;
 using Due.OrderMan.Core;
-using Due.OrderMan.Max.Implementors.Rendering.ClienteComanda;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.Main
 {

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using Due.EasyPos;
 using Due.Data;
-using Due.Entities;
 using Due.OrderMan.Core;
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.DAL;
@@ -98,7 +97,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
 
             device.IsListOpenedOnDisplay = true;
             Display.ListfileShow("cate", 1, 0, "");
-            Display.DeviceWaitsForInput(device, async: true);
+            Display.DeviceWaitsForInput(device, true);
         }
 
         [Due_OrderManDeviceCommand("OpenListaCategorieVariazioniPietanzaCorrente_Name", "OpenListaCategorieVariazioniPietanzaCorrente_Description")]
@@ -141,13 +140,13 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
                             string codeListaVariazioni = loader.GetCodeListaVariazioniPerCategoriaVariazioniPerCategoriaPietanze(idxCategoriaPietanze, idxCategoriaVariazioni);
                             device.IsListOpenedOnDisplay = true;
                             Display.ListfileShow(codeListaVariazioni, 1, 0, "");
-                            Display.DeviceWaitsForInput(device, async: true);
+                            Display.DeviceWaitsForInput(device, true);
                             break;
                         default:
                             string codeListaCategorieVariazioni = loader.GetCodeListaCategorieVariazioniPerCategoriaPietanze(catPietanza);
                             device.IsListOpenedOnDisplay = true;
                             Display.ListfileShow(codeListaCategorieVariazioni, 1, 0, "");
-                            Display.DeviceWaitsForInput(device, async: true);
+                            Display.DeviceWaitsForInput(device, true);
                             break;
                     }
                     return;
@@ -157,7 +156,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
             Display.MessageBox(ComandaManager.GetLocalizedString("CannotOpenListaCategorieVariazioniPietanzaCorrenteTitle"),
                 ComandaManager.GetLocalizedString("CannotOpenListaCategorieVariazioniPietanzaCorrenteMessage"));
 
-            Display.DeviceWaitsForInput(device, async: true);
+            Display.DeviceWaitsForInput(device, true);
 
             device.State = "RENDER_MAIN";
             device.LastResumableState = "RENDER_MAIN";
@@ -175,7 +174,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
                     ComandaManager.GetLocalizedString("PermissionDeniedOpenCategoriaVariazioniPietanzaCorrenteTitle"),
                     string.Format(ComandaManager.GetLocalizedString("PermissionDeniedOpenCategoriaVariazioniPietanzaCorrenteMessage"), idCategoriaVariazioniStr));
 
-                Display.DeviceWaitsForInput(device, async: true);
+                Display.DeviceWaitsForInput(device, true);
                 return;
             }
 
@@ -233,7 +232,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
                     string codeListaVariazioni = loader.GetCodeListaVariazioniPerCategoriaVariazioniPerCategoriaPietanze(idxCategoriaPietanze, idxCategoriaVariazioni);
                     device.IsListOpenedOnDisplay = true;
                     Display.ListfileShow(codeListaVariazioni, 1, 0, "");
-                    Display.DeviceWaitsForInput(device, async: true);
+                    Display.DeviceWaitsForInput(device, true);
                     return;
                 }
             }
@@ -241,7 +240,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
             Display.MessageBox(ComandaManager.GetLocalizedString("CannotOpenCategoriaVariazioniPietanzaCorrenteTitle"),
                 string.Format(ComandaManager.GetLocalizedString("CannotOpenCategoriaVariazioniPietanzaCorrenteMessage"), idCategoriaVariazioniStr));
 
-            Display.DeviceWaitsForInput(device, async: true);
+            Display.DeviceWaitsForInput(device, true);
 
             device.State = "RENDER_MAIN";
             device.LastResumableState = "RENDER_MAIN";
@@ -283,7 +282,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
 
             device.IsListOpenedOnDisplay = true;
             Display.ListfileShow(categoriaCode, 1, 0, "");
-            Display.DeviceWaitsForInput(device, async: true);
+            Display.DeviceWaitsForInput(device, true);
         }
 
         [Due_OrderManDeviceCommand("SetTurno_Name", "SetTurno_Description")]
@@ -369,7 +368,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
                     device.LastResumableState = "WAITING_ACTION_ON_MAIN";
                     device.IsListOpenedOnDisplay = true;
                     Display.ListfileShow("lfrp", 1, 0, "");
-                    Display.DeviceWaitsForInput(device, async: true);
+                    Display.DeviceWaitsForInput(device, true);
                 }
             }
         }
@@ -554,7 +553,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
                     ComandaManager.GetLocalizedString("AddVariazionePermissionDeniedTitle"),
                     string.Format(ComandaManager.GetLocalizedString("AddVariazionePermissionDeniedMessage"), codiceVariazione));
 
-                Display.DeviceWaitsForInput(device, async: true);
+                Display.DeviceWaitsForInput(device, true);
                 return;
             }
 
@@ -578,7 +577,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
                             Display.MessageBox(
                                 ComandaManager.GetLocalizedString("CannotAddVariazioneTitle"),
                                 string.Format(ComandaManager.GetLocalizedString("CannotAddVariazioneMessage"), codiceVariazione));
-                            Display.DeviceWaitsForInput(device, async: true);
+                            Display.DeviceWaitsForInput(device, true);
                             RalvaRioRenderingUtils.ForceRendering(device, "ComandaTotale");
                             return;
                         }
@@ -641,7 +640,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
             {
                 _log.Warn("Attempt to print when not ready. Re-enabling user input");
                 device.IsListOpenedOnDisplay = false;
-                Display.DeviceWaitsForInput(device, async: true);
+                Display.DeviceWaitsForInput(device, true);
                 return;
             }
 

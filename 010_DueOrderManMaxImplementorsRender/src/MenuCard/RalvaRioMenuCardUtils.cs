@@ -34,7 +34,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
          Due_OrderManDevice device,
          RalvaRioCommandBase callerCommand,
          string operation,
-         string[] menucardSchemas)
+         params string[] menucardSchemas)
       {
          if ( device == null )
          {

@@ -3,8 +3,6 @@ using System.Collections;
 using Due.Sys;
 using Due.Utils;
 using Due.OrderMan.Core;
-using Due.OrderMan.Core.Printing;
-using Due.OrderMan.Core.SubOrders;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.NonStampare
 {

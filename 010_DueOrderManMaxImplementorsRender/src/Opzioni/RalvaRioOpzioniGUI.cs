@@ -87,7 +87,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Opzioni
                 case BUTTON_STAMPA_DOCUMENTO_KEY:
                     RalvaRioStampaDocumentoUtils.ClearPendingReceivedMoney(device);
 
-                    RalvaRioStampaDocumentoUtils.SetPendingReceivedMoneyCurrency(device, RalvaRioReceivedMoneyCurrency.Eur);
+                    RalvaRioStampaDocumentoUtils.SetPendingReceivedMoneyCurrency(device, RalvaRioReceivedMoneyCurrency.MainCurrency);
 
                     device.LastResumableState = "RENDER_AND_RESET_STAMPA_DOCUMENTO_INPUT";
                     device.State = "RENDER_AND_RESET_STAMPA_DOCUMENTO_INPUT";

@@ -36,7 +36,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.PagamentoRicevuto
                 if (decimal.TryParse(receivedMoneyNoComma, NumberStyles.AllowDecimalPoint, culture.NumberFormat, out value))
                 {
                     RalvaRioReceivedMoneyCurrency currency = RalvaRioStampaDocumentoUtils.GetPendingReceivedMoneyCurrency(device).Value;
-                    RalvaRioStampaDocumentoUtils.AddPendingReceivedMoney(device, value, currency, MoneyManager.MoneyConversionFactor, RalvaRioReceivedPaymentType.Money, null);
+                    RalvaRioStampaDocumentoUtils.AddPendingReceivedMoney(device, value, currency, MoneyManager.MoneyConversionFactor, RalvaRioReceivedPaymentType.Cash, null);
                 }
             }
 

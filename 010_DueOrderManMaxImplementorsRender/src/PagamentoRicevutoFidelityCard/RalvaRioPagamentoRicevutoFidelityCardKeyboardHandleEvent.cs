@@ -57,7 +57,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.PagamentoRicevutoFidelityCard
                                                                                   maxValue,
                                                                                   currency,
                                                                                   MoneyManager.MoneyConversionFactor,
-                                                                                  RalvaRioReceivedPaymentType.FidelityCard,
+                                                                                  RalvaRioReceivedPaymentType.Fidelity,
                                                                                   cardCode);
                   }
                   else

@@ -18,21 +18,21 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ProblemiGiacenze
         {
             base.Execute(device, msg, parameters);
             
-            device.LastKeyCode = MelviTro.GetSingleKeyCode(parameters, KEY_CODE_NONE);
+            device.LastKeyCode = MelviTro.GetSingleKeyCode(parameters, -1);
 
-            if (device.LastKeyCode != KEY_CODE_NONE)
+            if (device.LastKeyCode != -1)
             {
                 switch (device.LastKeyCode)
                 {
                     case BUTTON_PROCEDI_KEY:
                         _comandaManager.PrintOrder(device, false);
-                        device.LastResumableState = STATE_RENDER_MAIN;
-                        device.State = STATE_RENDER_MAIN;
+                        device.LastResumableState = Due_OrderManDeviceStates.RENDER_MAIN;
+                        device.State = Due_OrderManDeviceStates.RENDER_MAIN;
                         return true;
 
                     case BUTTON_BACK_TO_COMANDA_KEY:
-                        device.LastResumableState = STATE_RENDER_MAIN;
-                        device.State = STATE_RENDER_MAIN;
+                        device.LastResumableState = Due_OrderManDeviceStates.RENDER_MAIN;
+                        device.State = Due_OrderManDeviceStates.RENDER_MAIN;
                         return true;
 
                     default:
@@ -41,7 +41,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ProblemiGiacenze
             }
             else
             {
-                return Display.HandleUnsupportedKeyCode(device, device.LastKeyCode, STATE_RENDER_MAIN);
+                return Display.HandleUnsupportedKeyCode(device, device.LastKeyCode, Due_OrderManDeviceStates.RENDER_MAIN);
             }
 
             return Display.HandleDoubleClick(device, device.LastKeyCode);

@@ -18,9 +18,9 @@ namespace Due.OrderMan.Max.Implementors.Rendering.RecuperoPreconto
         public override bool Execute(Due_OrderManDevice device, string msg, Hashtable parameters)
         {
             base.Execute(device, msg, parameters);
-            device.LastKeyCode = MelviTro.GetSingleKeyCode(parameters, KEY_CODE_NONE);
+            device.LastKeyCode = MelviTro.GetSingleKeyCode(parameters, -1);
 
-            if (device.LastKeyCode != KEY_CODE_NONE)
+            if (device.LastKeyCode != -1)
             {
                 switch (device.LastKeyCode)
                 {
@@ -40,29 +40,29 @@ namespace Due.OrderMan.Max.Implementors.Rendering.RecuperoPreconto
 
                             if (device.Comanda != null && device.Tavolo != null)
                             {
-                                device.LastResumableState = STATE_RENDER_MAIN;
-                                device.State = STATE_RENDER_MAIN;
+                                device.LastResumableState = Due_OrderManDeviceStates.RENDER_MAIN;
+                                device.State = Due_OrderManDeviceStates.RENDER_MAIN;
                             }
                             else
                             {
                                 device.Comanda = null;
                                 device.Tavolo = null;
-                                device.LastResumableState = STATE_RENDER_OPZIONI_GUI;
-                                device.State = STATE_RENDER_OPZIONI_GUI;
+                                device.LastResumableState = Due_OrderManDeviceStates.RENDER_OPZIONI_GUI;
+                                device.State = Due_OrderManDeviceStates.RENDER_OPZIONI_GUI;
                             }
                         }
                         catch (Due_OrderManException ex)
                         {
                             Display.MessageBox(GetLocalizedString("ErrorTitle"), ex.Message);
-                            device.LastResumableState = STATE_RENDER_RECUPERO_PRECONTO;
-                            device.State = STATE_RENDER_RECUPERO_PRECONTO;
+                            device.LastResumableState = Due_OrderManDeviceStates.RENDER_RECUPERO_PRECONTO;
+                            device.State = Due_OrderManDeviceStates.RENDER_RECUPERO_PRECONTO;
                         }
 
                         return true;
 
                     case BUTTON_BACK_TO_OPZIONI_KEY:
-                        device.LastResumableState = STATE_RENDER_OPZIONI_GUI;
-                        device.State = STATE_RENDER_OPZIONI_GUI;
+                        device.LastResumableState = Due_OrderManDeviceStates.RENDER_OPZIONI_GUI;
+                        device.State = Due_OrderManDeviceStates.RENDER_OPZIONI_GUI;
                         return true;
 
                     default:
@@ -71,7 +71,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.RecuperoPreconto
             }
             else
             {
-                return Display.HandleUnsupportedKeyCode(device, device.LastKeyCode, STATE_RENDER_OPZIONI_GUI);
+                return Display.HandleUnsupportedKeyCode(device, device.LastKeyCode, Due_OrderManDeviceStates.RENDER_OPZIONI_GUI);
             }
 
             return Display.HandleDoubleClick(device, device.LastKeyCode);

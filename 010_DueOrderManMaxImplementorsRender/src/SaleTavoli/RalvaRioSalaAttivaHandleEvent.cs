@@ -48,8 +48,8 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SaleTavoli
             // Start go to Grid for Sala
             if (SalaSelectorBinding == RalvaRioSalaSelectorBinding.TavoliGrid)
             {
-                device.State = Due_OrderManDevice.STATE_RENDER_SELEZIONA_TAVOLO_BY_GRAPHIC_GUI;
-                device.LastResumableState = Due_OrderManDevice.STATE_RENDER_MAIN;
+                device.State = Due_OrderManDeviceStates.RENDER_SELEZIONA_TAVOLO_BY_GRAPHIC_GUI;
+                device.LastResumableState = Due_OrderManDeviceStates.RENDER_MAIN;
             }
 
             return true;

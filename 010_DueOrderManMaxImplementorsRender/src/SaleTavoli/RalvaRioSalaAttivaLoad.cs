@@ -1,6 +1,5 @@
 using System.Collections;
 using Due.OrderMan.Core;
-using Quavefen.Due.OrderManUtils;
 using zennoLia;
 using log4net;
 

@@ -1,9 +1,7 @@
 using System.Collections;
 using Due.Utils;
 using zennoLia;
-using Quavefen.Due.OrderManUtils;
 using Due.OrderMan.Core;
-using Quavefen.Due.OrderManUtils.Utility;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.SaleTavoli {
 

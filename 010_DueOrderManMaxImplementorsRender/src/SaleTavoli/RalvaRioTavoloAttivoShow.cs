@@ -1,11 +1,7 @@
 using System.Collections;
 using Due.Utils;
 using zennoLia;
-using Quavefen.Due.OrderManUtils;
 using Due.OrderMan.Core;
-using Due.OrderMan.Max.Extras.Conditions;
-using Quavefen.Due.OrderManUtils.Utility;
-using Due.Objects;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.SaleTavoli {
 	public sealed class RalvaRioTavoloAttivoShow : RalvaRioSaleTavoliBase {
@@ -43,7 +39,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SaleTavoli {
 			}
 
 			if (device.IsTouchDefinitionNeededForGui(this) && (device.Tavolo == null)) {
-				int selectedSaleId = RalvaRioSalaUtils.GetIdSalaSuOrderman(DAL,(device.Sala as _Sala).id,0);
+				int selectedSaleId = RalvaRioSalaUtils.GetIdSalaSuOrderman(DAL,(device.Sala as Sala).id,0);
 				Display.TouchRect(99,buttonX1,buttonY1,buttonX2,buttonY2,4,0,RalvaRioSalaUtils.GetCodeSala(selectedSaleId));
 				Display.ForceRendering(device,"SalaAttiva");
 				Display.ForceRendering(device,"TavoloAttivo");

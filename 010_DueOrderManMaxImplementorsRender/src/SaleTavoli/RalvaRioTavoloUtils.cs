@@ -176,20 +176,20 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SaleTavoli
                 return true;
             }
 
-            Comanda currentComanda = device.Comanda;
+            zennoLia.Comanda currentComanda = device.Comanda;
 
             device.Comanda = DAL.GetComanda(device.Tavolo);
 
             // Test vecchia/nuova comanda per verificare la necessità di blocco.
             if (currentComanda != device.Comanda && device.Comanda != null)
             {
-                device.State = Due_OrderManDevice.STATE_RENDER_LOCKED_MAIN;
+                device.State = Due_OrderManDeviceStates.RENDER_LOCKED_MAIN;
             }
 
             if (DAL.IsTavoloBloccato(device.Comanda))
             {
-                device.State = Due_OrderManDevice.STATE_RENDER_BLOCCO_TAVOLO_INPUT;
-                device.LastResumableState = Due_OrderManDevice.STATE_RENDER_BLOCCO_TAVOLO_INPUT;
+                device.State = Due_OrderManDeviceStates.RENDER_BLOCCO_TAVOLO_INPUT;
+                device.LastResumableState = Due_OrderManDeviceStates.RENDER_BLOCCO_TAVOLO_INPUT;
                 // Non bisogna notificare i client dello stato di blocco del tavolo, per il fatto che il tavolo
                 // è libero, gli stessi verrebbero depistati e probabilmente andrebbero in blocco se lo stato cambiasse.
                 // Invece se esiste una comanda, ovvero il tavolo è stato occupato, si procede al blocco con la totale.

@@ -1,5 +1,4 @@
 using zennoLia;
-using Quavefen.Due.OrderManUtils;
 using Due.OrderMan.Core;
 using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;

@@ -1,8 +1,6 @@
 using System.Collections;
 using Due.OrderMan.Core;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
-using Quavefen.Due.OrderManUtils;
-using Quavefen.Due.OrderManUtils.Utility;
 using zennoLia;
 using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
 using Due.Utils;

@@ -2,9 +2,7 @@ using System;
 using System.Collections;
 using EldaTor;
 using Due.Utils;
-using Quavefen.Due.OrderManUtils.Utility;
 using Due.OrderMan.Core;
-using Quavefen.Due.OrderManUtils;
 using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
 
@@ -35,7 +33,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SpostaComanda {
 
 				int x = initialX;
 				if (device.Sala != null) {
-					String tavoloCodice = RalvaRioSalaUtils.GetCodeSala(DAL, (device.Sala as zennoLia._Sala).id, 0);
+					String tavoloCodice = RalvaRioSalaUtils.GetCodeSala(DAL, (device.Sala as zennoLia.Sala).id, 0);
 					Display.AddButton(messageWindowWidth, MOVE_FROM_TABLE_IN_CURRENT_ROOM_BUTTON_KEY, GetLocalizedString("MoveFromThisTableInCurrentRoomButton"), tavoloCodice, x, initialY + 17);
 					x = x + incrementY;
 				}
@@ -50,7 +48,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SpostaComanda {
 
 			int x2 = initialX;
 			if (device.Sala != null) {
-				String tavoloCodice = RalvaRioSalaUtils.GetCodeSala(DAL, (device.Sala as zennoLia._Sala).id, 0);
+				String tavoloCodice = RalvaRioSalaUtils.GetCodeSala(DAL, (device.Sala as zennoLia.Sala).id, 0);
 				Display.AddButton(messageWindowWidth, MOVE_TO_TABLE_IN_CURRENT_ROOM_BUTTON_KEY, GetLocalizedString("ToThisTableInCurrentRoomButton"), tavoloCodice, x2, initialY + 17);
 				x2 = x2 + incrementY;
 			}

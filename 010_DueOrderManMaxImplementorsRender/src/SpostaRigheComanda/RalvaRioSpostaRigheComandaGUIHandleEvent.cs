@@ -3,7 +3,6 @@ using log4net;
 using Due.Sys;
 using Due.Utils;
 using Due.OrderMan.Core;
-using Due.OrderMan.Core.SubOrders;
 using zennoLia;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.SpostaRigheComanda

@@ -5,7 +5,6 @@ using log4net;
 using Due.Sys;
 using Due.Utils;
 using Due.OrderMan.Core;
-using Due.OrderMan.Core.SubOrders;
 using zennoLia;
 using Due.OrderMan.Max.Implementors.Rendering.ComandaTotale;
 

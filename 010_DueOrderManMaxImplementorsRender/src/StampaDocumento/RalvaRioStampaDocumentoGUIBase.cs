@@ -4,7 +4,6 @@ using zennoLia;
 
 using Due.Sys;
 using Due.Utils;
-using Due.Entities;
 using Due.OrderMan.Core;
 using Due.OrderMan.Core.Payments;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;

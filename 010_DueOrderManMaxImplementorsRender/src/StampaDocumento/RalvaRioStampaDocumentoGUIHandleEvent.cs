@@ -1,14 +1,10 @@
 using EldaTor;
-using Due.OrderMan.Max.Implementors.Rendering.Tastiera;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
 using Due.Utils;
 using Due.OrderMan.Core;
-using Due.OrderMan.Max.Rendering.Comanda;
-using Quavefen.Due.OrderManUtils;
 using zennoLia;
 using log4net;
 using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
-using Quavefen.Due.OrderManUtils.Stampe;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.StampaDocumento {
 	public sealed class RalvaRioStampaDocumentoGUIHandleEvent : RalvaRioStampaDocumentoGUIBase {

@@ -1,8 +1,6 @@
 using System.Collections;
 using System.Data.Objects;
 using Due.OrderMan.Core;
-using Quavefen.Due.OrderManUtils;
-using Quavefen.Due.OrderManUtils.Utility;
 using log4net;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.StampaDocumento {

@@ -117,7 +117,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.StampaDocumento
 					throw new InvalidOperationException("Cannot show without a valid ComandaManager");
 				}
 
-				Comanda comandaInTavolo = device.Tavolo.LoadComanda(DAL.Listino);
+				zennoLia.Comanda comandaInTavolo = device.Tavolo.LoadComanda(DAL.Listino);
 
 				// Shows buttons. In case of error shows the error message instead
 				try
@@ -245,7 +245,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.StampaDocumento
 		/// </summary>
 		private void RenderVerticalSplitter()
 		{
-			Display.poly(1, MelviTro.ToPolyString(95, 00, 95, 72));
+			Display.poly(1, MelviTro.ToPolyString(new[] { 95, 00, 95, 72 }));
 		}
 
 		/// <summary>

@@ -9,7 +9,6 @@ using Due.OrderMan.Max.Implementors.Rendering.MenuCard;
 using Due.Security;
 using Due.Sys;
 using Due.Utils;
-using Due.WPF.Controls.Dialogs;
 using zennoLia;
 using log4net;
 
@@ -373,7 +372,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.StampaDocumento
 			{
 				throw new ArgumentNullException("device", "Cannot get the money to take from customer for a null device");
 			}
-			return device.PropertyBag["TotalMoneyToTakeFromCustomer"].ToDecimalNotNullable(0);
+			return Due_MathUtils.ToDecimalNotNullable(device.PropertyBag["TotalMoneyToTakeFromCustomer"], 0);
 		}
 
 		/// <summary>

@@ -4,8 +4,6 @@ using zennoLia;
 
 using Due.Sys;
 using Due.Utils;
-using Due.Entities;
-using Due.Sales;
 using Due.OrderMan.Core;
 using Due.OrderMan.Max.Implementors.Rendering.TavoliAdvanced;
 

@@ -67,8 +67,8 @@ namespace Due.OrderMan.Max.Implementors.Rendering.TavoliAdvanced
         private bool GoToSelectTavoloByNumericKeyboard(Due_OrderManDevice device)
         {
             device.RenderingEnabled = true;
-            device.State = OrderManStatesMax.RENDER_SELEZIONA_TAVOLO_BY_KEYBOARD_GUI;
-            device.LastResumableState = OrderManStates.WAITING_ACTION_ON_MAIN;
+            device.State = Due_OrderManDeviceStates.RENDER_SELEZIONA_TAVOLO_BY_KEYBOARD_GUI;
+            device.LastResumableState = Due_OrderManDeviceStates.WAITING_ACTION_ON_MAIN;
 
             return true;
         }
@@ -76,8 +76,8 @@ namespace Due.OrderMan.Max.Implementors.Rendering.TavoliAdvanced
         private bool GoToSelectTavoloByGraphicDektop(Due_OrderManDevice device)
         {
             device.RenderingEnabled = true;
-            device.State = OrderManStatesMax.RENDER_SELEZIONA_TAVOLO_BY_GRAPHIC_GUI;
-            device.LastResumableState = OrderManStates.WAITING_ACTION_ON_MAIN;
+            device.State = Due_OrderManDeviceStates.RENDER_SELEZIONA_TAVOLO_BY_GRAPHIC_GUI;
+            device.LastResumableState = Due_OrderManDeviceStates.WAITING_ACTION_ON_MAIN;
 
             return true;
         }

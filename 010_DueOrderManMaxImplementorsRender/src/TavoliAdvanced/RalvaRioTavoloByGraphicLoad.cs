@@ -144,7 +144,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.TavoliAdvanced
                     int end_x = (c * w) + indentation_x + w;
                     int end_y = (r * h) + h + start_y;
 
-                    Display.TouchRect(button_key, start_x, pos_y, end_x, end_y, TOUCH_TYPES.TOUCH_LEFTRIGHTDOWN, 0, null);
+                    Display.TouchRect(button_key, start_x, pos_y, end_x, end_y, (int)TOUCH_TYPES.TOUCH_LEFTRIGHTDOWN, 0, null);
                     tavoloIndex++;
                 }
             }

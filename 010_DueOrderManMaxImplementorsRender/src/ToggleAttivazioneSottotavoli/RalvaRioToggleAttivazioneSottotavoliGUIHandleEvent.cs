@@ -49,7 +49,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ToggleAttivazioneSottotavoli
                         device.ResetGuiRefreshPendingMode();
                     }
 
-                    device.State = OrderManStatesMax.RENDER_TOGGLE_ATTIVAZIONE_SOTTOTAVOLI_INPUT;
+                    device.State = Due_OrderManDeviceStates.RENDER_TOGGLE_ATTIVAZIONE_SOTTOTAVOLI_INPUT;
 
                     return true;
                 }
@@ -59,10 +59,10 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ToggleAttivazioneSottotavoli
             switch (device.LastKeyCode)
             {
                 case -1:
-                    return Display.HandleUnsupportedKeyCode(device, device.LastKeyCode, OrderManStatesMax.RENDER_OPZIONI_GUI);
+                    return Display.HandleUnsupportedKeyCode(device, device.LastKeyCode, Due_OrderManDeviceStates.RENDER_OPZIONI_GUI);
                 case BUTTON_SELECT_KEY:
-                    device.LastResumableState = OrderManStatesMax.RENDER_TOGGLE_ATTIVAZIONE_SOTTOTAVOLI_INPUT;
-                    device.State = OrderManStatesMax.WAITING_ACTION_ON_TOGGLE_ATTIVAZIONE_SOTTOTAVOLI_GUI;
+                    device.LastResumableState = Due_OrderManDeviceStates.RENDER_TOGGLE_ATTIVAZIONE_SOTTOTAVOLI_INPUT;
+                    device.State = Due_OrderManDeviceStates.WAITING_ACTION_ON_TOGGLE_ATTIVAZIONE_SOTTOTAVOLI_GUI;
                     return true;
                 case BUTTON_OK_KEY:
                     try
@@ -72,7 +72,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ToggleAttivazioneSottotavoli
                         device.Comanda = null;
                         device.Tavolo = null;
 
-                        device.State = device.LastResumableState = OrderManStatesMax.RENDER_MAIN;
+                        device.State = device.LastResumableState = Due_OrderManDeviceStates.RENDER_MAIN;
 
                         return true;
                     }
@@ -80,12 +80,12 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ToggleAttivazioneSottotavoli
                     {
                         Display.MessageBox(GetLocalizedString("Error"), ex.Message);
 
-                        device.State = device.LastResumableState = OrderManStatesMax.RENDER_TOGGLE_ATTIVAZIONE_SOTTOTAVOLI_INPUT;
+                        device.State = device.LastResumableState = Due_OrderManDeviceStates.RENDER_TOGGLE_ATTIVAZIONE_SOTTOTAVOLI_INPUT;
 
                         return true;
                     }
                 case BUTTON_BACK_TO_OPZIONI_KEY:
-                    device.State = device.LastResumableState = OrderManStatesMax.RENDER_OPZIONI_GUI;
+                    device.State = device.LastResumableState = Due_OrderManDeviceStates.RENDER_OPZIONI_GUI;
                     return true;
                 default:
                     return Display.HandleDoubleClick(device, device.LastKeyCode);

@@ -1,4 +1,3 @@
-using DUE.OrderMan.Max.Interop;
 using Due.OrderMan.Core;
 using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
 using Due.OrderMan.Turni;

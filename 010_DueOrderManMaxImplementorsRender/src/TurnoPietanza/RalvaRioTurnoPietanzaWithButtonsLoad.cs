@@ -1,4 +1,3 @@
-using DUE.OrderMan.Max.Interop;
 using Due.OrderMan.Core;
 using log4net;
 using System.Collections;

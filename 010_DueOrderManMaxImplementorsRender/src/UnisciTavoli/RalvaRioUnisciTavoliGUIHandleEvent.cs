@@ -2,7 +2,6 @@ using System.Collections;
 using Due.OrderMan.Core;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
 using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
-using Due.OrderMan.Max.Implementors.Rendering.Tavoli;
 using Due.Utils;
 using log4net;
 using EldaTor;

@@ -2,8 +2,6 @@ using System;
 using System.Collections;
 using Due.OrderMan.Core;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
-using Due.OrderMan.Max.Implementors.Rendering.Common;
-using Due.OrderMan.Max.Implementors.Rendering.Idle;
 using Due.OrderMan.Max.Implementors.Rendering.MenuCard;
 using Due.Sys;
 using zennoLia;

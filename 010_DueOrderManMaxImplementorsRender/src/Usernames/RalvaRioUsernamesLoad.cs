@@ -1,5 +1,4 @@
 using System.Collections;
-using Due.Audit;
 using Due.EasyPos.PrinterServer;
 using Due.OrderMan.Core;
 

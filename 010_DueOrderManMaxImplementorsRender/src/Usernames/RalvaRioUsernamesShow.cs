@@ -2,7 +2,6 @@ using System.Collections;
 using Due.OrderMan.Core;
 using Due.OrderMan.Max.Implementors.Rendering.ComandaTotale;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
-using Due.OrderMan.Max.Implementors.Rendering.Idle;
 using Due.OrderMan.Max.Implementors.Rendering.MenuCard;
 using Due.Utils;
 

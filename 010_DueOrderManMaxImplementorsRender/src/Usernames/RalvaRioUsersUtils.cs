@@ -1,7 +1,5 @@
 using System;
 using log4net;
-using Due.DataLayer;
-using Due.Entities.Generic;
 using Due.EasyPos;
 using Due.EasyPos.PrinterServer;
 using Due.OrderMan.Core;
@@ -9,7 +7,6 @@ using Due.OrderMan.Core.Entities;
 using Due.OrderMan.DAL;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda.EngineDriver;
 using Due.OrderMan.Max.Implementors.Rendering.MenuCard;
-using Due.OrderMan.TesseraSanitaria;
 using Due.Sys;
 using Due.Utils;
 using zennoLia;

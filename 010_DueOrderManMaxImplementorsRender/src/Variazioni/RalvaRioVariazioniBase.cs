@@ -8,8 +8,6 @@ using Due.Sys;
 using Due.Utils;
 using zennoLia;
 using EldaTor;
-using Due.OrderMan.Max.Implementors.Rendering.Common;
-using Due.OrderMan.Max.Implementors.Rendering.Idle;
 using Due.OrderMan.DAL;
 
 namespace Due.OrderMan.Max.Implementors.Rendering.Variazioni

@@ -5,7 +5,6 @@ using Due.OrderMan.Core;
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.DAL;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
-using Due.OrderMan.Max.Implementors.Rendering.Idle;
 using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
 using Due.Utils;
 using zennoLia;

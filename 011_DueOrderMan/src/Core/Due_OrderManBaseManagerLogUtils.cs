@@ -27,7 +27,7 @@ namespace Due.OrderMan.Core
 		/// </param>
 		/// <param name="isError">true sse il messaggio è un messaggio di errore, false altrimenti</param>
 		public static void Debug(this ILog log, Due_OrderManDevice device, object originalEvent,
-			string originalEventName, Hashtable info, int? serialNumber, bool isError)
+			string originalEventName, Hashtable info, int? serialNumber = null, bool isError = false)
 		{
 			// Example: serialNumber 7 with a device sets device.LastEvent to args whose ToString
 			// starts with "[7] ". A null serialNumber or a null device leaves LastEvent untouched.

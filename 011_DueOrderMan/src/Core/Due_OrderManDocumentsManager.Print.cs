@@ -44,6 +44,17 @@ namespace Due.OrderMan.Core {
             SendDocument( device , tipo );
         }
 
+        /// <summary>
+        /// Prints the document of a recovered pre-bill: the order is already printed, so the document request is sent at once
+        /// </summary>
+        public void PrintRecoveredDocument( Due_OrderManDevice device , Due_DocumentType tipo ) {
+            if ( device == null ) {
+                throw new ArgumentNullException( "device" , "Cannot Print Document for a null device" );
+            }
+            device.JustFreedTable = null;
+            SendDocument( device , tipo );
+        }
+
         private void SendDocument( Due_OrderManDevice device , Due_DocumentType tipo ) {
             Tavolo tavolo = device.Tavolo;
             RalvaRioReceivedPaymentsList receivedMoney = (RalvaRioReceivedPaymentsList)device.PropertyBag[ "PendingReceivedMoney" ];

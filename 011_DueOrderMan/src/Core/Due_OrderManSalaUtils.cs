@@ -16,7 +16,7 @@ namespace Due.OrderMan.Core {
         /// Gets the description
         /// associated with a valid Sala instance
         /// </summary>
-        public static string GetDescrizione( Sala s ) {
+        public static string GetDescrizione( this Sala s ) {
             if ( s == null ) {
                 throw new ArgumentNullException( "s" );
             }
@@ -40,7 +40,7 @@ namespace Due.OrderMan.Core {
         /// <summary>
         /// Gets the tables contained in the given room
         /// </summary>
-        public static Collection GetTavoli( Sala sala ) {
+        public static Collection GetTavoli( this Sala sala ) {
             return sala.tavoli;
         }
 

@@ -91,7 +91,7 @@ namespace Due.OrderMan.Core
 		/// <param name="parameters">I parametri dell'evento OnKey</param>
 		/// <param name="defaultVal">Il valore di default da usare se non presente il parametro keyCode</param>
 		/// <returns>Il codice tasto dell'evento OnKey</returns>
-		public static short GetSingleKeyCode(Hashtable parameters, short defaultVal)
+		public static short GetSingleKeyCode(this Hashtable parameters, short defaultVal = -1)
 		{
 			return Due_HashtableUtils.SafeGet(parameters, "keyCode", defaultVal);
 		}
@@ -134,7 +134,7 @@ namespace Due.OrderMan.Core
 		/// <param name="parameters">I parametri dell'evento OnDevClose</param>
 		/// <param name="defaultVal">Il valore di default da usare se non presente il parametro closeReason</param>
 		/// <returns>Code di chiusura dell'evento OnDevClose</returns>
-		public static LIST_CLOSING_REASONS GetCloseReason(Hashtable parameters, LIST_CLOSING_REASONS defaultVal)
+		public static LIST_CLOSING_REASONS GetCloseReason(this Hashtable parameters, LIST_CLOSING_REASONS defaultVal = LIST_CLOSING_REASONS.LIST_CLOSING_REASON_NOT_CLOSED_YET)
 		{
 			return Due_HashtableUtils.SafeGet(parameters, "closeReason", defaultVal);
 		}
@@ -174,7 +174,7 @@ namespace Due.OrderMan.Core
 		/// <param name="parameters">I parametri dell'evento OnWedel</param>
 		/// <param name="defaultVal">Il valore di default da usare se non presente il parametro wedelCount</param>
 		/// <returns>Il numero di buffer dell'evento OnWedel</returns>
-		public static short GetWedelCount(Hashtable parameters, short defaultVal)
+		public static short GetWedelCount(this Hashtable parameters, short defaultVal = 0)
 		{
 			// Uses the same SafeGet pattern as the key and scan codes, under the wedelCount key.
 			return Due_HashtableUtils.SafeGet(parameters, "wedelCount", defaultVal);
@@ -198,7 +198,7 @@ namespace Due.OrderMan.Core
 		/// <param name="parameters">I parametri dell'evento OnTouch</param>
 		/// <param name="defaultValue">Il valore di default da usare se non presente il parametro touchType</param>
 		/// <returns>Il tipo di tocco del dispositivo</returns>
-		public static TOUCH_TYPES GetTouchType(Hashtable parameters, TOUCH_TYPES defaultValue)
+		public static TOUCH_TYPES GetTouchType(this Hashtable parameters, TOUCH_TYPES defaultValue)
 		{
 			return Due_HashtableUtils.SafeGet(parameters, "touchType", defaultValue);
 		}

@@ -213,6 +213,24 @@ namespace Due.OrderMan.DAL
         }
 
         /// <summary>
+        /// Sets the round (turno) of an order row
+        /// </summary>
+        public void SetTurno(Due_OrderManDevice device, RigaComanda riga, int turno)
+        {
+            riga.turno = turno;
+            NotifyClients();
+        }
+
+        /// <summary>
+        /// Sets the family (famiglia) of an order row
+        /// </summary>
+        public void SetFamiglia(Due_OrderManDevice device, RigaComanda riga, int famiglia)
+        {
+            riga.famiglia = (short)famiglia;
+            NotifyClients();
+        }
+
+        /// <summary>
         /// Allows to check if a variazione can be added to the riga or not
         /// </summary>
         /// <returns></returns>
@@ -576,7 +594,7 @@ namespace Due.OrderMan.DAL
 
                     if (_log.IsWarnEnabled)
                     {
-                        _log.WarnFormat("Caricate {0} sale", pizzeria.sale.Count);
+                        _log.WarnFormat("Caricate {0} sale", pizzeria.sale.Count());
                     }
 
                     _lazyPizzeria = pizzeria;

@@ -409,7 +409,8 @@ namespace Due.Utils
         {
             DontChange = 0,
             FirstUpperOthersLower = 1,
-            TitleCase = 2
+            TitleCase = 2,
+            UpperCase = 3
         }
         public static string TransformCasing(string src, Due_StringCasingTransform casing)
         {
@@ -424,6 +425,8 @@ namespace Due.Utils
                     return (src.Substring(0, 1).ToUpper() + src.Substring(1).ToLower());
                 case Due_StringCasingTransform.TitleCase:
                     return (System.Globalization.CultureInfo.CurrentCulture.TextInfo.ToTitleCase(src));
+                case Due_StringCasingTransform.UpperCase:
+                    return (src.ToUpper());
                 default:
                     return (src);
             }

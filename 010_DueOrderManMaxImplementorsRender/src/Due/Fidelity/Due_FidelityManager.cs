@@ -4,14 +4,12 @@ using Due.Data;
 using Due.EasyPos.Documenti;
 using Due.EasyPos.PrinterServer;
 using Due.Globalization;
-using Due.Globalization.Data;
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.DAL;
 using Due.OrderMan.Max.Implementors;
 using Due.Security;
 using Due.Sys;
 using Due.Utils;
-using Due.OrderMan.Max.Helpers;
 using Due.OrderMan.Core;
 
 namespace Due.Fidelity
@@ -256,6 +254,45 @@ namespace Due.Fidelity
 				decimal currentCredit = Due_MathUtils.ToDecimalNotNullable(reader["TotaleImporto"], 0);
 
 				return currentCredit;
+			}
+			finally
+			{
+				command.Connection.Dispose();
+			}
+		}
+
+		/// <summary>
+		/// Creates a fidelity card with its starting credit; returns the ID of the new card.
+		/// </summary>
+		public int CreateFidelity(Due_OrderManDevice device, int cardTemplateId, int clientId, string cardCode, DateTime validFrom, DateTime validTo,
+			double discountPercentage, double credit, bool enabled, DateTime creationDate, string createdBy)
+		{
+			if (Exists(cardCode))
+			{
+				throw new Due_OrderManException("Fidelity card with code '" + cardCode + "' already exists");
+			}
+
+			IDbCommand command = ConnectionManager.GetNewConnection().CreateCommand();
+
+			command.CommandText = "oman.CreateFidelity";
+			command.CommandTimeout = 3600;
+			command.CommandType = CommandType.StoredProcedure;
+
+			Due_DbUtils.AddParameter<int>(command, "@IdModelloTessera", cardTemplateId, DbType.Int32, ParameterDirection.Input);
+			Due_DbUtils.AddParameter<int>(command, "@IdCliente", clientId, DbType.Int32, ParameterDirection.Input);
+			Due_DbUtils.AddParameter<string>(command, "@CodiceTessera", cardCode, DbType.String, ParameterDirection.Input);
+			Due_DbUtils.AddParameter<DateTime>(command, "@ValidaDal", validFrom, DbType.DateTime, ParameterDirection.Input);
+			Due_DbUtils.AddParameter<DateTime>(command, "@ValidaAl", validTo, DbType.DateTime, ParameterDirection.Input);
+			Due_DbUtils.AddParameter<double>(command, "@PercentualeSconto", discountPercentage, DbType.Double, ParameterDirection.Input);
+			Due_DbUtils.AddParameter<double>(command, "@TotaleImporto", credit, DbType.Double, ParameterDirection.Input);
+			Due_DbUtils.AddParameter<bool>(command, "@Abilitata", enabled, DbType.Boolean, ParameterDirection.Input);
+			Due_DbUtils.AddParameter<DateTime>(command, "@DataCreazione", creationDate, DbType.DateTime, ParameterDirection.Input);
+			Due_DbUtils.AddParameter<string>(command, "@CreataDa", createdBy, DbType.String, ParameterDirection.Input);
+
+			try
+			{
+				command.Connection.Open();
+				return Due_MathUtils.ToInt32NotNullable(command.ExecuteScalar(), -1);
 			}
 			finally
 			{

@@ -36,6 +36,14 @@ namespace Due.Windows.Wpf
       private List<Due_IDiagnosticFileGenerator> _generators = new List<Due_IDiagnosticFileGenerator>();
       private Due_IAssemblyDescriptor _descriptor;
 
+      /// <summary>
+      /// The folder holding one subfolder per diagnosys run: "Diagnosys" beside the application.
+      /// </summary>
+      public string DiagnosysFolderPath
+      {
+         get { return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Diagnosys"); }
+      }
+
 
       /// <summary>
       /// The descriptor is passed unchanged to every generator on each run.

@@ -1,15 +1,11 @@
 using System;
 using Due.Sys;
 using Due.Globalization;
-using Due.EasyPos.Config;
-using Due.Configuration;
 using Due.OrderMan.Core.Entities;
-using Due.Sys.Xml;
 using Due.OrderMan.Max.Implementors;
 using Due.Security;
 using Due.Data;
 using Due.OrderMan.DAL;
-using Due.Collections;
 using Due.Utils;
 using Due.OrderMan.Max;
 using Due.OrderMan.Max.Implementors.Rendering;

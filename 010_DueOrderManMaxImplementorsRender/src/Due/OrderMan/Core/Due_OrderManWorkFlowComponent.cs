@@ -4,8 +4,6 @@ using Due.Sys;
 using Due.OrderMan.Max.Implementors;
 using Due.Utils;
 using Due.Data;
-using Due.Collections;
-using Due.Configuration;
 
 namespace Due.OrderMan.Core
 {
@@ -65,7 +63,7 @@ namespace Due.OrderMan.Core
 			}
 
 			// GET TYPE
-			Type commandType = Due_ReflectionUtils.GetType(className, true);
+			Type commandType = Due_ReflectionUtils.GetType(className, true, false, false, false, false);
 
 			if (commandType == null)
 			{

@@ -1,7 +1,6 @@
 using System;
 using EldaTor;
 using Due.Sys;
-using Due.Sys.Xml;
 using Due.Utils;
 
 namespace Due.OrderMan.Max

@@ -4,13 +4,10 @@ using System.IO;
 using System.Reflection;
 using Due.EasyPos;
 using Due.Globalization;
-using Due.Globalization.Data;
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.DAL;
 using Due.Sys;
-using Due.Sys.Xml;
 using log4net;
-using Due.Collections;
 using EldaTor;
 
 namespace Due.OrderMan.Max

@@ -29,7 +29,7 @@ using Due.Utils;
 using Due.Windows.Forms;
 using Due.Windows.Wpf.Themes;
 using log4net;
-using Microsoft.Windows.Controls.Ribbon;
+using System.Windows.Controls.Ribbon;
 using Microsoft.Win32;
 
 namespace Due.Windows.Wpf.RibbonBar

@@ -4,7 +4,7 @@
  * the overload, and that decides whether Tags are compared by value or by reference.
  */
 using System;
-using Microsoft.Windows.Controls.Ribbon;
+using System.Windows.Controls.Ribbon;
 using System.Globalization;
 using System.Windows;
 using System.Windows.Controls;
@@ -18,7 +18,7 @@ namespace Due.Windows.Wpf.RibbonBar
         /// <summary>
         /// EnsureApplicationMenu
         /// </summary>
-        public static void EnsureApplicationMenu(Microsoft.Windows.Controls.Ribbon.Ribbon ribbon)
+        public static void EnsureApplicationMenu(System.Windows.Controls.Ribbon.Ribbon ribbon)
         {
             if (ribbon == null)
             {

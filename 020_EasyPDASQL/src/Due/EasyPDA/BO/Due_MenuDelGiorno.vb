@@ -22,7 +22,7 @@ Namespace Due.EasyPDA.BO
         ''' One id per active menu, in query order. Position k here matches position k in the
         ''' description and flag lists.
         ''' </summary>
-        Public ReadOnly Property ListaIdMenuGiorno() As List(Of System.Int32)
+        Public ReadOnly Property ListaIdMenuGiorno() As List(Of System.Int32) Implements Due_IMenuDelGiorno.ListaIdMenuGiorno
             Get
                 Return _listaIdMenuDelGiorno
             End Get
@@ -45,7 +45,7 @@ Namespace Due.EasyPDA.BO
         ''' Each property returns the internal list itself, so a change made by one caller is seen
         ''' by every other reader.
         ''' </summary>
-        Public ReadOnly Property DescrizioniMenuGiorno() As List(Of String)
+        Public ReadOnly Property DescrizioniMenuGiorno() As List(Of String) Implements Due_IMenuDelGiorno.DescrizioniMenuGiorno
             Get
                 Return _descrizioniMenuGiorno
             End Get
@@ -54,31 +54,31 @@ Namespace Due.EasyPDA.BO
         ''' <summary>
         ''' Counts every active menu row, including those whose dishes share set 2.
         ''' </summary>
-        Public ReadOnly Property countMenuGiornoAttivi() As Integer
+        Public ReadOnly Property countMenuGiornoAttivi() As Integer Implements Due_IMenuDelGiorno.countMenuGiornoAttivi
             Get
                 countMenuGiornoAttivi = _countMenuGiorno
             End Get
         End Property
 
-        Public ReadOnly Property UsaPrezziDefinitiNelMenu() As List(Of Boolean)
+        Public ReadOnly Property UsaPrezziDefinitiNelMenu() As List(Of Boolean) Implements Due_IMenuDelGiorno.UsaPrezziDefinitiNelMenu
             Get
                 Return _usaPrezziDefinitiNelMenu
             End Get
         End Property
 
-        Public ReadOnly Property ApplicaRegoleValidazione() As List(Of Boolean)
+        Public ReadOnly Property ApplicaRegoleValidazione() As List(Of Boolean) Implements Due_IMenuDelGiorno.ApplicaRegoleValidazione
             Get
                 Return _applicaRegoleValidazione
             End Get
         End Property
 
-        Public ReadOnly Property ApplicaPrezzoAVariazione_Aggiunta() As List(Of Boolean)
+        Public ReadOnly Property ApplicaPrezzoAVariazione_Aggiunta() As List(Of Boolean) Implements Due_IMenuDelGiorno.ApplicaPrezzoAVariazione_Aggiunta
             Get
                 Return _applicaPrezzoAVariazione_Aggiunta
             End Get
         End Property
 
-        Public ReadOnly Property ApplicaPrezzoAVariazione_Diminuzione() As List(Of Boolean)
+        Public ReadOnly Property ApplicaPrezzoAVariazione_Diminuzione() As List(Of Boolean) Implements Due_IMenuDelGiorno.ApplicaPrezzoAVariazione_Diminuzione
             Get
                 Return _applicaPrezzoAVariazione_Diminuzione
             End Get
@@ -121,7 +121,7 @@ Namespace Due.EasyPDA.BO
         ''' inside are the same instances held here. Index 1 selects set 1 and anything else selects
         ''' set 2.
         ''' </summary>
-        Public Function GetListaArticoliMenuGiorno(ByVal index As Integer) As List(Of Pietanza)
+        Public Function GetListaArticoliMenuGiorno(ByVal index As Integer) As List(Of Pietanza) Implements Due_IMenuDelGiorno.GetListaArticoliMenuGiorno
             Dim lista As New List(Of Pietanza)
             If index = 1 Then
                 lista.AddRange(listaArticoliMenuGiorno_1)
@@ -135,7 +135,7 @@ Namespace Due.EasyPDA.BO
         ''' A new list of the shared rule objects, with the same index rule as
         ''' GetListaArticoliMenuGiorno.
         ''' </summary>
-        Public Function GetListaRegoleValidazione(ByVal index As Integer) As List(Of RegolaValidazioneMenuDelGiorno)
+        Public Function GetListaRegoleValidazione(ByVal index As Integer) As List(Of RegolaValidazioneMenuDelGiorno) Implements Due_IMenuDelGiorno.GetListaRegoleValidazione
             Dim lista As New List(Of RegolaValidazioneMenuDelGiorno)
             If index = 1 Then
                 lista.AddRange(_listaRegoleValidazioneMenu_1)

@@ -9,7 +9,7 @@ Public NotInheritable Class Due_DatabaseFormattingUtils
     ''' </summary>
     Public Shared Function FormatDateForSQLCE() As String
         Try
-            Return Month(Now) & "/" & Day(Now) & "/" & Year(Now) & " " & Hour(Now) & ":" & Minute(Now)
+            Return Month(Now) & "/" & DateAndTime.Day(Now) & "/" & Year(Now) & " " & Hour(Now) & ":" & Minute(Now)
         Catch ex As Exception
             If _log.IsDebugEnabled Then _log.Debug("FormatDateForSQLCE: " & Global.Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
             Return ""

@@ -61,10 +61,9 @@ Public Class Due_DbSynchronizer
         ' again on the same instance.
         ReclaimResources()
 
-        _applicationPath = System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase
-        ' Keeps the text before the last backslash, which is the assembly's folder. A CodeBase
-        ' without a backslash gives -1 here, and Substring throws.
-        _applicationPath = _applicationPath.Substring(0, _applicationPath.LastIndexOf("\"))
+        _applicationPath = System.Reflection.Assembly.GetExecutingAssembly().Location
+        ' Keeps the text before the last path separator, which is the assembly's folder.
+        _applicationPath = _applicationPath.Substring(0, _applicationPath.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
 
         _tablesFiller = New Due_LocalDatabaseTablesFiller()
         _remoteConnection = New SqlClient.SqlConnection(_remoteConnectionString)

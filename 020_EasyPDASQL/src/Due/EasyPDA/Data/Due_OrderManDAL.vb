@@ -1449,17 +1449,17 @@ Namespace Due.EasyPDA.Data
 
         ''' <summary>
         ''' The database file sits next to the executing assembly, in the folder taken from its
-        ''' CodeBase up to the last backslash.
+        ''' file path up to the last path separator.
         ''' </summary>
         Private Shared Function GetLocalDbFilePath() As String
-            Dim path As String = System.Reflection.Assembly.GetExecutingAssembly().GetName.CodeBase
-            path = path.Substring(0, path.LastIndexOf("\"))
-            Return path & "\" & _localDbFileName
+            Dim path As String = System.Reflection.Assembly.GetExecutingAssembly().Location
+            path = path.Substring(0, path.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
+            Return path & System.IO.Path.DirectorySeparatorChar & _localDbFileName
         End Function
 
         Private Shared Function GetLocalDbConnectionString() As String
-            Dim path As String = System.Reflection.Assembly.GetExecutingAssembly().GetName.CodeBase
-            path = path.Substring(0, path.LastIndexOf("\"))
+            Dim path As String = System.Reflection.Assembly.GetExecutingAssembly().Location
+            path = path.Substring(0, path.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
             Return "Data Source=" & GetLocalDbFilePath() & "; Password=<LOCAL_DB_PASSWORD>"
         End Function
 
@@ -1551,8 +1551,8 @@ Namespace Due.EasyPDA.Data
         ''' <returns>True se l'operazione è andata a buon fine</returns>
         Public Shared Function BackupLocalDatabase() As Boolean
 
-            Dim dataBaseFilePathSdf As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase) & "\easyPDA.sdf"
-            Dim dataBaseBackupFilePathSdf As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase) & "\easyPDA.sdf.bak"
+            Dim dataBaseFilePathSdf As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & System.IO.Path.DirectorySeparatorChar & "easyPDA.sdf"
+            Dim dataBaseBackupFilePathSdf As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & System.IO.Path.DirectorySeparatorChar & "easyPDA.sdf.bak"
 
             ' An existing backup is never overwritten, so the first copy is kept. The method
             ' returns True whenever a backup file exists, even one made earlier.
@@ -1583,8 +1583,8 @@ Namespace Due.EasyPDA.Data
                     GlobalLocalDbConnection.Close()
                 End If
 
-                Dim dataBaseFilePathSdf As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase) & "\easyPDA.sdf"
-                Dim dataBaseBackupFilePathSdf As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase) & "\easyPDA.sdf.bak"
+                Dim dataBaseFilePathSdf As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & System.IO.Path.DirectorySeparatorChar & "easyPDA.sdf"
+                Dim dataBaseBackupFilePathSdf As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & System.IO.Path.DirectorySeparatorChar & "easyPDA.sdf.bak"
 
                 If System.IO.File.Exists(dataBaseBackupFilePathSdf) Then
                     System.IO.File.Copy(dataBaseBackupFilePathSdf, dataBaseFilePathSdf, True)
@@ -1874,7 +1874,7 @@ Namespace Due.EasyPDA.Data
                     objSocket.Disconnect()
                 End If
                 'Notifica in broadcast della modifica dello stato tavolo
-                objSocket.Connect("255.255.255.255", 6342, "UDP")
+                objSocket.Connect(SettingsHandler.Settings.GetString("BroadcastAddress"), 6342, "UDP")
                 parola = Utility.StrToByteArray("MODIFIED_TAV_STATE")
                 objSocket.Send(parola)
                 objSocket = Nothing

@@ -9,16 +9,13 @@ using System.Reflection;
 using Due.Data;
 using Due.EasyPos;
 using Due.Globalization;
-using Due.Log;
 using Due.OrderMan.Core;
 using Due.OrderMan.Core.ContiSeparati;
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.Core.Payments;
-using Due.OrderMan.Core.Versionings;
 using Due.OrderMan.Max.Implementors.Rendering;
 using Due.OrderMan.Clienti;
 using Due.OrderMan.Max.Implementors.Rendering.Variazioni;
-using Due.OrderMan.Max.Implementors.Rendering.Gestori;
 using Due.OrderMan.DAL;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda;
 using Due.OrderMan.Max.Implementors.Rendering.Comanda.EngineDriver;
@@ -436,7 +433,7 @@ namespace Due.OrderMan.Max.Implementors
             parameters["tavoloDefault"] = device.Tavolo;
             RalvaRioStampaDocumentoUtils.ClearPendingReceivedMoney(device);
             RalvaRioStampaDocumentoUtils.SetTotalMoneyToTakeFromCustomer(device, device.Comanda.GetTotalMoney());
-            RalvaRioStampaDocumentoUtils.SetPendingReceivedMoneyCurrency(device, RalvaRioReceivedMoneyCurrency.Cash);
+            RalvaRioStampaDocumentoUtils.SetPendingReceivedMoneyCurrency(device, RalvaRioReceivedMoneyCurrency.MainCurrency);
             RenderStampaDocumentoGUI(device, originalEventArgs, parameters, callingContext, isError);
         }
 
@@ -863,7 +860,7 @@ namespace Due.OrderMan.Max.Implementors
             }
 
             RalvaRioStampaDocumentoUtils.SetTotalMoneyToTakeFromCustomer(device, s.GetTotaleEuroSelezione());
-            RalvaRioStampaDocumentoUtils.SetPendingReceivedMoneyCurrency(device, RalvaRioReceivedMoneyCurrency.Cash);
+            RalvaRioStampaDocumentoUtils.SetPendingReceivedMoneyCurrency(device, RalvaRioReceivedMoneyCurrency.MainCurrency);
             RenderStampaDocumentoGUI(device, originalEventArgs, parameters, callingContext, isError);
         }
 
@@ -1550,7 +1547,7 @@ namespace Due.OrderMan.Max.Implementors
             RalvaRioComandaRenderingEngineDriver.ResetOrCreate(device);
             Due_OrderManWorkFlowComponent sala = Components["SalaAttiva"];
             sala.RenderingEngine.Execute(device, string.Empty, parameters);
-            device.SetGuiRefreshPendingMode(sala.RenderingEngine, Due_RefreshPendingMode.NoRefresh);
+            device.SetGuiRefreshPendingMode(sala.RenderingEngine, Due_RefreshPendingMode.DontRender);
             Due_OrderManWorkFlowComponent mainCmp = Components["Main"];
             bool waitingForInput = mainCmp.Render(device, string.Empty, parameters);
             if (waitingForInput)
@@ -2694,7 +2691,7 @@ Esempio: 1234567=1;456778678=2;345345=3")]
             {
                 Due_OrderManDeviceLogUtils.Warn(_log, device, "PowerOff");
             }
-            device.PowerState = Due_OrderManDevicePowerState.PowerOff;
+            device.PowerState = Due_OrderManDevicePowerState.OFF;
             device.IsWaitingUserInput = false;
         }
 
@@ -2709,7 +2706,7 @@ Esempio: 1234567=1;456778678=2;345345=3")]
             device.FaxEnabled = false;
             device.IsListOpenedOnDisplay = false;
 
-            device.PowerState = Due_OrderManDevicePowerState.PowerOn;
+            device.PowerState = Due_OrderManDevicePowerState.ON;
             device.MenuCardSchemaName = string.Empty;
             RalvaRioComandaTotaleShow.SetLastRenderedOrderTotal(device, string.Empty);
 
@@ -2982,7 +2979,7 @@ Esempio: 1234567=1;456778678=2;345345=3")]
             {
                 throw new InvalidOperationException("Cannot resolve a workflow component without a valid class fullname");
             }
-            Type cmpType = Due_ReflectionUtils.GetType(cmpClass);
+            Type cmpType = Due_ReflectionUtils.GetType(cmpClass, true, false, false, false, false);
             if (cmpType == null)
             {
                 throw new InvalidOperationException("Cannot resolve the type " + cmpClass);

@@ -1,24 +1,15 @@
 using System;
 using Due.Data;
-using Due.EasyPos.Config;
 using Due.EasyPos.PrinterServer;
 using Due.EasyPos.Documenti;
-using Due.EasyPos.Vendite;
 using Due.Globalization;
-using Due.Globalization.Data;
 using Due.OrderMan.Core;
 using Due.OrderMan.Core.Entities;
 using Due.OrderMan.DAL;
-using Due.OrderMan.Max.Config;
-using Due.OrderMan.Max.Helpers;
 using Due.OrderMan.Max.Implementors.Rendering;
-using Due.OrderMan.Max.Implementors.Rendering.Cycle;
-using Due.OrderMan.Max.Translation;
 using Due.Sys;
 using Due.Utils;
-using Due.Sys.Xml;
 using log4net;
-using Due.Collections;
 using Due.Fidelity;
 
 namespace Due.OrderMan.Max.Implementors

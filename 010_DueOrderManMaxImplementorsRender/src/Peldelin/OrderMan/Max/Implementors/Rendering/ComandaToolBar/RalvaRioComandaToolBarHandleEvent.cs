@@ -1,16 +1,16 @@
-namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
+namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 {
     using EldaTor;
-    using Peldelin.EasyPos.PrinterServer;
-    using Peldelin.OrderMan.Core;
-    using Peldelin.OrderMan.Core.Entities;
-    using Peldelin.OrderMan.Max.Implementors.Rendering.Comanda.EngineDriver;
-    using Peldelin.OrderMan.Max.Implementors.Rendering.MenuCard;
-    using Peldelin.OrderMan.Max.Implementors.Rendering.SaleTavoli;
-    using Peldelin.OrderMan.Max.Implementors.Rendering.StampaDocumento;
-    using Peldelin.OrderMan.Turni;
-    using Peldelin.Sys;
-    using Peldelin.Utils;
+    using Due.EasyPos.PrinterServer;
+    using Due.OrderMan.Core;
+    using Due.OrderMan.Core.Entities;
+    using Due.OrderMan.Max.Implementors.Rendering.Comanda.EngineDriver;
+    using Due.OrderMan.Max.Implementors.Rendering.MenuCard;
+    using Due.OrderMan.Max.Implementors.Rendering.SaleTavoli;
+    using Due.OrderMan.Max.Implementors.Rendering.StampaDocumento;
+    using Due.OrderMan.Turni;
+    using Due.Sys;
+    using Due.Utils;
     using zennoLia;
     using System;
     using System.Collections;
@@ -24,7 +24,7 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 
         #region LazyMembers
 
-        private static Peldelin_PrinterServerMessagesSpooler _lazyServerMessagesSpooler;
+        private static Due_PrinterServerMessagesSpooler _lazyServerMessagesSpooler;
 
         private TimeSpan? _lazySynchMinWait;
         private TimeSpan? _lazySynchMaxWait;
@@ -33,13 +33,13 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 
         #region Properties
 
-        protected Peldelin_PrinterServerMessagesSpooler ServerMessagesSpooler
+        protected Due_PrinterServerMessagesSpooler ServerMessagesSpooler
         {
             get
             {
                 if (_lazyServerMessagesSpooler == null)
                 {
-                    _lazyServerMessagesSpooler = Peldelin.Sys.Peldelin_ManagersPool.GetManager<Peldelin_PrinterServerMessagesSpooler>();
+                    _lazyServerMessagesSpooler = Due.Sys.Due_ManagersPool.GetManager<Due_PrinterServerMessagesSpooler>();
                 }
                 return _lazyServerMessagesSpooler;
             }
@@ -51,7 +51,7 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
             {
                 if (_lazySynchMinWait == null)
                 {
-                    _lazySynchMinWait = TimeSpan.FromMilliseconds(Peldelin.Utils.Peldelin_MathUtils.ToInt32NotNullable(GetAbsoluteSetting("SynchMinWait"), 0));
+                    _lazySynchMinWait = TimeSpan.FromMilliseconds(Due.Utils.Due_MathUtils.ToInt32NotNullable(GetAbsoluteSetting("SynchMinWait"), 0));
                 }
                 return _lazySynchMinWait.Value;
             }
@@ -63,7 +63,7 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
             {
                 if (_lazySynchMaxWait == null)
                 {
-                    _lazySynchMaxWait = TimeSpan.FromMilliseconds(Peldelin.Utils.Peldelin_MathUtils.ToInt32NotNullable(GetAbsoluteSetting("SynchMaxWait"), 5000));
+                    _lazySynchMaxWait = TimeSpan.FromMilliseconds(Due.Utils.Due_MathUtils.ToInt32NotNullable(GetAbsoluteSetting("SynchMaxWait"), 5000));
                 }
                 return _lazySynchMaxWait.Value;
             }
@@ -79,15 +79,15 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 
         #region IOrderManCommand members
 
-        /// <see cref="Peldelin.OrderMan.Core.Peldelin_IOrderManCommand.Execute"/>
-        public override bool Execute(Peldelin_OrderManDevice device, string msg, Hashtable parameters)
+        /// <see cref="Due.OrderMan.Core.Due_IOrderManCommand.Execute"/>
+        public override bool Execute(Due_OrderManDevice device, string msg, Hashtable parameters)
         {
             base.Execute(device, msg, parameters);
 
             device.LastKeyCode = MelviTro.GetSingleKeyCode(parameters, -1);
             TOUCH_TYPES type = MelviTro.GetTouchType(parameters, TOUCH_TYPES.TOUCH_TYPE_RELEASED);
 
-            if (ShowGoToPrintDocumentWindowToolButton && device.LastKeyCode == BUTTON_GO_TO_PRINT_DOCUMENT_WINDOW_TOUCH_KEY)
+            if (ShowGoToPrintDocumentWindowToolButton && device.LastKeyCode == BUTTON_GO_TO_PRINT_DOCUMENT_WINDOW_KEY)
             {
                 try
                 {
@@ -95,15 +95,15 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                 }
                 catch (Exception exc)
                 {
-                    Peldelin_OrderManDeviceLogUtils.Warn(_log, device, exc.Message);
+                    Due_OrderManDeviceLogUtils.Warn(_log, device, exc.Message);
                 }
                 return true;
             }
-            else if (ShowImmediatePrintDocument1ToolButton || Peldelin_HashtableUtils.SafeGet<bool>(parameters,"ShowImmediatePrintDocument1ToolButton",false))
+            else if (ShowImmediatePrintDocument1ToolButton || Due_HashtableUtils.SafeGet<bool>(parameters,"ShowImmediatePrintDocument1ToolButton",false))
             {
                 if (ImmediatePrintDocument1ToolButtonIndex >= 0)
                 {
-                    if (device.LastKeyCode == BUTTON_IMMEDIATE_PRINT_DOCUMENT_1_TOUCH_KEY)
+                    if (device.LastKeyCode == BUTTON_IMMEDIATE_PRINT_DOCUMENT_1_KEY)
                     {
                         try
                         {
@@ -111,15 +111,15 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                         }
                         catch (Exception exc)
                         {
-                            Peldelin_OrderManDeviceLogUtils.Warn(_log, device, exc.Message);
-                            device.LastResumableState = Peldelin_OrderManDevice.FORCE_RENDER_MAIN;
-                            device.State = Peldelin_OrderManDevice.FORCE_RENDER_MAIN;
+                            Due_OrderManDeviceLogUtils.Warn(_log, device, exc.Message);
+                            device.LastResumableState = Due_OrderManDeviceStates.FORCE_RENDER_MAIN;
+                            device.State = Due_OrderManDeviceStates.FORCE_RENDER_MAIN;
                         }
                         return true;
                     }
                 }
             }
-            if (ShowPrintOrderToolButton && device.LastKeyCode == BUTTON_PRINT_ORDER_TOUCH_KEY)
+            if (ShowPrintOrderToolButton && device.LastKeyCode == BUTTON_PRINT_ORDER_KEY)
             {
                 try
                 {
@@ -127,51 +127,51 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                 }
                 catch (Exception exc)
                 {
-                    Peldelin_OrderManDeviceLogUtils.Warn(_log, device, exc.Message);
+                    Due_OrderManDeviceLogUtils.Warn(_log, device, exc.Message);
                 }
                 return true;
             }
-            else if (ShowChangePriceToolButton && device.LastKeyCode == BUTTON_CHANGE_PRICE_TOUCH_KEY)
+            else if (ShowChangePriceToolButton && device.LastKeyCode == BUTTON_CHANGE_PRICE_KEY)
             {
                 try
                 {
                     if (device.ComandaSelectedItem != null)
                     {
-                        device.LastResumableState = Peldelin_OrderManDevice.RENDER_IMPORTO_RIGA_PIETANZA_INPUT_STATE;
-                        device.State = Peldelin_OrderManDevice.RENDER_IMPORTO_RIGA_PIETANZA_INPUT_STATE;
-                        device.PropertyBag[Peldelin_OrderManTerminal.REDIRECT_TO_MAIN_ON_RENDERING_ENGINE_RESULT] = Peldelin_OrderManTerminal.ONLY_FOR_REDIRECT_TO_MAIN;
+                        device.LastResumableState = Due_OrderManDeviceStates.RENDER_IMPORTO_RIGA_PIETANZA_INPUT;
+                        device.State = Due_OrderManDeviceStates.RENDER_IMPORTO_RIGA_PIETANZA_INPUT;
+                        device.PropertyBag["RedirectToMain"] = 1;
                     }
                     else
                     {
-                        device.State = Peldelin_OrderManDevice.FORCE_RENDER_MAIN;
-                        device.LastResumableState = Peldelin_OrderManDevice.FORCE_RENDER_MAIN;
-                        device.PropertyBag[Peldelin_OrderManTerminal.REDIRECT_TO_MAIN_ON_RENDERING_ENGINE_RESULT] = Peldelin_OrderManTerminal.ONLY_FOR_REDIRECT_TO_MAIN;
+                        device.State = Due_OrderManDeviceStates.FORCE_RENDER_MAIN;
+                        device.LastResumableState = Due_OrderManDeviceStates.FORCE_RENDER_MAIN;
+                        device.PropertyBag["RedirectToMain"] = 1;
                     }
                 }
                 catch (Exception exc)
                 {
-                    Peldelin_OrderManDeviceLogUtils.Warn(_log, device, exc.Message);
+                    Due_OrderManDeviceLogUtils.Warn(_log, device, exc.Message);
                 }
                 return true;
             }
-            else if (ShowMoveRowsOnTableToolButton && device.LastKeyCode == BUTTON_MOVE_ROWS_ON_TABLE_TOUCH_KEY)
+            else if (ShowMoveRowsOnTableToolButton && device.LastKeyCode == BUTTON_MOVE_ROWS_ON_TABLE_KEY)
             {
                 try
                 {
-                    device.LastResumableState = RalvaRioComandaMaster.RENDER_SPOSTA_RIGHE_COMANDA_INPUT_STATE;
-                    device.State = RalvaRioComandaMaster.RENDER_SPOSTA_RIGHE_COMANDA_INPUT_STATE;
-                    device.PropertyBag[Peldelin_OrderManTerminal.REDIRECT_TO_MAIN_ON_RENDERING_ENGINE_RESULT] = Peldelin_OrderManTerminal.ONLY_FOR_REDIRECT_TO_MAIN;
+                    device.LastResumableState = Due_OrderManDeviceStates.RENDER_SPOSTA_RIGHE_COMANDA_INPUT;
+                    device.State = Due_OrderManDeviceStates.RENDER_SPOSTA_RIGHE_COMANDA_INPUT;
+                    device.PropertyBag["RedirectToMain"] = 1;
                 }
                 catch (Exception exc)
                 {
-                    Peldelin_OrderManDeviceLogUtils.Warn(_log, device, exc.Message);
+                    Due_OrderManDeviceLogUtils.Warn(_log, device, exc.Message);
                 }
                 return true;
             }
             #region FamilyGrouping
             if (UseFamilyGrouping)
             {
-                String listName = Peldelin_HashtableUtils.SafeGet(parameters, LIST_NAME_KEY, string.Empty);
+                String listName = Due_HashtableUtils.SafeGet(parameters, Due_OrderManCommonParams.LIST_NAME, string.Empty);
                 if (listName == LIST_NAME_FAMIGLIE_RAGGRUPPAMENTO_ATTIVA)
                 {
 
@@ -181,7 +181,7 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                     }
                     LIST_CLOSING_REASONS closeReason = MelviTro.GetCloseReason(parameters, LIST_CLOSING_REASONS.LIST_CLOSING_REASON_ITEM_TOUCHED);
 
-                    int index = Peldelin_HashtableUtils.SafeGet(parameters, INDEX_KEY, -1);
+                    int index = Due_HashtableUtils.SafeGet(parameters, Due_OrderManCommonParams.INDEX, -1);
                     
                     if (index <= 0)
                     {
@@ -205,7 +205,7 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 
             if (UsaMarce)
             {
-                String listName = Peldelin_HashtableUtils.SafeGet(parameters, LIST_NAME_KEY, string.Empty);
+                String listName = Due_HashtableUtils.SafeGet(parameters, Due_OrderManCommonParams.LIST_NAME, string.Empty);
 
                 if (listName == LIST_NAME_MARCE)
                 {
@@ -217,7 +217,7 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 
                     LIST_CLOSING_REASONS closeReason = MelviTro.GetCloseReason(parameters, LIST_CLOSING_REASONS.LIST_CLOSING_REASON_ITEM_TOUCHED);
 
-                    int index = Peldelin_HashtableUtils.SafeGet(parameters, INDEX_KEY, -1);
+                    int index = Due_HashtableUtils.SafeGet(parameters, Due_OrderManCommonParams.INDEX, -1);
 
                     if (index <= 0)
                     {
@@ -229,8 +229,8 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                         return true; // Esco se non ho scelto niente in lista   
                     }
 
-                    zennoLia.Tavolo t = Peldelin_ComandaUtils.GetTavolo(device.Comanda);
-                    int salaId = Peldelin_ComandaUtils.GetSala(device.Comanda).id;
+                    zennoLia.Tavolo t = Due_ComandaUtils.GetTavolo(device.Comanda);
+                    int salaId = Due_ComandaUtils.GetSala(device.Comanda).id;
                     int tavoloId = t.id;
                     string ip = device.SerialNumber.ToString();
                     //Non conto il turno FISSO che è 0
@@ -240,11 +240,11 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                     string listNameTmp = null;
                     
 
-                    if (parameters[LIST_NAME_KEY] != null)
-                        listNameTmp = parameters[LIST_NAME_KEY] as string;
+                    if (parameters[Due_OrderManCommonParams.LIST_NAME] != null)
+                        listNameTmp = parameters[Due_OrderManCommonParams.LIST_NAME] as string;
 
                     if (listNameTmp == LIST_NAME_MARCE)
-                        serverMsgTarget = Convert.ToInt16(parameters[INDEX_KEY]) - 1;
+                        serverMsgTarget = Convert.ToInt16(parameters[Due_OrderManCommonParams.INDEX]) - 1;
 
                     short turnIndex = (short)serverMsgTarget;
                     kGestioneMarcia lastTurno = device.Tavolo.getTurnoIsStampato_ByTurnIndex(ref turnIndex);
@@ -254,7 +254,7 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                         bool hasPermission = SecurityManager.CheckUserPermission("PermessoPOS_RistampaMarcia", device.User.ID);
                         if (hasPermission)
                         {
-                            ServerMessagesSpooler.SendMessageToServerWaitMessageProcessing(tavoloId, salaId, Peldelin_PrinterServerMessages.PRINT, string.Empty, string.Empty, string.Empty, index, ip, "", "", "", "", false, device.User.ID, SynchMinWait, SynchMaxWait);
+                            ServerMessagesSpooler.SendMessageToServerWaitMessageProcessing(tavoloId, salaId, Due_PrinterServerMessages.PRINT, string.Empty, string.Empty, string.Empty, index, ip, "", "", "", "", false, device.User.ID, SynchMinWait, SynchMaxWait, true);
 
                             var resultParams = new Hashtable();
                             resultParams.Add("touchType", TOUCH_TYPES.TOUCH_TYPE_RELEASED);
@@ -272,14 +272,14 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                         else
                         {
                             RalvaRioMenuCardUtils.Display.MessageBox(device.ComandaManager.GetLocalizedString("PermissionErrorTitle"), device.ComandaManager.GetLocalizedString("PermissionErrorBody"));
-                            device.LastResumableState = Peldelin_OrderManDevice.RENDER_MAIN_STATE;
-                            device.State = Peldelin_OrderManDevice.RENDER_MAIN_STATE;
+                            device.LastResumableState = Due_OrderManDeviceStates.RENDER_MAIN;
+                            device.State = Due_OrderManDeviceStates.RENDER_MAIN;
                             device.ResetGuiRefreshPendingMode();
                         }
                     }
                     else
                     {
-                        ServerMessagesSpooler.SendMessageToServerWaitMessageProcessing(tavoloId, salaId, Peldelin_PrinterServerMessages.PRINT, string.Empty, string.Empty, string.Empty, index, ip, "", "", "", "", false, device.User.ID, SynchMinWait, SynchMaxWait);
+                        ServerMessagesSpooler.SendMessageToServerWaitMessageProcessing(tavoloId, salaId, Due_PrinterServerMessages.PRINT, string.Empty, string.Empty, string.Empty, index, ip, "", "", "", "", false, device.User.ID, SynchMinWait, SynchMaxWait, true);
 
                         var resultParams = new Hashtable();
                         resultParams.Add("touchType", TOUCH_TYPES.TOUCH_TYPE_RELEASED);
@@ -305,21 +305,21 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 
             if (ShowSubTables)
             {
-                if (device.LastKeyCode >= BUTTON_SUBTABLE_BASE_TOUCH_KEY && device.LastKeyCode <= BUTTON_SUBTABLE_MAX_KEY)
+                if (device.LastKeyCode >= BUTTON_SUBTABLE_BASE_KEY && device.LastKeyCode <= BUTTON_SUBTABLE_MAX_KEY)
                 {
                     Tavolo oldTable = device.Tavolo;
                     string controlPrintCDP = "";
                     if (!device.Comanda.TestaSeOkPerStampaSuCDP(ref controlPrintCDP))
                     {
                         RalvaRioMenuCardUtils.Display.MessageBox(device.ComandaManager.GetLocalizedString("VariationErrorTitle"), device.ComandaManager.GetLocalizedString("VariationErrorBody"));
-                        device.LastResumableState = Peldelin_OrderManDevice.RENDER_MAIN_STATE;
-                        device.State = Peldelin_OrderManDevice.RENDER_MAIN_STATE;
+                        device.LastResumableState = Due_OrderManDeviceStates.RENDER_MAIN;
+                        device.State = Due_OrderManDeviceStates.RENDER_MAIN;
                         device.ResetGuiRefreshPendingMode();
                         return false;
                     }
                     ComandaManager.PrintOrder(device, false);
 
-                    var keysToTable = Peldelin_HashtableUtils.SafeGet<List<KeyValuePair<int, int>>>(device.PropertyBag, "mappedKeysToTableIds", null);
+                    var keysToTable = Due_HashtableUtils.SafeGet<List<KeyValuePair<int, int>>>(device.PropertyBag, "mappedKeysToTableIds", null);
                     if (keysToTable == null || keysToTable.Count == 0)
                     {
                         return true;
@@ -342,7 +342,7 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
             return false;
         }
 
-        bool OpenListFamiglie(Peldelin_OrderManDevice device, short keyCode)
+        bool OpenListFamiglie(Due_OrderManDevice device, short keyCode)
         {
             bool found = device.FocusItem(keyCode, 117);
             if (!found)

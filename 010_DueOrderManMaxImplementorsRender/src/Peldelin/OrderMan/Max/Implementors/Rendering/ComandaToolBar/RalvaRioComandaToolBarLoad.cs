@@ -1,7 +1,7 @@
-namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
+namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 {
-    using Peldelin.OrderMan.Core;
-    using Peldelin.OrderMan.Turni;
+    using Due.OrderMan.Core;
+    using Due.OrderMan.Turni;
     using System.Collections;
     using System.Collections.Generic;
 
@@ -15,8 +15,8 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 
         #region IOrderManRenderingCommand + IOrderManDisplayUser members
 
-        /// <see cref="Peldelin.OrderMan.Core.Peldelin_IOrderManCommand.Execute"/>
-        public override bool Execute(Peldelin_OrderManDevice device, string msg, Hashtable parameters)
+        /// <see cref="Due.OrderMan.Core.Due_IOrderManCommand.Execute"/>
+        public override bool Execute(Due_OrderManDevice device, string msg, Hashtable parameters)
         {
             base.Execute(device, msg, parameters);
 
@@ -40,62 +40,62 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
             {
                 Channel.OpenDeviceForMacro(device);
                 Channel.AddMacro(device, _goToPrintDocumentWindowToolButtonRenderingMacro);
-                Display.SetGraphicLocation(BUTTON_X, y);
-                Display.ExtGraphicsShowIcon(BUTTON_GO_TO_PRINT_DOCUMENT_WINDOW_ICON, 1, BUTTON_GO_TO_PRINT_DOCUMENT_WINDOW_TOUCH_KEY, 24);
+                Display.SetGraphicLocation(xLeft, y);
+                Display.ExtGraphicsShowIcon(BUTTON_GO_TO_PRINT_DOCUMENT_WINDOW_ICON, 1, BUTTON_GO_TO_PRINT_DOCUMENT_WINDOW_KEY, 24, 0, "");
                 Channel.CloseDeviceForMacro(device);
 
                 Channel.OpenDeviceForMacro(device);
                 Channel.AddMacro(device, _goToPrintDocumentWindowToolButtonTouchMacro);
-                Display.TouchRect(BUTTON_GO_TO_PRINT_DOCUMENT_WINDOW_TOUCH_KEY, BUTTON_X, y, BUTTON_X + BUTTON_W, y + BUTTON_H, 24);
+                Display.TouchRect(BUTTON_GO_TO_PRINT_DOCUMENT_WINDOW_KEY, xLeft, y, xLeft + buttonWidth, y + buttonHeight, 24, 0, "");
                 Channel.CloseDeviceForMacro(device);
 
-                y += BUTTON_H;
+                y += buttonHeight;
             }
             if (ShowImmediatePrintDocument1ToolButton && ImmediatePrintDocument1ToolButtonIndex >= 0)
             {
                 Channel.OpenDeviceForMacro(device);
                 Channel.AddMacro(device, _immediatePrintDocumentWindowToolButtonRenderingMacro);
-                Display.SetGraphicLocation(BUTTON_X, y);
-                Display.ExtGraphicsShowIcon(BUTTON_IMMEDIATE_PRINT_DOCUMENT_1_ICON, 1, BUTTON_IMMEDIATE_PRINT_DOCUMENT_1_TOUCH_KEY, 24);
+                Display.SetGraphicLocation(xLeft, y);
+                Display.ExtGraphicsShowIcon(BUTTON_IMMEDIATE_PRINT_DOCUMENT_1_ICON, 1, BUTTON_IMMEDIATE_PRINT_DOCUMENT_1_KEY, 24, 0, "");
                 Channel.CloseDeviceForMacro(device);
 
                 Channel.OpenDeviceForMacro(device);
                 Channel.AddMacro(device, _immediatePrintDocumentWindowToolButtonTouchMacro);
-                Display.TouchRect(BUTTON_IMMEDIATE_PRINT_DOCUMENT_1_TOUCH_KEY, BUTTON_X, y, BUTTON_X + BUTTON_W, y + BUTTON_H, 24);
+                Display.TouchRect(BUTTON_IMMEDIATE_PRINT_DOCUMENT_1_KEY, xLeft, y, xLeft + buttonWidth, y + buttonHeight, 24, 0, "");
                 Channel.CloseDeviceForMacro(device);
 
-                y += BUTTON_H;
+                y += buttonHeight;
             }
             if (ShowPrintOrderToolButton)
             {
                 Channel.OpenDeviceForMacro(device);
                 Channel.AddMacro(device, _printOrderWindowToolButtonRenderingMacro);
-                Display.SetGraphicLocation(BUTTON_X, y);
-                Display.ExtGraphicsShowIcon(BUTTON_PRINT_ORDER_ICON, 1, BUTTON_PRINT_ORDER_TOUCH_KEY, 24);
+                Display.SetGraphicLocation(xLeft, y);
+                Display.ExtGraphicsShowIcon(BUTTON_PRINT_ORDER_ICON, 1, BUTTON_PRINT_ORDER_KEY, 24, 0, "");
                 Channel.CloseDeviceForMacro(device);
 
                 Channel.OpenDeviceForMacro(device);
                 Channel.AddMacro(device, _printOrderWindowToolButtonTouchMacro);
-                Display.TouchRect(BUTTON_PRINT_ORDER_TOUCH_KEY, BUTTON_X, y, BUTTON_X + BUTTON_W, y + BUTTON_H, 24);
+                Display.TouchRect(BUTTON_PRINT_ORDER_KEY, xLeft, y, xLeft + buttonWidth, y + buttonHeight, 24, 0, "");
                 Channel.CloseDeviceForMacro(device);
 
-                y += BUTTON_H;
+                y += buttonHeight;
             }
             
             if (ShowMoveRowsOnTableToolButton)
             {
                 Channel.OpenDeviceForMacro(device);
                 Channel.AddMacro(device, _moveRowsWindowToolButtonRenderingMacro);
-                Display.SetGraphicLocation(BUTTON_X, y);
-                Display.ExtGraphicsShowIcon(BUTTON_MOVE_ROWS_ON_TABLE_ICON, 1, BUTTON_MOVE_ROWS_ON_TABLE_TOUCH_KEY, 24);
+                Display.SetGraphicLocation(xLeft, y);
+                Display.ExtGraphicsShowIcon(BUTTON_MOVE_ROWS_ON_TABLE_ICON, 1, BUTTON_MOVE_ROWS_ON_TABLE_KEY, 24, 0, "");
                 Channel.CloseDeviceForMacro(device);
 
                 Channel.OpenDeviceForMacro(device);
                 Channel.AddMacro(device, _moveRowsWindowToolButtonTouchMacro);
-                Display.TouchRect(BUTTON_MOVE_ROWS_ON_TABLE_TOUCH_KEY, BUTTON_X, y, BUTTON_X + BUTTON_W, y + BUTTON_H, 24);
+                Display.TouchRect(BUTTON_MOVE_ROWS_ON_TABLE_KEY, xLeft, y, xLeft + buttonWidth, y + buttonHeight, 24, 0, "");
                 Channel.CloseDeviceForMacro(device);
 
-                y += BUTTON_H;
+                y += buttonHeight;
             }
             #region FamilyGrouping
             if (UseFamilyGrouping && FamilyGroupCount > 1)
@@ -115,7 +115,7 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
             return true;
         }
 
-        private void LoadListFamiglieRaggruppamento(Peldelin_OrderManDevice device)
+        private void LoadListFamiglieRaggruppamento(Due_OrderManDevice device)
         {
             //List
             Display.ListfileOpen(LIST_NAME_FAMIGLIE_RAGGRUPPAMENTO_ATTIVA);
@@ -127,10 +127,10 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                 Display.PrintOEM(base.GetLocalizedString("Famiglia") + " " + i.ToString() + '\r');
             }
             Display.ListfileClose();
-            device.KeyCodesForLists.Add(BUTTON_FAMIGLIE_RAGGRUPPAMENTO_KEY);
+            device.KeyCodesForLists.Add(BUTTON_CHANGE_ACTIVE_FAMILY_GROUP_KEY);
         }
 
-        private void LoadListMarce(Peldelin_OrderManDevice device)
+        private void LoadListMarce(Due_OrderManDevice device)
         {
             //List
             Display.ListfileOpen(LIST_NAME_MARCE);
@@ -142,7 +142,7 @@ namespace Peldelin.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                 Display.PrintOEM(turno.Name + '\r');
             }
             Display.ListfileClose();
-            device.KeyCodesForLists.Add(BUTTON_MARCE_KEY);
+            device.KeyCodesForLists.Add(BUTTON_PRINT_MARCIA_KEY);
         }
         #endregion
     }

@@ -1,0 +1,8 @@
+namespace Due.Sys
+{
+    public enum Due_DiagnosysResultRenderMode
+    {
+        Full,
+        Compact
+    }
+}
