@@ -61,7 +61,7 @@ namespace Microsoft.PointOfService.RCHGROUP.UPOS
 
         private readonly object sync = new object();
         private readonly Queue<string> replies = new Queue<string>();
-        private Stream stream;
+        private volatile Stream stream;
         private TcpClient client;
         private SerialPort serial;
         private Thread reader;
@@ -131,6 +131,13 @@ namespace Microsoft.PointOfService.RCHGROUP.UPOS
             stream = null;
             if (s != null)
             {
+                // A device line is shut only once its reader has left the read (it looks at 'stream' between
+                // waits): a read pending on a shut descriptor is restarted after a signal (e.g. the
+                // garbage collector's) under the same number, by then another file's or socket's.
+                if (s is Mono.Unix.UnixStream && reader != Thread.CurrentThread)
+                {
+                    reader.Join();
+                }
                 s.Dispose();
             }
             if (client != null)
@@ -200,7 +207,6 @@ namespace Microsoft.PointOfService.RCHGROUP.UPOS
 
         private DirectIOData Failed(string message, ErrorCode code)
         {
-            System.IO.File.AppendAllText("/tmp/dbg008.log", DateTime.Now.ToString("HH:mm:ss.ffffff") + " DRV FAILED " + message + "\n");
             TimeOutEvent?.Invoke(message);
             ErrorEvent?.Invoke(this, new DeviceErrorEventArgs(code, 0));
             return new DirectIOData(0, "");
@@ -221,7 +227,7 @@ namespace Microsoft.PointOfService.RCHGROUP.UPOS
             try
             {
                 int b;
-                while ((b = s.ReadByte()) >= 0)
+                while ((b = ReadByte(s)) >= 0)
                 {
                     char c = (char)b;
                     if (c == STX)
@@ -241,13 +247,11 @@ namespace Microsoft.PointOfService.RCHGROUP.UPOS
                         {
                             Received(frame);
                         }
-                        else System.IO.File.AppendAllText("/tmp/dbg008.log", DateTime.Now.ToString("HH:mm:ss.ffffff") + " DRV BAD FRAME " + frame + "\n");
                     }
                 }
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                System.IO.File.AppendAllText("/tmp/dbg008.log", DateTime.Now.ToString("HH:mm:ss.ffffff") + " DRV READ END " + ex.GetType() + ex.Message + "\n");
             }
             lock (sync)
             {
@@ -257,6 +261,25 @@ namespace Microsoft.PointOfService.RCHGROUP.UPOS
                 }
                 Monitor.PulseAll(sync);
             }
+        }
+
+        /// <summary>The next byte of the link, or -1 once it is closed; a device line is waited on in steps.</summary>
+        private int ReadByte(Stream s)
+        {
+            Mono.Unix.UnixStream device = s as Mono.Unix.UnixStream;
+            if (device == null)
+            {
+                return s.ReadByte();
+            }
+            Mono.Unix.Native.Pollfd[] wait = { new Mono.Unix.Native.Pollfd { fd = device.Handle, events = Mono.Unix.Native.PollEvents.POLLIN } };
+            while (stream == s)
+            {
+                if (Mono.Unix.Native.Syscall.poll(wait, 100) > 0)
+                {
+                    return s.ReadByte();
+                }
+            }
+            return -1;
         }
 
         private void Received(string frame)

@@ -46,9 +46,11 @@ namespace RchRegisterSimulator
         private TcpListener listener;
         private Stream link;
         private readonly List<Stream> links = new List<Stream>();
-        private bool stopped;
+        private volatile bool stopped;
         private bool paperOut;
         private int slave = -1;
+        private Stream master;
+        private Thread serial;
 
         public readonly List<Receipt> Receipts = new List<Receipt>();
         public readonly SortedDictionary<string, Plu> PluTable = new SortedDictionary<string, Plu>();
@@ -114,14 +116,11 @@ namespace RchRegisterSimulator
         public string StartSerial()
         {
             string device;
-            Stream master = PseudoTerminal.Open(out device, out slave);
-            lock (links)
-            {
-                links.Add(master);
-            }
-            Thread serve = new Thread(() => Serve(master));
-            serve.IsBackground = true;
-            serve.Start();
+            master = PseudoTerminal.Open(out device, out slave);
+            Stream line = master;
+            serial = new Thread(() => Serve(line));
+            serial.IsBackground = true;
+            serial.Start();
             return device;
         }
 
@@ -142,6 +141,16 @@ namespace RchRegisterSimulator
                 }
                 links.Clear();
             }
+            if (serial != null)
+            {
+                // The line is shut once Serve has left its read (it looks at 'stopped' between waits): a read
+                // pending on a shut descriptor is restarted after a signal (e.g. the garbage collector's) under
+                // the same number, by then another file's or socket's.
+                serial.Join();
+                serial = null;
+                master.Dispose();
+                master = null;
+            }
             if (slave >= 0)
             {
                 Mono.Unix.Native.Syscall.close(slave);
@@ -156,7 +165,7 @@ namespace RchRegisterSimulator
             try
             {
                 int b;
-                while ((b = stream.ReadByte()) >= 0)
+                while ((b = ReadByte(stream)) >= 0)
                 {
                     char c = (char)b;
                     if (c == STX)
@@ -184,18 +193,35 @@ namespace RchRegisterSimulator
                             }
                             Send(stream, reply.Substring(0, 1), reply.Substring(1), id);
                         }
-                        else System.IO.File.AppendAllText("/tmp/dbg008.log", DateTime.Now.ToString("HH:mm:ss.ffffff") + " SIM BAD FRAME " + frame + "\n");
                     }
                 }
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                System.IO.File.AppendAllText("/tmp/dbg008.log", DateTime.Now.ToString("HH:mm:ss.ffffff") + " SERVE END " + ex.GetType() + ex.Message + "\n");
             }
             if (link == stream)
             {
                 link = null;
             }
+        }
+
+        /// <summary>The next byte of the link, or -1 once it is closed; the serial line is waited on in steps.</summary>
+        private int ReadByte(Stream stream)
+        {
+            Mono.Unix.UnixStream line = stream as Mono.Unix.UnixStream;
+            if (line == null)
+            {
+                return stream.ReadByte();
+            }
+            Mono.Unix.Native.Pollfd[] wait = { new Mono.Unix.Native.Pollfd { fd = line.Handle, events = Mono.Unix.Native.PollEvents.POLLIN } };
+            while (!stopped)
+            {
+                if (Mono.Unix.Native.Syscall.poll(wait, 100) > 0)
+                {
+                    return stream.ReadByte();
+                }
+            }
+            return -1;
         }
 
         private void Send(string protId, string dati, char id)
@@ -219,9 +245,8 @@ namespace RchRegisterSimulator
                     s.Flush();
                 }
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                System.IO.File.AppendAllText("/tmp/dbg008.log", DateTime.Now.ToString("HH:mm:ss.ffffff") + " SEND FAIL " + ex + "\n");
             }
         }
 
