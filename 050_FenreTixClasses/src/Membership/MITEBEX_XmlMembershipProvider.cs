@@ -52,7 +52,8 @@ namespace FenreTix.Classes.Membership
             base.Initialize(MITEBEX_Utils.SafeCastToStringIfEmptyOrNull(name, "MITEBEX_XmlMembershipProvider"), config);
             _applicationName = MITEBEX_Utils.SafeCastToStringIfEmptyOrNull(config["applicationName"], "/");
             string path = MITEBEX_Utils.SafeCastToStringIfEmptyOrNull(config["xmlFileName"], "~/App_Data/Users.xml");
-            _xmlFileName = path.StartsWith("~") && HostingEnvironment.IsHosted ? HostingEnvironment.MapPath(path)
+            _xmlFileName = !path.StartsWith("~") ? Path.GetFullPath(path)
+                : HostingEnvironment.IsHosted ? HostingEnvironment.MapPath(path)
                 : Path.GetFullPath(path.TrimStart('~', '/', '\\'));
         }
 

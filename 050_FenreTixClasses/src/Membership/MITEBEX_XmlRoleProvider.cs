@@ -28,7 +28,8 @@ namespace FenreTix.Classes.Membership
             base.Initialize(MITEBEX_Utils.SafeCastToStringIfEmptyOrNull(name, "MITEBEX_XmlRoleProvider"), config);
             _applicationName = MITEBEX_Utils.SafeCastToStringIfEmptyOrNull(config["applicationName"], "/");
             string path = MITEBEX_Utils.SafeCastToStringIfEmptyOrNull(config["xmlFileName"], "~/App_Data/Roles.xml");
-            _xmlFileName = path.StartsWith("~") && HostingEnvironment.IsHosted ? HostingEnvironment.MapPath(path)
+            _xmlFileName = !path.StartsWith("~") ? Path.GetFullPath(path)
+                : HostingEnvironment.IsHosted ? HostingEnvironment.MapPath(path)
                 : Path.GetFullPath(path.TrimStart('~', '/', '\\'));
         }
 
