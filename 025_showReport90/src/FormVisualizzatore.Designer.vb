@@ -11,7 +11,7 @@ Partial Class FormVisualizzatore
             End If
         End If
         MyBase.Dispose(disposing)
-        End
+        If disposing Then End
     End Sub
     Friend WithEvents TimerKill As System.Windows.Forms.Timer
 

@@ -24,7 +24,7 @@ Public Class Crypto
         Private Const CryptDll As String = "advapi32.dll"
         Private Const KernelDll As String = "kernel32.dll"
 
-        Declare Function CryptAcquireContext Lib "advapi32.dll" Alias "CryptAcquireContext" (ByRef phProv As System.IntPtr, ByVal pszContainer As String, ByVal pszProvider As String, ByVal dwProvType As Integer, ByVal dwFlags As Integer) As Boolean
+        Declare Function CryptAcquireContext Lib "advapi32.dll" Alias "CryptAcquireContext" (ByRef phProv As System.IntPtr, <MarshalAs(UnmanagedType.LPStr)> ByVal pszContainer As String, <MarshalAs(UnmanagedType.LPStr)> ByVal pszProvider As String, ByVal dwProvType As Integer, ByVal dwFlags As Integer) As Boolean
         Declare Function CryptReleaseContext Lib "advapi32.dll" Alias "CryptReleaseContext" (ByVal hProv As System.IntPtr, ByVal dwFlags As Integer) As Boolean
 
         Declare Function CryptDeriveKey Lib "advapi32.dll" Alias "CryptDeriveKey" (ByVal hProv As System.IntPtr, ByVal Algid As Integer, ByVal hBaseData As System.IntPtr, ByVal dwFlags As Integer, ByRef phKey As System.IntPtr) As Boolean
@@ -38,7 +38,7 @@ Public Class Crypto
         Declare Function CryptDestroyKey Lib "advapi32.dll" Alias "CryptDestroyKey" (ByVal hKey As System.IntPtr) As Boolean
 
         Declare Function GetLastError Lib "kernel32.dll" Alias "GetLastError" () As Integer
-        Declare Function FormatMessage Lib "kernel32.dll" Alias "FormatMessage" (ByVal dwFlags As Integer, ByVal lpSource As String, ByVal dwMessageId As Integer, ByVal dwLanguageId As Integer, ByVal lpBuffer As StringBuilder, ByVal nSize As Integer, ByVal Arguments As String()) As Integer
+        Declare Function FormatMessage Lib "kernel32.dll" Alias "FormatMessage" (ByVal dwFlags As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal lpSource As String, ByVal dwMessageId As Integer, ByVal dwLanguageId As Integer, ByVal lpBuffer As StringBuilder, ByVal nSize As Integer, ByVal Arguments As String()) As Integer
 
         Public Const FORMAT_MESSAGE_FROM_SYSTEM As Integer = 4096
 

@@ -151,7 +151,7 @@ namespace CalteRel
                     }
                 }
 
-                DUE_Log.savelog("Start datasbe backup");
+                DUE_Log.savelog("End database backup");
 
             }
             catch (System.Exception ex)
