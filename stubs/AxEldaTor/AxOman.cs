@@ -19,6 +19,7 @@ namespace AxEldaTor
         public const int ERROR_NONE = 0;
         public const int ERROR_NOT_INITIALIZED = 1;
         public const int ERROR_NO_DEVICE_OPEN = 2;
+        public const int InstructionMacro = 44;
 
         private readonly SortedDictionary<int, SimulatedHandheld> _handhelds = new SortedDictionary<int, SimulatedHandheld>();
         private SimulatedHandheld _open;
@@ -92,12 +93,15 @@ namespace AxEldaTor
             if (!IsConnected) return _lastError = ERROR_NOT_INITIALIZED;
             _open = Handheld(SerialNumber);
             _open.LastInstructionType = InstructionType;
+            // instruction type 44: what follows is a macro the handheld keeps (its number first) until the device closes
+            if (InstructionType == InstructionMacro) _open.BeginMacro();
             return _lastError = ERROR_NONE;
         }
 
         public int closedevice(int SerialNumber)
         {
             if (_open == null || _open.SerialNumber != SerialNumber) return _lastError = ERROR_NO_DEVICE_OPEN;
+            _open.EndMacro();
             _open.CloseFiles();
             _open = null;
             return _lastError = ERROR_NONE;
@@ -107,7 +111,7 @@ namespace AxEldaTor
         private SimulatedHandheld Device()
         {
             if (_open == null) _lastError = ERROR_NO_DEVICE_OPEN;
-            return _open;
+            return _open != null && _open.MacroBeingRecorded != null ? _open.MacroBeingRecorded : _open;
         }
 
         #endregion
@@ -161,7 +165,7 @@ namespace AxEldaTor
         public void flushkeyboard() { var d = Device(); if (d != null) d.KeyboardFlushes++; }
         public void initkeyboard(object KeyboardData) { var d = Device(); if (d != null) d.KeyboardData = Convert.ToString(KeyboardData); }
         public void enablepoweroff() { var d = Device(); if (d != null) d.PowerOffEnabled = true; }
-        public void runmacro(int MacroNumber) { var d = Device(); if (d != null) d.MacrosRun.Add(MacroNumber); }
+        public void runmacro(int MacroNumber) { var d = Device(); if (d != null) d.RunMacro(MacroNumber); }
         public void InitMenuCardPart1(object MenuCardDefinition) { var d = Device(); if (d != null) d.MenuCardPart1 = Convert.ToString(MenuCardDefinition); }
         public void InitMenuCardPart2(object MenuCardDefinition) { var d = Device(); if (d != null) d.MenuCardPart2 = Convert.ToString(MenuCardDefinition); }
         public void FaxEnable(int Mode) { var d = Device(); if (d != null) d.FaxMode = Mode; }

@@ -19,6 +19,11 @@ namespace AxEldaTor
         private string _writingFile;
         private TouchArea _startedArea;
 
+        private readonly Dictionary<int, SimulatedHandheld> _macros = new Dictionary<int, SimulatedHandheld>();
+        private SimulatedHandheld _owner;
+        private int _macroNumber = -1;
+        private bool _macroClears;
+
         public SimulatedHandheld(int serialNumber)
         {
             SerialNumber = serialNumber;
@@ -122,8 +127,47 @@ namespace AxEldaTor
             CursorY = y;
         }
 
+        /// <summary>The macro being written (opened with instruction type 44): the drawing calls go to it, not to the screen.</summary>
+        public SimulatedHandheld MacroBeingRecorded { get; private set; }
+
+        /// <summary>The macros the handheld keeps, by number: what each draws when run.</summary>
+        public IDictionary<int, SimulatedHandheld> Macros
+        {
+            get { return _macros; }
+        }
+
+        internal void BeginMacro()
+        {
+            MacroBeingRecorded = new SimulatedHandheld(SerialNumber) { _owner = this };
+        }
+
+        internal void EndMacro()
+        {
+            SimulatedHandheld macro = MacroBeingRecorded;
+            MacroBeingRecorded = null;
+            if (macro != null && macro._macroNumber >= 0) _macros[macro._macroNumber] = macro;
+        }
+
+        // A macro run draws on the screen what was drawn while it was written.
+        internal void RunMacro(int number)
+        {
+            MacrosRun.Add(number);
+            SimulatedHandheld macro;
+            if (!(_owner ?? this)._macros.TryGetValue(number, out macro)) return;
+            if (macro._macroClears) ClearScreen();
+            Texts.AddRange(macro.Texts);
+            Icons.AddRange(macro.Icons);
+            Polys.AddRange(macro.Polys);
+            TouchAreas.AddRange(macro.TouchAreas);
+            if (macro.MessageWindow != null) MessageWindow = macro.MessageWindow;
+            if (macro.Input != null) Input = macro.Input;
+            if (macro.TouchEnabled) TouchEnabled = true;
+            if (macro.GetStringMode) GetStringMode = true;
+        }
+
         internal void ClearScreen()
         {
+            _macroClears = _owner != null;
             Texts.Clear();
             Icons.Clear();
             Polys.Clear();
@@ -153,6 +197,13 @@ namespace AxEldaTor
         internal void Print(string text)
         {
             if (string.IsNullOrEmpty(text)) return;
+            if (_owner != null && _macroNumber < 0)
+            {
+                // a macro's first character is its number
+                _macroNumber = text[0];
+                text = text.Substring(1);
+                if (text.Length == 0) return;
+            }
             if (_writingList != null)
             {
                 _writingList.Write(text, EntryType);

@@ -63,7 +63,11 @@ namespace AxEldaTor
         /// <summary>The user presses a touch key.</summary>
         public void SimulateTouch(int serialNumber, short keyCode, TOUCH_TYPES touchType = TOUCH_TYPES.TOUCH_TYPE_NORMAL, short wedelCount = 0)
         {
-            Handheld(serialNumber).EndInput(false);
+            SimulatedHandheld handheld = Handheld(serialNumber);
+            handheld.EndInput(false);
+            // a key with a list file opens that list on the handheld
+            TouchArea area = handheld.TouchAreas.LastOrDefault(a => a.Key == keyCode && !string.IsNullOrEmpty(a.ListFile));
+            if (area != null) handheld.ShowList(area.ListFile, area.Mode, 0, null);
             if (TouchButtonPressed != null) TouchButtonPressed(this, new _DOmanEvents_TouchButtonPressedEvent(serialNumber, keyCode, touchType, wedelCount));
         }
 
@@ -76,15 +80,20 @@ namespace AxEldaTor
             return true;
         }
 
-        /// <summary>The user picks an item (1-based) of the list on screen, with a multiplier.</summary>
-        public void SimulateListItemSelected(int serialNumber, int index, int multiplier = 1, LIST_CLOSING_REASONS closeReason = LIST_CLOSING_REASONS.LIST_CLOSING_REASON_ITEM_SELECTED)
+        /// <summary>The user picks an item of the list on screen (1-based: the list's first line is its title), with a multiplier.</summary>
+        public void SimulateListItemSelected(int serialNumber, int index, int multiplier = 1, LIST_CLOSING_REASONS closeReason = LIST_CLOSING_REASONS.LIST_CLOSING_REASON_ITEM_SELECTED, string listName = null)
         {
             SimulatedHandheld handheld = Handheld(serialNumber);
-            ScreenList list = handheld.ShownList;
-            string listName = list != null ? list.Name : string.Empty;
-            object itemData = list != null && index >= 1 && index <= list.Items.Count ? list.Items[index - 1].Text : null;
+            // the list on screen, or the one named (a list the handheld reports by its name)
+            ScreenList list = listName == null ? handheld.ShownList : handheld.List(listName);
+            if (listName == null) listName = list != null ? list.Name : string.Empty;
+            object itemData = list != null && index >= 1 && index < list.Items.Count ? list.Items[index].Text : null;
             handheld.EndInput(closeReason != LIST_CLOSING_REASONS.LIST_CLOSING_REASON_NOT_CLOSED_YET);
             if (ListItemSelected != null) ListItemSelected(this, new _DOmanEvents_ListItemSelectedEvent(serialNumber, listName, index, multiplier, closeReason, itemData));
+            // an item linked to another list (text, then 0x04 and the list's name) opens that list
+            string text = itemData as string;
+            int link = text == null ? -1 : text.IndexOf('\u0004');
+            if (link >= 0 && link < text.Length - 1) handheld.ShowList(text.Substring(link + 1), list != null ? list.ShowMode : 0, 0, null);
         }
 
         /// <summary>The user closes the list on screen, with the items (1-based) chosen and their multipliers.</summary>
@@ -129,6 +138,12 @@ namespace AxEldaTor
         public void SimulateOrderCardRead(int serialNumber, ORDER_CARD_READ_STATES status, string cardNumber)
         {
             if (OrderCardRead != null) OrderCardRead(this, new _DOmanEvents_OrderCardReadEvent(serialNumber, status, cardNumber));
+        }
+
+        /// <summary>The user writes a fax by hand on the handheld's screen (its points) and sends it.</summary>
+        public void SimulateFax(int serialNumber, int[] x, int[] y)
+        {
+            if (FAXReceived2 != null) FAXReceived2(this, new _DOmanEvents_FAXReceived2Event(serialNumber, new SimulatedFaxData(x, y), x.Length));
         }
 
         /// <summary>A waiter's key (OMT) is put on the handheld.</summary>
@@ -177,7 +192,7 @@ namespace AxEldaTor
         public object get_SelectedListItemData(int Index)
         {
             int item = _selected[Index];
-            return _list != null && item >= 1 && item <= _list.Items.Count ? _list.Items[item - 1].Text : null;
+            return _list != null && item >= 1 && item < _list.Items.Count ? _list.Items[item].Text : null;
         }
 
         public object get_SelectedListItemButtonNr(int Index)
@@ -194,6 +209,46 @@ namespace AxEldaTor
         private void Check(int index)
         {
             if (index < 0 || index >= _selected.Length) throw new ArgumentOutOfRangeException("Index");
+        }
+    }
+
+    /// <summary>A handwritten fax: the points the user drew.</summary>
+    public class SimulatedFaxData : FaxData
+    {
+        private readonly int[] _x;
+        private readonly int[] _y;
+
+        public SimulatedFaxData(int[] x, int[] y)
+        {
+            _x = x;
+            _y = y;
+        }
+
+        public void GetFAXCoordinates(ref object XCoords, ref object YCoords)
+        {
+            XCoords = _x;
+            YCoords = _y;
+        }
+
+        public object GetFAXCoordinatesX()
+        {
+            return _x;
+        }
+
+        public object GetFAXCoordinatesY()
+        {
+            return _y;
+        }
+
+        // the fax as a receipt printer's bit image: read by nobody
+        public string GetEpsonTMT88DataStrobe()
+        {
+            throw new NotSupportedException("The simulated fax has no printer image");
+        }
+
+        public object GetEpsonTMT88DataStrobeArray()
+        {
+            throw new NotSupportedException("The simulated fax has no printer image");
         }
     }
 

@@ -33,7 +33,7 @@ namespace zennoLia
                     pietanzeCategoria = BackOffice.Collection(piet.Where(p => p.idCategoria == BackOffice.I(r[0]))),
                     idCategorieVariazioni = BackOffice.Collection(links.Where(l => BackOffice.I(l[0]) == BackOffice.I(r[0])).Select(l => BackOffice.I(l[1])))
                 }));
-            var vars = BackOffice.Rows("SELECT idVariazione, idCategoriaVariazioni, descrizione, prezzoA, prezzoB, prezzoC, prezzoDim FROM PIZ_tabVariazioni ORDER BY idVariazione")
+            var vars = BackOffice.Rows("SELECT idVariazione, idCategoriaVariazioni, descrizione, prezzoA, prezzoB, prezzoC, prezzoDim, attivaAggiunta, attivaDiminuzione FROM PIZ_tabVariazioni ORDER BY idVariazione")
                 .Select(r => (Variazione)VariazioneClass.From(r)).ToList();
             // The variation categories are keyed "C_<id>", as the back office keys them.
             var catVariazioni = new CollectionClass();
@@ -66,7 +66,7 @@ namespace zennoLia
 
         public Variazione GetVariazioneByCodice(ref string codiceVariazione)
         {
-            var rows = BackOffice.Rows("SELECT idVariazione, idCategoriaVariazioni, descrizione, prezzoA, prezzoB, prezzoC, prezzoDim FROM PIZ_tabVariazioni WHERE codice = @codice", "@codice", codiceVariazione);
+            var rows = BackOffice.Rows("SELECT idVariazione, idCategoriaVariazioni, descrizione, prezzoA, prezzoB, prezzoC, prezzoDim, attivaAggiunta, attivaDiminuzione FROM PIZ_tabVariazioni WHERE codice = @codice", "@codice", codiceVariazione);
             return rows.Count == 0 ? null : VariazioneClass.From(rows[0]);
         }
 
@@ -150,6 +150,9 @@ namespace zennoLia
         public double prezzoC_QuartoDim { get; set; }
 
         internal double PrezzoDim { get; set; }
+        // whether the variation may be added to a dish, and taken away from it
+        public bool AttivaAggiunta { get; set; }
+        public bool AttivaDiminuzione { get; set; }
 
         internal static VariazioneClass From(object[] r)
         {
@@ -158,6 +161,7 @@ namespace zennoLia
             {
                 id = BackOffice.I(r[0]), idCategoriaVariazioni = BackOffice.I(r[1]), descrizione = BackOffice.S(r[2]),
                 prezzoA = a, prezzoB = b, prezzoC = c, PrezzoDim = dim,
+                AttivaAggiunta = BackOffice.B(r[7]), AttivaDiminuzione = BackOffice.B(r[8]),
                 prezzoA_Mezza = a / 2, prezzoB_Mezza = b / 2, prezzoC_Mezza = c / 2,
                 prezzoA_Quarto = a / 4, prezzoB_Quarto = b / 4, prezzoC_Quarto = c / 4,
                 prezzoA_MezzaDim = dim / 2, prezzoB_MezzaDim = dim / 2, prezzoC_MezzaDim = dim / 2,

@@ -53,7 +53,9 @@ CREATE TABLE [dbo].[PIZ_tabVariazioni] (
     [prezzoA] [float] NOT NULL DEFAULT (0),
     [prezzoB] [float] NOT NULL DEFAULT (0),
     [prezzoC] [float] NOT NULL DEFAULT (0),
-    [prezzoDim] [float] NOT NULL DEFAULT (0)
+    [prezzoDim] [float] NOT NULL DEFAULT (0),
+    [attivaAggiunta] [bit] NOT NULL DEFAULT (1),
+    [attivaDiminuzione] [bit] NOT NULL DEFAULT (1)
 )
 GO
 CREATE TABLE [dbo].[PIZ_tabMenuDelGiorno] (

@@ -519,8 +519,6 @@ namespace zennoLia
         double global::zennoLia.Variazione.prezzoCDim { get { throw BackOffice.NotKept("prezzoCDim"); } set { throw BackOffice.NotKept("prezzoCDim"); } }
         string global::zennoLia.Variazione.DescrizioneAggiunta { get { throw BackOffice.NotKept("DescrizioneAggiunta"); } set { throw BackOffice.NotKept("DescrizioneAggiunta"); } }
         string global::zennoLia.Variazione.DescrizioneDiminuzione { get { throw BackOffice.NotKept("DescrizioneDiminuzione"); } set { throw BackOffice.NotKept("DescrizioneDiminuzione"); } }
-        bool global::zennoLia.Variazione.AttivaAggiunta { get { throw BackOffice.NotKept("AttivaAggiunta"); } set { throw BackOffice.NotKept("AttivaAggiunta"); } }
-        bool global::zennoLia.Variazione.AttivaDiminuzione { get { throw BackOffice.NotKept("AttivaDiminuzione"); } set { throw BackOffice.NotKept("AttivaDiminuzione"); } }
         double global::zennoLia.Variazione.prezzoADim_Mezza { get { throw BackOffice.NotKept("prezzoADim_Mezza"); } set { throw BackOffice.NotKept("prezzoADim_Mezza"); } }
         double global::zennoLia.Variazione.prezzoBDim_Mezza { get { throw BackOffice.NotKept("prezzoBDim_Mezza"); } set { throw BackOffice.NotKept("prezzoBDim_Mezza"); } }
         double global::zennoLia.Variazione.prezzoCDim_Mezza { get { throw BackOffice.NotKept("prezzoCDim_Mezza"); } set { throw BackOffice.NotKept("prezzoCDim_Mezza"); } }
@@ -681,7 +679,6 @@ namespace zennoLia
     {
         global::zennoLia.LinguaListino global::zennoLia.VariazioneRigaComanda.lingua { get { throw BackOffice.NotKept("lingua"); } set { throw BackOffice.NotKept("lingua"); } }
         global::VBA.Collection global::zennoLia.VariazioneRigaComanda.Faxdata { get { throw BackOffice.NotKept("Faxdata"); } set { throw BackOffice.NotKept("Faxdata"); } }
-        double global::zennoLia.VariazioneRigaComanda.prezzo { get { throw BackOffice.NotKept("prezzo"); } set { throw BackOffice.NotKept("prezzo"); } }
         global::zennoLia.kTipoVariazione global::zennoLia.VariazioneRigaComanda.TipoVariazione { get { throw BackOffice.NotKept("TipoVariazione"); } set { throw BackOffice.NotKept("TipoVariazione"); } }
         double global::zennoLia.VariazioneRigaComanda.aliquotaIva { get { throw BackOffice.NotKept("aliquotaIva"); } set { throw BackOffice.NotKept("aliquotaIva"); } }
         int global::zennoLia.VariazioneRigaComanda.idListinoAttivo { get { throw BackOffice.NotKept("idListinoAttivo"); } set { throw BackOffice.NotKept("idListinoAttivo"); } }

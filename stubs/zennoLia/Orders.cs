@@ -254,11 +254,10 @@ namespace zennoLia
             return BackOffice.I(BackOffice.Scalar("SELECT COUNT(*) FROM PIZ_tabRigheComanda r JOIN PIZ_tabPietanze p ON p.idPietanza = r.idPietanza JOIN PIZ_tabCategorie c ON c.idCategoria = p.idCategoria WHERE r.idComanda = @id AND r.eliminata = 0 AND r.famiglia = @famiglia AND c.descrizione = 'Coperti'", "@id", id, "@famiglia", famiglia)) > 0;
         }
 
-        /// <summary>An order can go to the production centres when it has rows and none of them is locked.</summary>
+        /// <summary>An order can go to the production centres when none of its rows is locked (an empty one sends nothing).</summary>
         public bool TestaSeOkPerStampaSuCDP(ref string retMessaggio)
         {
-            if (Righe == null || Righe.Count() == 0) { retMessaggio = "Comanda vuota"; return false; }
-            if (Righe.Cast<RigaComanda>().Any(r => r.bloccata)) { retMessaggio = "Righe bloccate"; return false; }
+            if (Righe != null && Righe.Cast<RigaComanda>().Any(r => r.bloccata)) { retMessaggio = "Righe bloccate"; return false; }
             retMessaggio = string.Empty;
             return true;
         }
@@ -391,6 +390,8 @@ namespace zennoLia
         public double qta { get; set; }
         internal double Prezzo { get; set; }
         internal int IdVariazioneRiga { get; set; }
+
+        double global::zennoLia.VariazioneRigaComanda.prezzo { get { return Prezzo; } set { Prezzo = value; } }
         internal RigaComandaClass Riga { get; set; }
 
         /// <summary>Removes the variation from its row; a printed row is marked modified.</summary>
