@@ -148,6 +148,7 @@ namespace Due.OrderMan.Max.Tests
             Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10004, 1001, 'S4', 1)");
             Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10005, 1001, 'S5', 1)");
             Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10006, 1001, 'S6', 1)");
+            Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10007, 1001, 'S7', 1)");
             Execute("INSERT INTO PIZ_tabCategorie (idCategoria, descrizione) VALUES (1001, 'Primi')");
             Execute("INSERT INTO PIZ_tabPietanze (idPietanza, idCategoria, codice, descrizione, prezzo) VALUES (10001, 1001, 'P10001', 'Carbonara', 9)");
             Execute("INSERT INTO PIZ_tabPietanze (idPietanza, idCategoria, codice, descrizione, prezzo) VALUES (10002, 1001, 'P10002', 'Amatriciana', 8.5)");

@@ -179,6 +179,38 @@ namespace Due.OrderMan.Max.Tests
             Assert.Contains("Contanti", hh.ScreenText);
             Assert.NotNull(hh.TouchAreaWithCaption("Importo ricevuto (\u20ac)"));
         }
+
+        // On the print-document screen of a split bill the waiter takes a cash payment on the keyboard; once it covers
+        // the bill the document keys are drawn, and the one chosen sends the bill's rows with the payment to the
+        // printer server.
+        [Fact]
+        public void ASplitBillPaidInCashGoesToThePrinterServerWithThePayment()
+        {
+            const int serial = 9017;
+            Due_OrderManDevice device = _s.OpenTable(serial, "S7");
+            SimulatedHandheld hh = _s.Station.Handheld(serial);
+            _s.AddDish(serial, "Primi", "Carbonara", 1);
+            _s.AddDish(serial, "Primi", "Amatriciana", 1);
+            _s.SendOrder(serial, 10007);
+            _s.TouchLine(serial, "Opzioni");
+            _s.TouchLine(serial, "Conti separati");
+            _s.PickFromList(serial, "1 Amatriciana", 1, LIST_CLOSING_REASONS._LCROK);
+
+            _s.Station.SimulateTouch(serial, 137);
+            Assert.Equal("WAITING_ACTION_ON_RECEIVED_MONEY_CASH_GUI", device.State);
+            _s.Station.SimulateKeyString(serial, 0, "", "10" + (char)17);
+            _s.Station.SimulateTouch(serial, 17);
+            Assert.Equal("WAITING_ACTION_ON_STAMPA_DOCUMENTO_GUI", device.State);
+            Assert.Contains("Resto 1,50 \u20ac", hh.ScreenText);
+
+            _s.Station.SimulateTouch(serial, (short)hh.TouchAreaWithCaption("Ricevuta").Key);
+
+            // the receipt (document type 2) of the Amatriciana row alone, with the 10 euro received in cash
+            object amatriciana = _s.Scalar("SELECT idRiga FROM PIZ_tabRigheComanda r JOIN PIZ_tabComande c ON c.idComanda = r.idComanda WHERE c.idTavolo = 10007 AND r.idPietanza = 10002");
+            Assert.Equal("2", _s.Scalar("SELECT messaggio1 FROM PIZ_Messaggi WHERE utenteMittente = '9017' AND tipoMessaggio = 'CREADOC_C' AND idTavolo = 10007"));
+            Assert.Equal("<" + amatriciana + "::1>;10|MainCurrency|10|10|1||Cash", _s.Scalar("SELECT testoMessaggio FROM PIZ_Messaggi WHERE utenteMittente = '9017' AND tipoMessaggio = 'CREADOC_C'"));
+            Assert.Equal("WAITING_ACTION_ON_MAIN", device.State);
+        }
     
         // From the options the waiter sends a handwritten fax: the table is the handheld's, the production centre is
         // picked from its list, which turns the handheld's fax on; the fax drawn goes to that centre for the table.
