@@ -56,15 +56,20 @@ namespace DueCFComponents.Tests
         [Fact]
         public void MemoryBarShowsTheMachinesMemory()
         {
+            // the machine's memory moves while the bar reads it: what the bar shows lies between a read before and after
+            int total, used, usedPerc, free, freePerc, total2, used2, usedPerc2;
+            Due_MemoryUtils.GetMemoryInfoMB(out total, out used, out usedPerc, out free, out freePerc);
             var memoryBar = new Due_MemoryBar();
             memoryBar.SetupGui();
             var pb = memoryBar.Controls.OfType<Due_ProgressBar>().Single();
+            Due_MemoryUtils.GetMemoryInfoMB(out total2, out used2, out usedPerc2, out free, out freePerc);
 
-            int total, used, usedPerc, free, freePerc;
-            Due_MemoryUtils.GetMemoryInfoMB(out total, out used, out usedPerc, out free, out freePerc);
             Assert.True(total > 0);
-            Assert.Equal(usedPerc, pb.Value);
-            Assert.Equal(used + "/" + total + " MB", pb.RenderedText);
+            Assert.Equal(total, total2);
+            Assert.InRange(pb.Value, System.Math.Min(usedPerc, usedPerc2), System.Math.Max(usedPerc, usedPerc2));
+            string[] shown = pb.RenderedText.Split('/', ' ');
+            Assert.InRange(int.Parse(shown[0]), System.Math.Min(used, used2), System.Math.Max(used, used2));
+            Assert.Equal(total + " MB", shown[1] + " " + shown[2]);
             Assert.InRange(usedPerc, 1, 99);
         }
     
