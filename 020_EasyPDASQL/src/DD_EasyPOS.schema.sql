@@ -179,7 +179,9 @@ CREATE TABLE [dbo].[PIZ_tabComande] (
     [idRigaMaster_Mezza] [int] NULL,
     [tipoComposizione] [int] NULL,
     [nonFiscale] [int] NULL,
-    [isOmaggio] [int] NULL
+    [isOmaggio] [int] NULL,
+    [idMenuFissoAssociato] [int] NULL,
+    [prezzoComplessivo] [float] NULL
 )
 GO
 CREATE TABLE [dbo].[PIZ_tabIngredienti] (

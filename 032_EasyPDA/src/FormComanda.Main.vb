@@ -186,6 +186,8 @@ Partial Public Class FormComanda
             AddHandler frameTurni.SelectedIndexChanged, AddressOf frameTurni_SelectedIndexChanged
             AddHandler Due_NumericKeyboard1.KeyClicked, AddressOf Due_NumericKeyboard1_KeyClicked_1
             AddHandler Due_NumericKeyboard1.NumberClicked, AddressOf Due_NumericKeyboard1_NumberClicked_1
+
+            ShowFrame(frameArticoli, True)
         Catch ex As Exception
             _log.Error("FormComanda_Load: " & Due_ReflectionUtils.GetExtendedDescription(ex), ex)
             MessageBox.Show(Due_ReflectionUtils.GetReadableMessage(ex))
@@ -246,7 +248,8 @@ Partial Public Class FormComanda
         txtCodice.Text = ""
         txtVisoreIngredienti.Text = ""
         grdPietanze.Rows.Clear()
-        ShowFrame(frameArticoli, True)
+        ' The first opening comes before Load has listed the panels; Load shows the dishes then.
+        If _frames IsNot Nothing Then ShowFrame(frameArticoli, True)
     End Sub
 
     ''' <summary>
@@ -727,6 +730,8 @@ Partial Public Class FormComanda
             If txtRicerca.Focused Then txtVisoreBold.Focus()
             _tagStampa = "ESC"
 
+            ' The table's rows are read again: covers and other screens write them without the list.
+            FillDatagrid(False, _idtavolo, _idsala, False, True, False)
             If _comandaDS Is Nothing OrElse _comandaDS.Rows.Count = 0 Then
                 MsgBox("Impossibile stampare. Comanda vuota.", MsgBoxStyle.Information)
                 Exit Sub

@@ -496,7 +496,7 @@ Public Class frmSelezioneTavolo
                     If ClientSocket1.Connected Then
                         ClientSocket1.Disconnect()
                     End If
-                    ClientSocket1.Connect("255.255.255.255", 6342, "UDP")
+                    ClientSocket1.Connect(SettingsHandler.Settings.GetString("BroadcastAddress"), 6342, "UDP")
                     Dim adat() As Byte = Nothing
                     adat = Utility.StrToByteArray("MODIFIED_TAV_STATE")
                     ClientSocket1.Send(adat)

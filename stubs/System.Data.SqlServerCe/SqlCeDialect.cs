@@ -1,5 +1,5 @@
 // Stands in for the SQL dialect of SQL Server Compact: the T-SQL forms the project sends to its local database are
-// rewritten for SQLite (TOP n -> LIMIT n, DATEDIFF's unit as text, INFORMATION_SCHEMA.TABLES), and the functions
+// rewritten for SQLite (TOP n -> LIMIT n, DATEDIFF's unit as text, INFORMATION_SCHEMA.TABLES, N'..' -> '..'), and the functions
 // SQLite lacks (GETDATE, DATEDIFF) are added to every connection.
 using System.Globalization;
 using System.Text;
@@ -13,6 +13,7 @@ namespace System.Data.SqlServerCe
         private static readonly Regex Top = new Regex(@"^(\s*SELECT\s+(?:DISTINCT\s+)?)TOP\s*\(?\s*(\d+)\s*\)?\s*", RegexOptions.IgnoreCase);
         private static readonly Regex DateDiffUnit = new Regex(@"\bDATEDIFF\s*\(\s*([A-Za-z]+)\s*,", RegexOptions.IgnoreCase);
         private static readonly Regex Tables = new Regex(@"\bINFORMATION_SCHEMA\.TABLES\b", RegexOptions.IgnoreCase);
+        private static readonly Regex UnicodePrefix = new Regex(@"(^|[^\w\]\.])[Nn]$");
 
         internal const string DateFormat = "yyyy-MM-dd HH:mm:ss.fff";
 
@@ -45,6 +46,8 @@ namespace System.Data.SqlServerCe
                 }
                 parts[i] = DateDiffUnit.Replace(parts[i], "DATEDIFF('$1',");
                 parts[i] = Tables.Replace(parts[i], "(SELECT name AS TABLE_NAME FROM sqlite_master WHERE type = 'table')");
+                // N'text' (a Unicode literal) is a plain literal in SQLite
+                if (i + 1 < parts.Length) parts[i] = UnicodePrefix.Replace(parts[i], "$1");
             }
             string result = string.Join("'", parts);
             if (limit != null) result = result.TrimEnd().TrimEnd(';') + " LIMIT " + limit;

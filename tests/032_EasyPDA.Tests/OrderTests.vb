@@ -1,0 +1,93 @@
+Imports EasyPDA_Environment
+Imports Xunit
+
+''' <summary>
+''' Order entry (FormComanda) opened as the workflow opens it after the login, for a table of the test's room.
+''' </summary>
+<Collection("Handheld")>
+Public Class OrderTests
+
+    Public Sub New()
+        Handheld.Login()
+        Handheld.ClearTables()
+    End Sub
+
+    <Fact>
+    Public Sub AnOrderTakenAtATableChosenInItsRoomReachesTheServerWithItsPrintRequest()
+        ' the room screen: room Veranda, table V1, "Accedi"
+        Due_NavigationWorkFlow.State = Due_NavigationState.SelezioneTavolo
+        Dim roomBoxes As List(Of String) = Handheld.Drive(Of frmSelezioneTavolo)(
+            AddressOf Due_NavigationHandler.OpenSelezioneTavoloGUI,
+            Sub(t)
+                Dim grdSale As Resco.Controls.SmartGrid.SmartGrid = CType(Handheld.Ctl(t, "grdSale"), Resco.Controls.SmartGrid.SmartGrid)
+                grdSale.ActivateCell(0, Array.IndexOf(CType(Handheld.GetField(t, "sale"), Integer()), Handheld.IdSala))
+                Handheld.CallPrivate(t, "grdSale_CellClick", grdSale, Nothing)
+                Dim pulsante As Integer = Array.IndexOf(CType(Handheld.GetField(t, "_Tavoli"), Integer()), Handheld.IdTavolo)
+                Dim colonne As Integer = CInt(Handheld.GetField(t, "numeroPulsantiTavolo"))
+                CType(Handheld.Ctl(t, "grdTavoli"), Resco.Controls.SmartGrid.SmartGrid).ActivateCell(pulsante \ colonne, pulsante Mod colonne)
+                Handheld.Tap(Handheld.Ctl(t, "AccediTavoloBT"))
+            End Sub)
+        Assert.Empty(roomBoxes)
+        Assert.Equal(Due_NavigationState.Comanda, Due_NavigationWorkFlow.State)
+        Assert.Equal(Handheld.IdTavolo, Due_NavigationHandler.IdTavolo)
+        Assert.Equal(Handheld.IdSala, Due_NavigationHandler.IdSala)
+        ' the table is in use on the server while the order is taken
+        Assert.Equal(-1, CInt(Handheld.ServerScalar("SELECT OnWorking FROM PIZ_tabTavoli WHERE idTavolo = 6001")))
+
+        ' the order screen, as the workflow opens it for that table
+        Dim boxes As List(Of String) = Handheld.Drive(Of FormComanda)(
+            AddressOf Due_NavigationHandler.OpenComandaGui,
+            Sub(f)
+                ' a dish from its category, then a variation on it by code
+                Handheld.CallPrivate(f, "aggiornaCategoria", Handheld.IdCategoria, False, -1)
+                Assert.True(CBool(Handheld.CallPrivate(f, "inserisciArticoloById", Handheld.IdMargherita)))
+                Handheld.SelectDish(f, Handheld.IdMargherita)
+                Handheld.Ctl(f, "txtCodice").Text = CStr(Handheld.IdVariazione)
+                Handheld.Tap(Handheld.Ctl(f, "VarCodiceAggiunta"))
+                ' the dish's quantity up by one from the order list
+                Handheld.SelectDish(f, Handheld.IdMargherita)
+                Handheld.Ctl(f, "txtVisoreBold").Text = ""
+                Handheld.Tap(Handheld.Ctl(f, "cmdAggiungi"))
+                ' a second dish, deleted again
+                Handheld.CallPrivate(f, "aggiornaCategoria", Handheld.IdCategoria, False, -1)
+                Assert.True(CBool(Handheld.CallPrivate(f, "inserisciArticoloById", Handheld.IdDiavola)))
+                Handheld.SelectDish(f, Handheld.IdDiavola)
+                Handheld.Tap(Handheld.Ctl(f, "cmdElimina"))
+                ' send and print
+                Handheld.Tap(Handheld.Ctl(f, "cmdStampa"))
+            End Sub)
+
+        Assert.True(Due_NavigationWorkFlow.State = Due_NavigationState.SelezioneTavolo, "state " & Due_NavigationWorkFlow.State.ToString() & " boxes: " & String.Join(" | ", boxes))
+        Dim righe As Integer = CInt(Handheld.ServerScalar("SELECT COUNT(*) FROM PIZ_tabComande WHERE idTavolo = 6001"))
+        Assert.True(righe = 2, "rows on the server: " & righe & " boxes: " & String.Join(" | ", boxes))
+        Assert.Equal(2.0, CDbl(Handheld.ServerScalar("SELECT Qta FROM PIZ_tabComande WHERE idTavolo = 6001 AND idArticolo = 6001 AND (variazione = 0 OR variazione IS NULL)")))
+        Assert.Equal(1, CInt(Handheld.ServerScalar("SELECT COUNT(*) FROM PIZ_tabComande WHERE idTavolo = 6001 AND variazione = 1")))
+        Assert.Equal(0, CInt(Handheld.ServerScalar("SELECT COUNT(*) FROM PIZ_tabComande WHERE idTavolo = 6001 AND idArticolo = 6002")))
+        Assert.True(CInt(Handheld.ServerScalar("SELECT COUNT(*) FROM piz_Messaggi WHERE idTavolo = 6001 AND idSala = 6001 AND TipoMessaggio = 'STAMPACONF'")) = 1)
+        Assert.Equal(0, CInt(Handheld.ServerScalar("SELECT OnWorking FROM PIZ_tabTavoli WHERE idTavolo = 6001")))
+    End Sub
+
+    <Fact>
+    Public Sub CoversEnteredForTheTableAreSavedInItsOrder()
+        Due_NavigationHandler.IdSala = Handheld.IdSala
+        Due_NavigationHandler.IdTavolo = Handheld.IdTavoloLibero
+        Dim boxes As List(Of String) = Handheld.Drive(Of FormComanda)(
+            AddressOf Due_NavigationHandler.OpenComandaGui,
+            Sub(f)
+                Handheld.Tap(Handheld.Ctl(f, "cmdCoperti"))
+                Handheld.Tap(Handheld.Ctl(f, "cmdStampa"))
+            End Sub,
+            alongside:=Handheld.WhenOpen(Of frmInserimentoCopertiTavolo)(
+                Sub(c)
+                    Dim lista As Resco.Controls.SmartGrid.SmartGrid = CType(Handheld.Ctl(c, "lstCoperti"), Resco.Controls.SmartGrid.SmartGrid)
+                    Dim riga As Integer = CType(Handheld.GetField(c, "m_idCoperti"), IList).IndexOf(6000)
+                    lista.Cells(riga, 0).Selected = True
+                    Handheld.Ctl(c, "txtVisoreBold").Text = "3"
+                    Handheld.Tap(Handheld.Ctl(c, "cmdAggiungiCoperto"))
+                End Sub))
+
+        Assert.True(CInt(Handheld.ServerScalar("SELECT COUNT(*) FROM PIZ_tabComande WHERE idTavolo = 6002 AND idArticolo = 6000")) = 1, "boxes: " & String.Join(" | ", boxes))
+        Assert.Equal(3.0, CDbl(Handheld.ServerScalar("SELECT Qta FROM PIZ_tabComande WHERE idTavolo = 6002 AND idArticolo = 6000")))
+    End Sub
+
+End Class
