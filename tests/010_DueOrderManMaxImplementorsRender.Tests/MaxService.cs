@@ -277,13 +277,6 @@ namespace Due.OrderMan.Max.Tests
         }
     }
 
-    public static class Host
-    {
-        public static void Main()
-        {
-        }
-    }
-
     [CollectionDefinition("MaxService")]
     public class MaxServiceCollection : ICollectionFixture<MaxService> { }
 }
