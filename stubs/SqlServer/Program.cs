@@ -3,7 +3,7 @@
 // connection settings ("Data Source=127.0.0.1,14330;Initial Catalog=X;User ID=sa;Password=x"); CI sets
 // DUE_SQLSERVER=127.0.0.1,<port> for them.
 //
-//   mono SqlServer.exe --port 14330 --data /tmp/sqldata --schemas /work/main [--schemas more] [--log]
+//   mono SqlServer.exe --port 14330 --data <data folder> --schemas <repository root> [--schemas more] [--log]
 //   prints "listening 127.0.0.1:14330" when ready.
 //
 // Protocol: PRELOGIN (answers ENCRYPT_NOT_SUP: no TLS; a client with Encrypt=true is refused), LOGIN7 (any user and
