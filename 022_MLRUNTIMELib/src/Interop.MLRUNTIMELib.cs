@@ -31,6 +31,8 @@ namespace MLRUNTIMELib {
                         [In()]
                         [MarshalAs(UnmanagedType.BStr)]
                         string Language);
+        
+        public virtual extern event IMLSupportEvent_LanguageChangedEventHandler LanguageChanged;
     }
     
     [ComImport()]

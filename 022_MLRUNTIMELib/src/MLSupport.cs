@@ -12,5 +12,14 @@ namespace MLRUNTIMELib {
     [TypeLibTypeAttribute(TypeLibTypeFlags.FHidden)]
     [ComEventInterface(typeof(IMLSupportEvent), typeof(IMLSupportEvent_EventProvider))]
     public interface IMLSupportEvent_Event {
+        event IMLSupportEvent_LanguageChangedEventHandler LanguageChanged;
+    }
+    
+    internal sealed partial class IMLSupportEvent_EventProvider {
+        
+        event IMLSupportEvent_LanguageChangedEventHandler IMLSupportEvent_Event.LanguageChanged {
+            add { this.add_LanguageChanged(value); }
+            remove { this.remove_LanguageChanged(value); }
+        }
     }
 }

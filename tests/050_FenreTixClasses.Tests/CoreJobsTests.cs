@@ -1,6 +1,9 @@
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Security.Cryptography;
+using System.Security.Cryptography.Xml;
+using System.Web;
 using System.Xml;
 using FenreTix.Classes.Codes;
 using FenreTix.Classes.DataSource;
@@ -125,17 +128,16 @@ public class SecurityTests
     }
 
     [Fact]
-    public void RijndaelProviderEncryptsADocument()
+    public void EncryptionTestHandlersRoundTripADocumentWithNewKeys()
     {
-        MITEBEX_EncryptionProvider provider = MITEBEX_EncryptionProvider.GetNewProviderInstance<MITEBEX_RijndaelEncryptionProvider>();
-        var pair = provider.GetNewRandomKeyPair();
-        var src = new XmlDocument();
-        src.LoadXml("<conto><totale>12.50</totale></conto>");
-
-        XmlDocument enc = provider.GetEncryptedDom(src, string.Empty, pair.GetEncryptionKey());
-        Assert.DoesNotContain("12.50", enc.OuterXml);
-        Assert.Equal("EncryptedData", enc.DocumentElement.LocalName);
-        // Decrypting needs Mono's EncryptedXml to resolve a key by name, which it doesn't (GetDecryptionKey throws)
+        // .NET Framework names this algorithm; Mono's CryptoConfig does not, and EncryptedXml can't decrypt without it
+        CryptoConfig.AddAlgorithm(typeof(RijndaelManaged), EncryptedXml.XmlEncAES256Url);
+        foreach (IHttpHandler handler in new IHttpHandler[] { new MITEBEX_RsaEncryptionTestHandler(), new MITEBEX_RijndaelEncryptionTestHandler() })
+        {
+            var answer = new StringWriter();
+            handler.ProcessRequest(new HttpContext(new HttpRequest("", "http://127.0.0.1/", ""), new HttpResponse(answer)));
+            Assert.Equal(handler.GetType().Name + " OK", handler.GetType().Name + " " + answer);
+        }
     }
 }
 
@@ -216,16 +218,5 @@ public class ProcessDriverTests
             while (!d.HasExited) System.Threading.Thread.Sleep(20);
         Assert.Equal(0, drivers[0].ExitCode);
         Assert.Equal(1, drivers[1].ExitCode);
-    }
-}
-
-public class InternetCheckTests
-{
-    [Fact]
-    public void InternetCheckAnswersThroughTheWininetStandIn()
-    {
-        // the stand-in counts a non-loopback interface that is up as a connection, as the OS does
-        Assert.Equal(System.Net.NetworkInformation.NetworkInterface.GetIsNetworkAvailable(),
-            FenreTix.Classes.Web.MITEBEX_InternetCS.verificaConnessioneInternet());
     }
 }

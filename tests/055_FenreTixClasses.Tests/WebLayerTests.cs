@@ -1,10 +1,12 @@
 using System;
+using System.IO;
 using System.Linq;
 using System.Net;
 using System.Net.Http;
 using System.Text;
 using System.Text.RegularExpressions;
 using System.Xml;
+using FenreTix.Classes.RelationalContents;
 using Xunit;
 
 public class WebLayerTests : IClassFixture<WebSite>
@@ -91,13 +93,13 @@ public class WebLayerTests : IClassFixture<WebSite>
         string xml = response.Content.ReadAsStringAsync().Result;
         var dom = new XmlDocument();
         dom.LoadXml(xml);
-        var result = dom.GetElementsByTagName(method + "Result");
+        var result = dom.GetElementsByTagName(method + "Response");
         Assert.True(result.Count == 1, xml);
         return result[0].InnerText;
     }
 
     [Fact]
-    public void WebServiceLogsInAgainstTheSiteMembershipAndKnowsTheUserAfterwards()
+    public void WebServiceLogsInAgainstTheSiteMembershipKnowsTheUserAndLogsOut()
     {
         var browser = _site.NewBrowser();
 
@@ -107,5 +109,26 @@ public class WebLayerTests : IClassFixture<WebSite>
         Assert.Equal("still anonymous false", "still anonymous " + Soap(browser, "IsAuthenticated", ""));
         Assert.Equal("login true", "login " + Soap(browser, "Login", "<username>anna</username><password>pw1</password>"));
         Assert.Equal("known true", "known " + Soap(browser, "IsAuthenticated", ""));
+        Soap(browser, "LogOut", "");
+        Assert.Equal("logged out false", "logged out " + Soap(browser, "IsAuthenticated", ""));
+    }
+}
+
+public class NavigationMenuTests
+{
+    [Fact]
+    public void MenuManagerFindsAPageByItsPathAndMovesItDown()
+    {
+        string file = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() + ".sitemap");
+        File.WriteAllText(file, "<siteMap xmlns=\"http://schemas.microsoft.com/AspNet/SiteMap-File-1.0\">"
+            + "<siteMapNode url=\"~/Default.aspx\" title=\"Home\"><siteMapNode url=\"~/Sala/Tavoli.aspx\" title=\"Tables\" />"
+            + "<siteMapNode url=\"~/Sala/Conti.aspx\" title=\"Bills\" /></siteMapNode></siteMap>");
+        var menu = new MITEBEX_NavigationMenuManager(file);
+
+        Assert.Equal("Tables", menu.GetNodeByDataPath("/Sala/Tavoli.aspx").Attributes["title"].Value);
+        Assert.True(menu.CanMoveDownMenuItem("/Sala/Tavoli.aspx"));
+        menu.MoveDownMenuItem("/Sala/Tavoli.aspx");
+        Assert.Equal("Bills", menu.GetNodeByDataPath("/Default.aspx").FirstChild.Attributes["title"].Value);
+        Assert.False(menu.CanMoveDownMenuItem("/Sala/Tavoli.aspx"));
     }
 }

@@ -4,6 +4,7 @@ using System.Collections.Generic;
 using System.Globalization;
 using System.IO;
 using System.Text;
+using System.Xml;
 
 namespace FenreTix.Classes.Utils
 {
@@ -63,11 +64,12 @@ namespace FenreTix.Classes.Utils
     }
 
     /// <summary>
-    /// The string form of the value, or defVal when the value is null (or DBNull).
+    /// The string form of the value (the text of an XML node or attribute), or defVal when the value is null (or DBNull).
     /// </summary>
     public static string SafeCastToString(this object o, string defVal)
     {
       if (IsNullValue(o)) return defVal;
+      if (o is XmlNode) return ((XmlNode)o).InnerText;
       return o.ToString();
     }
 

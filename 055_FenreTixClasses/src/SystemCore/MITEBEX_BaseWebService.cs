@@ -288,6 +288,7 @@ namespace FenreTix.Classes.SystemCore
         public void LogOut()
         {
             System.Web.Security.FormsAuthentication.SignOut();
+            Session.Remove("Identity");
         }
 
         #endregion
