@@ -63,6 +63,7 @@ namespace AxEldaTor
         public List<ScreenPoly> Polys { get; private set; }
         public List<TouchArea> TouchAreas { get; private set; }
         public string MessageWindow { get; set; }
+        /// <summary>The message box on screen (MsgBox): it stays over what is drawn until the handheld closes it (MsgBoxClosed).</summary>
         public ScreenMessageBox MessageBox { get; set; }
         public EntryType EntryType { get; set; }
 
@@ -171,7 +172,6 @@ namespace AxEldaTor
             Texts.Clear();
             Icons.Clear();
             Polys.Clear();
-            MessageBox = null;
             MessageWindow = null;
             ShownList = null;
             Input = null;

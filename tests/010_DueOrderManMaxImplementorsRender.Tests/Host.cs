@@ -9,6 +9,7 @@ namespace Due.OrderMan.Max.Tests
     // The program's entry. Without arguments it does nothing (the tests' fixture runs it as the domain's entry); with
     // --console it starts the host's part of 040's App.OnStartup (MaxService) and acts as one waiter's handheld: each
     // line of stdin is an event injected through the base-station stand-in, then the handheld's screen is printed.
+    // "on" is the handheld's own power-on: the program's licence check decides.
     public static class Host
     {
         private const string Help = "on [serial] | touch <key> | pick <index> [list] | keys <text, \\NN = char NN> | list <name> | ok | off | screen | quit";
@@ -33,7 +34,7 @@ namespace Due.OrderMan.Max.Tests
                         {
                             case "on":
                                 if (arg.Length > 0) serial = int.Parse(arg);
-                                service.PowerOnPastLicenceCheck(serial);
+                                station.SimulateMaxPowerOn(serial);
                                 break;
                             case "touch": station.SimulateTouch(serial, short.Parse(arg)); break;
                             case "pick":

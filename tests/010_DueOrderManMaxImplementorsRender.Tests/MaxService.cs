@@ -1,13 +1,10 @@
 using System;
 using System.Collections.Generic;
-using System.Collections.Specialized;
 using System.Linq;
 using System.Data.SqlClient;
-using System.IO;
 using System.Reflection;
 using System.Threading;
 using System.Threading.Tasks;
-using System.Xml;
 using AxEldaTor;
 using Due.Crypto;
 using Due.Data;
@@ -39,7 +36,7 @@ using Xunit;
 namespace Due.OrderMan.Max.Tests
 {
     // The table-service server as 040's App.OnStartup starts it, on the base-station stand-in (AxEldaTor.AxOman) and the
-    // restaurant database EasyPOS of the SQL Server stand-in. Data: room 1001 "Sala" with tables 10001-10006 (S1-S6), room 1002, user 1001 "Anna"
+    // restaurant database EasyPOS of the SQL Server stand-in. Data: room 1001 "Sala" with tables 10001-10009 (S1-S9, S9 occupied), room 1002, user 1001 "Anna"
     // with password 1234 (group 1001), dishes P10001-P10002 of category 1001 with the variation "Pecorino", production
     // centre 1001 "Cucina".
     public sealed class MaxService : IDisposable
@@ -62,15 +59,9 @@ namespace Due.OrderMan.Max.Tests
             zennoLia.BackOffice.ConnectionString = ConnectionString;
             Seed();
 
-            var settings = new NameValueCollection();
-            foreach (string file in new[] { "OrderMan.settings.xml", "OrderManManagerMax.settings.xml" })
-            {
-                var doc = new XmlDocument();
-                doc.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file));
-                foreach (XmlElement e in doc.SelectNodes("//setting")) settings[e.GetAttribute("name")] = e["value"].InnerText;
-            }
-            settings["OrderManConnectionDBServer"] = server;
-            Due_SettingsHandler.Initialize(settings);
+            // the app's settings, as App.OnStartup hands them to the managers, with the database server DUE_SQLSERVER names
+            BelneDex.Properties.Settings.Default.OrderManConnectionDBServer = server;
+            Due_SettingsHandler.Initialize(BelneDex.Properties.Settings.Default);
 
             if (Due_LocalizationManager.LocalizationProviders.Count == 0)
             {
@@ -110,8 +101,8 @@ namespace Due.OrderMan.Max.Tests
             Due_ManagersPool.AddManager(new RalvaRioDevicesManager());
             Manager = Due_ManagersPool.AddManager(new Due_OrderManManagerMax());
             Station = antenna.OrderManCtrl;
-            // the host's window connects the antenna of the base station (serial port 1, 38400 baud)
-            antenna.InitializeAntenna(1, 38400);
+            // as the app's main window connects the antenna of the base station
+            antenna.InitializeAntenna(BelneDex.Properties.Settings.Default.AntennaPortNumber, BelneDex.Properties.Settings.Default.AntennaBaudRate);
 
             // the printer server: prints the orders sent (STAMPACONF: the table's rows are printed) and marks the
             // test handhelds' requests as processed
@@ -149,6 +140,9 @@ namespace Due.OrderMan.Max.Tests
             Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10005, 1001, 'S5', 1)");
             Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10006, 1001, 'S6', 1)");
             Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10007, 1001, 'S7', 1)");
+            Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10008, 1001, 'S8', 1)");
+            // a table taken by an order of the front office (state 2, occupied)
+            Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10009, 1001, 'S9', 2)");
             Execute("INSERT INTO PIZ_tabCategorie (idCategoria, descrizione) VALUES (1001, 'Primi')");
             Execute("INSERT INTO PIZ_tabPietanze (idPietanza, idCategoria, codice, descrizione, prezzo) VALUES (10001, 1001, 'P10001', 'Carbonara', 9)");
             Execute("INSERT INTO PIZ_tabPietanze (idPietanza, idCategoria, codice, descrizione, prezzo) VALUES (10002, 1001, 'P10002', 'Amatriciana', 8.5)");

@@ -154,6 +154,28 @@ namespace Due.OrderMan.Max.Tests
             Assert.Contains("T:S4", hh.ScreenText);
         }
     
+        // The order can't go to a table that has one: the error stays on the handheld over the redrawn move screen until
+        // the waiter closes it, and nothing is sent to move the order.
+        [Fact]
+        public void MovingTheOrderToAnOccupiedTableShowsTheError()
+        {
+            const int serial = 9018;
+            Due_OrderManDevice device = _s.OpenTable(serial, "S8");
+            SimulatedHandheld hh = _s.Station.Handheld(serial);
+            _s.AddDish(serial, "Primi", "Amatriciana", 1);
+
+            _s.TouchLine(serial, "Opzioni");
+            _s.TouchLine(serial, "Sposta comanda");
+            _s.TouchLine(serial, "Al tavolo della sala");
+            _s.PickFromList(serial, "S9", 1, LIST_CLOSING_REASONS.LIST_CLOSED_BY_END);
+            _s.TouchLine(serial, "Sposta");
+
+            Assert.Equal("Il tavolo di arrivo \u00e8 occupato", hh.MessageBox.Text);
+            Assert.Equal("Sposta comanda - Sala", hh.MessageWindow);
+            Assert.Equal(10008, device.Tavolo.GetId());
+            Assert.Null(_s.Scalar("SELECT testoMessaggio FROM PIZ_Messaggi WHERE utenteMittente = '9018' AND tipoMessaggio = 'MOVECOM'"));
+        }
+
         // Once the order is sent, the options offer split bills: the waiter picks one row of the order for a separate
         // bill and the print-document screen shows that bill's total with the ways of payment (cash first).
         [Fact]

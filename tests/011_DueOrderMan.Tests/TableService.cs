@@ -1,13 +1,10 @@
 using System;
-using System.Collections.Specialized;
 using System.Data.SqlClient;
-using System.IO;
 using System.Reflection;
 using Due.Globalization;
 using Due.Utils;
 using System.Threading;
 using System.Threading.Tasks;
-using System.Xml;
 using Due.Crypto;
 using Due.Data;
 using Due.EasyPos;
@@ -27,8 +24,8 @@ using zennoLia;
 
 namespace Due.OrderMan.Tests
 {
-    // The table-service core as the table-service app (040) starts it: the settings of 011 (OrderMan.settings.xml, with the
-    // database server DUE_SQLSERVER names), the managers in the pool in the app's order, on the restaurant database EasyPOS
+    // The table-service core as the table-service app (040) starts it: the app's settings (with the database server
+    // DUE_SQLSERVER names), the managers in the pool in the app's order, on the restaurant database EasyPOS
     // of the SQL Server stand-in. The data of these tests: room 1101/1102, tables 11001-11004, users 1101/1102, dishes 11001-11003.
     public sealed class TableService : IDisposable
     {
@@ -45,12 +42,9 @@ namespace Due.OrderMan.Tests
             BackOffice.ConnectionString = ConnectionString;
             Seed();
 
-            var settings = new NameValueCollection();
-            var doc = new XmlDocument();
-            doc.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OrderMan.settings.xml"));
-            foreach (XmlElement e in doc.SelectNodes("//setting")) settings[e.GetAttribute("name")] = e["value"].InnerText;
-            settings["OrderManConnectionDBServer"] = server;
-            Due_SettingsHandler.Initialize(settings);
+            // the app's settings, as App.OnStartup hands them to the managers, with the database server DUE_SQLSERVER names
+            BelneDex.Properties.Settings.Default.OrderManConnectionDBServer = server;
+            Due_SettingsHandler.Initialize(BelneDex.Properties.Settings.Default);
 
             // the string tables, as App.SetupGlobalization loads them
             if (Due_LocalizationManager.LocalizationProviders.Count == 0)
