@@ -335,19 +335,19 @@ GO
 CREATE PROCEDURE getNonDefaultSalePriceLists
 AS
 SELECT l.idListino AS localIdListino, ak.RemoteKey AS remoteIdListino, l.Nome AS NomeListino, CAST(1 AS bit) AS PrezzoDaSincronizzare
-FROM tabListini l LEFT JOIN AssociationKey ak ON ak.Entity = 'listini' AND ak.LocalKey = l.idListino
+FROM tabListini l LEFT JOIN AssociationKey ak ON ak.Entity = 'ListinoVendita' AND ak.LocalKey = l.idListino
 WHERE l.Predefinito = 0
 GO
 CREATE PROCEDURE getNonDefaultSalePriceListToRemove
 AS
 SELECT ak.RemoteKey AS remoteIdListino FROM AssociationKey ak
-WHERE ak.Entity = 'listini' AND NOT EXISTS (SELECT 1 FROM tabListini l WHERE l.idListino = ak.LocalKey AND l.Predefinito = 0)
+WHERE ak.Entity = 'ListinoVendita' AND NOT EXISTS (SELECT 1 FROM tabListini l WHERE l.idListino = ak.LocalKey AND l.Predefinito = 0)
 GO
 CREATE PROCEDURE getNonDefaultSalePriceListForProduct @IdProdotto int
 AS
 SELECT l.idListino AS localIdListino, ak.RemoteKey AS remoteIdListino, l.Nome AS NomeListino, CAST(1 AS bit) AS PrezzoDaSincronizzare
 FROM tabListini l JOIN tabPrezziVendita pv ON pv.idListino = l.idListino AND pv.idArticolo = @IdProdotto
-LEFT JOIN AssociationKey ak ON ak.Entity = 'listini' AND ak.LocalKey = l.idListino
+LEFT JOIN AssociationKey ak ON ak.Entity = 'ListinoVendita' AND ak.LocalKey = l.idListino
 WHERE l.Predefinito = 0
 GO
 CREATE PROCEDURE getValidProductSalePriceInNonDefaultPriceList @IdProdotto int
@@ -357,15 +357,15 @@ SELECT l.idListino AS localIdListino, lk.RemoteKey AS remoteIdListino, sp.Remote
        0 AS localIdVariante2, 0 AS remoteIdVariante2, 0 AS localIdVariante3, 0 AS remoteIdVariante3,
        CAST(ISNULL(pv.PrezzoVendita, 0) AS float) AS PrezzoVendita, CAST(ISNULL(pv.Sconto, 0) AS float) AS Sconto
 FROM tabPrezziVendita pv JOIN tabListini l ON l.idListino = pv.idListino AND l.Predefinito = 0
-JOIN AssociationKey lk ON lk.Entity = 'listini' AND lk.LocalKey = l.idListino
+JOIN AssociationKey lk ON lk.Entity = 'ListinoVendita' AND lk.LocalKey = l.idListino
 JOIN AssociationKey pk ON pk.Entity = 'articoli' AND pk.LocalKey = pv.idArticolo
-LEFT JOIN AssociationKey sp ON sp.Entity = 'prezzi' AND sp.LocalKey = pv.idArticolo AND sp.idListino = l.idListino
+LEFT JOIN AssociationKey sp ON sp.Entity = 'PrezzoVendita' AND sp.LocalKey = pv.idArticolo AND sp.idListino = l.idListino
 WHERE pv.idArticolo = @IdProdotto
 GO
 CREATE PROCEDURE getDeletedProductSalePriceInNonDefaultPriceList @IdProdotto int
 AS
 SELECT ak.RemoteKey AS idPrezzoRemoto FROM AssociationKey ak
-WHERE ak.Entity = 'prezzi' AND ak.LocalKey = @IdProdotto
+WHERE ak.Entity = 'PrezzoVendita' AND ak.LocalKey = @IdProdotto
   AND NOT EXISTS (SELECT 1 FROM tabPrezziVendita pv WHERE pv.idArticolo = @IdProdotto AND pv.idListino = ak.idListino)
 GO
 

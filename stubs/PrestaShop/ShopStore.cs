@@ -25,6 +25,33 @@ namespace PrestaShopStandIn
 
         private static readonly XNamespace xlink = "http://www.w3.org/1999/xlink";
 
+        /// <summary>The fields the shop keeps in every installed language.</summary>
+        private static readonly Dictionary<string, string[]> languageFields = new Dictionary<string, string[]>
+        {
+            { "categories", new[] { "name", "link_rewrite", "description", "meta_title", "meta_description", "meta_keywords" } },
+            { "manufacturers", new[] { "description", "short_description", "meta_title", "meta_description", "meta_keywords" } },
+            { "suppliers", new[] { "description", "meta_title", "meta_description", "meta_keywords" } },
+            { "products", new[] { "meta_description", "meta_keywords", "meta_title", "link_rewrite", "name", "description", "description_short", "available_now", "available_later" } },
+            { "product_features", new[] { "name" } }, { "product_feature_values", new[] { "value" } },
+            { "product_options", new[] { "name", "public_name" } }, { "product_option_values", new[] { "name" } }, { "carriers", new[] { "delay" } }
+        };
+
+        /// <summary>The order in which the shop lists the fields of a resource (the fields it has not listed come before associations).</summary>
+        private static readonly Dictionary<string, string[]> fieldOrder = new Dictionary<string, string[]>
+        {
+            { "orders", ("id id_address_delivery id_address_invoice id_cart id_currency id_lang id_customer id_carrier current_state module invoice_number " +
+                "invoice_date delivery_number delivery_date valid date_add date_upd shipping_number note id_shop_group id_shop secure_key payment recyclable gift " +
+                "gift_message mobile_theme total_discounts total_discounts_tax_incl total_discounts_tax_excl total_paid total_paid_tax_incl total_paid_tax_excl " +
+                "total_paid_real total_products total_products_wt total_shipping total_shipping_tax_incl total_shipping_tax_excl carrier_tax_rate total_wrapping " +
+                "total_wrapping_tax_incl total_wrapping_tax_excl round_mode round_type conversion_rate reference associations").Split(' ') },
+            { "order_details", ("id id_order product_id product_attribute_id product_quantity_reinjected group_reduction discount_quantity_applied download_hash " +
+                "download_deadline id_order_invoice id_warehouse id_shop id_customization product_name product_quantity product_quantity_in_stock " +
+                "product_quantity_return product_quantity_refunded product_price reduction_percent reduction_amount reduction_amount_tax_incl " +
+                "reduction_amount_tax_excl product_quantity_discount product_ean13 product_isbn product_upc product_mpn product_reference " +
+                "product_supplier_reference product_weight tax_computation_method id_tax_rules_group ecotax ecotax_tax_rate download_nb unit_price_tax_incl " +
+                "unit_price_tax_excl total_price_tax_incl total_price_tax_excl associations").Split(' ') }
+        };
+
         private readonly Dictionary<string, SortedDictionary<long, XElement>> data = new Dictionary<string, SortedDictionary<long, XElement>>();
         private readonly Dictionary<string, byte[]> images = new Dictionary<string, byte[]>();
         private long nextImageId = 1;
@@ -150,7 +177,7 @@ namespace PrestaShopStandIn
                 entity.Element("date_add").Value = now;
             if (entity.Element("date_upd") != null)
                 entity.Element("date_upd").Value = now;
-            table[id] = entity;
+            table[id] = Shape(resource, entity);
 
             if (resource == "products")
                 AddStock(id, 0);
@@ -158,6 +185,40 @@ namespace PrestaShopStandIn
                 AddStock(long.Parse(Value(entity, "id_product") ?? "0", CultureInfo.InvariantCulture), id);
             else if (resource == "orders")
                 AddOrderDetails(id, entity);
+            return entity;
+        }
+
+        /// <summary>A record as the shop lists it: its fields in the shop's order, a field kept in every language given in each.</summary>
+        private XElement Shape(string resource, XElement entity)
+        {
+            string[] fields;
+            if (languageFields.TryGetValue(resource, out fields))
+                foreach (var field in fields.Select(f => entity.Element(f)).Where(e => e != null && !e.HasElements))
+                {
+                    var text = field.Value;
+                    field.RemoveAll();
+                    field.Add(data["languages"].Keys.Select(l => new XElement("language", new XAttribute("id", l), text)));
+                }
+            if (resource == "categories")
+            {
+                // the shop works out how deep a category lies: the root 0, its children 1...
+                long parentId;
+                var parent = long.TryParse(Value(entity, "id_parent"), out parentId) ? Get(resource, parentId) : null;
+                entity.Elements("level_depth").Remove();
+                (entity.Element("id_parent") ?? entity.Element("id")).AddAfterSelf(new XElement("level_depth", parent == null ? 0 : int.Parse(Value(parent, "level_depth"), CultureInfo.InvariantCulture) + 1));
+            }
+            if (fieldOrder.TryGetValue(resource, out fields))
+            {
+                var last = Array.IndexOf(fields, "associations");
+                Func<XElement, double> place = e =>
+                {
+                    var i = Array.IndexOf(fields, e.Name.LocalName);
+                    return i >= 0 ? i : last - 0.5;
+                };
+                var children = entity.Elements().OrderBy(place).ToList();
+                entity.RemoveNodes();
+                entity.Add(children);
+            }
             return entity;
         }
 
@@ -214,7 +275,10 @@ namespace PrestaShopStandIn
                 entity.Element("date_add").Value = old.Element("date_add").Value;
             if (entity.Element("date_upd") != null)
                 entity.Element("date_upd").Value = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture);
-            data[resource][id] = entity;
+            // a product's cover stays its cover unless the update names another picture
+            if (resource == "products" && string.IsNullOrEmpty(Value(entity, "id_default_image")) && !string.IsNullOrEmpty(Value(old, "id_default_image")))
+                SetValue(entity, "id_default_image", Value(old, "id_default_image"));
+            data[resource][id] = Shape(resource, entity);
             return entity;
         }
 
@@ -279,14 +343,18 @@ namespace PrestaShopStandIn
             var element = elementNames[resource];
             var list = new XElement(resource);
             var full = query["display"] == "full";
+            // display=[field,...]: each record with those fields only
+            var shown = (query["display"] ?? string.Empty).StartsWith("[") ? query["display"].Trim('[', ']').Split(',').Select(f => f.Trim()).ToList() : null;
             foreach (var e in items.ToList())
             {
                 if (full)
                     list.Add(new XElement(e));
+                else if (shown != null)
+                    list.Add(new XElement(element, e.Elements().Where(f => shown.Contains(f.Name.LocalName)).Select(f => new XElement(f))));
                 else
                     list.Add(new XElement(element, new XAttribute("id", Id(e)), new XAttribute(xlink + "href", "api/" + resource + "/" + Id(e))));
             }
-            return full ? list : new XElement(list.Name, new XAttribute(XNamespace.Xmlns + "xlink", xlink.NamespaceName), list.Elements());
+            return full || shown != null ? list : new XElement(list.Name, new XAttribute(XNamespace.Xmlns + "xlink", xlink.NamespaceName), list.Elements());
         }
 
         /// <summary>PrestaShop's filter forms: value, [a|b|c], [from,to], %[text]%, [text]%, %[text], [text].</summary>

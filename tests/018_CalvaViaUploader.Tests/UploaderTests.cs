@@ -28,7 +28,7 @@ namespace CalvaViaUploader.Tests
             Sql(@"DELETE FROM tabWeb_Aggiornamenti; DELETE FROM tabWeb_BatchAggiornamenti; DELETE FROM AssociationKey; DELETE FROM tabCategorieWeb;
                   DELETE FROM tabArticoli; DELETE FROM tabBarcode; DELETE FROM tabArticoliCategorieWeb; DELETE FROM tabGiacenze; DELETE FROM tabClienti;
                   DELETE FROM tabDestinazioni; DELETE FROM tabTestataOrdiniCliente; DELETE FROM tabDettaglioOrdiniCliente; DELETE FROM tabCorrieri;
-                  DELETE FROM tabTipologiePagamento;
+                  DELETE FROM tabTipologiePagamento; DELETE FROM tabListini; DELETE FROM tabPrezziVendita;
                   INSERT INTO tabCategorieWeb (id, ParentCategoryId, Nome, Descrizione, Ordine, PubblicaSuEcommerce) VALUES (1, NULL, 'Pane', 'Pane fresco', 1, 1);
                   INSERT INTO tabArticoli (idArticolo, Codice, Descrizione, DescrizioneBreve, PrezzoVendita, AliquotaIva, UM, idCategoriaWeb, Peso, PubblicaSuEcommerce)
                       VALUES (100, 'P100', 'Pagnotta integrale', 'Pagnotta di farina integrale', 3.5, 22, 'pz', 1, 0.5, 1);
@@ -119,6 +119,27 @@ namespace CalvaViaUploader.Tests
             Assert.Single(shop.Store.List("products", new System.Collections.Specialized.NameValueCollection()).Elements());
             Assert.Equal("3.9", ShopStore.Value(shop.Store.Get("products", 1), "price"));
             Assert.Contains("<quantity>7</quantity>", Shop("stock_availables?display=full&filter[id_product]=1"));
+        }
+
+        [Fact]
+        public void PriceInASecondListArrivesAsOneGroupAndOneSpecificPrice()
+        {
+            Sql("INSERT INTO tabListini (idListino, Nome, Predefinito) VALUES (1, 'Pubblico', 1), (2, 'Rivenditori', 0);" +
+                "INSERT INTO tabPrezziVendita (idArticolo, idListino, PrezzoVendita, Sconto) VALUES (100, 2, 10.0, 0)");
+            for (int sync = 0; sync < 2; sync++)
+            {
+                Sql("INSERT INTO tabWeb_Aggiornamenti (idTipoDato, idTipoOperazione, Codice1, Codice2) VALUES (1, 1, '100', '100')");
+                Run("/carica_dati_aggiornati=1");
+            }
+
+            var none = new System.Collections.Specialized.NameValueCollection();
+            var group = shop.Store.List("groups", none).Elements().Select(g => shop.Store.Get("groups", long.Parse(g.Attribute("id").Value)))
+                .Single(g => ShopStore.Value(g, "name") == "Rivenditori");
+            var price = shop.Store.List("specific_prices", none).Elements().Single();
+            price = shop.Store.Get("specific_prices", long.Parse(price.Attribute("id").Value));
+            Assert.Equal(ShopStore.Value(group, "id"), ShopStore.Value(price, "id_group"));
+            Assert.Equal("1", ShopStore.Value(price, "id_product"));
+            Assert.Equal(10m, decimal.Parse(ShopStore.Value(price, "price"), System.Globalization.CultureInfo.InvariantCulture));
         }
 
         [Fact]

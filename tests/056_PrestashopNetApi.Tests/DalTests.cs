@@ -1,4 +1,6 @@
 using System;
+using System.Collections.Generic;
+using System.Linq;
 using Prestashop.Net.Api;
 using Prestashop.Net.Api.Dal;
 using Prestashop.Net.Api.Model;
@@ -42,6 +44,40 @@ namespace Prestashop.Net.Api.Tests
 
             Assert.Equal("mario.rossi@example.com", customer.Email);
             Assert.Equal(new DateTime(1980, 5, 17), customer.Birthday);
+        }
+
+        static LocalizedString Text(string value)
+        {
+            return new LocalizedString { LanguageId = 1, Value = value };
+        }
+
+        [Fact]
+        public void ProductCategoryManufacturerAndOrderAreReadBack()
+        {
+            var products = new ProductDal(shop.BaseUrl, Key);
+            var inserted = products.Insert(new Product { CategoryId = 2, Name = Text("Pagnotta"), Description = Text("Pane integrale"), LinkRewrite = Text("pagnotta"), Reference = "P100" });
+            var product = products.GetById(inserted.Id.Value);
+            Assert.Equal("Pagnotta", product.Name.Value);
+            Assert.Equal("P100", product.Reference);
+
+            var categories = new CategoryDal(shop.BaseUrl, Key);
+            var pane = categories.Insert(new Category { ParentId = 2, IsActive = true, Name = Text("Pane"), LinkRewrite = Text("pane") });
+            var home = categories.Get().Single().Categories.Single();
+            Assert.Equal("Pane", home.Categories.Single(c => c.Id == pane.Id).Name.Value);
+
+            var manufacturers = new ManufacturerDal(shop.BaseUrl, Key);
+            var mulino = manufacturers.Insert(new Manufacturer { Name = "Mulino Rossi" });
+            Assert.Equal("Mulino Rossi", manufacturers.GetById(mulino.Id.Value).Name);
+
+            shop.Store.Add("orders", System.Xml.Linq.XElement.Parse("<order><id/><id_customer>1</id_customer><current_state>2</current_state><payment>Bonifico bancario</payment><total_paid_tax_incl>8.54</total_paid_tax_incl><associations><order_rows><order_row><product_id>1</product_id><product_quantity>2</product_quantity><product_name>Pagnotta</product_name><unit_price_tax_incl>4.27</unit_price_tax_incl><unit_price_tax_excl>3.50</unit_price_tax_excl></order_row></order_rows></associations></order>"));
+            var orders = new OrderDal(shop.BaseUrl, Key);
+            Assert.Equal(new List<int> { 1 }, orders.Get());
+            var order = orders.Get(1, 1).Single();
+            Assert.Equal(8.54f, order.TotalPaidTaxIncluded);
+            Assert.Equal(DateTime.Today, order.AdditionDate.Date);
+            var row = orders.GetRow(order.Associations.OrderRows.Single().Id);
+            Assert.Equal("Pagnotta", row.ProductName);
+            Assert.Equal(3.5f, row.ProductPrice);
         }
 
         [Fact]

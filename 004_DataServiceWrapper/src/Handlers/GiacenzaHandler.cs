@@ -550,10 +550,6 @@ namespace DataServiceWrapper.Handlers
                     foreach (int id in listaMagazziniByID)
                     {
                         filter += (id + " and IdMagazzino ne ");
-                        if (cancellaByMagazzino)
-                        {
-                            DeleteGiacenzaByIDMagazzino(id);
-                        }                      
                     }
                     filter = filter.Substring(0, filter.Length - 20);
 
@@ -563,11 +559,13 @@ namespace DataServiceWrapper.Handlers
                     giacenze.AddRange(ODataResult.Value);
                     if (cancellaByMagazzino)
                     {
+                        foreach (int magID in giacenze.Select(g => g.IdMagazzino.Value).Distinct())
+                            DeleteGiacenzaByIDMagazzino(magID);
                         retVal += SaveGiacenzaToDBInBulkMode(giacenze);
                     }
                     else
                     {
-                        foreach (int magID in listaMagazziniByID)
+                        foreach (int magID in giacenze.Select(g => g.IdMagazzino.Value).Distinct())
                         {
                             retVal += SaveGiacenzaToDB(giacenze, saltaBarcodeInesistenti, magID);
                         }
@@ -716,6 +714,9 @@ namespace DataServiceWrapper.Handlers
                     {
                         foreach (tabGiacenze giac in listaGiacenze)
                         {
+                            // solo le righe del magazzino indicato
+                            if (giac.IdMagazzino != magID)
+                                continue;
                             // salto il record se richiesto
                             if (saltaBarcodeInesistenti)
                             {

@@ -24,11 +24,16 @@ namespace Prestashop.Net.Api.Model
         {
             reader.ReadStartElement(reader.LocalName);
 
+            reader.MoveToContent();
             this.LanguageId = int.Parse(reader.GetAttribute("id"));
 
             reader.ReadStartElement("language");
             this.Value = reader.ReadString();
             reader.ReadEndElement();
+
+            // the shop sends the field in every installed language: the first one is kept
+            while (reader.IsStartElement("language"))
+                reader.Skip();
 
             reader.ReadEndElement();
         }

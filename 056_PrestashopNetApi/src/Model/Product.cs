@@ -404,7 +404,7 @@ namespace Prestashop.Net.Api.Model
         [DataMember(Name = "associations", Order = 58)]
         public Associations Associations { get; set; }
 
-        [DataMember(Name = "", Order = 58)]
+        [DataMember(Name = "product_bundle", Order = 58)]
         public Associations QuantityPerPack { get; set; }
 
         public object Clone()
