@@ -364,6 +364,7 @@ namespace CalvaViaUploader
                             StartSincronizzazioneModifica(id);
                             interpreteAggiornamento.EseguiAggiornamento();
                             EndSincronizzazioneModifica(id);
+                            IncrementBatchCounter(false);
                         }
                         catch (SynchException sexc)
                         {
@@ -373,6 +374,7 @@ namespace CalvaViaUploader
 
                             // Segnalo il fatto che c'è stato un errore.
                             SalvaInfoErroreSincronizzazioneModifica(id, true, sexc.Message);
+                            IncrementBatchCounter(true);
                         }
                         catch (Exception exception)
                         {
@@ -382,6 +384,7 @@ namespace CalvaViaUploader
 
                             // Segnalo il fatto che c'è stato un errore.
                             SalvaInfoErroreSincronizzazioneModifica(id, true, exception.Message);
+                            IncrementBatchCounter(true);
                         }
                         finally
                         {

@@ -158,6 +158,8 @@ namespace CalvaViaUploader.Tests
             Assert.Equal("Rossi", ShopStore.Value(customer, "lastname"));
             Assert.Null(shop.Store.Get("customers", 2));
             Assert.Contains("email non valida", (string)Sql("SELECT descrizioneErrore FROM tabWeb_Aggiornamenti WHERE Codice1 = '" + anna + "'"));
+            Assert.Equal(2L, Convert.ToInt64(Sql("SELECT numeroAggiornamentiProcessati FROM tabWeb_BatchAggiornamenti")));
+            Assert.Equal(1L, Convert.ToInt64(Sql("SELECT numeroErrori FROM tabWeb_BatchAggiornamenti")));
         }
 
         [Fact]
