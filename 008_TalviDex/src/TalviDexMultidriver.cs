@@ -417,6 +417,7 @@ return -1;
         public bool StampaScontrino()
         {
             string[] d12 = scontrino.ToArray();
+            scontrino = null;
             bool result = false;
             foreach (string s in d12)
             {
@@ -426,7 +427,6 @@ return -1;
                     return false;
                 }
             }
-            scontrino = null;
             return true;
         }
 

@@ -781,7 +781,7 @@ namespace Due.ApplicationInfo
                 {
                     _log.InfoFormat("Found '{0}' company in registry", subKeyName);
                     var expectedCompanyDirectoryName = subKeyName;
-                    if (expectedCompanyDirectoryName.StartsWith("DD_"))
+                    if (expectedCompanyDirectoryName.StartsWith("DD_", StringComparison.OrdinalIgnoreCase))
                     {
                         expectedCompanyDirectoryName = expectedCompanyDirectoryName.Substring(3);
                     }

@@ -609,7 +609,7 @@ namespace Due.ApplicationInfo
 
                     string companyName = subKeyName;
 
-                    if (companyName.StartsWith("DD_"))
+                    if (companyName.StartsWith("DD_", StringComparison.OrdinalIgnoreCase))
                         companyName = companyName.Substring(3);
 
                     string possibleCompanySubFolder = Path.Combine(installationAbsolutePath, companyName);

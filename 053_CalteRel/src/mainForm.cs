@@ -1,7 +1,7 @@
 /*
  * The backup tool's window: it collects the software (RETAIL for DUE, EasyPOS), the workstation (Server or Client),
  * the customer, a file to attach and the destination folder, and opens waitForm for the backup; it sends a backup
- * zip through waitSend.
+ * zip through waitSend; it opens the restore window waitRestore.
  */
 using System;
 using System.Drawing;
@@ -20,6 +20,7 @@ namespace CalteRel
         private TextBox TB_zip;
         private Button BT_backup;
         private Button BT_send;
+        private Button BT_restore;
 
         public mainForm()
         {
@@ -38,6 +39,11 @@ namespace CalteRel
                 wait.ShowDialog(this);
         }
 
+        private void BT_restore_Click(object sender, EventArgs e)
+        {
+            new waitRestore().Show(this);
+        }
+
         private void InitializeComponent()
         {
             this.CB_software = new ComboBox();
@@ -48,6 +54,7 @@ namespace CalteRel
             this.TB_zip = new TextBox();
             this.BT_backup = new Button();
             this.BT_send = new Button();
+            this.BT_restore = new Button();
             this.SuspendLayout();
             string[] labels = { "Software", "Postazione", "Cliente", "File allegato", "Cartella destinazione", "File da inviare" };
             Control[] fields = { CB_software, CB_workStation, TB_customer, TB_attach, TB_destination, TB_zip };
@@ -87,11 +94,21 @@ namespace CalteRel
             this.BT_send.Text = "Invia";
             this.BT_send.Click += new EventHandler(this.BT_send_Click);
             // 
+            // BT_restore
+            // 
+            this.BT_restore.Name = "BT_restore";
+            this.BT_restore.Location = new Point(12, 185);
+            this.BT_restore.Size = new Size(115, 25);
+            this.BT_restore.TabIndex = 8;
+            this.BT_restore.Text = "Ripristino";
+            this.BT_restore.Click += new EventHandler(this.BT_restore_Click);
+            // 
             // mainForm
             // 
             this.ClientSize = new Size(410, 222);
             this.Controls.Add(this.BT_backup);
             this.Controls.Add(this.BT_send);
+            this.Controls.Add(this.BT_restore);
             this.FormBorderStyle = FormBorderStyle.FixedSingle;
             this.MaximizeBox = false;
             this.Name = "mainForm";

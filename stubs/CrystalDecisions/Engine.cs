@@ -160,9 +160,11 @@ namespace CrystalDecisions.CrystalReports.Engine
                     throw new PrintException("Invalid printer specified: " + _printOptions.PrinterName);
                 document.PrinterSettings.Copies = (short)Math.Max(1, nCopies);
                 document.PrinterSettings.Collate = collated;
-                foreach (System.Drawing.Printing.PaperSource source in document.PrinterSettings.PaperSources)
-                    if (source.RawKind == (int)_printOptions.PaperSource)
-                        document.DefaultPageSettings.PaperSource = source;
+                // Mono lists no paper sources (null) for a CUPS queue without a PPD: it prints from its default tray
+                if (document.PrinterSettings.PaperSources != null)
+                    foreach (System.Drawing.Printing.PaperSource source in document.PrinterSettings.PaperSources)
+                        if (source.RawKind == (int)_printOptions.PaperSource)
+                            document.DefaultPageSettings.PaperSource = source;
                 int first = startPageN > 0 ? startPageN : 1;
                 int last = endPageN > 0 ? Math.Min(endPageN, pages.Count) : pages.Count;
                 if (startPageN > 0 || endPageN > 0)

@@ -2,8 +2,8 @@
 ' compile the C# stand-in beside it: the members the Visual Basic code calls (025_showReport90 opens an Access file,
 ' reads its Columns schema rowset and runs a command). Compiled as linked source through OleDb.targets: a type declared
 ' in source wins over the one in the referenced System.Data. File databases (Microsoft.Jet.OLEDB.*,
-' Microsoft.ACE.OLEDB.*) are handed to SQLite (Mono.Data.Sqlite) on the file named by Data Source; like Jet, a missing
-' file is an error.
+' Microsoft.ACE.OLEDB.*) are handed to SQLite (Mono.Data.Sqlite) on the file named by Data Source, found whatever the
+' case of its name as Jet finds it; like Jet, a missing file is an error.
 Imports System.Collections.Generic
 Imports System.ComponentModel
 Imports System.Data.Common
@@ -124,7 +124,7 @@ Namespace Global.System.Data.OleDb
             Dim path As String = builder.DataSource
             If IO.Path.DirectorySeparatorChar = "/"c Then path = path.Replace("\"c, "/"c)
             Dim sqlite As New SqliteConnectionStringBuilder()
-            sqlite.DataSource = path
+            sqlite.DataSource = AsOnDisk(path)
             sqlite.FailIfMissing = True
             Dim inner As New SqliteConnection(sqlite.ConnectionString)
             Try
@@ -135,6 +135,25 @@ Namespace Global.System.Data.OleDb
             End Try
             _inner = inner
         End Sub
+
+        ' Jet finds a file whatever the case of its name and of its folders' names, as Windows does: each part of the
+        ' path is taken as it is written in its folder (the same case first, else any case).
+        Private Shared Function AsOnDisk(ByVal path As String) As String
+            Dim name As String = IO.Path.GetFileName(path)
+            Dim parent As String = IO.Path.GetDirectoryName(path)
+            If String.IsNullOrEmpty(name) OrElse parent Is Nothing Then Return path
+            parent = AsOnDisk(parent)
+            Dim folder As String = If(parent.Length = 0, ".", parent)
+            Dim match As String = Nothing
+            If Directory.Exists(folder) Then
+                For Each entry As String In Directory.GetFileSystemEntries(folder)
+                    Dim found As String = IO.Path.GetFileName(entry)
+                    If found = name Then Return IO.Path.Combine(parent, found)
+                    If match Is Nothing AndAlso String.Equals(found, name, StringComparison.OrdinalIgnoreCase) Then match = found
+                Next
+            End If
+            Return IO.Path.Combine(parent, If(match, name))
+        End Function
 
         Public Sub Close()
             If _inner IsNot Nothing Then

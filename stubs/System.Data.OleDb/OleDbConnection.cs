@@ -7,7 +7,7 @@
 //   Like SQLOLEDB, a command run while a reader still holds the connection runs on a further connection of its own
 //   (SqlClient alone would refuse it), except inside a transaction.
 // - file databases (Microsoft.Jet.OLEDB.*, Microsoft.ACE.OLEDB.*) -> SQLite (Mono.Data.Sqlite) on the file named by
-//   Data Source; like Jet, a missing file is an error.
+//   Data Source, found whatever the case of its name as Jet finds it; like Jet, a missing file is an error.
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Data.Common;
@@ -249,9 +249,34 @@ namespace System.Data.OleDb
             if (Path.DirectorySeparatorChar == '/')
                 path = path.Replace('\\', '/');
             SqliteConnectionStringBuilder sqlite = new SqliteConnectionStringBuilder();
-            sqlite.DataSource = path;
+            sqlite.DataSource = AsOnDisk(path);
             sqlite.FailIfMissing = true;
             return sqlite.ConnectionString;
+        }
+
+        // Jet finds a file whatever the case of its name and of its folders' names, as Windows does: each part of the
+        // path is taken as it is written in its folder (the same case first, else any case).
+        private static string AsOnDisk(string path)
+        {
+            string name = Path.GetFileName(path);
+            string parent = Path.GetDirectoryName(path);
+            if (string.IsNullOrEmpty(name) || parent == null)
+                return path;
+            parent = AsOnDisk(parent);
+            string folder = parent.Length == 0 ? "." : parent;
+            string match = null;
+            if (Directory.Exists(folder))
+            {
+                foreach (string entry in Directory.GetFileSystemEntries(folder))
+                {
+                    string found = Path.GetFileName(entry);
+                    if (found == name)
+                        return Path.Combine(parent, found);
+                    if (match == null && string.Equals(found, name, StringComparison.OrdinalIgnoreCase))
+                        match = found;
+                }
+            }
+            return Path.Combine(parent, match ?? name);
         }
     }
 

@@ -143,7 +143,7 @@ public class RegisterTests : IDisposable
     }
 
     [Fact]
-    public void PaperEndIsReportedAndStopsTheReceiptUntilErrorsAreCleared()
+    public void ARefusedReceiptLeavesTheQueueSoItIsKeyedAgainWithoutADouble()
     {
         Connect();
         register.PaperOut = true;
@@ -157,8 +157,15 @@ public class RegisterTests : IDisposable
 
         register.PaperOut = false;
         ecr.ClearAllErrors();
+        ecr.caricaSingolaRiga("=BAD");
+        Assert.False(ecr.StampaScontrino());
+        Assert.Equal(1, ecr.codeError());
+
+        ecr.ClearAllErrors();
+        ecr.caricaSingolaRiga("=R1/$150/(ACQUA)");
+        ecr.caricaSingolaRiga("=T1");
         Assert.True(ecr.StampaScontrino());
-        Assert.Single(register.Receipts);
+        Assert.Equal(new[] { "=R1/$150/(ACQUA)", "=T1" }, Assert.Single(register.Receipts).Lines);
     }
 
     [Fact]

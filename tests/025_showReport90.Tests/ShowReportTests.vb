@@ -1,6 +1,8 @@
 Imports System.Diagnostics
 Imports System.IO
+Imports System.Reflection
 Imports System.Text
+Imports System.Windows.Forms
 Imports Mono.Data.Sqlite
 Imports Xunit
 
@@ -124,15 +126,38 @@ Public Class ShowReportTests
     End Sub
 
     <Fact>
-    Public Sub AReportThatCannotBeReadExportsNothing()
-        ' the program tells so in a message box and ends: only the missing PDF is checked here
+    Public Sub AReportThatCannotBeReadIsToldAndEndsTheProgramWithoutAPdf()
+        ' the viewer as the start opens it for an export, in this process: the program's end (Application.Exit, then the
+        ' form's Dispose ends the process) is held back here, so that the test sees it asked for
         File.WriteAllText(F("guasto.rpt"), "<report><table name=""Mancante"" />")
-        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(ExeDir, "showReport90.exe") & """ " & Token & " """ & F("guasto.rpt") & """ """ & F("campi.xml") & """ """ & F("clienti.mdb") & """ """ & F("x.pdf") & """ NULL 1 -1 -1 -1 -1 !DEMO!")
-        info.UseShellExecute = False
-        Using p = Process.Start(info)
-            p.WaitForExit(5000)
-            If Not p.HasExited Then p.Kill()
+        Dim frm As New FormVisualizzatore()
+        Dim args = {Token, F("guasto.rpt"), F("campi.xml"), F("clienti.mdb"), F("x.pdf"), "NULL", "1", "-1", "-1", "-1", "-1", "!DEMO!"}
+        args.CopyTo(frm.Argomenti, 0)
+        Dim told As String = Nothing, ending As String = Nothing, ticks As Integer = 0
+        AddHandler frm.FormClosing, Sub(s, e)
+                                        ending = e.CloseReason.ToString()
+                                        e.Cancel = True
+                                    End Sub
+        Dim running As New ApplicationContext()
+        Using poll As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler poll.Tick, Sub()
+                                      ' Mono's message box keeps its text in a field of its own
+                                      For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
+                                          told = box.Text & ": " & CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+                                          box.Close()
+                                      Next
+                                      ticks += 1
+                                      If ending IsNot Nothing OrElse ticks > 300 Then running.ExitThread()
+                                  End Sub
+            poll.Start()
+            frm.WindowState = FormWindowState.Minimized
+            frm.ShowInTaskbar = False
+            frm.Show()
+            Application.Run(running)
         End Using
+
+        Assert.Equal("Visualizzatore Report: Errore nel caricamento del report. Procedura Interrotta.", told)
+        Assert.Equal("ApplicationExitCall", ending)
         Assert.False(File.Exists(F("x.pdf")))
     End Sub
 

@@ -81,15 +81,15 @@ namespace Due.ApplicationInfo.Tests
             {
                 inst.AddExecutable("due.exe");
                 inst.Register();
-                // Mono's registry gives subkey names back in lower case (Windows keeps "DD_Bar"): the companies here are
-                // named in lower case, without the DD_ prefix the code strips on Windows
-                inst.RegisterCompany("bar");
-                inst.RegisterCompany("ristorante");
+                // the setup's subkeys are DD_<company>; Mono's registry gives their names back in lower case
+                inst.RegisterCompany("DD_Bar");
+                inst.RegisterCompany("DD_Ristorante");
                 Directory.CreateDirectory(Path.Combine(inst.ProductFolder, "bar"));
 
+                Assert.Equal(new[] { "bar" }, new AutoDiscoveringSoftwareInfoManager().GetInstalledCompanies().Select(c => c.CompanyName.ToLowerInvariant()));
                 var info = new Due_SpecificSoftwareInfoManager(1, "due", "Due");
                 Assert.True(info.IsInstalled);
-                Assert.Equal(new[] { "bar" }, info.GetInstalledCompanies().Select(c => c.CompanyName));
+                Assert.Equal(new[] { "bar" }, info.GetInstalledCompanies().Select(c => c.CompanyName.ToLowerInvariant()));
 
                 Assert.False(info.IsMultipleCompaniesManagementEnabled);
                 info.EnableMultipleCompaniesManagement();
