@@ -4,7 +4,8 @@
 -- into the handheld's local database (it re-creates each there from these column layouts, in this column order:
 -- the handheld reads some of them by position); PIZ_tabComande is also the server's copy of the orders, which
 -- INSERISCI_RIGACOMANDA fills row by row. piz_Messaggi and INSERISCI_MESSAGGIO are the printer server's message
--- queue, PIZ_tabPagamentiConti the payments of the orders.
+-- queue, PIZ_tabPagamentiConti the payments of the orders; PIZ_tabContiPDA, PIZ_TabTAvoliuniti and
+-- piz_tabCentriProduzione are the bills asked, the joined tables and the production centres the handheld reads.
 CREATE TABLE [dbo].[PIZ_tabColoreStatiTavolo] (
     [idStato] [int] NOT NULL PRIMARY KEY,
     [descrizione] [nvarchar](50) NULL,
@@ -210,7 +211,9 @@ CREATE TABLE [dbo].[PIZ_tabTavoli] (
     [ordinamentoPDA] [int] NULL,
     [importoComandaAssociata] [float] NULL,
     [budgetMinimo] [float] NULL,
-    [idListino] [int] NULL DEFAULT (1)
+    [idListino] [int] NULL DEFAULT (1),
+    [hasRichiestaConto] [int] NULL DEFAULT (0),
+    [importoTotalePagamenti] [float] NULL
 )
 GO
 CREATE TABLE [dbo].[PIZ_tabTipoVariazioni] (
@@ -397,7 +400,34 @@ CREATE TABLE [dbo].[piz_Messaggi] (
     [NomiStampanti] [nvarchar](255) NULL,
     [stampaCompleta] [bit] NULL,
     [idUtente] [int] NULL,
-    [DataOra] [datetime] NOT NULL DEFAULT (GETDATE())
+    [DataOra] [datetime] NOT NULL DEFAULT (GETDATE()),
+    [idComanda] [int] NULL,
+    [StatoMessaggio] [int] NULL,
+    [MessaggioLetto] [int] NULL,
+    [MessaggioInviato] [int] NULL
+)
+GO
+-- The bills asked from the handhelds ("Richiedi il conto"), one row per order sent to the till.
+CREATE TABLE [dbo].[PIZ_tabContiPDA] (
+    [idComanda] [int] NOT NULL,
+    [idConto] [bigint] NOT NULL,
+    [idTavoloOrigine] [int] NULL,
+    [idSalaOrigine] [int] NULL,
+    [idTavolo_tabComande] [int] NULL,
+    [idSala_tabComande] [int] NULL,
+    [idUtenteRichiesta] [int] NULL
+)
+GO
+-- The tables the till has joined to others: the handheld offers them to be split again.
+CREATE TABLE [dbo].[PIZ_TabTAvoliuniti] (
+    [idTavolo] [int] NOT NULL,
+    [idSala] [int] NOT NULL
+)
+GO
+-- The production centres (kitchen, bar...) the custom print names its print rules by.
+CREATE TABLE [dbo].[piz_tabCentriProduzione] (
+    [id] [int] NOT NULL PRIMARY KEY,
+    [descrizione] [nvarchar](50) NULL
 )
 GO
 CREATE TABLE [dbo].[PIZ_tabPagamentiConti] (
@@ -487,7 +517,8 @@ BEGIN
         Prezzo, Totale, Aiva, idUtente, Turno, turnoPreModifica, Variazione, idVariazione, TipoVariazione, Eliminato,
         idTipoComanda, idListino, formato, Stampa, StampataAlmenoUnaVolta, Modificato, descrizionePreModifica,
         descrizionePreModifica_Lingua_1, descrizionePreModifica_Lingua_2, descrizionePreModifica_Lingua_3,
-        descrizionePreModifica_Lingua_4, bloccata, rigaStampabile, segnalazione, ora, idContoSeparato, idMenuDelGiorno)
+        descrizionePreModifica_Lingua_4, bloccata, rigaStampabile, segnalazione, ora, idContoSeparato, idMenuDelGiorno,
+        isOmaggio, nonFiscale)
     SELECT ISNULL(MAX(id), 0) + 1, @idComanda, @ID_TAVOLO, @ID_SALA, @riga, @riga, @ID_PIETANZA, @ID_CATEGORIA,
         @DESCRIZIONE_RIGA, @DESCRIZIONE_RIGA_LINGUA_1, @DESCRIZIONE_RIGA_LINGUA_2, @DESCRIZIONE_RIGA_LINGUA_3,
         @DESCRIZIONE_RIGA_LINGUA_4, @QTA_RIGA, @QTA_PREMODIFICA_RIGA, @PREZZO_RIGA, @PREZZO_RIGA * @QTA_RIGA,
@@ -495,7 +526,7 @@ BEGIN
         @ELIMINATO, 0, @ID_LISTINO, @FORMATO, @STAMPA, @STAMPATA_ALMENOUNAVOLTA, @MODIFICATO, @DESCRIZIONE_PREMODIFICA,
         @DESCRIZIONE_PREMODIFICA_LINGUA_1, @DESCRIZIONE_PREMODIFICA_LINGUA_2, @DESCRIZIONE_PREMODIFICA_LINGUA_3,
         @DESCRIZIONE_PREMODIFICA_LINGUA_4, @BLOCCATA, @STAMPABILE, @SEGNALAZIONE, @ORA_INSERIMENTO_RIGA,
-        @ID_CONTOSEPARATO, @IDMENUDELGIORNO
+        @ID_CONTOSEPARATO, @IDMENUDELGIORNO, 0, 0
     FROM PIZ_tabComande
 END
 GO

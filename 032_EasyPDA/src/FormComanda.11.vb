@@ -320,8 +320,15 @@ Partial Public Class FormComanda
     Private Sub ButtonEx10_Click(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs)
         Try
-
-
+            ' The dish of the typed code, added as a new row (CmdAggiungi_Click does so with the code frame).
+            Dim ris As EasyPDA_BO.Pietanza = GetArticoloByCodice(txtCodice.Text)
+            If ris Is Nothing Then
+                MsgBox("Codice non valido", MsgBoxStyle.Exclamation)
+            ElseIf inserisciArticoloById(ris.getIdPietanza) Then
+                _lastCodiceRicercato = ris.codiceArticoloPietanza
+                Me._comandaModificata = True
+                _modIndiceListaArticoli = False
+            End If
             txtCodice.Text = ""
         Catch ex As Exception
             _log.Error("ButtonEx10_Click: " & Due_ReflectionUtils.GetExtendedDescription(ex), ex)

@@ -31,7 +31,7 @@ Partial Public Class FormComanda
         If (indiceMenuDelGiorno < 1 Or indiceMenuDelGiorno > 2) Then Return 0
 
         Dim res As Double
-
+        res = CType(Due_DataContext.MenuDelGiorno, EasyPDA_SQL.Due.EasyPDA.BO.Due_MenuDelGiorno).GetPrezzo(indiceMenuDelGiorno, idPietanza)
 
         Return res
     End Function

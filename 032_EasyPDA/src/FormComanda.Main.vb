@@ -160,6 +160,15 @@ Partial Public Class FormComanda
 
             creaMenuFormatiPietanza()
             InizializzaGridIngredienti()
+            ' The print menu's own entries above its separator: all, custom print (frmStampa), empty order.
+            mnuPrintAll = New MenuItem With {.Text = "Stampa tutto"}
+            mnuPrintPers = New MenuItem With {.Text = "Stampa personalizzata..."}
+            MenuSvuota = New MenuItem With {.Text = "Svuota comanda"}
+            MenuItem2.MenuItems.Add(0, mnuPrintAll)
+            MenuItem2.MenuItems.Add(1, mnuPrintPers)
+            MenuItem2.MenuItems.Add(2, MenuSvuota)
+            ' The variations are laid out as the dishes are (comboVariazioni_SelectedIndexChanged).
+            Due_RescoGridUtils.CreateColumns(grdVariazioni, _numeroColonnePietanze)
 
             ' Handlers of the buttons the designer creates without joining them.
             AddHandler cmdNonStampare.Click, AddressOf cmdNonStampare_Click
@@ -441,7 +450,7 @@ Partial Public Class FormComanda
 
         Dim sorgente As New List(Of Pietanza)
         If isMenuGiorno Then
-            sorgente.AddRange(Due_DataContext.MenuDelGiorno.GetListaArticoliMenuGiorno(indexMenuGiorno - 1))
+            sorgente.AddRange(Due_DataContext.MenuDelGiorno.GetListaArticoliMenuGiorno(indexMenuGiorno))
         ElseIf tutteLeCategorie Then
             For i As Integer = 0 To Due_DataContext.Categorie.numeroCategorie() - 1
                 sorgente.AddRange(Due_DataContext.Categorie.GetCategoriaByIndex(i).GetListaArticoliArray())
@@ -773,12 +782,10 @@ Partial Public Class FormComanda
                 EasyPDAGlobal.erroreStampa = False
                 Using wait As New frmWait(NomeSala, "Stampa comanda")
                     TimerTest.Enabled = True
+                    ' A print error shows in frmWait itself, which waits for its Chiudi.
                     wait.ShowDialog()
                     TimerTest.Enabled = False
                 End Using
-                If EasyPDAGlobal.erroreStampa Then
-                    MsgBox(EasyPDAGlobal.stringaErroreStampa, MsgBoxStyle.Exclamation, "Stampa")
-                End If
             End If
 
             Due_OrderManDAL.AggiornaStatoTavolo(_idsala, _idtavolo, 0, -1)

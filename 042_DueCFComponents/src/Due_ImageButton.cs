@@ -1,8 +1,9 @@
 /*
  * The image button of the handheld forms: draws its image (the high resolution one on screens wider
  * than 240 pixels, when one is set, else the low resolution one), fitted inside ImagePadding when
- * AdaptImage is on, with ButtonText over it. A pressed button takes the pushed colours, a Checked
- * one the checked background. A click raises Click as any control does.
+ * AdaptImage is on, with its text over it: Text when set (callers change it at run time), else ButtonText.
+ * A pressed button takes the pushed colours, a Checked one the checked background. A click raises Click
+ * as any control does.
  */
 using System.ComponentModel;
 using System.Drawing;
@@ -98,6 +99,12 @@ namespace Due.CF.Components
             Invalidate();
         }
 
+        protected override void OnTextChanged(System.EventArgs e)
+        {
+            base.OnTextChanged(e);
+            Invalidate();
+        }
+
         protected override void OnEnabledChanged(System.EventArgs e)
         {
             base.OnEnabledChanged(e);
@@ -136,12 +143,13 @@ namespace Due.CF.Components
                 }
             }
 
-            if (_buttonText.Length > 0)
+            string text = string.IsNullOrEmpty(Text) ? _buttonText : Text;
+            if (text.Length > 0)
             {
                 using (var brush = new SolidBrush(Enabled ? ForeColor : SystemColors.GrayText))
                 using (var format = new StringFormat { Alignment = StringAlignment.Center, LineAlignment = StringAlignment.Center })
                 {
-                    gfx.DrawString(_buttonText, Font, brush, ClientRectangle, format);
+                    gfx.DrawString(text, Font, brush, ClientRectangle, format);
                 }
             }
 

@@ -103,11 +103,26 @@ Public Module Handheld
     End Sub
 
     ''' <summary>
+    ''' A window manager (openbox, when installed) on the test's X display, as the handheld's screens have one: Mono
+    ''' raises Form.Activated only under one, and the order screen loads its categories on its first activation.
+    ''' One already running keeps the display and this one leaves.
+    ''' </summary>
+    Private Sub StartWindowManager()
+        If String.IsNullOrEmpty(Environment.GetEnvironmentVariable("DISPLAY")) Then Return
+        Dim openbox As String = Environment.GetEnvironmentVariable("PATH").Split(":"c).Select(Function(d) Path.Combine(d, "openbox")).FirstOrDefault(AddressOf File.Exists)
+        If openbox Is Nothing Then Return
+        Dim wm As Process = Process.Start(New ProcessStartInfo(openbox) With {.UseShellExecute = False, .RedirectStandardError = True})
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not wm.HasExited Then wm.Kill()
+        Threading.Thread.Sleep(1000)
+    End Sub
+
+    ''' <summary>
     ''' Settings at the server, the local database made as the program makes a missing one and filled by the
     ''' synchronizer the splash runs; once per test run.
     ''' </summary>
     Public Sub EnsureSynchronized()
         If _ready Then Return
+        StartWindowManager()
         PointSettingsAtServer()
         SeedServer()
 
@@ -158,8 +173,10 @@ Public Module Handheld
     ''' <summary>Empties the test's tables on both sides, so each test starts from free tables.</summary>
     Public Sub ClearTables()
         ExecuteOnServer("DELETE FROM PIZ_tabComande WHERE idTavolo >= 6000 AND idTavolo < 7000;" &
+                        "DELETE FROM PIZ_tabComande WHERE idComanda IN (SELECT idComanda FROM PIZ_tabContiPDA WHERE idTavoloOrigine >= 6000 AND idTavoloOrigine < 7000);" &
+                        "DELETE FROM PIZ_tabContiPDA WHERE idTavoloOrigine >= 6000 AND idTavoloOrigine < 7000;" &
                         "DELETE FROM piz_Messaggi WHERE idSala >= 6000 AND idSala < 7000;" &
-                        "UPDATE PIZ_tabTavoli SET stato = 1, OnWorking = 0 WHERE idTavolo >= 6000 AND idTavolo < 7000")
+                        "UPDATE PIZ_tabTavoli SET stato = 1, OnWorking = 0, hasRichiestaConto = 0 WHERE idTavolo >= 6000 AND idTavolo < 7000")
         Due_OrderManDAL.EnsureLocalDbConnection()
         Using cmd As New SqlCeCommand("DELETE FROM PIZ_tabComande WHERE idTavolo >= 6000 AND idTavolo < 7000", Due_OrderManDAL.GlobalLocalDbConnection)
             cmd.ExecuteNonQuery()
@@ -284,6 +301,25 @@ Public Module Handheld
 
     Public Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
         target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(target, value)
+    End Sub
+
+    ''' <summary>
+    ''' A tap on a category of the order screen, once its first activation has loaded them: its dishes show.
+    ''' </summary>
+    Public Sub TapCategory(ByVal f As FormComanda, ByVal idCategoria As Integer)
+        Dim grid As Resco.Controls.SmartGrid.SmartGrid = CType(Ctl(f, "grdCategorie"), Resco.Controls.SmartGrid.SmartGrid)
+        WaitUntil(Function() grid.Rows.Count > 0, 10)
+        For r As Integer = 0 To grid.Rows.Count - 1
+            For c As Integer = 0 To grid.Columns.Count - 1
+                Dim d As Object = grid.Cells(r, c).Data
+                If d IsNot Nothing AndAlso CInt(d.GetType().GetField("Id").GetValue(d)) = idCategoria Then
+                    grid.ActivateCell(r, c)
+                    CallPrivate(f, "grdCategorie_CellClick", grid, New Resco.Controls.SmartGrid.CellEventArgs(grid.SelectedCell))
+                    Return
+                End If
+            Next
+        Next
+        Throw New InvalidOperationException("category " & idCategoria & " not shown")
     End Sub
 
     ''' <summary>A tap on a control: its Click event with the handlers the screen joined.</summary>

@@ -39,7 +39,7 @@ Public Class OrderTests
             AddressOf Due_NavigationHandler.OpenComandaGui,
             Sub(f)
                 ' a dish from its category, then a variation on it by code
-                Handheld.CallPrivate(f, "aggiornaCategoria", Handheld.IdCategoria, False, -1)
+                Handheld.TapCategory(f, Handheld.IdCategoria)
                 Assert.True(CBool(Handheld.CallPrivate(f, "inserisciArticoloById", Handheld.IdMargherita)))
                 Handheld.SelectDish(f, Handheld.IdMargherita)
                 Handheld.Ctl(f, "txtCodice").Text = CStr(Handheld.IdVariazione)
@@ -49,7 +49,7 @@ Public Class OrderTests
                 Handheld.Ctl(f, "txtVisoreBold").Text = ""
                 Handheld.Tap(Handheld.Ctl(f, "cmdAggiungi"))
                 ' a second dish, deleted again
-                Handheld.CallPrivate(f, "aggiornaCategoria", Handheld.IdCategoria, False, -1)
+                Handheld.TapCategory(f, Handheld.IdCategoria)
                 Assert.True(CBool(Handheld.CallPrivate(f, "inserisciArticoloById", Handheld.IdDiavola)))
                 Handheld.SelectDish(f, Handheld.IdDiavola)
                 Handheld.Tap(Handheld.Ctl(f, "cmdElimina"))
@@ -88,6 +88,69 @@ Public Class OrderTests
 
         Assert.True(CInt(Handheld.ServerScalar("SELECT COUNT(*) FROM PIZ_tabComande WHERE idTavolo = 6002 AND idArticolo = 6000")) = 1, "boxes: " & String.Join(" | ", boxes))
         Assert.Equal(3.0, CDbl(Handheld.ServerScalar("SELECT Qta FROM PIZ_tabComande WHERE idTavolo = 6002 AND idArticolo = 6000")))
+    End Sub
+
+    ''' <summary>The order screen for the free table V2, as the workflow opens it; script runs once it shows.</summary>
+    Private Function OnTableV2(ByVal script As Action(Of FormComanda)) As List(Of String)
+        Due_NavigationHandler.IdSala = Handheld.IdSala
+        Due_NavigationHandler.IdTavolo = Handheld.IdTavoloLibero
+        Return Handheld.Drive(Of FormComanda)(AddressOf Due_NavigationHandler.OpenComandaGui, script)
+    End Function
+
+    Private Function LocalRows(ByVal where As String) As Integer
+        Return CInt(Handheld.LocalScalar("SELECT COUNT(*) FROM PIZ_tabComande WHERE idTavolo = 6002 AND " & where))
+    End Function
+
+    <Fact>
+    Public Sub TheVariationsPanelListsTheTypesVariationsAndAddsTheOneTapped()
+        Dim aggiunte As Integer = -1
+        Dim boxes As List(Of String) = OnTableV2(
+            Sub(f)
+                Handheld.TapCategory(f, Handheld.IdCategoria)
+                Assert.True(CBool(Handheld.CallPrivate(f, "inserisciArticoloById", Handheld.IdMargherita)))
+                Handheld.SelectDish(f, Handheld.IdMargherita)
+                Handheld.Tap(Handheld.Ctl(f, "cmdVariazioni"))
+                Dim grid As Resco.Controls.SmartGrid.SmartGrid = CType(Handheld.Ctl(f, "grdVariazioni"), Resco.Controls.SmartGrid.SmartGrid)
+                Assert.Equal("bufala", grid.Cells(0, 0).Text)
+                grid.ActivateCell(0, 0)
+                Handheld.CallPrivate(f, "grdVariazioni_CellClick", grid, New Resco.Controls.SmartGrid.CellEventArgs(grid.SelectedCell))
+                Handheld.Tap(Handheld.Ctl(f, "cmdAggiungiVariazione"))
+                aggiunte = LocalRows("variazione = 1 AND idArticolo = 6001 AND Descrizione = '+bufala'")
+            End Sub)
+        Assert.True(aggiunte = 1, "boxes: " & String.Join(" | ", boxes))
+    End Sub
+
+    <Fact>
+    Public Sub TheCodeFramesDishButtonAddsTheDishOfTheTypedCode()
+        Dim righe As Integer = -1
+        Dim boxes As List(Of String) = OnTableV2(
+            Sub(f)
+                Handheld.TapCategory(f, Handheld.IdCategoria)
+                Handheld.MenuCommand(f, "MenuItem19").PerformClick()
+                Handheld.Ctl(f, "txtCodice").Text = "DIA6"
+                Handheld.Tap(Handheld.Ctl(f, "AggiungiPerCodiceBTN"))
+                Handheld.Ctl(f, "txtCodice").Text = "NOPE"
+                Handheld.Tap(Handheld.Ctl(f, "AggiungiPerCodiceBTN"))
+                Assert.Equal("", Handheld.Ctl(f, "txtCodice").Text)
+                righe = LocalRows("idArticolo = 6002")
+            End Sub)
+        Assert.True(righe = 1, "boxes: " & String.Join(" | ", boxes))
+        Assert.Equal({"Codice non valido"}, boxes)
+    End Sub
+
+    <Fact>
+    Public Sub ABillAskedForTheTablesOrderSendsItAsABillOfTheTill()
+        Dim boxes As List(Of String) = OnTableV2(
+            Sub(f)
+                Handheld.TapCategory(f, Handheld.IdCategoria)
+                Assert.True(CBool(Handheld.CallPrivate(f, "inserisciArticoloById", Handheld.IdMargherita)))
+                Handheld.MenuCommand(f, "MenuItem10").PerformClick()
+            End Sub)
+        Dim idComanda As Object = Handheld.ServerScalar("SELECT idComanda FROM PIZ_tabContiPDA WHERE idTavoloOrigine = 6002 AND idSalaOrigine = 6001")
+        Assert.True(idComanda IsNot Nothing, "boxes: " & String.Join(" | ", boxes))
+        Assert.Equal(1, CInt(Handheld.ServerScalar("SELECT hasRichiestaConto FROM PIZ_tabTavoli WHERE idTavolo = 6002")))
+        ' the order's row, as the split bill reads it
+        Assert.Equal(1, CInt(Handheld.ServerScalar("SELECT COUNT(*) FROM PIZ_tabComande WHERE idComanda = " & CInt(idComanda) & " AND idArticolo = 6001 AND isOmaggio = 0 AND nonFiscale = 0")))
     End Sub
 
 End Class
