@@ -383,10 +383,13 @@ Public Module Handheld
         Return shown
     End Function
 
+    ' a box answered on one tick may still be listed on the next: its text is read once, the answer repeated
+    Private ReadOnly answered As New HashSet(Of Form)
+
     Private Sub AnswerMessageBoxes(ByVal shown As List(Of String))
         For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().FullName.Contains("MessageBox")).ToList()
             Dim text As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-            shown.Add(If(text IsNot Nothing, CStr(text.GetValue(box)), box.Text))
+            If answered.Add(box) Then shown.Add(If(text IsNot Nothing, CStr(text.GetValue(box)), box.Text))
             Dim yes As Button = AllControls(box).OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes OrElse b.Text.Replace("&", "") = "Yes")
             If yes IsNot Nothing Then
                 yes.PerformClick()
