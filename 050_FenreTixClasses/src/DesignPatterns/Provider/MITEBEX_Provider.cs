@@ -560,6 +560,7 @@ namespace FenreTix.Classes.DesignPatterns.Provider
             {
                 MITEBEX_IItemHandler itemHandler = GetItem(code, identity);
                 item = itemHandler.DynamicReference;
+                item.FromXmlDom(xmlDocument);
             }
             else
             {
@@ -571,9 +572,9 @@ namespace FenreTix.Classes.DesignPatterns.Provider
                 if (requestedType == null)
                     return null;
                 item = GetNewItemInstanceFromType(requestedType, identity);
+                item.FromXmlDom(xmlDocument);
                 MITEBEX_IItemHandler itemHandler = new MITEBEX_ItemHandler(this, item, DefaultNewlyLoadedItemBehaviour, DefaultItemEvaluator);
             }
-            item.FromXmlDom(xmlDocument);
             item.SaveData(saveMode, identity);
             return item;
         }
