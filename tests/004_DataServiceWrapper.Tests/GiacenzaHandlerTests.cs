@@ -84,6 +84,17 @@ namespace DataServiceWrapper.Tests
         }
 
         [Fact]
+        public void AllWarehousesDeleteFirstReplacesTheStockOfEveryWarehouse()
+        {
+            var result = Handler().GetGiacenza(new List<int>(), false, true);
+
+            Assert.True(string.IsNullOrEmpty(result), result);
+            Assert.Equal(2L, Convert.ToInt64(Sql("SELECT COUNT(*) FROM tabGiacenze WHERE IdMagazzino = 1")));
+            Assert.Equal(5.0, Convert.ToDouble(Sql("SELECT Giacenza FROM tabGiacenze WHERE IdMagazzino = 1 AND Barcode = '800000000001'")));
+            Assert.Equal(3.0, Convert.ToDouble(Sql("SELECT Giacenza FROM tabGiacenze WHERE IdMagazzino = 2")));
+        }
+
+        [Fact]
         public void WrongPasswordGivesAnErrorAndLeavesTheStock()
         {
             var result = Handler("wrong").GetGiacenza(new List<int> { 1 }, false, false);

@@ -93,7 +93,7 @@ namespace Due.OrderMan.Max.Tests
 
         // On the order's main screen the waiter adds two dishes from the category lists (one twice), a variation to the
         // first (its row touched, then a variation category and a variation picked) and sends the order: rows and
-        // variation are on the screen and in the database, the total counts them, the print request goes out.
+        // variation are on the screen with their prices and in the database, the total counts them, the print request goes out.
         [Fact]
         public void TwoDishesWithAVariationAreAddedAndTheOrderIsSent()
         {
@@ -112,9 +112,11 @@ namespace Due.OrderMan.Max.Tests
             _s.PickFromList(serial, "Pecorino", 1, LIST_CLOSING_REASONS.ELB_CloseWithEnter);
             _s.AddDish(serial, "Primi", "Amatriciana", 1);
 
-            Assert.Contains("2x Carb", hh.ScreenText);
-            Assert.Contains("1x Amat", hh.ScreenText);
-            Assert.Contains("+Pecorino", hh.ScreenText);
+            // prices are shown from the start: a row's unit price stands after it on its line
+            ScreenText carbonara = hh.Texts.Last(t => t.Text.StartsWith("2x C"));
+            Assert.Equal("9,00", hh.Texts.Last(t => t.Y == carbonara.Y && t.X > carbonara.X).Text);
+            Assert.Contains("1x A", hh.ScreenText);
+            Assert.Contains("+Pe", hh.ScreenText);
             Assert.Equal("Totale 28,50 \u20ac", hh.Texts.Last(t => t.Text.StartsWith("Totale")).Text);
             Assert.Equal("+Pecorino", _s.Scalar("SELECT v.descrizione FROM PIZ_tabVariazioniRigheComanda v JOIN PIZ_tabRigheComanda r ON r.idRiga = v.idRiga JOIN PIZ_tabComande c ON c.idComanda = r.idComanda WHERE c.idTavolo = 10001 AND r.idPietanza = 10001"));
             Assert.Equal(2L, System.Convert.ToInt64(_s.Scalar("SELECT COUNT(*) FROM PIZ_tabRigheComanda r JOIN PIZ_tabComande c ON c.idComanda = r.idComanda WHERE c.idTavolo = 10001")));

@@ -472,6 +472,9 @@ namespace DataServiceWrapper.Handlers
                     IRestResponse restResponse = restClient.Execute(restRequestData);
                     TechEntities.OData ODataResult = JsonConvert.DeserializeObject<TechEntities.OData>(restResponse.Content);
                     giacenze = ODataResult.Value;
+                    if (cancellaByMagazzino)
+                        foreach (int magID in giacenze.Select(g => g.IdMagazzino.Value).Distinct())
+                            DeleteGiacenzaByIDMagazzino(magID);
                 }
                 // altrimenti filtro le giacenze per l'ID del magazzino specificato
                 else
@@ -496,7 +499,7 @@ namespace DataServiceWrapper.Handlers
                 }
                 else
                 {
-                    foreach (int magID in listaMagazziniByID)
+                    foreach (int magID in giacenze.Select(g => g.IdMagazzino.Value).Distinct())
                     {
                         retVal += SaveGiacenzaToDB(giacenze, saltaBarcodeInesistenti, magID);
                     }
@@ -534,18 +537,18 @@ namespace DataServiceWrapper.Handlers
                 RestClient restClient = new RestClient(URL);
                 restClient.Authenticator = new HttpBasicAuthenticator(userWS, pwdWS);
 
+                List<tabGiacenze> giacenze = new List<tabGiacenze>();
                 // se non viene valorizzato l'ID del magazzino recupero le giacenze di tutti i magazzini
                 if (listaMagazziniByID == null || listaMagazziniByID.Count == 0)
                 {
                     RestRequest restRequestData = new RestRequest("tabGiacenze", Method.GET);
                     IRestResponse restResponse = restClient.Execute(restRequestData);
                     TechEntities.OData ODataResult = JsonConvert.DeserializeObject<TechEntities.OData>(restResponse.Content);
-                    List<tabGiacenze> giacenze = ODataResult.Value;
+                    giacenze = ODataResult.Value;
                 }
                 // altrimenti filtro le giacenze per l'ID del magazzino specificato
                 else
                 {
-                    List<tabGiacenze> giacenze = new List<tabGiacenze>();
                     String filter = "tabGiacenze?$filter=IdMagazzino ne ";
                     foreach (int id in listaMagazziniByID)
                     {
@@ -557,18 +560,18 @@ namespace DataServiceWrapper.Handlers
                     IRestResponse restResponse = restClient.Execute(restRequestData);
                     TechEntities.OData ODataResult = JsonConvert.DeserializeObject<TechEntities.OData>(restResponse.Content);
                     giacenze.AddRange(ODataResult.Value);
-                    if (cancellaByMagazzino)
+                }
+                if (cancellaByMagazzino)
+                {
+                    foreach (int magID in giacenze.Select(g => g.IdMagazzino.Value).Distinct())
+                        DeleteGiacenzaByIDMagazzino(magID);
+                    retVal += SaveGiacenzaToDBInBulkMode(giacenze);
+                }
+                else
+                {
+                    foreach (int magID in giacenze.Select(g => g.IdMagazzino.Value).Distinct())
                     {
-                        foreach (int magID in giacenze.Select(g => g.IdMagazzino.Value).Distinct())
-                            DeleteGiacenzaByIDMagazzino(magID);
-                        retVal += SaveGiacenzaToDBInBulkMode(giacenze);
-                    }
-                    else
-                    {
-                        foreach (int magID in giacenze.Select(g => g.IdMagazzino.Value).Distinct())
-                        {
-                            retVal += SaveGiacenzaToDB(giacenze, saltaBarcodeInesistenti, magID);
-                        }
+                        retVal += SaveGiacenzaToDB(giacenze, saltaBarcodeInesistenti, magID);
                     }
                 }
             }

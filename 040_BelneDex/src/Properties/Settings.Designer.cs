@@ -194,12 +194,12 @@ namespace BelneDex.Properties {
 
         [global::System.Configuration.UserScopedSettingAttribute()]
         [global::System.Configuration.DefaultSettingValueAttribute("True")]
-        public string Due_OrderMan_Core_Due_OrderManDevice_IsPricesVisible {
+        public string Due_OrderMan_Max_Implementors_Due_OrderManManagerMax_IsPricesVisible {
             get {
-                return ((string)(this["Due_OrderMan_Core_Due_OrderManDevice_IsPricesVisible"]));
+                return ((string)(this["Due_OrderMan_Max_Implementors_Due_OrderManManagerMax_IsPricesVisible"]));
             }
             set {
-                this["Due_OrderMan_Core_Due_OrderManDevice_IsPricesVisible"] = value;
+                this["Due_OrderMan_Max_Implementors_Due_OrderManManagerMax_IsPricesVisible"] = value;
             }
         }
 
