@@ -204,8 +204,8 @@ Partial Public Class FormComanda
     End Sub
 
     ''' <summary>
-    ''' Resets the screen for the table set through IdSala/IdTavolo. The order itself is loaded
-    ''' by TimerApertura once the screen shows.
+    ''' Resets the screen for the table set through IdSala/IdTavolo and reads the table's order
+    ''' (rows, id, total); TimerApertura shows it once the screen shows.
     ''' </summary>
     Public Sub Initialize()
         _isFirstActivation = True
@@ -239,8 +239,7 @@ Partial Public Class FormComanda
         _vettArticoliSaved = New List(Of Pietanza)
         ReDim _chiaviPulsantiPreferiti(15)
         ReDim _chiaviStilePulsantiPreferiti(15)
-        If _comandaDS IsNot Nothing Then _comandaDS.Dispose()
-        _comandaDS = New Due_Comanda
+        FillDatagrid(False, _idtavolo, _idsala, False, True, False)
 
         _idListinoTavolo = Due_OrderManDAL.getIdListinoTavolo(_idtavolo)
 

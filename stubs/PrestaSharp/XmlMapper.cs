@@ -1,7 +1,7 @@
 // Stand-in for the PrestaSharp shop client library: maps its entities to and from the shop web service's XML.
 // Each public field or property becomes an element of the same name, in declaration order; a list of localized
 // texts becomes <language id="..">text</language> items, a list of other entities becomes items named after
-// their class; an empty element reads as null.
+// their class; a null member is left out, and an empty element reads as null.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -51,10 +51,10 @@ namespace PrestaSharp
             {
                 var type = MemberType(m);
                 var value = GetValue(m, entity);
-                if (IsSimple(type))
-                    element.Add(new XElement(m.Name, ToText(value)));
-                else if (value == null)
+                if (value == null)
                     continue;
+                else if (IsSimple(type))
+                    element.Add(new XElement(m.Name, ToText(value)));
                 else if (value is IList)
                 {
                     var list = new XElement(m.Name);

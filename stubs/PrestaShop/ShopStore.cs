@@ -36,9 +36,30 @@ namespace PrestaShopStandIn
             { "product_options", new[] { "name", "public_name" } }, { "product_option_values", new[] { "name" } }, { "carriers", new[] { "delay" } }
         };
 
-        /// <summary>The order in which the shop lists the fields of a resource (the fields it has not listed come before associations).</summary>
+        /// <summary>The fields the shop keeps of a resource, in the order it lists them (it keeps no other field).</summary>
         private static readonly Dictionary<string, string[]> fieldOrder = new Dictionary<string, string[]>
         {
+            { "products", ("id id_manufacturer id_supplier id_category_default new cache_default_attribute id_default_image id_default_combination " +
+                "id_tax_rules_group position_in_category manufacturer_name quantity type id_shop_default reference supplier_reference location width " +
+                "height depth weight quantity_discount ean13 isbn upc mpn cache_is_pack cache_has_attachments is_virtual state additional_delivery_times " +
+                "delivery_in_stock delivery_out_stock on_sale online_only ecotax minimal_quantity low_stock_threshold low_stock_alert price " +
+                "wholesale_price unity unit_price_ratio additional_shipping_cost customizable text_fields uploadable_files active redirect_type " +
+                "id_type_redirected available_for_order available_date show_condition condition show_price indexed visibility " +
+                "advanced_stock_management date_add date_upd pack_stock_type meta_description meta_keywords meta_title link_rewrite name description " +
+                "description_short available_now available_later associations").Split(' ') },
+            { "categories", ("id id_parent level_depth nb_products_recursive active id_shop_default is_root_category position date_add date_upd " +
+                "name link_rewrite description meta_title meta_description meta_keywords associations").Split(' ') },
+            { "customers", ("id id_default_group id_lang newsletter_date_add ip_registration_newsletter last_passwd_gen secure_key deleted passwd " +
+                "lastname firstname email id_gender birthday newsletter optin website company siret ape outstanding_allow_amount show_public_prices " +
+                "id_risk max_payment_days active note is_guest id_shop id_shop_group date_add date_upd reset_password_token reset_password_validity " +
+                "associations").Split(' ') },
+            { "addresses", ("id id_customer id_manufacturer id_supplier id_warehouse id_country id_state alias company lastname firstname vat_number " +
+                "address1 address2 postcode city other phone phone_mobile dni deleted date_add date_upd").Split(' ') },
+            { "manufacturers", ("id active link_rewrite name date_add date_upd description short_description meta_title meta_description " +
+                "meta_keywords associations").Split(' ') },
+            { "combinations", ("id id_product location ean13 isbn upc mpn quantity reference supplier_reference wholesale_price price ecotax weight " +
+                "unit_price_impact minimal_quantity low_stock_threshold low_stock_alert default_on available_date associations").Split(' ') },
+            { "stock_availables", "id id_product id_product_attribute id_shop id_shop_group quantity depends_on_stock out_of_stock location".Split(' ') },
             { "orders", ("id id_address_delivery id_address_invoice id_cart id_currency id_lang id_customer id_carrier current_state module invoice_number " +
                 "invoice_date delivery_number delivery_date valid date_add date_upd shipping_number note id_shop_group id_shop secure_key payment recyclable gift " +
                 "gift_message mobile_theme total_discounts total_discounts_tax_incl total_discounts_tax_excl total_paid total_paid_tax_incl total_paid_tax_excl " +
@@ -49,7 +70,7 @@ namespace PrestaShopStandIn
                 "product_quantity_return product_quantity_refunded product_price reduction_percent reduction_amount reduction_amount_tax_incl " +
                 "reduction_amount_tax_excl product_quantity_discount product_ean13 product_isbn product_upc product_mpn product_reference " +
                 "product_supplier_reference product_weight tax_computation_method id_tax_rules_group ecotax ecotax_tax_rate download_nb unit_price_tax_incl " +
-                "unit_price_tax_excl total_price_tax_incl total_price_tax_excl associations").Split(' ') }
+                "unit_price_tax_excl total_price_tax_incl total_price_tax_excl purchase_supplier_price original_product_price original_wholesale_price associations").Split(' ') }
         };
 
         private readonly Dictionary<string, SortedDictionary<long, XElement>> data = new Dictionary<string, SortedDictionary<long, XElement>>();
@@ -165,9 +186,10 @@ namespace PrestaShopStandIn
             var id = table.Count == 0 ? 1 : table.Keys.Max() + 1;
             SetValue(entity, "id", id.ToString(CultureInfo.InvariantCulture));
             var now = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture);
-            if (resource == "orders")
+            string[] fields;
+            if (fieldOrder.TryGetValue(resource, out fields) && fields.Contains("date_add"))
             {
-                // an order always carries when it was placed and last changed
+                // the shop records when a record was added and last changed
                 if (entity.Element("date_add") == null)
                     entity.Add(new XElement("date_add"));
                 if (entity.Element("date_upd") == null)
@@ -207,15 +229,12 @@ namespace PrestaShopStandIn
                 entity.Elements("level_depth").Remove();
                 (entity.Element("id_parent") ?? entity.Element("id")).AddAfterSelf(new XElement("level_depth", parent == null ? 0 : int.Parse(Value(parent, "level_depth"), CultureInfo.InvariantCulture) + 1));
             }
+            // a product's condition is new unless it is given
+            if (resource == "products" && entity.Element("condition") == null)
+                entity.Add(new XElement("condition", "new"));
             if (fieldOrder.TryGetValue(resource, out fields))
             {
-                var last = Array.IndexOf(fields, "associations");
-                Func<XElement, double> place = e =>
-                {
-                    var i = Array.IndexOf(fields, e.Name.LocalName);
-                    return i >= 0 ? i : last - 0.5;
-                };
-                var children = entity.Elements().OrderBy(place).ToList();
+                var children = entity.Elements().Where(e => fields.Contains(e.Name.LocalName)).OrderBy(e => Array.IndexOf(fields, e.Name.LocalName)).ToList();
                 entity.RemoveNodes();
                 entity.Add(children);
             }
@@ -271,10 +290,10 @@ namespace PrestaShopStandIn
             var old = Get(resource, id);
             if (old == null)
                 return null;
-            if (entity.Element("date_add") != null && string.IsNullOrEmpty(entity.Element("date_add").Value) && old.Element("date_add") != null)
-                entity.Element("date_add").Value = old.Element("date_add").Value;
-            if (entity.Element("date_upd") != null)
-                entity.Element("date_upd").Value = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture);
+            if (string.IsNullOrEmpty(Value(entity, "date_add")) && old.Element("date_add") != null)
+                SetValue(entity, "date_add", old.Element("date_add").Value);
+            if (entity.Element("date_upd") != null || old.Element("date_upd") != null)
+                SetValue(entity, "date_upd", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture));
             // a product's cover stays its cover unless the update names another picture
             if (resource == "products" && string.IsNullOrEmpty(Value(entity, "id_default_image")) && !string.IsNullOrEmpty(Value(old, "id_default_image")))
                 SetValue(entity, "id_default_image", Value(old, "id_default_image"));
@@ -421,7 +440,10 @@ namespace PrestaShopStandIn
             {
                 var product = Get("products", owner);
                 if (string.IsNullOrEmpty(Value(product, "id_default_image")) || Value(product, "id_default_image") == "0")
+                {
                     SetValue(product, "id_default_image", id.ToString(CultureInfo.InvariantCulture));
+                    Shape("products", product);
+                }
             }
             return id;
         }

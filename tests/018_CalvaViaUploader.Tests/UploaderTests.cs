@@ -6,6 +6,7 @@ using System.Linq;
 using System.Net;
 using System.Text;
 using PrestaShopStandIn;
+using Prestashop.Net.Api.Dal;
 using Xunit;
 
 namespace CalvaViaUploader.Tests
@@ -104,6 +105,11 @@ namespace CalvaViaUploader.Tests
             Assert.Contains("<quantity>12</quantity>", Shop("stock_availables?display=full&filter[id_product]=1"));
             Assert.Equal(1L, Convert.ToInt64(Sql("SELECT RemoteKey FROM AssociationKey WHERE Entity = 'articoli' AND LocalKey = 100")));
             Assert.Equal(1L, Convert.ToInt64(Sql("SELECT COUNT(*) FROM tabWeb_Aggiornamenti WHERE Processato = 1 AND errore IS NULL")));
+            // both read back through 056 as the shop lists them
+            Assert.Equal("Pagnotta integrale", new ProductDal(shop.BaseUrl, Key).GetById(1).Name.Value);
+            var pane = new CategoryDal(shop.BaseUrl, Key).Get().Single().Categories.Single().Categories.Single();
+            Assert.Equal("Pane", pane.Name.Value);
+            Assert.Equal("Pane fresco", pane.Description.Value);
         }
 
         [Fact]
@@ -156,6 +162,7 @@ namespace CalvaViaUploader.Tests
             var customer = shop.Store.Get("customers", 1);
             Assert.Equal("mario.rossi@example.com", ShopStore.Value(customer, "email"));
             Assert.Equal("Rossi", ShopStore.Value(customer, "lastname"));
+            Assert.Equal("1", ShopStore.Value(customer, "id_gender"));
             Assert.Null(shop.Store.Get("customers", 2));
             Assert.Contains("email non valida", (string)Sql("SELECT descrizioneErrore FROM tabWeb_Aggiornamenti WHERE Codice1 = '" + anna + "'"));
             Assert.Equal(2L, Convert.ToInt64(Sql("SELECT numeroAggiornamentiProcessati FROM tabWeb_BatchAggiornamenti")));

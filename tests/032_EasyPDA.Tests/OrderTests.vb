@@ -15,19 +15,7 @@ Public Class OrderTests
     <Fact>
     Public Sub AnOrderTakenAtATableChosenInItsRoomReachesTheServerWithItsPrintRequest()
         ' the room screen: room Veranda, table V1, "Accedi"
-        Due_NavigationWorkFlow.State = Due_NavigationState.SelezioneTavolo
-        Dim roomBoxes As List(Of String) = Handheld.Drive(Of frmSelezioneTavolo)(
-            AddressOf Due_NavigationHandler.OpenSelezioneTavoloGUI,
-            Sub(t)
-                Dim grdSale As Resco.Controls.SmartGrid.SmartGrid = CType(Handheld.Ctl(t, "grdSale"), Resco.Controls.SmartGrid.SmartGrid)
-                grdSale.ActivateCell(0, Array.IndexOf(CType(Handheld.GetField(t, "sale"), Integer()), Handheld.IdSala))
-                Handheld.CallPrivate(t, "grdSale_CellClick", grdSale, Nothing)
-                Dim pulsante As Integer = Array.IndexOf(CType(Handheld.GetField(t, "_Tavoli"), Integer()), Handheld.IdTavolo)
-                Dim colonne As Integer = CInt(Handheld.GetField(t, "numeroPulsantiTavolo"))
-                CType(Handheld.Ctl(t, "grdTavoli"), Resco.Controls.SmartGrid.SmartGrid).ActivateCell(pulsante \ colonne, pulsante Mod colonne)
-                Handheld.Tap(Handheld.Ctl(t, "AccediTavoloBT"))
-            End Sub)
-        Assert.Empty(roomBoxes)
+        Assert.Empty(EnterFromRoom(Handheld.IdTavolo))
         Assert.Equal(Due_NavigationState.Comanda, Due_NavigationWorkFlow.State)
         Assert.Equal(Handheld.IdTavolo, Due_NavigationHandler.IdTavolo)
         Assert.Equal(Handheld.IdSala, Due_NavigationHandler.IdSala)
@@ -66,6 +54,22 @@ Public Class OrderTests
         Assert.True(CInt(Handheld.ServerScalar("SELECT COUNT(*) FROM piz_Messaggi WHERE idTavolo = 6001 AND idSala = 6001 AND TipoMessaggio = 'STAMPACONF'")) = 1)
         Assert.Equal(0, CInt(Handheld.ServerScalar("SELECT OnWorking FROM PIZ_tabTavoli WHERE idTavolo = 6001")))
     End Sub
+
+    ''' <summary>The room screen as the workflow opens it: room Veranda, the table's button, "Accedi".</summary>
+    Private Function EnterFromRoom(ByVal idTavolo As Integer) As List(Of String)
+        Due_NavigationWorkFlow.State = Due_NavigationState.SelezioneTavolo
+        Return Handheld.Drive(Of frmSelezioneTavolo)(
+            AddressOf Due_NavigationHandler.OpenSelezioneTavoloGUI,
+            Sub(t)
+                Dim grdSale As Resco.Controls.SmartGrid.SmartGrid = CType(Handheld.Ctl(t, "grdSale"), Resco.Controls.SmartGrid.SmartGrid)
+                grdSale.ActivateCell(0, Array.IndexOf(CType(Handheld.GetField(t, "sale"), Integer()), Handheld.IdSala))
+                Handheld.CallPrivate(t, "grdSale_CellClick", grdSale, Nothing)
+                Dim pulsante As Integer = Array.IndexOf(CType(Handheld.GetField(t, "_Tavoli"), Integer()), idTavolo)
+                Dim colonne As Integer = CInt(Handheld.GetField(t, "numeroPulsantiTavolo"))
+                CType(Handheld.Ctl(t, "grdTavoli"), Resco.Controls.SmartGrid.SmartGrid).ActivateCell(pulsante \ colonne, pulsante Mod colonne)
+                Handheld.Tap(Handheld.Ctl(t, "AccediTavoloBT"))
+            End Sub)
+    End Function
 
     <Fact>
     Public Sub CoversEnteredForTheTableAreSavedInItsOrder()
@@ -140,17 +144,21 @@ Public Class OrderTests
 
     <Fact>
     Public Sub ABillAskedForTheTablesOrderSendsItAsABillOfTheTill()
-        Dim boxes As List(Of String) = OnTableV2(
-            Sub(f)
-                Handheld.TapCategory(f, Handheld.IdCategoria)
-                Assert.True(CBool(Handheld.CallPrivate(f, "inserisciArticoloById", Handheld.IdMargherita)))
-                Handheld.MenuCommand(f, "MenuItem10").PerformClick()
-            End Sub)
+        ' table V2 holds a printed order on the server; V1 is empty
+        Handheld.ExecuteOnServer("UPDATE PIZ_tabTavoli SET stato = 2 WHERE idTavolo = 6002;" &
+            "INSERT INTO PIZ_tabComande (id, idComanda, idTavolo, idSala, Riga, Ordinamento, idArticolo, Cat, Descrizione, Qta, Prezzo, Totale, Stampa, Eliminato, variazione, nonFiscale, bloccata, isOmaggio) VALUES (600021, 60021, 6002, 6001, 1, 1000, 6001, 6001, 'Margherita V', 1, 5, 5, 1, 0, 0, 0, 0, 0);" &
+            "INSERT INTO PIZ_tabComande (id, idComanda, idTavolo, idSala, Riga, Ordinamento, idArticolo, Cat, Descrizione, Qta, Prezzo, Totale, Stampa, Eliminato, variazione, nonFiscale, bloccata, isOmaggio) VALUES (600022, 60021, 6002, 6001, 2, 2000, 6002, 6001, 'Diavola V', 1, 5, 5, 1, 0, 0, 0, 0, 0)")
+        ' each table entered from the room screen, the bill asked for at once
+        Dim askAtOnce As Action(Of FormComanda) = Sub(f) Handheld.MenuCommand(f, "MenuItem10").PerformClick()
+        EnterFromRoom(Handheld.IdTavolo)
+        Assert.Equal({"Impossibile richiedere il conto. Comanda vuota."}, Handheld.Drive(Of FormComanda)(AddressOf Due_NavigationHandler.OpenComandaGui, askAtOnce))
+        EnterFromRoom(Handheld.IdTavoloLibero)
+        Dim boxes As List(Of String) = Handheld.Drive(Of FormComanda)(AddressOf Due_NavigationHandler.OpenComandaGui, askAtOnce)
         Dim idComanda As Object = Handheld.ServerScalar("SELECT idComanda FROM PIZ_tabContiPDA WHERE idTavoloOrigine = 6002 AND idSalaOrigine = 6001")
         Assert.True(idComanda IsNot Nothing, "boxes: " & String.Join(" | ", boxes))
         Assert.Equal(1, CInt(Handheld.ServerScalar("SELECT hasRichiestaConto FROM PIZ_tabTavoli WHERE idTavolo = 6002")))
-        ' the order's row, as the split bill reads it
-        Assert.Equal(1, CInt(Handheld.ServerScalar("SELECT COUNT(*) FROM PIZ_tabComande WHERE idComanda = " & CInt(idComanda) & " AND idArticolo = 6001 AND isOmaggio = 0 AND nonFiscale = 0")))
+        ' the order's rows, as the split bill reads them
+        Assert.Equal(2, CInt(Handheld.ServerScalar("SELECT COUNT(*) FROM PIZ_tabComande WHERE idComanda = " & CInt(idComanda) & " AND isOmaggio = 0 AND nonFiscale = 0")))
     End Sub
 
 End Class

@@ -38,10 +38,11 @@ namespace Prestashop.Net.Api.Tests
         [Fact]
         public void CustomerIsReadBackWithItsDates()
         {
-            shop.Store.Add("customers", System.Xml.Linq.XElement.Parse("<customer><id/><lastname>Rossi</lastname><firstname>Mario</firstname><email>mario.rossi@example.com</email><birthday>1980-05-17</birthday><date_add/><date_upd/></customer>"));
+            shop.Store.Add("customers", System.Xml.Linq.XElement.Parse("<customer><id/><firstname>Mario</firstname><lastname>Rossi</lastname><email>mario.rossi@example.com</email><birthday>1980-05-17</birthday><date_add/><date_upd/></customer>"));
 
             var customer = new CustomerDal(shop.BaseUrl, Key).Get(1);
 
+            Assert.Equal("Rossi", customer.LastName);
             Assert.Equal("mario.rossi@example.com", customer.Email);
             Assert.Equal(new DateTime(1980, 5, 17), customer.Birthday);
         }

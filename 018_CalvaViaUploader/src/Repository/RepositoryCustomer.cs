@@ -61,6 +61,7 @@ namespace CalvaViaUploader.Repository
                             }
 
                             customer = new Customer();
+                            customer.GenderId = sesso.GetValueOrDefault();
 
                             if (reader["DataNascita"] != null && !DBNull.Value.Equals(reader["DataNascita"]))
                             {

@@ -125,21 +125,21 @@ namespace Prestashop.Net.Api.Model
         /// Gets or sets a description of this category.
         /// </summary>
         /// <value>The description.</value>
-        [DataMember(Name = "description", Order = 10)]
+        [DataMember(Name = "description", Order = 7)]
         public LocalizedString Description { get; set; }
 
         /// <summary>
         /// Gets or sets the internal value of the addition date.
         /// </summary>
         /// <value>The internal addition date.</value>
-        [DataMember(Name = "date_add", Order = 11)]
+        [DataMember(Name = "date_add", Order = 4)]
         private string InternalAdditionDate { get; set; }
 
         /// <summary>
         /// Gets or sets the internal value of the last update
         /// </summary>
         /// <value>The internal last update.</value>
-        [DataMember(Name = "date_upd", Order = 12)]
+        [DataMember(Name = "date_upd", Order = 4)]
         private string InternalUpdateDate { get; set; }
 
         /// <summary>
