@@ -1,17 +1,24 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
 using System.Text;
+using System.Text.RegularExpressions;
 using Microsoft.Win32;
 
 namespace CalteRel
 {
     /// <summary>
-    /// Legge dal registro la cartella di installazione e le stringhe di connessione e ne salva una copia (.reg)
+    /// Legge dal registro la cartella di installazione e le stringhe di connessione e ne salva una copia (.reg);
+    /// nel ripristino rilegge la copia, la rimette nel registro e allinea le stringhe ai database ripristinati
     /// </summary>
     class DUE_ReadRegitry
     {
         private const string _keyDue = @"Software\SELVARIO\DUE";
         private const string _keyEasyPos = @"Software\SELVARIO\EasyPOS";
+        private const string _hkcu = @"HKEY_CURRENT_USER\";
+
+        // chiavi e valori letti dal file .reg, la prima e' la chiave del programma
+        private List<KeyValuePair<string, Dictionary<string, object>>> _regKeys = new List<KeyValuePair<string, Dictionary<string, object>>>();
 
         public string InstallDirectory { get; private set; }
         public string ConnectionDB { get; private set; }
@@ -58,6 +65,116 @@ namespace CalteRel
             {
                 DUE_Log.savelog(String.Format("Errore registry backup: \n\r{0}", ex));
             }
+        }
+
+        /// <summary>
+        /// Legge il file .reg del backup: la cartella di installazione e le stringhe di connessione
+        /// </summary>
+        /// <param name="_regFile">file .reg salvato da save_Registry</param>
+        public void read_RegFile(string _regFile)
+        {
+            try
+            {
+                Dictionary<string, object> values = null;
+                foreach (string line in File.ReadAllLines(_regFile))
+                {
+                    if (line.StartsWith("[") && line.EndsWith("]"))
+                    {
+                        values = new Dictionary<string, object>();
+                        _regKeys.Add(new KeyValuePair<string, Dictionary<string, object>>(line.Substring(1, line.Length - 2).Substring(_hkcu.Length), values));
+                    }
+                    else if (values != null && (line.StartsWith("@=") || line.StartsWith("\"")))
+                    {
+                        int i = 0;
+                        string name = line.StartsWith("@=") ? "" : unescape(line, ref i);
+                        string data = line.Substring(i + 2);
+                        if (data.StartsWith("\""))
+                        {
+                            i = 0;
+                            values[name] = unescape(data, ref i);
+                        }
+                        else if (data.StartsWith("dword:"))
+                            values[name] = Convert.ToInt32(data.Substring(6), 16);
+                        else if (data.StartsWith("hex:"))
+                            values[name] = data.Length == 4 ? new byte[0] : Array.ConvertAll(data.Substring(4).Split(','), b => Convert.ToByte(b, 16));
+                    }
+                }
+                Dictionary<string, object> program = _regKeys[0].Value;
+                InstallDirectory = program.ContainsKey("InstallDirectory") ? Convert.ToString(program["InstallDirectory"]) : "";
+                ConnectionDB = program.ContainsKey("ConnectionDB") ? Convert.ToString(program["ConnectionDB"]) : "";
+                connectionPOS = program.ContainsKey("ConnectionPOS") ? Convert.ToString(program["ConnectionPOS"]) : "";
+            }
+            catch (Exception ex)
+            {
+                DUE_Log.savelog(String.Format("Errore lettura file reg: \n\r{0}", ex));
+            }
+        }
+
+        /// <summary>
+        /// Rimette nel registro le chiavi lette dal file .reg
+        /// </summary>
+        public void restore_Registry()
+        {
+            DUE_Log.savelog("Start registry restore");
+            try
+            {
+                foreach (KeyValuePair<string, Dictionary<string, object>> regKey in _regKeys)
+                    using (RegistryKey key = Registry.CurrentUser.CreateSubKey(regKey.Key))
+                        foreach (KeyValuePair<string, object> value in regKey.Value)
+                            key.SetValue(value.Key, value.Value);
+                DUE_Log.savelog("End registry restore");
+            }
+            catch (Exception ex)
+            {
+                DUE_Log.savelog(String.Format("Errore registry restore: \n\r{0}", ex));
+            }
+        }
+
+        /// <summary>
+        /// Allinea il registro ai database ripristinati: le stringhe di connessione puntano al database ripristinato
+        /// </summary>
+        /// <param name="_restoredDB">nome del database salvato -> nome del database ripristinato</param>
+        public void allign_Registry(Dictionary<string, string> _restoredDB)
+        {
+            DUE_Log.savelog("Start registry allign");
+            try
+            {
+                using (RegistryKey key = Registry.CurrentUser.CreateSubKey(_regKeys[0].Key))
+                {
+                    foreach (string name in new[] { "ConnectionDB", "ConnectionPOS" })
+                    {
+                        string connection = Convert.ToString(key.GetValue(name, ""));
+                        string restored;
+                        if (connection != "" && _restoredDB.TryGetValue(databaseOf(connection), out restored))
+                            key.SetValue(name, _catalog.Replace(connection, "${key}" + restored));
+                    }
+                    ConnectionDB = Convert.ToString(key.GetValue("ConnectionDB", ""));
+                    connectionPOS = Convert.ToString(key.GetValue("ConnectionPOS", ""));
+                }
+                DUE_Log.savelog("End registry allign");
+            }
+            catch (Exception ex)
+            {
+                DUE_Log.savelog(String.Format("Errore registry allign: \n\r{0}", ex));
+            }
+        }
+
+        // il database di una stringa di connessione (Initial Catalog o Database)
+        private static readonly Regex _catalog = new Regex(@"(?<key>(^|;)\s*(Initial Catalog|Database)\s*=\s*)[^;]*", RegexOptions.IgnoreCase);
+
+        public static string databaseOf(string _connection)
+        {
+            Match m = _catalog.Match(_connection);
+            return m.Success ? m.Value.Substring(m.Groups["key"].Length).Trim() : "";
+        }
+
+        // il testo tra virgolette che comincia in _text[i], senza gli escape; i va sulla virgoletta di chiusura
+        private static string unescape(string _text, ref int i)
+        {
+            StringBuilder text = new StringBuilder();
+            for (i++; _text[i] != '"'; i++)
+                text.Append(_text[i] == '\\' ? _text[++i] : _text[i]);
+            return text.ToString();
         }
 
         private static void exportKey(StreamWriter w, RegistryKey key, string fullName)

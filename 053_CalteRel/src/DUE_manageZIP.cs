@@ -30,5 +30,27 @@ namespace CalteRel
                 DUE_Log.savelog(String.Format("Errore zip: \n\r{0}", ex));
             }
         }
+
+        /// <summary>
+        /// Estrae uno zip in una cartella
+        /// </summary>
+        /// <param name="_zipFile">file zip da estrarre</param>
+        /// <param name="_directory">cartella dove estrarlo</param>
+        public static void extractZip(string _zipFile, string _directory)
+        {
+            DUE_Log.savelog("Start unzip");
+            try
+            {
+                using (ZipFile zip = ZipFile.Read(_zipFile.Replace('\\', Path.DirectorySeparatorChar)))
+                {
+                    zip.ExtractAll(_directory.Replace('\\', Path.DirectorySeparatorChar), ExtractExistingFileAction.OverwriteSilently);
+                }
+                DUE_Log.savelog("End unzip");
+            }
+            catch (Exception ex)
+            {
+                DUE_Log.savelog(String.Format("Errore unzip: \n\r{0}", ex));
+            }
+        }
     }
 }

@@ -23,5 +23,23 @@ namespace CalteRel
                 DUE_Log.savelog(String.Format("Errore ini backup: \n\r{0}", ex));
             }
         }
+
+        /// <summary>
+        /// Rimette i file .ini del backup nella cartella di installazione
+        /// </summary>
+        public static void restoreIni(string _pathBackup, string _installDirectory)
+        {
+            DUE_Log.savelog("Start ini restore");
+            try
+            {
+                foreach (string file in Directory.GetFiles(_pathBackup + @"\INI", "*.ini"))
+                    saveFile.simpleSaveFile(file, _installDirectory);
+                DUE_Log.savelog("End ini restore");
+            }
+            catch (Exception ex)
+            {
+                DUE_Log.savelog(String.Format("Errore ini restore: \n\r{0}", ex));
+            }
+        }
     }
 }

@@ -1,7 +1,7 @@
 /*
  * The backup tool's window: it collects the software (RETAIL for DUE, EasyPOS), the workstation (Server or Client),
  * the customer, a file to attach and the destination folder, and opens waitForm for the backup; it sends a backup
- * zip through waitSend; it opens the restore window waitRestore.
+ * zip through waitSend; it restores the backup zip named in the same field through RestoreBgW and the window waitRestore.
  */
 using System;
 using System.Drawing;
@@ -41,7 +41,11 @@ namespace CalteRel
 
         private void BT_restore_Click(object sender, EventArgs e)
         {
-            new waitRestore().Show(this);
+            using (waitRestore wait = new waitRestore())
+            {
+                new RestoreBgW().executeRestoreBgW(TB_zip.Text, wait);
+                wait.ShowDialog(this);
+            }
         }
 
         private void InitializeComponent()

@@ -11,7 +11,7 @@ using Stubs.FtpServer;
 using Stubs.SmtpServer;
 using Xunit;
 
-// The backup and send windows as the tool's main window opens them, on an EasyPOS installation made here (registry
+// The backup, send and restore windows as the tool's main window opens them, on an EasyPOS installation made here (registry
 // key, files, a database on the SQL Server stand-in that CI starts: DUE_SQLSERVER), with the FTP and mail stand-ins
 // where the tool's settings point (127.0.0.1:2121 due/due, 127.0.0.1:2525). Run with MONO_IOMAP=all.
 public class BackupTests : IDisposable
@@ -129,6 +129,47 @@ public class BackupTests : IDisposable
         string message = File.ReadAllText(Directory.GetFiles(mail).Single());
         Assert.Contains("X-Receiver: assistenza@localhost", message);
         Assert.Contains("Subject: Backup " + name, message);
+    }
+
+    [Fact]
+    public void RipristinoRestoresTheBackupZipAndPointsTheRegistryAtTheRestoredDatabase()
+    {
+        string zipPath = Backup();
+        string server = Environment.GetEnvironmentVariable("DUE_SQLSERVER");
+        using (var conn = new SqlConnection("Data Source=" + server + ";Initial Catalog=" + database + ";User ID=sa;Password=sa"))
+        {
+            conn.Open();
+            new SqlCommand("UPDATE Coperti SET Nome = 'Tavolo 9' WHERE Id = 1", conn).ExecuteNonQuery();
+        }
+        File.Delete(Path.Combine(install, "EasyPOS.ini"));
+        Registry.CurrentUser.DeleteSubKeyTree(Key);
+
+        var main = new mainForm();
+        main.Controls["TB_zip"].Text = zipPath;
+        CheckBox[] boxes = null;
+        var click = new Timer { Interval = 200 };
+        click.Tick += (s, e) => { click.Stop(); ((Button)main.Controls["BT_restore"]).PerformClick(); main.Close(); };
+        var look = new Timer { Interval = 50 };
+        look.Tick += (s, e) => boxes = boxes ?? Application.OpenForms.OfType<waitRestore>().Select(f => f.Controls.OfType<CheckBox>().ToArray()).FirstOrDefault();
+        click.Start();
+        look.Start();
+        RunUntilClosed(main);
+        look.Dispose();
+
+        Assert.Equal(7, boxes.Count(b => b.Checked));
+        Assert.Equal("[Cassa]\r\nNumero=1\r\n", File.ReadAllText(Path.Combine(install, "EasyPOS.ini")));
+        using (RegistryKey key = Registry.CurrentUser.OpenSubKey(Key))
+        {
+            Assert.Equal(install + "\\", key.GetValue("InstallDirectory"));
+            Assert.Equal(3, key.GetValue("Licenze"));
+            string restored = database + "-" + DateTime.Now.ToString("ddMMyyyy");
+            Assert.Equal("Provider=SQLOLEDB;Data Source=" + server + ";Initial Catalog=" + restored + ";User ID=sa;Password=sa", key.GetValue("ConnectionDB"));
+            using (var conn = new SqlConnection(((string)key.GetValue("ConnectionDB")).Replace("Provider=SQLOLEDB;", "")))
+            {
+                conn.Open();
+                Assert.Equal("Tavolo 7", new SqlCommand("SELECT Nome FROM Coperti WHERE Id = 1", conn).ExecuteScalar());
+            }
+        }
     }
 }
 
