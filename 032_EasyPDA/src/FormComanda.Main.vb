@@ -261,14 +261,13 @@ Partial Public Class FormComanda
     End Sub
 
     ''' <summary>
-    ''' First activation of an opening: loads the categories and the table's order.
+    ''' First activation of an opening: loads the categories and shows the table's order that Initialize read.
     ''' </summary>
     Private Sub TimerApertura_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerApertura.Tick
         TimerApertura.Enabled = False
         Try
             CaricaCategorie()
 
-            FillDatagrid(False, _idtavolo, _idsala, False, True, False)
             If _comandaDS.Rows.Count > 0 Then
                 ' An order already on the table opens on its list.
                 MostraListaComanda()
