@@ -56,6 +56,20 @@ namespace DataServiceWrapper.Tests
             }
         }
 
+        string Rows(string where)
+        {
+            var text = "";
+            using (var connection = new SqlConnection(connectionString))
+            {
+                connection.Open();
+                using (var command = new SqlCommand("SELECT IdArticolo, IdMagazzino, Barcode, Giacenza FROM tabGiacenze " + where + " ORDER BY IdArticolo, IdMagazzino, Barcode", connection))
+                using (var reader = command.ExecuteReader())
+                    while (reader.Read())
+                        text += reader[0] + "/" + reader[1] + "/" + reader[2] + "=" + Convert.ToDouble(reader[3]).ToString(System.Globalization.CultureInfo.InvariantCulture) + " ";
+            }
+            return text;
+        }
+
         IGiacenzaHandler Handler(string password = "secret")
         {
             var configurator = new WrapperConfigurator();
@@ -92,6 +106,22 @@ namespace DataServiceWrapper.Tests
             Assert.Equal(2L, Convert.ToInt64(Sql("SELECT COUNT(*) FROM tabGiacenze WHERE IdMagazzino = 1")));
             Assert.Equal(5.0, Convert.ToDouble(Sql("SELECT Giacenza FROM tabGiacenze WHERE IdMagazzino = 1 AND Barcode = '800000000001'")));
             Assert.Equal(3.0, Convert.ToDouble(Sql("SELECT Giacenza FROM tabGiacenze WHERE IdMagazzino = 2")));
+        }
+
+        [Fact]
+        public void ArticlesUpdateModeKeepsOneRowPerArticleAndWarehouse()
+        {
+            foreach (var r in new[] { Row(1, "800000000201", 201, 21), Row(2, "800000000201", 201, 22), Row(3, "800000000201", 201, 23),
+                                      Row(1, "800000000202", 202, 12), Row(3, "800000000202", 202, 32) })
+                service.Sets["tabGiacenze"].Add(r);
+            Sql("INSERT INTO tabGiacenze (IdMagazzino, Barcode, IdArticolo, Giacenza) VALUES (4, '800000000201', 201, 40)");
+            const string expected = "201/1/800000000201=21 201/2/800000000201=22 201/3/800000000201=23 201/4/800000000201=40 202/1/800000000202=12 202/3/800000000202=32 ";
+
+            for (int run = 0; run < 2; run++)
+            {
+                Assert.Null(Handler().GetGiacenzaArticoli(new List<int> { 201, 202 }, false, false));
+                Assert.Equal(expected, Rows("WHERE IdArticolo IN (201, 202)"));
+            }
         }
 
         [Fact]

@@ -297,6 +297,9 @@ namespace DataServiceWrapper.Handlers
                     {
                         foreach (tabGiacenze giac in listaGiacenze)
                         {
+                            // solo le righe dell'articolo indicato
+                            if (giac.IdArticolo != artID)
+                                continue;
                             // salto il record se richiesto
                             if (saltaBarcodeInesistenti)
                             {
@@ -312,7 +315,7 @@ namespace DataServiceWrapper.Handlers
                             }
 
                             // controllo se l'articolo è già presente
-                            Int32? giacenzaID = IsProdottoPresenteByArticoloID(command, giac.Barcode, artID);
+                            Int32? giacenzaID = IsProdottoPresenteByArticoloID(command, giac.Barcode, artID, giac.IdMagazzino);
 
                             if (giacenzaID.HasValue)
                             {
@@ -371,14 +374,15 @@ namespace DataServiceWrapper.Handlers
             return retVal;
         }
 
-        private Int32? IsProdottoPresenteByArticoloID(SqlCommand command, String barcode, int artID)
+        private Int32? IsProdottoPresenteByArticoloID(SqlCommand command, String barcode, int artID, int? magID)
         {
             try
             {
                 command.CommandType = CommandType.Text;
-                command.CommandText = "select IdGiacenza from dbo.tabGiacenze where IdArticolo=" + artID  + " and BarCode=@Barcode";
+                command.CommandText = "select IdGiacenza from dbo.tabGiacenze where IdArticolo=" + artID  + " and BarCode=@Barcode and IdMagazzino=@IdMagazzino";
                 command.Parameters.Clear();
                 command.Parameters.AddWithValue("@Barcode", barcode ?? "");
+                command.Parameters.AddWithValue("@IdMagazzino", magID);
                 using (SqlDataReader reader = command.ExecuteReader())
                 {
                     if (reader.Read())
