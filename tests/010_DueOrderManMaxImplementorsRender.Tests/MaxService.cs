@@ -37,7 +37,7 @@ namespace Due.OrderMan.Max.Tests
 {
     // The table-service server as 040's App.OnStartup starts it, on the base-station stand-in (AxEldaTor.AxOman) and the
     // restaurant database EasyPOS of the SQL Server stand-in. Data: room 1001 "Sala" with tables 10001-10009 (S1-S9, S9 occupied), room 1002, user 1001 "Anna"
-    // with password 1234 (group 1001), dishes P10001-P10002 of category 1001 with the variation "Pecorino", production
+    // with password 1234 (group 1001), dishes P10001-P10004 of category 1001 with the variation "Pecorino", production
     // centre 1001 "Cucina".
     public sealed class MaxService : IDisposable
     {
@@ -146,6 +146,9 @@ namespace Due.OrderMan.Max.Tests
             Execute("INSERT INTO PIZ_tabCategorie (idCategoria, descrizione) VALUES (1001, 'Primi')");
             Execute("INSERT INTO PIZ_tabPietanze (idPietanza, idCategoria, codice, descrizione, prezzo) VALUES (10001, 1001, 'P10001', 'Carbonara', 9)");
             Execute("INSERT INTO PIZ_tabPietanze (idPietanza, idCategoria, codice, descrizione, prezzo) VALUES (10002, 1001, 'P10002', 'Amatriciana', 8.5)");
+            // dearer dishes: with prices, their rows leave no room for the name on the 10-character row
+            Execute("INSERT INTO PIZ_tabPietanze (idPietanza, idCategoria, codice, descrizione, prezzo) VALUES (10003, 1001, 'P10003', 'Fiorentina', 45)");
+            Execute("INSERT INTO PIZ_tabPietanze (idPietanza, idCategoria, codice, descrizione, prezzo) VALUES (10004, 1001, 'P10004', 'Menu degustazione', 120)");
             Execute("INSERT INTO PIZ_tabCentriProduzione (idCentro, descrizione) VALUES (1001, 'Cucina')");
             Execute("INSERT INTO PIZ_tabCategorieVariazioni (idCategoriaVariazioni, descrizione) VALUES (1001, 'Aggiunte')");
             Execute("INSERT INTO PIZ_tabVariazioni (idVariazione, idCategoriaVariazioni, codice, descrizione, prezzoA, prezzoB, prezzoC, prezzoDim) VALUES (10001, 1001, 'V10001', 'Pecorino', 1, 1, 1, 0)");

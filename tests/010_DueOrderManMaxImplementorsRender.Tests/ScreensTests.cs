@@ -92,8 +92,9 @@ namespace Due.OrderMan.Max.Tests
         }
 
         // On the order's main screen the waiter adds two dishes from the category lists (one twice), a variation to the
-        // first (its row touched, then a variation category and a variation picked) and sends the order: rows and
-        // variation are on the screen with their prices and in the database, the total counts them, the print request goes out.
+        // first (its row touched, then a variation category and a variation picked): the rows show name and course, and
+        // with "Prezzi" of the options their prices and the total. Then 10 of a 45,00 dish and one of 120,00 (rows with
+        // no room left for the name): rows and variation are in the database, and the handheld still sends the order and logs out.
         [Fact]
         public void TwoDishesWithAVariationAreAddedAndTheOrderIsSent()
         {
@@ -112,21 +113,31 @@ namespace Due.OrderMan.Max.Tests
             _s.PickFromList(serial, "Pecorino", 1, LIST_CLOSING_REASONS.ELB_CloseWithEnter);
             _s.AddDish(serial, "Primi", "Amatriciana", 1);
 
-            // prices are shown from the start: a row's unit price stands after it on its line
-            ScreenText carbonara = hh.Texts.Last(t => t.Text.StartsWith("2x C"));
-            Assert.Equal("9,00", hh.Texts.Last(t => t.Y == carbonara.Y && t.X > carbonara.X).Text);
-            Assert.Contains("1x A", hh.ScreenText);
-            Assert.Contains("+Pe", hh.ScreenText);
+            // a row's name and, after it on its line, its course; "Prezzi" shows its unit price there instead
+            System.Func<string, string> after = row => { ScreenText r = hh.Texts.Last(t => t.Text.StartsWith(row)); return hh.Texts.Last(t => t.Y == r.Y && t.X > r.X).Text; };
+            Assert.Equal("T1", after("2x Carb "));
+            Assert.Contains("+Pecorino", hh.ScreenText);
+            _s.TouchLine(serial, "Opzioni");
+            _s.TouchLine(serial, "Prezzi");
+            Assert.Equal("9,00", after("2x C"));
             Assert.Equal("Totale 28,50 \u20ac", hh.Texts.Last(t => t.Text.StartsWith("Totale")).Text);
+
+            _s.AddDish(serial, "Primi", "Fiorentina", 10);
+            _s.AddDish(serial, "Primi", "Menu degustazione", 1);
+            Assert.Equal("45,00", after("10x "));
+            Assert.Equal("Totale 598,50 \u20ac", hh.Texts.Last(t => t.Text.StartsWith("Totale")).Text);
             Assert.Equal("+Pecorino", _s.Scalar("SELECT v.descrizione FROM PIZ_tabVariazioniRigheComanda v JOIN PIZ_tabRigheComanda r ON r.idRiga = v.idRiga JOIN PIZ_tabComande c ON c.idComanda = r.idComanda WHERE c.idTavolo = 10001 AND r.idPietanza = 10001"));
-            Assert.Equal(2L, System.Convert.ToInt64(_s.Scalar("SELECT COUNT(*) FROM PIZ_tabRigheComanda r JOIN PIZ_tabComande c ON c.idComanda = r.idComanda WHERE c.idTavolo = 10001")));
+            Assert.Equal(4L, System.Convert.ToInt64(_s.Scalar("SELECT COUNT(*) FROM PIZ_tabRigheComanda r JOIN PIZ_tabComande c ON c.idComanda = r.idComanda WHERE c.idTavolo = 10001")));
             Assert.Equal(2.0, System.Convert.ToDouble(_s.Scalar("SELECT r.qta FROM PIZ_tabRigheComanda r JOIN PIZ_tabComande c ON c.idComanda = r.idComanda WHERE c.idTavolo = 10001 AND r.idPietanza = 10001")));
 
-            // the toolbar's print-order key
+            // the handheld goes on answering: the toolbar's print-order key, then the options and their logout
             _s.Station.SimulateTouch(serial, 156);
-
             Assert.Equal("WAITING_ACTION_ON_MAIN", device.State);
             Assert.Equal("STAMPACONF", _s.Scalar("SELECT tipoMessaggio FROM PIZ_Messaggi WHERE utenteMittente = '9013' AND idTavolo = 10001"));
+            _s.TouchLine(serial, "Opzioni");
+            Assert.Equal("WAITING_ACTION_ON_OPZIONI_GUI", device.State);
+            _s.TouchLine(serial, "Esci");
+            Assert.Equal("WAITING_USERNAME_SELECTION", device.State);
         }
     
         // From the options the waiter moves the order to another table of the room: the destination is picked from

@@ -193,7 +193,7 @@ namespace BelneDex.Properties {
         }
 
         [global::System.Configuration.UserScopedSettingAttribute()]
-        [global::System.Configuration.DefaultSettingValueAttribute("True")]
+        [global::System.Configuration.DefaultSettingValueAttribute("False")]
         public string Due_OrderMan_Max_Implementors_Due_OrderManManagerMax_IsPricesVisible {
             get {
                 return ((string)(this["Due_OrderMan_Max_Implementors_Due_OrderManManagerMax_IsPricesVisible"]));
