@@ -17,8 +17,8 @@ namespace CalteRel
         private const string _keyEasyPos = @"Software\SELVARIO\EasyPOS";
         private const string _hkcu = @"HKEY_CURRENT_USER\";
 
-        // chiavi e valori letti dal file .reg, la prima e' la chiave del programma
-        private List<KeyValuePair<string, Dictionary<string, object>>> _regKeys = new List<KeyValuePair<string, Dictionary<string, object>>>();
+        // chiavi e valori (con il tipo) letti dal file .reg, la prima e' la chiave del programma
+        private List<KeyValuePair<string, Dictionary<string, (object value, RegistryValueKind kind)>>> _regKeys = new List<KeyValuePair<string, Dictionary<string, (object value, RegistryValueKind kind)>>>();
 
         public string InstallDirectory { get; private set; }
         public string ConnectionDB { get; private set; }
@@ -75,13 +75,13 @@ namespace CalteRel
         {
             try
             {
-                Dictionary<string, object> values = null;
+                Dictionary<string, (object value, RegistryValueKind kind)> values = null;
                 foreach (string line in File.ReadAllLines(_regFile))
                 {
                     if (line.StartsWith("[") && line.EndsWith("]"))
                     {
-                        values = new Dictionary<string, object>();
-                        _regKeys.Add(new KeyValuePair<string, Dictionary<string, object>>(line.Substring(1, line.Length - 2).Substring(_hkcu.Length), values));
+                        values = new Dictionary<string, (object value, RegistryValueKind kind)>();
+                        _regKeys.Add(new KeyValuePair<string, Dictionary<string, (object value, RegistryValueKind kind)>>(line.Substring(1, line.Length - 2).Substring(_hkcu.Length), values));
                     }
                     else if (values != null && (line.StartsWith("@=") || line.StartsWith("\"")))
                     {
@@ -91,18 +91,28 @@ namespace CalteRel
                         if (data.StartsWith("\""))
                         {
                             i = 0;
-                            values[name] = unescape(data, ref i);
+                            values[name] = (unescape(data, ref i), RegistryValueKind.String);
                         }
                         else if (data.StartsWith("dword:"))
-                            values[name] = Convert.ToInt32(data.Substring(6), 16);
-                        else if (data.StartsWith("hex:"))
-                            values[name] = data.Length == 4 ? new byte[0] : Array.ConvertAll(data.Substring(4).Split(','), b => Convert.ToByte(b, 16));
+                            values[name] = (Convert.ToInt32(data.Substring(6), 16), RegistryValueKind.DWord);
+                        else if (data.StartsWith("hex"))
+                        {
+                            byte[] bytes = data.EndsWith(":") ? new byte[0] : Array.ConvertAll(data.Substring(data.IndexOf(':') + 1).Split(','), b => Convert.ToByte(b, 16));
+                            if (data.StartsWith("hex:"))
+                                values[name] = (bytes, RegistryValueKind.Binary);
+                            else if (data.StartsWith("hex(7):"))
+                                values[name] = (Encoding.Unicode.GetString(bytes).Split(new[] { '\0' }, StringSplitOptions.RemoveEmptyEntries), RegistryValueKind.MultiString);
+                            else if (data.StartsWith("hex(2):"))
+                                values[name] = (Encoding.Unicode.GetString(bytes).TrimEnd('\0'), RegistryValueKind.ExpandString);
+                            else if (data.StartsWith("hex(b):"))
+                                values[name] = (BitConverter.ToInt64(bytes, 0), RegistryValueKind.QWord);
+                        }
                     }
                 }
-                Dictionary<string, object> program = _regKeys[0].Value;
-                InstallDirectory = program.ContainsKey("InstallDirectory") ? Convert.ToString(program["InstallDirectory"]) : "";
-                ConnectionDB = program.ContainsKey("ConnectionDB") ? Convert.ToString(program["ConnectionDB"]) : "";
-                connectionPOS = program.ContainsKey("ConnectionPOS") ? Convert.ToString(program["ConnectionPOS"]) : "";
+                Dictionary<string, (object value, RegistryValueKind kind)> program = _regKeys[0].Value;
+                InstallDirectory = program.ContainsKey("InstallDirectory") ? Convert.ToString(program["InstallDirectory"].value) : "";
+                ConnectionDB = program.ContainsKey("ConnectionDB") ? Convert.ToString(program["ConnectionDB"].value) : "";
+                connectionPOS = program.ContainsKey("ConnectionPOS") ? Convert.ToString(program["ConnectionPOS"].value) : "";
             }
             catch (Exception ex)
             {
@@ -118,10 +128,10 @@ namespace CalteRel
             DUE_Log.savelog("Start registry restore");
             try
             {
-                foreach (KeyValuePair<string, Dictionary<string, object>> regKey in _regKeys)
+                foreach (KeyValuePair<string, Dictionary<string, (object value, RegistryValueKind kind)>> regKey in _regKeys)
                     using (RegistryKey key = Registry.CurrentUser.CreateSubKey(regKey.Key))
-                        foreach (KeyValuePair<string, object> value in regKey.Value)
-                            key.SetValue(value.Key, value.Value);
+                        foreach (KeyValuePair<string, (object value, RegistryValueKind kind)> value in regKey.Value)
+                            key.SetValue(value.Key, value.Value.value, value.Value.kind);
                 DUE_Log.savelog("End registry restore");
             }
             catch (Exception ex)
@@ -192,9 +202,17 @@ namespace CalteRel
                     case RegistryValueKind.String:
                         line += "\"" + escape((string)value) + "\"";
                         break;
+                    case RegistryValueKind.MultiString:
+                        line += "hex(7):" + hex(Encoding.Unicode.GetBytes(String.Concat(Array.ConvertAll((string[])value, s => s + "\0")) + "\0"));
+                        break;
+                    case RegistryValueKind.ExpandString:
+                        line += "hex(2):" + hex(Encoding.Unicode.GetBytes((string)value + "\0"));
+                        break;
+                    case RegistryValueKind.QWord:
+                        line += "hex(b):" + hex(BitConverter.GetBytes((long)value));
+                        break;
                     default:
-                        byte[] bytes = value as byte[] ?? Encoding.Unicode.GetBytes(Convert.ToString(value) + "\0");
-                        line += "hex:" + BitConverter.ToString(bytes).Replace("-", ",").ToLowerInvariant();
+                        line += "hex:" + hex(value as byte[] ?? Encoding.Unicode.GetBytes(Convert.ToString(value) + "\0"));
                         break;
                 }
                 w.Write(line + "\r\n");
@@ -202,6 +220,12 @@ namespace CalteRel
             foreach (string sub in key.GetSubKeyNames())
                 using (RegistryKey subKey = key.OpenSubKey(sub))
                     exportKey(w, subKey, fullName + @"\" + sub);
+        }
+
+        // i byte come li scrive regedit: esadecimali separati da virgole
+        private static string hex(byte[] bytes)
+        {
+            return BitConverter.ToString(bytes).Replace("-", ",").ToLowerInvariant();
         }
 
         private static string escape(string text)

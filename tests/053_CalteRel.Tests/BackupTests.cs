@@ -49,6 +49,10 @@ public class BackupTests : IDisposable
             key.SetValue("InstallDirectory", install + "\\");
             key.SetValue("ConnectionDB", "Provider=SQLOLEDB;Data Source=" + server + ";Initial Catalog=" + database + ";User ID=sa;Password=sa");
             key.SetValue("Licenze", 3);
+            key.SetValue("Stampanti", new[] { "Cassa1", "Cucina" });
+            key.SetValue("Scontrini", @"%USERPROFILE%\Scontrini", RegistryValueKind.ExpandString);
+            key.SetValue("Totale", 5000000000L, RegistryValueKind.QWord);
+            key.CreateSubKey("Cassa").SetValue("Numero", "1");
         }
     }
 
@@ -162,6 +166,13 @@ public class BackupTests : IDisposable
         {
             Assert.Equal(install + "\\", key.GetValue("InstallDirectory"));
             Assert.Equal(3, key.GetValue("Licenze"));
+            Assert.Equal(new[] { "Cassa1", "Cucina" }, key.GetValue("Stampanti") as string[]);
+            Assert.Equal(@"%USERPROFILE%\Scontrini", key.GetValue("Scontrini", null, RegistryValueOptions.DoNotExpandEnvironmentNames));
+            Assert.Equal(5000000000L, key.GetValue("Totale"));
+            Assert.Equal(RegistryValueKind.MultiString, key.GetValueKind("Stampanti"));
+            Assert.Equal(RegistryValueKind.ExpandString, key.GetValueKind("Scontrini"));
+            Assert.Equal(RegistryValueKind.QWord, key.GetValueKind("Totale"));
+            Assert.Equal("1", key.OpenSubKey("Cassa").GetValue("Numero"));
             string restored = database + "-" + DateTime.Now.ToString("ddMMyyyy");
             Assert.Equal("Provider=SQLOLEDB;Data Source=" + server + ";Initial Catalog=" + restored + ";User ID=sa;Password=sa", key.GetValue("ConnectionDB"));
             using (var conn = new SqlConnection(((string)key.GetValue("ConnectionDB")).Replace("Provider=SQLOLEDB;", "")))
