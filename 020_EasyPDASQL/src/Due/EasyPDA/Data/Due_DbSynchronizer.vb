@@ -88,8 +88,8 @@ Public Class Due_DbSynchronizer
     End Sub
 
     Private Sub CompactLocalDatabase()
-        Dim ceEngine As New SqlCeEngine
-        ceEngine.Compact(Due_OrderManDAL.GlobalLocalDbConnection.ConnectionString)
+        Dim ceEngine As New SqlCeEngine(Due_OrderManDAL.GlobalLocalDbConnection.ConnectionString)
+        ceEngine.Compact(Nothing)
         ceEngine.Dispose()
         ceEngine = Nothing
     End Sub
@@ -146,7 +146,7 @@ Public Class Due_DbSynchronizer
         Dim sqlPK As String = ""
         If nomeChiavePrimaria.GetLength(0) > 1 Then
             sqlPK = "PRIMARY KEY ("
-            For i As Integer = 0 To nomeChiavePrimaria.GetUpperBound(0) - 1
+            For i As Integer = 0 To nomeChiavePrimaria.GetUpperBound(0)
                 sqlPK &= nomeChiavePrimaria(i) & ","
             Next
             sqlPK = Mid(sqlPK, 1, sqlPK.Length - 1) & ")"
@@ -173,7 +173,11 @@ Public Class Due_DbSynchronizer
             sql &= " comandaSincronizzataConServer bit not null default(0), "
         End If
 
-        ' Removes the trailing ", " of the last column. "CREATE TABLE T (a INT, " becomes "CREATE
+        If sqlPK <> "" Then
+            sql &= sqlPK & ", "
+        End If
+
+        ' Removes the trailing ", " of the last entry. "CREATE TABLE T (a INT, " becomes "CREATE
         ' TABLE T (a INT) ". This needs at least one column, because otherwise the " (" is cut
         ' off.
         sql = Mid$(sql, 1, Len(sql) - 2) & ") "
@@ -214,7 +218,7 @@ Public Class Due_DbSynchronizer
             Case "System.String"
                 Return ("NVARCHAR(" & CStr(IIf(columnSize = -1, "4000", CStr(Math.Min(columnSize, 4000)))) & ")")
             Case "System.Decimal"
-                Return "INT"
+                Return "FLOAT"
             Case "System.Double", "System.Single"
                 Return "FLOAT"
             Case "System.Int64"
