@@ -73,6 +73,21 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub ChangedRow_KeepsAHalfQuantity_UnderAnItalianCulture()
+        OrdinaMargheritaConMozzarella(1)
+        Dim riga As Integer = CInt(LocalScalar("SELECT Riga FROM PIZ_tabComande WHERE idTavolo = 7001 AND Variazione = 0"))
+        Dim idComanda As Integer = CInt(LocalScalar("SELECT idComanda FROM PIZ_tabComande WHERE idTavolo = 7001 AND Variazione = 0"))
+        Dim culture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("it-IT")
+        Try
+            Assert.True(Due_OrderManDAL.ModificaPietanza(idComanda, Tavolo, Sala, riga, "Margherita", 1.5, 6.5, 10, 7001, "", False, -1, 1))
+        Finally
+            System.Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal(1.5, CDbl(LocalScalar("SELECT Qta FROM PIZ_tabComande WHERE idTavolo = 7001 AND Variazione = 0")))
+    End Sub
+
+    <Fact>
     Public Sub QueuedOrder_IsCountedAsSuspended()
         OrdinaMargheritaConMozzarella(1)
         Dim prima As Integer = Due_OrderManDAL.GetCountComandeSospeseLocali()

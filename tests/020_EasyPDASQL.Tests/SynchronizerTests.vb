@@ -50,6 +50,16 @@ Public Class SynchronizerTests
     End Sub
 
     <Fact>
+    Public Sub AggiornaCategorie_ASecondLoad_GivesEachDishAndVariationOnce()
+        Using bar As New Global.Due.CF.Components.Due_ProgressBar()
+            Assert.True(Due_OrderManDAL.AggiornaCategorie(bar))
+        End Using
+        Dim pizze As Categoria = Due_DataContext.Categorie.GetListaCategorieClone().First(Function(c) c.getId() = 7001)
+        Assert.Equal(New Integer() {7001, 7002}, pizze.GetListaArticoliArray().Select(Function(p) p.getIdPietanza()).ToArray())
+        Assert.Equal(1, Due_DataContext.TipologieVariazioni.GetCategorieVariazioniArray().Count(Function(t) t.getTipoVariazione() = 7001))
+    End Sub
+
+    <Fact>
     Public Sub Login_ComparesTheTypedPasswordEncryptedWithTheUsersTable()
         ' as the login screen does: the stored password is the encrypted one
         Dim salvata As String = CStr(LocalScalar("SELECT Pwd FROM tabUtenti WHERE Nome = 'Mario'"))

@@ -208,6 +208,7 @@ Namespace Due.EasyPDA.Data
                                                           "where ((PIZ_tabCategorie.visibilePDA=1 or PIZ_tabCategorie.idCategoria=1) and nomeCategoria<>'' and nomeCategoria is not null) and (PIZ_TabPietanze.visibilePDA=1 or PIZ_tabCategorie.idCategoria=1) and PIZ_TabPietanze.descrizione<>'' and PIZ_TabPietanze.descrizione is not null " & sort, _
                                                           GlobalLocalDbConnection)
 
+                    _dataSetAnagrafica.Clear()
                     adapterLocale.Fill(_dataSetAnagrafica, "Articoli")
 
                     indice = -1
@@ -500,6 +501,8 @@ Namespace Due.EasyPDA.Data
                 obj = Nothing
 
                 GC.Collect()
+
+                risultato = True
 
             Catch ex As Exception
                 _log.Error("GetCategorie: " & Due_ReflectionUtils.GetExtendedDescription(ex), ex)
@@ -1806,9 +1809,9 @@ Namespace Due.EasyPDA.Data
                     If nRighe <> 0 Then
                         infoTavolo = infoTavolo & "1,"
                         For i = 0 To nRighe - 1
-                            infoTavolo = infoTavolo & CStr(ds_DatiOffline.Tables("StatoTavolo").Rows(0)("Nominativo")) & ","
-                            infoTavolo = infoTavolo & CStr(ds_DatiOffline.Tables("StatoTavolo").Rows(0)("DataPrenotazione")) & ","
-                            infoTavolo = infoTavolo & CStr(ds_DatiOffline.Tables("StatoTavolo").Rows(0)("idPrenotazione")) & ","
+                            infoTavolo = infoTavolo & CStr(ds_DatiOffline.Tables("StatoTavolo").Rows(i)("Nominativo")) & ","
+                            infoTavolo = infoTavolo & CStr(ds_DatiOffline.Tables("StatoTavolo").Rows(i)("DataPrenotazione")) & ","
+                            infoTavolo = infoTavolo & CStr(ds_DatiOffline.Tables("StatoTavolo").Rows(i)("idPrenotazione")) & ","
                         Next
                     Else
                         infoTavolo = infoTavolo & "0" & ","
@@ -2147,7 +2150,7 @@ Namespace Due.EasyPDA.Data
                                              " turnoPreModifica=" & idTurnoCorrente & _
                                              ", Turno=" & idTurno & _
                                              ", Descrizione =N'" & Due_DatabaseFormattingUtils.SqlEscape(descrizione) & _
-                                             "', qta=" & qta & _
+                                             "', qta=" & Replace(qta, ",", ".") & _
                                              ", prezzo=" & Replace(prezzo, ",", ".") & _
                                              ", Totale=" & Replace(totale, ",", ".") & _
                                              ", Aiva =  " & Replace(aiva, ",", ".") & _
@@ -2164,7 +2167,7 @@ Namespace Due.EasyPDA.Data
                     ExecuteLocalNonQuery("update PIZ_TabComande set " & _
                                          aggiuntaDescrizioneLingua & _
                                          " Descrizione=N'" & Due_DatabaseFormattingUtils.SqlEscape(descrizione) & _
-                                         "', qta=" & qta & _
+                                         "', qta=" & Replace(qta, ",", ".") & _
                                          ", prezzo=" & Replace(prezzo, ",", ".") & _
                                          ", Totale=" & Replace(totale, ",", ".") & _
                                          ", Aiva =  " & Replace(aiva, ",", ".") & _
@@ -2183,7 +2186,7 @@ Namespace Due.EasyPDA.Data
                     ExecuteLocalNonQuery("update PIZ_TabComande set " & _
                                          aggiuntaDescrizioneLingua & _
                                          " Descrizione =N'" & Due_DatabaseFormattingUtils.SqlEscape(descrizione) & _
-                                         "', qta=" & qta & _
+                                         "', qta=" & Replace(qta, ",", ".") & _
                                          ", prezzo=" & Replace(prezzo, ",", ".") & _
                                          ", Totale=" & Replace(totale, ",", ".") & _
                                          ", Aiva =  " & Replace(aiva, ",", ".") & _
