@@ -227,9 +227,10 @@ Public Class FormVisualizzatore
             _nodeListCheques = xmlDoc.GetElementsByTagName("report")
             For Each _nodeCheques In _nodeListCheques
                 Try
-                    ' If any child element is missing, this node throws and is skipped without a
+                    ' If any child element is missing, this node throws and is skipped after a
                     ' message. Any change already made to the object, such as suppression, stays
                     ' in place.
+                    tmpstr = ""
                     tmpstr = _nodeCheques("NomeCampo").FirstChild.Value
 
                     If _nodeCheques("NascondiCampo").FirstChild.Value = "1" Then
@@ -264,6 +265,7 @@ Public Class FormVisualizzatore
 
                 Catch ex As Exception
 
+                    MessageBox.Show("Problema nell'impostazione del campo " & tmpstr & ". Errore:" & ex.Message, "DUE")
 
                 End Try
 
@@ -271,6 +273,7 @@ Public Class FormVisualizzatore
             Next _nodeCheques
         Catch ex As Exception
 
+            MessageBox.Show("Problema nel caricamento del file XML dei parametri. Errore:" & ex.Message, "DUE")
 
         End Try
 

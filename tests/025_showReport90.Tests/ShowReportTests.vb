@@ -161,4 +161,33 @@ Public Class ShowReportTests
         Assert.False(File.Exists(F("x.pdf")))
     End Sub
 
+    <Fact>
+    Public Sub AFieldThatCannotBeSetAndAnUnreadableXmlAreTold()
+        File.WriteAllText(F("mancante.xml"), "<campi>" & Campo("Mancante", "0", "0", "0", "y") & Campo("Titolo", "0", "0", "0", "Clienti di prova") & "</campi>")
+        File.WriteAllText(F("rotto.xml"), "<campi><report><NomeCampo>Titolo</NomeCampo>")
+        Assert.Equal({"DUE: Problema nell'impostazione del campo Mancante. Errore:Invalid object name: Mancante"}, Told("mancante.xml"))
+        Assert.Equal(1, Told("rotto.xml").Count(Function(t) t.StartsWith("DUE: Problema nel caricamento del file XML dei parametri. Errore:")))
+    End Sub
+
+    ' The message boxes that applying the XML to the report shows. The form is not shown (its Dispose ends the
+    ' process), so the report it loads at its start is put in its place here.
+    Private Function Told(ByVal xml As String) As String()
+        Dim frm As New FormVisualizzatore()
+        Dim report As New CrystalDecisions.CrystalReports.Engine.ReportDocument()
+        report.Load(F("elenco.rpt"))
+        GetType(FormVisualizzatore).GetField("CustomerReport", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, report)
+        Dim boxes As New List(Of String)
+        Using poll As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler poll.Tick, Sub()
+                                      For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
+                                          boxes.Add(box.Text & ": " & CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                                          box.Close()
+                                      Next
+                                  End Sub
+            poll.Start()
+            frm.SetParameterFromXML(F(xml))
+        End Using
+        Return boxes.ToArray()
+    End Function
+
 End Class
