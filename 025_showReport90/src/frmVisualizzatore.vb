@@ -115,7 +115,7 @@ Module StartupModule
             FineCiclo = TimerApplicazione + millisecondi
             ' This waits on the tick count while pumping messages, so the form keeps repainting.
             ' For example, a start of 5000 with 1400 ms gives an end of 6400.
-            While GetTickCount() < FineCiclo
+            While ((CLng(GetTickCount()) - TimerApplicazione) And &HFFFFFFFFL) < millisecondi
                 Thread.Sleep(0)
                 Application.DoEvents()
             End While
