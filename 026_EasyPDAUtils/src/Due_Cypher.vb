@@ -124,7 +124,7 @@ Public Class Due_Cypher
         ' FehlerUmleitung einschalten
         On Error Resume Next
 
-        Dim myLen_In, bit6_In, inIndex, bit8_In, bit4_In, pos_In As Integer
+        Dim myLen_In, bit6_In, inIndex, bit8_In, bit4_In, pos_In, bits_In As Integer
         myLen_In = Len(_masterText)
         Dim masterText_Out As String = Space(myLen_In - 1 - ((myLen_In - 1) \ 4))
 
@@ -136,14 +136,14 @@ Public Class Due_Cypher
                 Case 1
                     bit4_In = bit4_In + 4
                     If bit4_In > myLen_In Then bit4_In = myLen_In
-                    bit8_In = AscAscii(Mid$(_masterText, bit4_In, 1)) - 59
-                    bit8_In = ((bit8_In \ 16) And 3) * 64
+                    bits_In = AscAscii(Mid$(_masterText, bit4_In, 1)) - 59
+                    bit8_In = ((bits_In \ 16) And 3) * 64
 
                 Case 2
-                    bit8_In = ((bit8_In \ 4) And 3) * 64
+                    bit8_In = ((bits_In \ 4) And 3) * 64
 
                 Case 0
-                    bit8_In = (bit8_In And 3) * 64
+                    bit8_In = (bits_In And 3) * 64
                     inIndex = inIndex + 1
             End Select
             Mid$(masterText_Out, pos_In, 1) = chrAscii(bit6_In Or bit8_In)

@@ -27,6 +27,16 @@ Public Class CryptoUtilsTests
     End Sub
 
     <Fact>
+    Public Sub Cypher_DoCdGivesBackWhatStretchPacked()
+        Dim cypher As New Due_Cypher
+        cypher.Text = "Password1 Mario"
+        cypher.Stretch()
+        Assert.NotEqual("Password1 Mario", cypher.Text)
+        cypher.DoCd()
+        Assert.Equal("Password1 Mario", cypher.Text)
+    End Sub
+
+    <Fact>
     Public Sub ToRGB_ReadsTheColourAsBlueGreenRed()
         Dim colore As Color = Due_ConversionUtils.ToRGB(&H102030)
         Assert.Equal(New Integer() {&H30, &H20, &H10}, New Integer() {colore.R, colore.G, colore.B})
