@@ -60,7 +60,7 @@ Public NotInheritable Class Registry
             Dim value As String = ""
             Dim buffer() As Byte = GetValue(rootKey, keyName, valueName)
             If buffer IsNot Nothing Then
-                value = System.Text.Encoding.Unicode.GetString(buffer, 0, buffer.Length)
+                value = System.Text.Encoding.Unicode.GetString(buffer, 0, buffer.Length).TrimEnd(ChrW(0))
             End If
             Return value
         Catch ex As Exception
