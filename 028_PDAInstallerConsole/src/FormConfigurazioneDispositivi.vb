@@ -131,7 +131,7 @@ Public Class FormConfigurazioneDispositivi
             ConfigPath = Path.Combine( _
                                             Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location), _
                                             "configDisp.xml")
-            ds.WriteXml(ConfigPath)
+            If Not File.Exists(ConfigPath) Then ds.WriteXml(ConfigPath)
             ds = Nothing
 
         End Try
@@ -147,6 +147,9 @@ Public Class FormConfigurazioneDispositivi
                 Exit Sub
             ElseIf txtIP.Text = "" Then
                 MsgBox("Inserire un indirizzo IP per il dispositivo.", MsgBoxStyle.OKOnly + MsgBoxStyle.Information)
+                Exit Sub
+            ElseIf index + 1 > UBound(m_disp) Then
+                MsgBox("Numero massimo di dispositivi raggiunto.", MsgBoxStyle.OKOnly + MsgBoxStyle.Information)
                 Exit Sub
             Else
                 m_disp(index + 1).descrizione = txtDescrizione.Text

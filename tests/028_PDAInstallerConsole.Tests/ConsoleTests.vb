@@ -150,4 +150,18 @@ Public Class ConsoleTests
         Assert.False(File.Exists(ConfigPath)) ' the device list never opened
     End Sub
 
+    <Fact>
+    Public Sub ASavedFileThatCannotBeReadIsNotOverwrittenWhenTheListOpens()
+        ' a file cut short, as a write broken off leaves it
+        Dim cut As String = "<NewDataSet><Table1><Descrizione /><IP>0.0.0.0</IP><tipoDisp>1</tipoDisp></Table1>" &
+                            "<Table1><Descrizione>Stampante bar</Descrizione><IP>127.0.0.21</IP><tipoDisp>2</tipoDisp></Table1>" &
+                            "<Table1><Descrizione>Palmare 2</Descrizione><IP>127.0.0.22</IP>"
+        File.WriteAllText(ConfigPath, cut)
+        Driven(Sub() Call New FormConfigurazioneDispositivi().ShowDialog(),
+               Sub(f) f.Close(),
+               Function(box) DialogResult.OK)
+
+        Assert.Equal(cut, File.ReadAllText(ConfigPath))
+    End Sub
+
 End Class
