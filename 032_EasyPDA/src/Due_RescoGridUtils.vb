@@ -39,10 +39,10 @@ Public NotInheritable Class Due_RescoGridUtils
                 For i As Integer = 0 To numeroColonne - 1
                     col = New Column
                     col.Alignment = contentAlignment
-                    ' Only rounding up is corrected, and it is checked against grd.Width. For
+                    ' Only rounding up is corrected, and it is checked against totwidth. For
                     ' 100 over 6 columns, 17 * 6 = 102, so the last column gets 100 - 85 = 15.
                     ' Rounding down leaves a gap, as in 3 * 33 = 99.
-                    If i = numeroColonne - 1 AndAlso colwidth * numeroColonne > grd.Width Then
+                    If i = numeroColonne - 1 AndAlso colwidth * numeroColonne > totwidth Then
                         colwidth = totwidth - colwidth * (numeroColonne - 1)
                     End If
                     col.Width = colwidth
