@@ -50,16 +50,20 @@ Public Class Due_RiattivazioneWiFi
     End Sub
 
     Private Sub ExitBTN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitBTN.Click
+        CloseTimer.Enabled = False
+        AutoCloseTimer.Enabled = False
         Close()
     End Sub
 
     Private Sub CloseTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseTimer.Tick
+        CloseTimer.Enabled = False
         wifiPS.Visible = True
         ExitBTN.Visible = True
         AutoCloseTimer.Enabled = True
     End Sub
 
     Private Sub AutoCloseTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoCloseTimer.Tick
+        AutoCloseTimer.Enabled = False
         Close()
     End Sub
 #End Region
