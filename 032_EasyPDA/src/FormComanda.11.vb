@@ -163,6 +163,11 @@ Partial Public Class FormComanda
             If _isListaComandaVisibile Then Return
 
 
+            If frameIngredienti.Visible Then
+                cmdNascondiIngredienti_Click(sender, e)
+                Return
+            End If
+
             ShowFrame(frameIngredienti, Not frameIngredienti.Visible)
             cmdPreferiti.Visible = False
 
