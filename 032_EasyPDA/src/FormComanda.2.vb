@@ -95,6 +95,7 @@ Partial Public Class FormComanda
             End Using
         Catch ex As Exception
             _log.Error("TimerTest_Tick: " & Due_ReflectionUtils.GetExtendedDescription(ex), ex)
+            TimerTest.Enabled = True
         End Try
 
     End Sub
@@ -127,6 +128,7 @@ Partial Public Class FormComanda
         End If
         txtVisoreBold.Text = ""
         txtVisoreIngredienti.Text = ""
+        Return True
     End Function
 
     Private Function aggiungi() As Boolean
