@@ -27,11 +27,11 @@ Partial Public Class FormComanda
 
 
     Private Sub UpdateVariazioniRigaFormatoNormale(ByVal idriga As Integer, ByVal nuovaQta As Double)
-        ' Only the first modifier row attached to the line (idVariazione = idriga) is read and
-        ' updated. Any further modifiers of the same line are left as they are.
+        ' Every modifier row attached to the line (idVariazione = idriga) is read and
+        ' updated.
         Using cmdSelectVariazione As New SqlCeCommand("Select qta,prezzo,tipoVariazione,Riga from PIZ_TabComande where idComanda=" & _idcomanda & " and idVariazione=" & idriga, Due_OrderManDAL.GlobalLocalDbConnection)
             Using Dr As SqlCeDataReader = cmdSelectVariazione.ExecuteReader
-                If Dr.Read Then
+                While Dr.Read
                     Dim oldqta As Double = Due_MathUtils.ToDoubleNotNullable(Dr, "qta", 0)
                     Dim prezzo As Double = Due_MathUtils.ToDoubleNotNullable(Dr, "prezzo", 0)
                     Dim riga As Long = Due_MathUtils.ToLongNotNullable(Dr, "riga", 0)
@@ -46,7 +46,7 @@ Partial Public Class FormComanda
                     ' decimals with a comma, and the SQL text needs a dot.
                     Due_OrderManDAL.ExecuteLocalNonQuery("UPDATE PIZ_TabComande SET qta=" & Replace(oldqta, ",", ".") & _
                                                                             ", Totale=" & Replace(prezzo, ",", ".") & " WHERE idComanda=" & _idcomanda & " and riga=" & riga)
-                End If
+                End While
             End Using
         End Using
 
@@ -55,7 +55,7 @@ Partial Public Class FormComanda
     Private Sub UpdateVariazioniRigaFormatoSpeciale(ByVal idriga As Integer, ByVal idCategoriaPietanzaMaster As Integer, ByVal formato As Due_FormatoPietanza)
         Using cmdSelectVariazione As New SqlCeCommand("Select qta,prezzo,tipoVariazione,Riga,idArticolo from PIZ_TabComande where idComanda=" & _idcomanda & " and idVariazione=" & idriga, Due_OrderManDAL.GlobalLocalDbConnection)
             Using Dr As SqlCeDataReader = cmdSelectVariazione.ExecuteReader
-                If Dr.Read Then
+                While Dr.Read
 
                     Dim idArticolo As Integer = Due_MathUtils.ToInt32NotNullable(Dr, "idArticolo", 0)
                     ' A null tipoVariazione defaults to 1, so it is treated as a Segnalazione. Any
@@ -70,7 +70,7 @@ Partial Public Class FormComanda
                     ' the price for the new format and price list.
                     Due_OrderManDAL.ExecuteLocalNonQuery("UPDATE PIZ_TabComande SET qta=" & Replace(qta, ",", ".") & _
                                                                             ", prezzo=" & Replace(newprezzo, ",", ".") & " WHERE idComanda=" & _idcomanda & " and riga=" & riga)
-                End If
+                End While
             End Using
         End Using
 
