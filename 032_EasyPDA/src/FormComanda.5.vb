@@ -154,8 +154,14 @@ Partial Public Class FormComanda
                 Dim descriz As String = ""
                 If TipoVariaz = Variazione.kTipoVariazione.Ass_Variazione_Aggiunta Then
                     descriz = variazioneToAdd.GetDescrizioneAggiunta
+                    For i = 0 To 3
+                        DescrizioneLingua(i) = variazioneToAdd.descrizioneLingua_Aggiunta(i) & variazioneToAdd.descrizioneLingua(i)
+                    Next
                 ElseIf TipoVariaz = Variazione.kTipoVariazione.Ass_Variazione_Diminuzione Then
                     descriz = variazioneToAdd.GetDescrizioneDiminuzione
+                    For i = 0 To 3
+                        DescrizioneLingua(i) = variazioneToAdd.descrizioneLingua_Diminuzione(i) & variazioneToAdd.descrizioneLingua(i)
+                    Next
                 End If
 
                 Descrizione = descriz & variazioneToAdd.getDescrizione()
@@ -209,8 +215,7 @@ Partial Public Class FormComanda
             For j = 1 To 4
                 strcolonne = strcolonne & "Descrizione_Lingua_" & j & ","
                 ' The four language columns Descrizione_Lingua_1 to 4 are filled from
-                ' DescrizioneLingua(0) to (3) as Unicode literals. When variazioneToAdd is given,
-                ' these texts are never filled.
+                ' DescrizioneLingua(0) to (3) as Unicode literals.
                 strvalori = strvalori & "N'" & Due_DatabaseFormattingUtils.SqlEscape(DescrizioneLingua(j - 1)) & "',"
             Next j
 			' The variation row points back to its dish: idVariazione gets the master row number
@@ -398,7 +403,7 @@ Partial Public Class FormComanda
             qtaComanda = GetNumeroPietanzeNonStampate(idcomanda, Pietanza.getIdPietanza())
 
             ' Items not yet printed are taken off the stock: stock 5 with 3 pending leaves 2.
-            If (giacenzaAttualeLight - qtaComanda <= 0) Then
+            If (giacenzaAttualeLight - qtaComanda <= 0 Or giacenzaAttualeLight - qtaComanda < qtaInserita) Then
                 If (MsgBox("Attenzione, Pietanza esaurita!, Desideri proseguire?", 4) = vbYes) Then Exit Function
                 Return False
             End If
@@ -507,7 +512,7 @@ Partial Public Class FormComanda
             "         ,SUM(datiComanda.quantita) AS quantita" & Environment.NewLine & _
             "   FROM (" & Environment.NewLine & _
             "       SELECT " & idGruppoCategoria & " AS idGruppoCategoria" & Environment.NewLine & _
-            "             ," & quantita & " AS quantita" & Environment.NewLine & _
+            "             ," & Replace(quantita.ToString(), ",", ".") & " AS quantita" & Environment.NewLine & _
             "" & Environment.NewLine & _
             "       UNION ALL" & Environment.NewLine & _
             "       SELECT cat.idGruppoCategoria" & Environment.NewLine & _
