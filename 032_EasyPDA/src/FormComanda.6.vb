@@ -130,6 +130,16 @@ Partial Public Class FormComanda
 
         Dim idTurnoAttivoPerCategoria As Integer = Due_OrderManDAL.GetTurnoCategoria(_currentCategoriaForVariazione)
 
+        ' A number typed on the display sets the quantity. Otherwise an earlier quantity is
+        ' kept, and 0 becomes 1.
+        If (IsNumeric(txtVisoreBold.Text)) Then
+            _qta = CDbl(txtVisoreBold.Text)
+        Else
+            If (_qta = 0) Then
+                _qta = 1
+            End If
+        End If
+
         ' The stock check runs before the transaction is opened, so a refusal leaves nothing to
         ' roll back.
         If currentPietanza.GetUseGiacenzaLight() Then
@@ -148,17 +158,6 @@ Partial Public Class FormComanda
             ' id is allocated inside the transaction.
             If (_idcomanda = 0) Then
                 _idcomanda = Due_OrderManDAL.GetIdComanda_Transaction(tx)
-            End If
-
-
-            ' A number typed on the display sets the quantity. Otherwise an earlier quantity is
-            ' kept, and 0 becomes 1.
-            If (IsNumeric(txtVisoreBold.Text)) Then
-                _qta = CDbl(txtVisoreBold.Text)
-            Else
-                If (_qta = 0) Then
-                    _qta = 1
-                End If
             End If
 
 
@@ -287,7 +286,7 @@ Partial Public Class FormComanda
             "         ,'" & Due_DatabaseFormattingUtils.SqlEscape(descrizionePietanza) & "'" & Environment.NewLine & _
             "         ," & Replace(_qta.ToString(), ",", ".") & Environment.NewLine & _
             "         ," & Replace(prezzoPietanza, ",", ".") & Environment.NewLine & _
-            "         ," & Replace(prezzoPietanza, ",", ".") & Environment.NewLine & _
+            "         ," & Replace(prezzoPietanza * _qta, ",", ".") & Environment.NewLine & _
             "         ," & ivaPietanza & Environment.NewLine & _
             "         ," & Replace(importoIva, ",", ".") & Environment.NewLine & _
             "         ," & Replace(imponibilePietanza.ToString(), ",", ".") & Environment.NewLine & _

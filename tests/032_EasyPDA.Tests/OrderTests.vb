@@ -142,6 +142,57 @@ Public Class OrderTests
         Assert.Equal({"Codice non valido"}, boxes)
     End Sub
 
+    Private Function LocalTotale(ByVal idArticolo As Integer) As Double
+        Return CDbl(Handheld.LocalScalar("SELECT Totale FROM PIZ_tabComande WHERE idTavolo = 6002 AND idArticolo = " & idArticolo & " AND (variazione = 0 OR variazione IS NULL)"))
+    End Function
+
+    <Fact>
+    Public Sub ADishEnteredWithATypedQuantityStoresItsLineTotal()
+        Dim margherita As Double = -1
+        Dim diavola As Double = -1
+        Dim boxes As List(Of String) = OnTableV2(
+            Sub(f)
+                Handheld.TapCategory(f, Handheld.IdCategoria)
+                ' two Margherita tapped in the dish grid, three Diavola by their id
+                Dim grid As Resco.Controls.SmartGrid.SmartGrid = CType(Handheld.Ctl(f, "grdPietanze"), Resco.Controls.SmartGrid.SmartGrid)
+                Dim cella As Integer = Enumerable.Range(0, grid.Columns.Count).First(Function(c) grid.Cells(0, c).Text = "Margherita V")
+                grid.ActivateCell(0, cella)
+                Handheld.Ctl(f, "txtVisoreBold").Text = "2"
+                Handheld.CallPrivate(f, "inserisciArticoloFromGridPietanze")
+                Handheld.Ctl(f, "txtVisoreBold").Text = "3"
+                Assert.True(CBool(Handheld.CallPrivate(f, "inserisciArticoloById", Handheld.IdDiavola)))
+                margherita = LocalTotale(Handheld.IdMargherita)
+                diavola = LocalTotale(Handheld.IdDiavola)
+            End Sub)
+        Assert.True(margherita = 13.0, "Margherita total " & margherita & " boxes: " & String.Join(" | ", boxes))
+        Assert.Equal(24.0, diavola)
+    End Sub
+
+    <Fact>
+    Public Sub EveryVariationOfADishFollowsItsNewQuantity()
+        Dim variazioni As Integer = -1
+        Dim aggiornate As Integer = -1
+        Dim boxes As List(Of String) = OnTableV2(
+            Sub(f)
+                Handheld.TapCategory(f, Handheld.IdCategoria)
+                Assert.True(CBool(Handheld.CallPrivate(f, "inserisciArticoloById", Handheld.IdMargherita)))
+                ' double bufala: the variation added twice by its code
+                For k As Integer = 1 To 2
+                    Handheld.SelectDish(f, Handheld.IdMargherita)
+                    Handheld.Ctl(f, "txtCodice").Text = CStr(Handheld.IdVariazione)
+                    Handheld.Tap(Handheld.Ctl(f, "VarCodiceAggiunta"))
+                Next
+                variazioni = LocalRows("variazione = 1")
+                ' the dish's quantity up by one from the order list
+                Handheld.SelectDish(f, Handheld.IdMargherita)
+                Handheld.Ctl(f, "txtVisoreBold").Text = ""
+                Handheld.Tap(Handheld.Ctl(f, "cmdAggiungi"))
+                aggiornate = LocalRows("variazione = 1 AND qta = 2")
+            End Sub)
+        Assert.True(variazioni = 2, "variations: " & variazioni & " boxes: " & String.Join(" | ", boxes))
+        Assert.Equal(2, aggiornate)
+    End Sub
+
     <Fact>
     Public Sub ABillAskedForTheTablesOrderSendsItAsABillOfTheTill()
         ' table V2 holds a printed order on the server; V1 is empty
