@@ -106,6 +106,16 @@ Partial Public Class FormComanda
             ' at CalcolaTurno.
             [short] = Due_OrderManDAL.GetTurnoCategoria(_currentCategoriaForVariazione)
 
+            ' A number typed on the display wins. Otherwise the quantity already set is kept,
+            ' and it falls back to 1 when it is 0.
+            If IsNumeric(txtVisoreBold.Text) = True Then
+                _qta = CDbl(txtVisoreBold.Text)
+            Else
+                If _qta = 0 Then
+                    _qta = 1
+                End If
+            End If
+
             ' The stock check runs before the transaction opens. When it fails, nothing is written
             ' and the stored list index is reset.
             If pietanza.GetUseGiacenzaLight = True Then
@@ -122,16 +132,6 @@ Partial Public Class FormComanda
                 If _idcomanda = 0 Then
                     _idcomanda = Due_OrderManDAL.GetIdComanda_Transaction(transaction)
 
-                End If
-
-                ' A number typed on the display wins. Otherwise the quantity already set is kept,
-                ' and it falls back to 1 when it is 0.
-                If IsNumeric(txtVisoreBold.Text) = True Then
-                    _qta = CDbl(txtVisoreBold.Text)
-                Else
-                    If _qta = 0 Then
-                        _qta = 1
-                    End If
                 End If
 
                 _idriga = riga_transaction(_idtavolo, _idsala, _idcomanda, transaction)
@@ -175,8 +175,8 @@ Partial Public Class FormComanda
                 ' Values are matched to columns by position, so any column added or moved in the
                 ' list must be moved the same way in the VALUES part. Decimals have commas
                 ' replaced by dots so a comma-decimal locale still gives a valid SQL literal: 2,5
-                ' becomes 2.5. Prezzo and Totale both get pietPrezzo. idArticolo is written as
-                ' null when idListino is -1.
+                ' becomes 2.5. Prezzo gets pietPrezzo and Totale pietPrezzo times _qta. idArticolo
+                ' is written as null when idListino is -1.
                 Dim _sql As String = "INSERT INTO PIZ_TabComande(nonFiscale," & _
                 str & _
                 "formato,turnoPreModifica, ora,rigaStampabile,menuFisso,modificato,isOmaggio,bloccata,segnalazione,idListino,id," & _
@@ -194,7 +194,7 @@ Partial Public Class FormComanda
                 ",'" & SqlEscape(pietDescr) & "'," & _
                 Replace(_qta.ToString(), ",", ".") & "," & _
                 Replace(pietPrezzo, ",", ".") & "," & _
-                Replace(pietPrezzo, ",", ".") & "," & _
+                Replace(pietPrezzo * _qta, ",", ".") & "," & _
                 pietIva & "," & _
                 Replace(pietImportoIva, ",", ".") & "," & _
                 Replace(pietImponibile.ToString(), ",", ".") & "," & _
@@ -246,9 +246,10 @@ Partial Public Class FormComanda
         Catch ex As Exception
             _log.Error("inserisciArticoloById: " & Due_ReflectionUtils.GetExtendedDescription(ex), ex)
             MessageBox.Show(Due_ReflectionUtils.GetReadableMessage(ex))
+            Return False
         End Try
-        ' False comes only from the connection and stock checks. Exceptions are logged and shown
-        ' in the handlers above.
+        ' False comes from the connection and stock checks and from exceptions, which are logged
+        ' and shown in the handlers above.
         Return True
     End Function
 
@@ -399,6 +400,7 @@ Partial Public Class FormComanda
         Catch ex As Exception
             _log.Error("inserisciRigaLibera: " & Due_ReflectionUtils.GetExtendedDescription(ex), ex)
             MessageBox.Show(Due_ReflectionUtils.GetReadableMessage(ex))
+            Return False
         End Try
         Return True
     End Function
