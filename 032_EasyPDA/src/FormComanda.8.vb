@@ -142,10 +142,10 @@ L0:
                     ' Favourites are laid out four per grid row, so row 2, column 1 is
                     ' favourite 9.
                     aggiungiPreferito(grdPietanze.SelectedCell.RowIndex * 4 + grdPietanze.SelectedCell.ColumnIndex)
-                    cmdDiminuisci.Enabled = True
-                    cmdAggiungi.Enabled = True
-                    _semaforoPulsanti = False
                 End If
+                cmdDiminuisci.Enabled = True
+                cmdAggiungi.Enabled = True
+                _semaforoPulsanti = False
             Else
                 Me._lastPreferitoPremuto = -1
                 If Me.frameCodici.Visible And _isListaComandaVisibile = False Then
@@ -239,7 +239,7 @@ L0:
                     If _idCategoriaCorrente = -1 Then
                         Dim l As Pietanza
                         Dim lista As List(Of Pietanza) = Due_DataContext.MenuDelGiorno.GetListaArticoliMenuGiorno(_indexMenuGiornoAttivo)
-                        Dim pos = grdPietanze.SelectedCell.ColumnIndex + grdPietanze.SelectedCell.RowIndex
+                        Dim pos = grdPietanze.SelectedCell.ColumnIndex + grdPietanze.SelectedCell.RowIndex * grdPietanze.Columns.Count
                         l = Due_CollectionUtils.SafeGetByIndex(Of Pietanza)(lista, pos, Nothing)
                         If l IsNot Nothing Then
                             Me._currentCategoriaForVariazione = l.getCategoria
