@@ -94,6 +94,7 @@ Public Class frmGestioneMessaggi
         Dim indexSelectedItem As Integer
         Try
             indexSelectedItem = comboMessaggi.SelectedIndex
+            If indexSelectedItem < 0 Then Exit Sub
             ' The save key comes from the combo position, which matches the suffix only because
             ' the list is always rebuilt in order 0 to 49.
             SettingsHandler.Settings.SetValue("Mess_Predefinito_" & indexSelectedItem, txtMessaggio.Text)
