@@ -205,8 +205,8 @@ Public Class FrmMessaggio_popUp
             If modVistaMessaggi = 0 Then
                 EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.ExecuteRemoteNonQuery("Delete from PIZ_Messaggi where id=" & m_idMessaggio)
             Else
-                ' The text boxes are not refreshed after this removal, so txtMittente still holds
-                ' the sender of the removed message. The reply form below relies on that.
+                ' The text boxes are refreshed only after the reply form closes, so txtMittente still
+                ' holds the sender of the removed message. The reply form below relies on that.
                 EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.ExecuteRemoteNonQuery("Delete from PIZ_Messaggi where id=" & listaIdMessaggi(cursoreMessaggi))
                 listaMessaggi.Remove(cursoreMessaggi)
                 listaMittenti.Remove(cursoreMessaggi)
@@ -222,6 +222,19 @@ Public Class FrmMessaggio_popUp
                 End Using
             Finally
                 Me.Enabled = True
+                If modVistaMessaggi <> 0 Then
+                    If listaMessaggi.Count > 0 Then
+                        cursoreMessaggi = 1
+                        txtMittente.Text = listaMittenti(1)
+                        txtTesto.Text = listaMessaggi(1)
+                        Label2.Text = "Nuovo messaggio (1 di " & listaMessaggi.Count & ")"
+                    Else
+                        cursoreMessaggi = 0
+                        txtMittente.Text = ""
+                        txtTesto.Text = ""
+                        Label2.Text = "Nessun messaggio in lista"
+                    End If
+                End If
                 Me.Refresh()
             End Try
         Catch ex As Exception
