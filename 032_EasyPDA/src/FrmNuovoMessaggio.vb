@@ -138,6 +138,7 @@ Public Class FrmNuovoMessaggio
         Catch ex As Exception
             _log.Error("cmdInviaMessaggio_Click: " & Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
             cmdInviaMessaggio.Enabled = True
+            MessageBox.Show(Due.Utils.Due_ReflectionUtils.GetReadableMessage(ex), "Errore")
         End Try
 
     End Sub
