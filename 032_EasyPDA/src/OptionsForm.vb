@@ -83,6 +83,7 @@ Public Class OptionsForm
             If Not IsNumeric(txtSogliaBlocco.Text) Or Not IsNumeric(txtSogliaAttenzione.Text) Then
                 MsgBox("Inserire dei valori corretti per le soglie del segnale di rete.", 48, "easyPDA")
                 e.Cancel = True
+                Exit Sub
             End If
 
             'salva impostazioni
