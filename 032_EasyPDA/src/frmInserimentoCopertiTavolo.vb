@@ -205,15 +205,8 @@ Public Class frmInserimentoCopertiTavolo
                 End If
 
                 ' Only statuses 4, 1 and 10 change, to 5, 2 and 11. Any other status is left as it
-                ' is. This runs before Trans is begun, so it is not part of that transaction.
+                ' is. The status is read before Trans is begun and changed only after it commits.
                 Dim statoTavolo As Integer = Due_OrderManDAL.GetStatoTavolo(m_idSala, m_idTavolo)
-                If statoTavolo = 4 Then
-                    Due_OrderManDAL.AggiornaStatoTavolo(m_idSala, m_idTavolo, 1, 5)
-                ElseIf statoTavolo = 1 Then
-                    Due_OrderManDAL.AggiornaStatoTavolo(m_idSala, m_idTavolo, 1, 2)
-                ElseIf statoTavolo = 10 Then
-                    Due_OrderManDAL.AggiornaStatoTavolo(m_idSala, m_idTavolo, 1, 11)
-                End If
 
                 Dim Trans As SqlCeTransaction = Due_OrderManDAL.GlobalLocalDbConnection.BeginTransaction
 
@@ -274,11 +267,19 @@ Public Class frmInserimentoCopertiTavolo
                                 "0,0,0," & IIf(bloccata, "1", "0") & ",0," & m_idListino & "," & idNuovaComanda & ",0,0,0,0,0," & _
                                 m_idComanda & "," & m_idTavolo & "," & m_idSala & "," & riga & "," & ordinamento & "," & _
                                 idCoperto & ",1 ,'" & Due_DatabaseFormattingUtils.SqlEscape(desCoperto) & "'," & _
-                                qta & "," & Replace(CStr(prezzo), ",", ".") & "," & Replace(CStr(prezzo), ",", ".") & "," & aliquotaIva & "," & Replace(CStr(prezzo - ivaCoperto), ",", ".") & "," & Replace(CStr(ivaCoperto), ",", ".") & "," & idUtenteGlobal & ",1," & IIf(Due_OrderManDAL.ComandaCorrenteSincronizzataConServer, "1", "0") & ")"
+                                qta & "," & Replace(CStr(prezzo), ",", ".") & "," & Replace(CStr(prezzo * qta), ",", ".") & "," & Replace(CStr(aliquotaIva), ",", ".") & "," & Replace(CStr((prezzo - ivaCoperto) * qta), ",", ".") & "," & Replace(CStr(ivaCoperto * qta), ",", ".") & "," & idUtenteGlobal & ",1," & IIf(Due_OrderManDAL.ComandaCorrenteSincronizzataConServer, "1", "0") & ")"
 
                     Due_DbCeUtils.ExecuteNonQuery(query, Due_OrderManDAL.GlobalLocalDbConnection, Trans)
 
                     Trans.Commit()
+
+                    If statoTavolo = 4 Then
+                        Due_OrderManDAL.AggiornaStatoTavolo(m_idSala, m_idTavolo, 1, 5)
+                    ElseIf statoTavolo = 1 Then
+                        Due_OrderManDAL.AggiornaStatoTavolo(m_idSala, m_idTavolo, 1, 2)
+                    ElseIf statoTavolo = 10 Then
+                        Due_OrderManDAL.AggiornaStatoTavolo(m_idSala, m_idTavolo, 1, 11)
+                    End If
 
                     ' Set only after the commit succeeds, so CopertiInseriti stays False if the
                     ' insert rolled back.
