@@ -256,7 +256,7 @@ Public Class frmModifica
             End If
 
             ' Stores the quantity the line had when the form was opened, not the new one.
-            Due_DbCeUtils.ExecuteNonQuery("UPDATE PIZ_tabComande SET qtaPreModifica=" & Me.qtaPrecedente & " where idComanda=" & Me.idComanda & " and riga=" & Me.idRiga, EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.GlobalLocalDbConnection)
+            Due_DbCeUtils.ExecuteNonQuery("UPDATE PIZ_tabComande SET qtaPreModifica=" & Me.qtaPrecedente.ToString(System.Globalization.CultureInfo.InvariantCulture) & " where idComanda=" & Me.idComanda & " and riga=" & Me.idRiga, EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.GlobalLocalDbConnection)
 
             ' The checkbox means "do not print", so the stored rigaStampabile is its inverse.
             setRigaStampabile(IIf(Me.chkRigaNonStampabile.Checked, False, True))
