@@ -200,6 +200,8 @@ Public Class frmSelezioneTavolo
                 Using dtsTavoli As New DataSet
                     dtaTavoli.Fill(dtsTavoli, "Tavoli")
                     colonna = 0
+                    Array.Clear(_Tavoli, 0, _Tavoli.Length)
+                    Array.Clear(_sottoTavoliAttivi, 0, _sottoTavoliAttivi.Length)
                     ' With the default True the state collection is emptied, so cells show no
                     ' state colour until the next sync.
                     If resetStatoTavoli Then
@@ -500,6 +502,7 @@ Public Class frmSelezioneTavolo
                     Dim adat() As Byte = Nothing
                     adat = Utility.StrToByteArray("MODIFIED_TAV_STATE")
                     ClientSocket1.Send(adat)
+                    ClientSocket1.Disconnect()
                 Catch ex As Exception
                     _log.Error("ExecuteAccediAlTavolo (0): " & Due_ReflectionUtils.GetExtendedDescription(ex), ex)
                     MsgBox("Errore inatteso (2): " & ex.Message)
@@ -597,7 +600,7 @@ Public Class frmSelezioneTavolo
             ' Clamps the column index into sale, so no selection (-1) maps to sale(0).
             Dim idSala As Integer = sale(Due_MathUtils.Constraint(grdSale.SelectedCell.ColumnIndex, 0, sale.Length - 1))
 
-            AggiornaTavolo(idSala)
+            AggiornaTavolo(idSala, False)
         End If
         AttivaRicezioneMessaggi(True)
 
@@ -760,13 +763,13 @@ Public Class frmSelezioneTavolo
                     grdSottoTavoli.SuspendLayout()
                     .Rows.Clear()
                     .ResumeLayout()
+                    ' AggiornaTavolo uses its default reset here, so _statoTavoli is emptied before
+                    ' the optional sync.
+                    AggiornaTavolo(sale(grdSale.SelectedCell.ColumnIndex))
                     If _recuperoAutomaticoStatoTavoli Then
                         'SINCRONIZZO LO STATO DEI TAVOLI DELLA SALA SOLO SE RECUPERO STATO TAVOLI IMPOSTATO NELLE OPZIONI
                         SincronizzaStatoTavoli(sale(grdSale.SelectedCell.ColumnIndex))
                     End If
-                    ' AggiornaTavolo uses its default reset here, so _statoTavoli is emptied after
-                    ' the optional sync.
-                    AggiornaTavolo(sale(grdSale.SelectedCell.ColumnIndex))
                     _lastSalaClicked = grdSale.SelectedCell.ColumnIndex
                     grdSottoTavoli.ResumeLayout()
 
@@ -948,11 +951,13 @@ Public Class frmSelezioneTavolo
         AttivaRicezioneMessaggi(False)
         If Not Due_OrderManDAL.EnsureLocalDbConnection() Then
             Due_OrderManDAL.ShowNoLocalDbConnectionMessage()
+            AttivaRicezioneMessaggi(True)
             Exit Sub
         End If
 
         If Not Due_NetUtils.PingServer("SincronizzaStatoTavoli", True) Then
             MsgBox("Nessun segnale di rete. Impossibile recuperare lo stato dei tavoli")
+            AttivaRicezioneMessaggi(True)
             Exit Sub
         End If
 
@@ -977,6 +982,7 @@ Public Class frmSelezioneTavolo
 
                         If Not Due_OrderManDAL.EnsureLocalDbConnection() Then
                             Due_OrderManDAL.ShowNoLocalDbConnectionMessage()
+                            AttivaRicezioneMessaggi(True)
                             Exit Sub
                         End If
 
@@ -993,6 +999,7 @@ Public Class frmSelezioneTavolo
 
                     If Not Due_OrderManDAL.EnsureLocalDbConnection() Then
                         Due_OrderManDAL.ShowNoLocalDbConnectionMessage()
+                        AttivaRicezioneMessaggi(True)
                         Exit Sub
                     End If
                     ' Local bookings are replaced from the server only when RecuperoPrenotazioni
@@ -1026,6 +1033,7 @@ Public Class frmSelezioneTavolo
 
                 If Not Due_OrderManDAL.EnsureLocalDbConnection() Then
                     Due_OrderManDAL.ShowNoLocalDbConnectionMessage()
+                    AttivaRicezioneMessaggi(True)
                     Exit Sub
                 End If
 
@@ -1335,12 +1343,15 @@ Public Class frmSelezioneTavolo
     Private Sub tmr_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmr.Tick
         ' -1 means no print confirmation is being awaited.
         If _currentIndexStampa = -1 Then Exit Sub
-        ' The timer stops itself while it queries. It is turned back on only when the row exists
-        ' but is not yet STAMPAOK.
+        ' The timer stops itself while it queries. It is turned back on when the row exists but is
+        ' not yet STAMPAOK, or when the check could not be made.
         tmr.Enabled = False
 
         Try
-            If Not Due_NetUtils.PingServer("tmr_Tick", True) Then Exit Sub
+            If Not Due_NetUtils.PingServer("tmr_Tick", True) Then
+                tmr.Enabled = True
+                Exit Sub
+            End If
 
             Dim cSql As SqlConnection = Due_OrderManDAL.GetNewOpenedRemoteServerConnection
 
@@ -1401,6 +1412,7 @@ Public Class frmSelezioneTavolo
         Catch ex As Exception
             _log.Error("TimerTest_Tick: " & Due_ReflectionUtils.GetExtendedDescription(ex), ex)
             MessageBox.Show(Due_ReflectionUtils.GetReadableMessage(ex))
+            tmr.Enabled = True
 
         End Try
     End Sub
