@@ -434,6 +434,7 @@ Public Class frmStampa
                     Else
                         ' errore nella ricezione delle stampanti
                         EasyPDAGlobal.RispostaStampaVeloce = 1
+                        Me.ForzaUscita = True
                         MsgBox("Errore nel recupero delle stampanti disponibili. Procedura Interrotta")
                         Me.TimerTest.Enabled = False
                     End If
@@ -441,6 +442,7 @@ Public Class frmStampa
             End Using
         Catch ex As Exception
             _log.Error("TimerTest_Tick (1): " & Due_ReflectionUtils.GetExtendedDescription(ex), ex)
+            Me.ForzaUscita = True
         End Try
     End Sub
 
