@@ -612,11 +612,12 @@ Public Class frmTavoli
                         ' order from table 7 to table 12 sends MCOM:12:7.
                         Mex = "MCOM:" & IdTavoloDest & ":" & idTavolo
                         descrizioneComando = "Sposta comanda"
+                        Dim idComandaSpostata As Integer = Due_OrderManDAL.getRemoteIdComandaFromTavolo(Me.idTavolo)
                         Me.currentIndexMessaggio = Due_OrderManDAL.SendMessageToServer(Nothing, c, -1, -1, "MOVECOM", "", Mex, "", EasyPDAGlobal.NomePalmare, "", "", "", "", False)
 
                         If MessageBox.Show("Notificare lo spostamento ai centri di produzione della comanda?", "Attenzione!", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
                             'SPOSTAMENTO COMANDA
-                            Dim messaggio As String = "Comanda " & Due_OrderManDAL.getRemoteIdComandaFromTavolo(Me.IdTavoloDest) & " spostata da: " & vbCrLf & getDescrizioneSalaTavolo(IdSala, Me.idTavolo) & " a: " & vbCrLf & getDescrizioneSalaTavolo(Me.IdSalaDest, Me.IdTavoloDest)
+                            Dim messaggio As String = "Comanda " & idComandaSpostata & " spostata da: " & vbCrLf & getDescrizioneSalaTavolo(IdSala, Me.idTavolo) & " a: " & vbCrLf & getDescrizioneSalaTavolo(Me.IdSalaDest, Me.IdTavoloDest)
 
                             Due_OrderManDAL.SendMessageToServer(Nothing, c, Me.IdTavoloDest, Me.IdSalaDest, "N_MCOMANDA", messaggio, "", "", EasyPDAGlobal.NomePalmare, "", "", "", "", False)
                         End If
@@ -787,6 +788,7 @@ Public Class frmTavoli
         Catch ex As Exception
             _log.Error("TimerTest_Tick: " & Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
             MessageBox.Show(Due.Utils.Due_ReflectionUtils.GetReadableMessage(ex))
+            Me.TimerTest.Enabled = True
         End Try
 
     End Sub
