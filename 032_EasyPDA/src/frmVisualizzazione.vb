@@ -168,6 +168,8 @@ Public Class frmVisualizzazione
         Dim maxNumRiga As Integer = 0
         ' Data-table index of the last dish seen, or -1 before the first dish.
         Dim primaOccorrenza As Integer = -1
+        ' Header count when that dish was added.
+        Dim headerPrimaOccorrenza As Integer = 0
         Dim catCorrente As String = ""
         Dim catUltimaInserita As String = ""
 
@@ -226,15 +228,16 @@ Public Class frmVisualizzazione
                     ' The total is written only when the previous dish had at least one variation,
                     ' and only once the next dish is reached. Example: a dish at 8.00 with
                     ' variations at 1.50 and 0.50 gives "€ 10.00". It goes into column 4 of the
-                    ' grid row at primaOccorrenza plus the header count.
+                    ' grid row at primaOccorrenza plus the header count at that dish.
                     If primaOccorrenza <> -1 And maxNumRiga > 0 Then
                         ' CDbl is needed because IIf returns Object.
-                        grdDettaglio.Rows.Item(CInt(primaOccorrenza + CDbl(IIf(nomeCampoRaggruppamento <> "", numRiga, 0)))).StringData(4) = "€ " & Format(currPrice, "#0.00")
+                        grdDettaglio.Rows.Item(CInt(primaOccorrenza + CDbl(IIf(nomeCampoRaggruppamento <> "", headerPrimaOccorrenza, 0)))).StringData(4) = "€ " & Format(currPrice, "#0.00")
                     End If
 
                     currPrice = ods.Tables("ListaPietanze").Rows(i)("Prezzo")
                     maxNumRiga = 0
                     primaOccorrenza = i
+                    headerPrimaOccorrenza = numRiga
                 End If
             Else
                 isVar = False
