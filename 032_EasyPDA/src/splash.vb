@@ -63,8 +63,7 @@ Public Class splash
                             Else
                                 ' Stored passwords are compared in encrypted form, so the typed
                                 ' text is encrypted with the shared key first.
-                                Passwd = Due_CryptoUtils.EnCryptEx(Passwd, Due_CryptoUtils.key)
-                                If Passwd = CStr(ds.Tables("Utenti").Rows(i)("Pwd")) Then
+                                If Due_CryptoUtils.EnCryptEx(Passwd, Due_CryptoUtils.key) = CStr(ds.Tables("Utenti").Rows(i)("Pwd")) Then
                                     idUtente = CInt(ds.Tables("Utenti").Rows(i)("idUtente"))
                                 End If
                             End If
@@ -185,6 +184,8 @@ Public Class splash
                 Catch exCategorie As Exception
                     _log.Error("cmdEntra_Click: Errore durante l'aggiornamento delle categorie: " & Due_ReflectionUtils.GetExtendedDescription(exCategorie), exCategorie)
                     MessageBox.Show("Errore durante l'aggiornamento delle categorie: " & Due_ReflectionUtils.GetExtendedDescription(exCategorie))
+                    ProgressBarWait.Visible = False
+                    ShowAllButtons(True)
                     Return
                 End Try
 
@@ -193,6 +194,8 @@ Public Class splash
                 Catch exPermessi As Exception
                     _log.Error("cmdEntra_Click: Errore durante il caricamento dei permessi: " & Due_ReflectionUtils.GetExtendedDescription(exPermessi), exPermessi)
                     MessageBox.Show("Errore durante il caricamento dei permessi: " & Due_ReflectionUtils.GetExtendedDescription(exPermessi))
+                    ProgressBarWait.Visible = False
+                    ShowAllButtons(True)
                     Return
                 End Try
 
