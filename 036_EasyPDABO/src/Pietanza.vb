@@ -547,6 +547,9 @@ Public Class Pietanza
 
 
     Public Overrides Function ToString() As String
+        If _dataRow_Pietanza.Item(1) IsNot DBNull.Value Then
+            Me._idCategoria = getCategoria()
+        End If
         Return String.Format("{0} (ID={1}; ID_CAT={2})", Me.getDescrizione(), Me._idPietanza, Me._idCategoria)
 
     End Function
