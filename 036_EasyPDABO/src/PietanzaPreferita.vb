@@ -15,6 +15,8 @@ Public Class PietanzaPreferita
     Private _colorePulsante As Color
     Private _coloreTesto As Color
     Private _descrizionePulsante As String
+    Private _colorePulsanteValore As Nullable(Of Integer)
+    Private _coloreTestoValore As Nullable(Of Integer)
 
     Public Sub New(ByVal idArticoloAdd As Integer, ByVal articoloDR As DataRow)
         MyBase.New(idArticoloAdd, articoloDR)
@@ -24,11 +26,13 @@ Public Class PietanzaPreferita
 
     Public Shadows Sub setColorePulsante(ByVal value As Integer)
         _colorePulsante = EasyPDA_Utils.Due_ConversionUtils.ToRGB(value)
+        _colorePulsanteValore = value
     End Sub
 
 
     Public Shadows Sub setColoreTesto(ByVal value As Integer)
         _coloreTesto = EasyPDA_Utils.Due_ConversionUtils.ToRGB(value)
+        _coloreTestoValore = value
     End Sub
 
     Public Shadows Sub setDescrizionePulsante(ByVal value As String)
@@ -40,14 +44,17 @@ Public Class PietanzaPreferita
     ''' runs the base member.
     ''' </summary>
     Public Shadows Function GetColorePulsante() As Integer
+        If _colorePulsanteValore.HasValue Then Return _colorePulsanteValore.Value
         Return MyBase.GetColorePulsante()
     End Function
 
     Public Shadows Function GetColoreTesto() As Integer
+        If _coloreTestoValore.HasValue Then Return _coloreTestoValore.Value
         Return MyBase.GetColoreTesto()
     End Function
 
     Public Shadows Function GetDescrizionePulsante() As String
+        If _descrizionePulsante IsNot Nothing Then Return _descrizionePulsante
         Return MyBase.GetDescrizionePulsante()
     End Function
 
