@@ -45,7 +45,7 @@ Public Class ListaPietanze
         End If
 
         If (index > (_listaArticoli.Count() - 1)) Then
-            index = _listaArticoli.Count() - 1
+            _index = _listaArticoli.Count() - 1
         End If
 
         Return _index

@@ -163,7 +163,7 @@ Public Class Listino
             _toReturn = 0
         End If
         If (index > (_categorieContainer.Count() - 1)) Then
-            index = _categorieContainer.Count() - 1
+            _toReturn = _categorieContainer.Count() - 1
         End If
 
         Return _toReturn

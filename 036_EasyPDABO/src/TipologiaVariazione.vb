@@ -100,7 +100,7 @@ Public Class TipologiaVariazione
         End If
 
         If (index > (count - 1)) Then
-            index = count - 1
+            _index = count - 1
         End If
 
         Return _index
@@ -140,6 +140,7 @@ Public Class TipologiaVariazione
 
             ' Stopping one short of the upper bound skips the empty trailing slot left by
             ' accodaVariazione.
+            If variazioni IsNot Nothing Then
             For _i = 0 To variazioni.GetUpperBound(0) - 1
                 ' An article id of -1 marks a variation with no article, which can never be in a
                 ' component list.
@@ -153,6 +154,7 @@ Public Class TipologiaVariazione
                     _i2 = _i2 + 1
                 End If
             Next
+            End If
 
             _toReturn = _listVar
         Catch ex As Exception

@@ -44,4 +44,19 @@ Public Class PrezziTests
         Assert.Equal(0.0, v.getPrezzo(4, Variazione.kTipoVariazione.Aggiunta))
     End Sub
 
+    <Fact>
+    Public Sub AnIndexPastTheEnd_ReadsTheLastVariationOrDish()
+        Dim tipo As New TipologiaVariazione(1, "Ingredienti", Nothing, False)
+        tipo.accodaVariazione(3, Riga(76, 8, "mozzarella"))
+        tipo.accodaVariazione(4, Riga(76, 8, "basilico"))
+        Assert.Equal("basilico", tipo.getDescrizione(2))
+        Assert.Equal(4, tipo.getId(5))
+
+        Dim lista As New ListaPietanze()
+        lista.accodaArticolo(7, Riga(99, 3, "Margherita"))
+        lista.accodaArticolo(8, Riga(99, 3, "Diavola"))
+        Assert.Equal("Diavola", lista.getDescrizioneArticolo(2))
+        Assert.Equal(8, lista.getIdArticolo(3))
+    End Sub
+
 End Class
