@@ -371,7 +371,7 @@ namespace Addimat_COM_WF
 
         /// <summary>
         /// Stops the timer and closes the current port before opening the chosen one; if opening
-        /// fails, the method returns with the timer stopped and the status label unchanged.
+        /// fails, the method returns with the timer stopped and the status label showing the failure.
         /// </summary>
         private void cbComPort_SelectedIndexChanged(object sender, EventArgs e)
         {
@@ -382,6 +382,8 @@ namespace Addimat_COM_WF
             string errorString = "";
             if (vcp.OpenComPort(port, ref errorString) == false)
             {
+                lbConnectState.Text = port + " cannot be opened.";
+                lbConnectState.ForeColor = Color.Red;
                 MessageBox.Show(port + " cannot be opened. Reason: " + errorString, "Error", MessageBoxButtons.OK);
                 return;
             }
@@ -445,11 +447,12 @@ namespace Addimat_COM_WF
         /// <summary>
         /// Pauses polling while the dialog is open and the file is written. After a successful
         /// write the list is cleared and both remembered codes are reset, so the next code read is
-        /// logged even if it repeats; on a write error the list is kept. The timer restarts whether
-        /// the dialog was confirmed or cancelled.
+        /// logged even if it repeats; on a write error the list is kept. If polling was running, the
+        /// timer restarts whether the dialog was confirmed or cancelled.
         /// </summary>
         private void butSaveToFile_Click(object sender, EventArgs e)
         {
+            bool wasPolling = timer1.Enabled;
             timer1.Stop();
 
             SaveFileDialog saveFileDialog1 = new SaveFileDialog();
@@ -462,12 +465,14 @@ namespace Addimat_COM_WF
                 try
                 {
                     string filename = saveFileDialog1.FileName;
-                    TextWriter writer = new StreamWriter(filename);
-                    foreach (string text in listBox1.Items)
+                    using (TextWriter writer = new StreamWriter(filename))
                     {
-                        writer.WriteLine(text);
+                        foreach (string text in listBox1.Items)
+                        {
+                            writer.WriteLine(text);
+                        }
+                        writer.Close();
                     }
-                    writer.Close();
                     listBox1.Items.Clear();
                     oldENQ9Num = "";
                     oldENQ1Num = "";
@@ -478,7 +483,8 @@ namespace Addimat_COM_WF
                 }
             }
 
-            timer1.Start();
+            if (wasPolling)
+                timer1.Start();
         }
 
         /// <summary>
