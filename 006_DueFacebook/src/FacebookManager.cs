@@ -133,6 +133,11 @@ namespace Due.Facebook
 			}
 
 
+			if (string.IsNullOrEmpty(accessToken))
+			{
+				MessageBox.Show("Login non eseguito.", "Errore");
+				return false;
+			}
 			var fb = new FacebookClient(accessToken.ToString());
 
 
@@ -185,7 +190,7 @@ namespace Due.Facebook
 				MessageBox.Show("Indirizzo web non valido.", "Errore");
 				return false;
 			}
-			linkWeb = linkWeb.Replace("\\", "//");
+			linkWeb = linkWeb.Replace("\\", "/");
 			linkWeb = linkWeb.Trim();
 			if (linkWeb.StartsWith("WWW", StringComparison.OrdinalIgnoreCase))
 				linkWeb = "http://" + linkWeb;

@@ -77,7 +77,7 @@ public class FacebookManagerTests : IDisposable
         Assert.True(manager.Post("Nuovo menu", "Il nostro sito", " WWW.ristorante.it\\menu "));
 
         var post = screen.Network.Posts.Single();
-        Assert.Equal("http://WWW.ristorante.it//menu", post.Fields["link"]);
+        Assert.Equal("http://WWW.ristorante.it/menu", post.Fields["link"]);
         Assert.Equal("Il nostro sito", post.Fields["name"]);
         Assert.Equal("{\"value\":\"ALL_FRIENDS\"}", post.Fields["privacy"]);
     }
@@ -92,6 +92,19 @@ public class FacebookManagerTests : IDisposable
         Assert.False(screen.Run(() => manager.Post("testo", "descrizione", "")));
 
         Assert.Equal(new[] { "Lunghezza del post non valida.", "Percorso immagine non valida.", "Indirizzo web non valido." }, screen.Messages);
+        Assert.Empty(screen.Network.Posts);
+    }
+
+    [Fact]
+    public void AnImagePostBeforeLoginIsShownAndNothingIsPosted()
+    {
+        var manager = new FacebookManager("4242");
+        string image = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() + ".jpg");
+        File.WriteAllBytes(image, new byte[] { 0xFF, 0xD8, 0xFF, 0xD9 });
+
+        Assert.False(screen.Run(() => manager.Post("testo", image)));
+
+        Assert.Equal(new[] { "Login non eseguito." }, screen.Messages);
         Assert.Empty(screen.Network.Posts);
     }
 
