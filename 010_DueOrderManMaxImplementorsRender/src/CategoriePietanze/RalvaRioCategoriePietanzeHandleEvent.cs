@@ -112,8 +112,14 @@ namespace Due.OrderMan.Max.Implementors.Rendering.CategoriePietanze
 
                                             return false;
                                         }
-                                        catch (Exception)
+                                        catch (Exception ex)
                                         {
+                                            Display.MessageBox(this.GetLocalizedString("ErrorTitle"), ex.Message);
+                                            device.LastResumableState = "RENDER_MAIN";
+                                            device.State = "RENDER_MAIN";
+                                            device.ResetGuiRefreshPendingMode();
+
+                                            return false;
                                         }
 
                                         return true;
