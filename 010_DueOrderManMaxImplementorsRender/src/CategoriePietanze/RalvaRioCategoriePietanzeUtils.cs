@@ -39,7 +39,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.CategoriePietanze
             {
 				if (_lazyPietanzeVisibility == null)
 	            {
-		            _lazyPietanzeVisibility = new SortedDictionary<int, bool>();
+		            SortedDictionary<int, bool> loaded = new SortedDictionary<int, bool>();
 
 		            using (IDbConnection c = ConnectionProvider.GetNewConnection())
 		            {
@@ -51,11 +51,13 @@ namespace Due.OrderMan.Max.Implementors.Rendering.CategoriePietanze
 				            {
 					            while (n.Read())
 					            {
-						            _lazyPietanzeVisibility[Due_MathUtils.ToInt32NotNullable(n["idPietanza"], 0)] = Due_MathUtils.ToBoolNotNullable(n["visibilePDA"], false);
+						            loaded[Due_MathUtils.ToInt32NotNullable(n["idPietanza"], 0)] = Due_MathUtils.ToBoolNotNullable(n["visibilePDA"], false);
 					            }
 				            }
 			            }
 		            }
+
+		            _lazyPietanzeVisibility = loaded;
 	            }
 
 	            return _lazyPietanzeVisibility;
