@@ -19,7 +19,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.CentriProduzione
 		{
 			CentroProduzione[] cpArray = cpMan.GetAll();
 			
-			if (cpArray.Length < index) 
+			if (index < 1 || cpArray.Length < index) 
 			{
 				return null;
 			}
