@@ -244,7 +244,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 
                     int renderedButtons = 0;
 
-                    for (int i = 0; i < listSubtables.Count; i++)
+                    for (int i = 0; i < listSubtables.Count && renderedButtons < numRenderedButtons; i++)
                     {
                         int tableId = listSubtables[i];
 
