@@ -71,6 +71,10 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ContiSeparati
             Due_OrderManSubOrderRows contoSeparato = ContiSeparatiManager.GetPendingSubOrder(device, createIfNotExists: true, updateIfExists: false);
 
             RigaComanda[] righeDisponibili = contoSeparato.GetRigheDisponibili();
+            if (oneBasedIndex < 1)
+            {
+                return;
+            }
             RigaComanda rigaSelezionata = righeDisponibili[oneBasedIndex - 1];
             contoSeparato.AddRigaSelezionata(rigaSelezionata, multiplier);
         }
