@@ -266,9 +266,14 @@ namespace Due.OrderMan.Max
             {
                 Channel.OpenDevice(_device, OpenDeviceModes.ForceResetAll);
 
-                OrderManManagerMax.ResetDevice(_device, false);
-
-                Channel.CloseDevice(_device);
+                try
+                {
+                    OrderManManagerMax.ResetDevice(_device, false);
+                }
+                finally
+                {
+                    Channel.CloseDevice(_device);
+                }
             }
             catch (Exception exc)
             {
@@ -281,9 +286,14 @@ namespace Due.OrderMan.Max
             try
             {
                 Channel.OpenDevice(_device, OpenDeviceModes.ForceResetAll);
-                OrderManManagerMax.ResetDevice(_device, true);
-
-                Channel.CloseDevice(_device);
+                try
+                {
+                    OrderManManagerMax.ResetDevice(_device, true);
+                }
+                finally
+                {
+                    Channel.CloseDevice(_device);
+                }
             }
             catch (Exception exc)
             {
@@ -296,9 +306,14 @@ namespace Due.OrderMan.Max
             try
             {
                 Channel.OpenDevice(_device, OpenDeviceModes.ForceResetAll);
-                Display.DeviceWaitsForInput(_device, true);
-
-                Channel.CloseDevice(_device);
+                try
+                {
+                    Display.DeviceWaitsForInput(_device, true);
+                }
+                finally
+                {
+                    Channel.CloseDevice(_device);
+                }
             }
             catch (Exception exc)
             {
@@ -328,9 +343,14 @@ namespace Due.OrderMan.Max
             {
                 Channel.OpenDevice(_device, OpenDeviceModes.ForceResetAll);
 
-                OrderManManagerMax.SetMenuCard(_device, "FullActive");
-
-                Channel.CloseDevice(_device);
+                try
+                {
+                    OrderManManagerMax.SetMenuCard(_device, "FullActive");
+                }
+                finally
+                {
+                    Channel.CloseDevice(_device);
+                }
             }
             catch (Exception exc)
             {
@@ -344,9 +364,14 @@ namespace Due.OrderMan.Max
             {
                 Channel.OpenDevice(_device, OpenDeviceModes.ForceResetAll);
 
-                OrderManManagerMax.SetMenuCard(_device, "FullDeactive");
-
-                Channel.CloseDevice(_device);
+                try
+                {
+                    OrderManManagerMax.SetMenuCard(_device, "FullDeactive");
+                }
+                finally
+                {
+                    Channel.CloseDevice(_device);
+                }
             }
             catch (Exception exc)
             {
