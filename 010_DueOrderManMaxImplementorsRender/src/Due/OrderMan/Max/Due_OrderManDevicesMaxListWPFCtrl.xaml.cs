@@ -23,6 +23,8 @@ namespace Due.OrderMan.Max
 		{
 			_devicesControls.Clear();
 			stackPanel1.Children.Clear();
+
+			UpdateGUI();
 		}
 
 		public void AddDevice(Due_OrderManDevice device)
