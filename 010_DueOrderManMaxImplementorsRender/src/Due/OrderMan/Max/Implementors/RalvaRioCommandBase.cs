@@ -199,7 +199,7 @@ namespace Due.OrderMan.Max.Implementors
 			// check your casting 
 			if (obj != this)
 			{
-				return -1;
+				return string.CompareOrdinal(GetType().FullName, obj.GetType().FullName);
 			}
 
 			return 0;
@@ -216,7 +216,7 @@ namespace Due.OrderMan.Max.Implementors
 			// check your casting 
 			if (obj != this)
 			{
-				return -1;
+				return string.CompareOrdinal(GetType().FullName, obj.GetType().FullName);
 			}
 
 			return 0;
