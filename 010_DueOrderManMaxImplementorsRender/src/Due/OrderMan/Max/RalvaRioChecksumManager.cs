@@ -93,7 +93,7 @@ namespace Due.OrderMan.Max
 			{
 				retList.Add(key, new Due_Pair<object, object>(currentData, incomingData));
 			}
-			else if (!currentData.Equals(incomingData))
+			else if (currentData != null && !currentData.Equals(incomingData))
 			{
 				retList.Add(key, new Due_Pair<object, object>(currentData, incomingData));
 			}
