@@ -343,6 +343,11 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
 
                 string[] keyValuePair = item.Split(new char[] { _exceptionKeyValueSplitter }, StringSplitOptions.RemoveEmptyEntries);
 
+                if (keyValuePair.Length < 2)
+                {
+                    continue;
+                }
+
                 string key = keyValuePair[0];
 
                 string startIndeces = keyValuePair[1];
@@ -351,11 +356,11 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
 
                 foreach (string itemToSplit in toSplit)
                 {
-                    byte asNumber = (byte)Due_MathUtils.ToInt32NotNullable(itemToSplit, -1);
+                    int asNumber = Due_MathUtils.ToInt32NotNullable(itemToSplit, -1);
 
-                    if (asNumber >= 0)
+                    if (asNumber >= 0 && asNumber <= byte.MaxValue)
                     {
-                        intList.Add(asNumber);
+                        intList.Add((byte)asNumber);
                     }
                 }
                 
