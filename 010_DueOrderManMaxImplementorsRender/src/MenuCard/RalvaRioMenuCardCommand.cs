@@ -177,7 +177,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
 
         public override string ToString()
         {
-            return "MenuCard command reflected on method '" + Method + "' for scan code='" + ScanCode + "': " + Config;
+            return "MenuCard command reflected on method '" + (_lazyMethod != null ? _lazyMethod.ToString() : MethodName) + "' for scan code='" + ScanCode + "': " + Config;
         }
     }
 }
