@@ -582,8 +582,10 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
                             return;
                         }
                     }
-                    catch (Core.Due_OrderManException)
-                    { }
+                    catch (Core.Due_OrderManException ex)
+                    {
+                        Due_OrderManDeviceLogUtils.Warn(_log, device, ex.Message);
+                    }
                 }
             }
 
