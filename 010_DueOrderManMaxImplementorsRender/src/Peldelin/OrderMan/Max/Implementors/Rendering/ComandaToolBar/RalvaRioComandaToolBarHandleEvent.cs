@@ -267,7 +267,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                             device.LastResumableState = "RENDER_SELEZIONA_TAVOLO_BY_GRAPHIC_GUI";
 
                             var innerDriver = OrderManManagerMax.Components["Main"].RenderingEngine;
-                            innerDriver.Execute(device, msg, parameters);
+                            innerDriver.Execute(device, msg, resultParams);
                         }
                         else
                         {
@@ -292,7 +292,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                         device.LastResumableState = "RENDER_SELEZIONA_TAVOLO_BY_GRAPHIC_GUI";
 
                         var innerDriver = OrderManManagerMax.Components["Main"].RenderingEngine;
-                        innerDriver.Execute(device, msg, parameters);
+                        innerDriver.Execute(device, msg, resultParams);
                         device.LastPrintOrderEndDate = DateTime.Now;
                     }
 
