@@ -279,7 +279,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering
 
         public static string GetBlankCharsToFillWidth(int pixelCount)
         {
-            int blankCharWidth = 7;
+            int blankCharWidth = _charLengths[' '] + 1;
             int charCount = (int)Math.Ceiling((double)pixelCount / blankCharWidth);
             return string.Empty.PadLeft(charCount);
         }
