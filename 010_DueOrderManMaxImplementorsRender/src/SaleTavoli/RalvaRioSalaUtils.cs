@@ -41,6 +41,11 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SaleTavoli
         {
             Sala[] sale = DAL.GetSale(false);
 
+            if (sale == null)
+            {
+                return notFound;
+            }
+
             for (int i = 0; i < sale.Length; i++)
             {
                 if (sale[i].id == idSala)
@@ -107,7 +112,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SaleTavoli
 
             var index2 = index - 1;
 
-            if (sale.Length <= index2)
+            if (sale == null || sale.Length <= index2)
             {
                 return null;
             }

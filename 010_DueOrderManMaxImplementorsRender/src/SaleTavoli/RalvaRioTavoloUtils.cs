@@ -220,6 +220,11 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SaleTavoli
 
             Sala[] sale = DAL.GetSale(false);
 
+            if (sale == null)
+            {
+                return;
+            }
+
             foreach (Sala s in sale)
             {
                 foreach (Tavolo t in s.tavoli)

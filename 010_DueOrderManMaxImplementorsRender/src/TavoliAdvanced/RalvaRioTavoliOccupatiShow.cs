@@ -130,6 +130,10 @@ namespace Due.OrderMan.Max.Implementors.Rendering.TavoliAdvanced
 		{
 			var allRooms = DAL.GetSale(true);
 			var selectableTables = new List<Tavolo>();
+			if (allRooms == null)
+			{
+				return selectableTables;
+			}
 			for (int i = 0; i < allRooms.Length; i++)
 			{
 				Sala sala = allRooms[i];
