@@ -87,6 +87,12 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Usernames
                 return;
             }
 
+            if (device.Comanda == null)
+            {
+                _log.Error("Cannot send stats message. No open order on the device");
+                return;
+            }
+
             DAL.GetNewConnection();
             var device_tavolo = device.Comanda.GetTavolo();
             var sala_idx = device.Comanda.GetSala().id;
