@@ -36,7 +36,7 @@ using Xunit;
 namespace Due.OrderMan.Max.Tests
 {
     // The table-service server as 040's App.OnStartup starts it, on the base-station stand-in (AxEldaTor.AxOman) and the
-    // restaurant database EasyPOS of the SQL Server stand-in. Data: room 1001 "Sala" with tables 10001-10009 (S1-S9, S9 occupied), room 1002, user 1001 "Anna"
+    // restaurant database EasyPOS of the SQL Server stand-in. Data: room 1001 "Sala" with tables 10001-10012 (S1-S12, S9 occupied), room 1002, user 1001 "Anna"
     // with password 1234 (group 1001), dishes P10001-P10004 of category 1001 with the variation "Pecorino", production
     // centre 1001 "Cucina".
     public sealed class MaxService : IDisposable
@@ -123,9 +123,9 @@ namespace Due.OrderMan.Max.Tests
 
         private void Seed()
         {
-            foreach (string t in new[] { "PIZ_tabVariazioniRigheComanda WHERE idRiga IN (SELECT idRiga FROM PIZ_tabRigheComanda WHERE idComanda IN (SELECT idComanda FROM PIZ_tabComande WHERE idTavolo BETWEEN 10001 AND 10009))",
-                "PIZ_tabRigheComanda WHERE idComanda IN (SELECT idComanda FROM PIZ_tabComande WHERE idTavolo BETWEEN 10001 AND 10009)",
-                "PIZ_tabComande WHERE idTavolo BETWEEN 10001 AND 10009", "PIZ_tabTavoli WHERE idSala = 1001", "PIZ_tabSale WHERE idSala IN (1001, 1002)",
+            foreach (string t in new[] { "PIZ_tabVariazioniRigheComanda WHERE idRiga IN (SELECT idRiga FROM PIZ_tabRigheComanda WHERE idComanda IN (SELECT idComanda FROM PIZ_tabComande WHERE idTavolo BETWEEN 10001 AND 10012))",
+                "PIZ_tabRigheComanda WHERE idComanda IN (SELECT idComanda FROM PIZ_tabComande WHERE idTavolo BETWEEN 10001 AND 10012)",
+                "PIZ_tabComande WHERE idTavolo BETWEEN 10001 AND 10012", "PIZ_tabTavoli WHERE idSala = 1001", "PIZ_tabSale WHERE idSala IN (1001, 1002)",
                 "PIZ_tabPietanze WHERE idPietanza BETWEEN 10001 AND 10009", "PIZ_tabCategorie WHERE idCategoria = 1001",
                 "PIZ_tabCategorieCatVariazioni WHERE idCategoria = 1001", "PIZ_tabVariazioni WHERE idVariazione = 10001", "PIZ_tabCategorieVariazioni WHERE idCategoriaVariazioni = 1001", "tabUtenti WHERE idUtente = 1001", "tabPermessi WHERE IdGruppo = 1001", "PIZ_tabFaxCentriProduzione WHERE idCentro = 1001", "PIZ_tabCentriProduzione WHERE idCentro = 1001",
                 "PIZ_Messaggi WHERE utenteMittente LIKE '" + Handhelds + "'" })
@@ -143,6 +143,9 @@ namespace Due.OrderMan.Max.Tests
             Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10008, 1001, 'S8', 1)");
             // a table taken by an order of the front office (state 2, occupied)
             Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10009, 1001, 'S9', 2)");
+            Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10010, 1001, 'S10', 1)");
+            Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10011, 1001, 'S11', 1)");
+            Execute("INSERT INTO PIZ_tabTavoli (idTavolo, idSala, descrizione, stato) VALUES (10012, 1001, 'S12', 1)");
             Execute("INSERT INTO PIZ_tabCategorie (idCategoria, descrizione) VALUES (1001, 'Primi')");
             Execute("INSERT INTO PIZ_tabPietanze (idPietanza, idCategoria, codice, descrizione, prezzo) VALUES (10001, 1001, 'P10001', 'Carbonara', 9)");
             Execute("INSERT INTO PIZ_tabPietanze (idPietanza, idCategoria, codice, descrizione, prezzo) VALUES (10002, 1001, 'P10002', 'Amatriciana', 8.5)");

@@ -247,6 +247,74 @@ namespace Due.OrderMan.Max.Tests
             Assert.Equal("WAITING_ACTION_ON_MAIN", device.State);
         }
     
+        // The split-bill list closed with OK on its title line (index 0, no row) goes on to the print-document screen
+        // like any other OK, with no row taken for the bill.
+        [Fact]
+        public void ASplitBillListClosedOnItsTitleGoesOnWithNoRow()
+        {
+            const int serial = 9019;
+            Due_OrderManDevice device = _s.OpenTable(serial, "S10");
+            SimulatedHandheld hh = _s.Station.Handheld(serial);
+            _s.AddDish(serial, "Primi", "Amatriciana", 1);
+            _s.SendOrder(serial, 10010);
+            _s.TouchLine(serial, "Opzioni");
+            _s.TouchLine(serial, "Conti separati");
+            Assert.Equal("lcsi", hh.ShownList.Name);
+
+            _s.Station.SimulateListItemSelected(serial, 0, 1, LIST_CLOSING_REASONS._LCROK);
+
+            Assert.Equal("WAITING_ACTION_ON_STAMPA_DOCUMENTO_GUI", device.State);
+            Assert.Equal("Stampa documento", hh.MessageWindow);
+        }
+
+        // The production centres' list of the fax screen picked on its title line (index 0): no centre is chosen, the
+        // fax stays off and the event is handled to its end (the handheld's channel closed again); then the centre
+        // picked turns the fax on.
+        [Fact]
+        public void TheFaxCentreListPickedOnItsTitleChoosesNoCentre()
+        {
+            const int serial = 9021;
+            Due_OrderManDevice device = _s.OpenTable(serial, "S12");
+            SimulatedHandheld hh = _s.Station.Handheld(serial);
+            _s.TouchLine(serial, "Opzioni");
+            _s.TouchLine(serial, "Invia fax");
+            _s.Station.SimulateTouch(serial, 148);
+            Assert.Equal("cpro", hh.ShownList.Name);
+
+            _s.Station.SimulateListItemSelected(serial, 0, 1, LIST_CLOSING_REASONS.LCR_USER_OPERATION);
+
+            Assert.False(device.IsOpen);
+            Assert.Equal(0, hh.FaxMode);
+            Assert.Equal("Fax al centro di produzione", hh.MessageWindow);
+            _s.Station.SimulateTouch(serial, 148);
+            _s.PickFromList(serial, "Cucina", 1, LIST_CLOSING_REASONS.LCR_USER_OPERATION);
+            Assert.Equal(1, hh.FaxMode);
+        }
+
+        // Variations picked by gesture wait in the buffer; the gesture ended without adding one more (the handheld's X)
+        // puts those picked on the row.
+        [Fact]
+        public void VariationsPickedByGestureGoOnTheRowWhenTheGestureEndsWithoutAdding()
+        {
+            const int serial = 9020;
+            Due_OrderManDevice device = _s.OpenTable(serial, "S11");
+            SimulatedHandheld hh = _s.Station.Handheld(serial);
+            _s.AddDish(serial, "Primi", "Carbonara", 1);
+            _s.Station.SimulateTouch(serial, 117);
+            string categoriesList = new RalvaRioVariazioniGestureHandleEvent().GetCodeListaCategorieVariazioniPerCategoriaPietanze(
+                Due_ManagersPool.GetManager<Due_OrderManDAL>().GetCategoriaPietanza((zennoLia.RigaComanda)device.ComandaSelectedItem));
+            int aggiunte = hh.List(categoriesList).Texts.ToList().FindIndex(t => t.StartsWith("Aggiunte"));
+            _s.Station.SimulateListItemSelected(serial, aggiunte, 1, LIST_CLOSING_REASONS.LIST_CLOSING_REASON_NOT_CLOSED_YET, categoriesList);
+            string variations = hh.ShownList.Name;
+            int pecorino = hh.ShownList.Texts.ToList().FindIndex(t => t.StartsWith("Pecorino"));
+
+            _s.Station.SimulateListItemSelected(serial, pecorino, 1, LIST_CLOSING_REASONS.GS_Gesture, variations);
+            _s.Station.SimulateListItemSelected(serial, pecorino, 1, LIST_CLOSING_REASONS.GS_GestureTerminatorNoAdd, variations);
+
+            Assert.Equal("+Pecorino", _s.Scalar("SELECT v.descrizione FROM PIZ_tabVariazioniRigheComanda v JOIN PIZ_tabRigheComanda r ON r.idRiga = v.idRiga JOIN PIZ_tabComande c ON c.idComanda = r.idComanda WHERE c.idTavolo = 10011"));
+            Assert.Empty(device.PendingVariazioni);
+        }
+
         // From the options the waiter sends a handwritten fax: the table is the handheld's, the production centre is
         // picked from its list, which turns the handheld's fax on; the fax drawn goes to that centre for the table.
         [Fact]

@@ -91,6 +91,9 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Variazioni
                                 }
                             case LIST_CLOSING_REASONS.GS_GestureTerminatorNoAdd:
                                 {
+                                    _variazioniBufferManager.Commit(device);
+                                    RalvaRioRenderingUtils.ForceRendering(device,
+                                                                                 "ComandaTotale");
                                     break;
                                 }
                             case LIST_CLOSING_REASONS.ELB_CloseWithError:
