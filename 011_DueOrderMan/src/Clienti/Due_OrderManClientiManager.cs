@@ -86,19 +86,24 @@ namespace Due.OrderMan.Clienti {
 			Due_DbUtils.AddParameter(command, "@forceNeutral", 1, DbType.Boolean);
 			Due_DbUtils.AddParameter(command, "@neutralDescription", FindClientiBySearchString_DefaultMaxNeutralDescription, DbType.String);
 
-			command.Connection.Open();
-			var reader = command.ExecuteReader();
 			var clienti = new System.Collections.Generic.List<Due_OrderManCliente>();
-			while(reader.Read()) {
-				var id = (int)reader["ID"];
-				var descr = (string)reader["Description"];
-				var cliente = new Due_OrderManCliente {
-					ID = id,
-					Description = descr
-				};
-				clienti.Add(cliente);
+			try {
+				command.Connection.Open();
+				using(var reader = command.ExecuteReader()) {
+					while(reader.Read()) {
+						var id = (int)reader["ID"];
+						var descr = (string)reader["Description"];
+						var cliente = new Due_OrderManCliente {
+							ID = id,
+							Description = descr
+						};
+						clienti.Add(cliente);
+					}
+				}
+			} finally {
+				command.Connection.Close();
+				command.Dispose();
 			}
-			command.Connection.Close();
 
 			return clienti.ToArray();
 		}
