@@ -352,7 +352,7 @@ namespace Due.OrderMan.Core
             if (_powerOnDates.Count >= AutoResetCounterForSequentialPowerOnEvents)
             {
                 var last = _powerOnDates[_powerOnDates.Count - 1];
-                var prec = _powerOnDates[_powerOnDates.Count - 3];
+                var prec = _powerOnDates[_powerOnDates.Count - AutoResetCounterForSequentialPowerOnEvents];
 
                 if (last - prec < AutoResetInterval)
                 {
