@@ -232,6 +232,40 @@ namespace Due.OrderMan.Tests
         }
 
         [Fact]
+        public void TheDevicesListRemovesAPairOnlyWithTheDeviceStoredUnderItsKey()
+        {
+            var list = new Due_OrderManDevicesList();
+            var first = new Due_OrderManDevice(9001, "MAX");
+            var second = new Due_OrderManDevice(9002, "MAX");
+            var removed = new List<Due_OrderManDevice>();
+            list.Removed += (sender, args) => removed.Add(args.Device);
+            list.Add(1, first);
+            list.Add(2, second);
+
+            Assert.False(list.Contains(new KeyValuePair<int, Due_OrderManDevice>(1, second)));
+            Assert.False(list.Remove(new KeyValuePair<int, Due_OrderManDevice>(1, second)));
+            Assert.Equal(2, list.Count);
+            Assert.Empty(removed);
+
+            Assert.True(list.Contains(new KeyValuePair<int, Due_OrderManDevice>(1, first)));
+            Assert.True(list.Remove(new KeyValuePair<int, Due_OrderManDevice>(1, first)));
+            Assert.Equal(new[] { first }, removed);
+            Assert.Equal(new[] { 2 }, list.Keys.ToArray());
+        }
+
+        [Fact]
+        public void TwoQuickPowerOnsResetTheDeviceWhenTheCounterIsTwo()
+        {
+            var device = new Due_OrderManDevice(9003, "MAX");
+            device.AutoResetCounterForSequentialPowerOnEvents = 2;
+
+            device.PowerState = Due_OrderManDevicePowerState.ON;
+            device.PowerState = Due_OrderManDevicePowerState.ON;
+
+            Assert.True(device.JustForcedReset);
+        }
+
+        [Fact]
         public void TheFrontOfficeIsNotifiedByUdpOnThisMachine()
         {
             using (var listener = new UdpClient(new IPEndPoint(IPAddress.Any, 6342)))

@@ -117,9 +117,10 @@ namespace Due.OrderMan.Core
 		/// <param name="item"></param>
 		public bool Contains(KeyValuePair<int, Due_OrderManDevice> item)
 		{
-			// Matches by value only and ignores the pair's key, so a device stored under any key
-			// counts as contained. ContainsValue scans every value.
-			return _internalList.ContainsValue(item.Value);
+			// Matches only when the device is stored under the pair's key.
+			Due_OrderManDevice stored;
+			return _internalList.TryGetValue(item.Key, out stored) &&
+				EqualityComparer<Due_OrderManDevice>.Default.Equals(stored, item.Value);
 		}
 
 		/// <summary>
@@ -145,11 +146,14 @@ namespace Due.OrderMan.Core
 		/// <param name="item"></param>
 		public bool Remove(KeyValuePair<int, Due_OrderManDevice> item)
 		{
-			// Removes by key alone, and the Removed event carries item.Value as passed in, which
-			// may not be the device that was stored under that key.
-			if (_internalList.Remove(item.Key))
+			// Removes only when the stored device matches item.Value, and the Removed event
+			// carries the device that was stored under that key.
+			Due_OrderManDevice stored;
+			if (_internalList.TryGetValue(item.Key, out stored) &&
+				EqualityComparer<Due_OrderManDevice>.Default.Equals(stored, item.Value) &&
+				_internalList.Remove(item.Key))
 			{
-				OnRemoved(item.Value);
+				OnRemoved(stored);
 				return true;
 			}
 
