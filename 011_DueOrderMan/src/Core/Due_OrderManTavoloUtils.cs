@@ -202,7 +202,9 @@ namespace Due.OrderMan.Core {
             );
             Due_DbUtils.AddParameter( cmd , "@idTavolo" , DbType.Int32 , ParameterDirection.Input ).Value = tavolo.GetId();
             cmd.Connection.Open();
-            IDataReader dr = cmd.ExecuteReader();
+            IDataReader dr = null;
+            try {
+            dr = cmd.ExecuteReader();
             int preorderId;
             int id;
             int riga;
@@ -237,8 +239,13 @@ namespace Due.OrderMan.Core {
                     }
                 }
             }
-            dr.Close();
-            cmd.Connection.Close();
+            }
+            finally {
+                if ( dr != null ) {
+                    dr.Close();
+                }
+                cmd.Connection.Close();
+            }
 
             return result;
         }
