@@ -99,16 +99,17 @@ namespace Due.OrderMan.Core
                 return _lazyUsers;
             }
 
-            IDbConnection conn = ConnectionProvider.GetNewConnection();
+            List<Due_OrderManUser> users = new List<Due_OrderManUser>();
+
+            using (IDbConnection conn = ConnectionProvider.GetNewConnection())
+            {
             IDbCommand cmd = conn.CreateCommand();
 
             cmd.CommandText = this.ManagerConfigurationSettings["GetUsersCmd"];
 
             conn.Open();
-            IDataReader userReader = cmd.ExecuteReader();
-
-            List<Due_OrderManUser> users = new List<Due_OrderManUser>();
-
+            using (IDataReader userReader = cmd.ExecuteReader())
+            {
             while (userReader.Read())
             {
                 string username = (string)userReader["Nome"];
@@ -127,7 +128,9 @@ namespace Due.OrderMan.Core
                     break;
                 }
             }
+            }
             conn.Close();
+            }
 
             _lazyUsers = users.ToArray();
             return _lazyUsers;
