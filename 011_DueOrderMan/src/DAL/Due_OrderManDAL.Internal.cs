@@ -130,7 +130,7 @@ namespace Due.OrderMan.DAL
                 try
                 {
                     var versionInfo = FileVersionInfo.GetVersionInfo(NeededEasyPosDllReferenceFilePath);
-                    return new Version(versionInfo.ProductMajorPart, versionInfo.ProductMinorPart, versionInfo.FileBuildPart, versionInfo.FilePrivatePart);
+                    return new Version(versionInfo.FileMajorPart, versionInfo.FileMinorPart, versionInfo.FileBuildPart, versionInfo.FilePrivatePart);
                 }
                 catch (Exception ex)
                 {
