@@ -48,7 +48,7 @@ namespace Due.OrderMan.DAL
         {
             if (_lazyRegoleMenu == null)
             {
-                _lazyRegoleMenu = new List<RegolaMenu>();
+                var regoleMenu = new List<RegolaMenu>();
 
                 using (var connection = GetNewConnection())
                 {
@@ -68,11 +68,13 @@ namespace Due.OrderMan.DAL
                                 regolaMenu.idGruppoCategoria = Convert.ToInt32(reader["idGruppoCategoria"]);
                                 regolaMenu.quantitaMassima = Convert.ToDouble(reader["Quantita"]);
 
-                                _lazyRegoleMenu.Add(regolaMenu);
+                                regoleMenu.Add(regolaMenu);
                             }
                         }
                     }
                 }
+
+                _lazyRegoleMenu = regoleMenu;
             }
 
             return _lazyRegoleMenu;
@@ -258,7 +260,7 @@ namespace Due.OrderMan.DAL
             }
 
             Categoria cat = GetCategoriaPietanza(riga);
-            if (!HasVariazione(cat, variazione))
+            if (cat == null || !HasVariazione(cat, variazione))
             {
                 return false;
             }
@@ -531,7 +533,12 @@ namespace Due.OrderMan.DAL
                 {
                     lock (_lockWrapCategorieVariazioni)
                     {
-                        _lazyWrapCategorieVariazioni = new List<Due_CategoriaVariazioniOrderman>();
+                        if (_lazyWrapCategorieVariazioni != null)
+                        {
+                            return _lazyWrapCategorieVariazioni;
+                        }
+
+                        var wrapCategorieVariazioni = new List<Due_CategoriaVariazioniOrderman>();
 
                         for (int i = 0; i < CategorieVariazioni.Length; i++)
                         {
@@ -542,12 +549,14 @@ namespace Due.OrderMan.DAL
 
                             var codice = catVarList.ToPolyString();
 
-                            _lazyWrapCategorieVariazioni.Add(new Due_CategoriaVariazioniOrderman()
+                            wrapCategorieVariazioni.Add(new Due_CategoriaVariazioniOrderman()
                                 {
                                     Categoria = cat,
                                     CodiceOrderman = codice,
                                 });
                         }
+
+                        _lazyWrapCategorieVariazioni = wrapCategorieVariazioni;
                     }
                 }
 
@@ -720,9 +729,8 @@ namespace Due.OrderMan.DAL
                         return null;
                     }
                     VBA.Collection categorie = Listino.CatVariazioni;
-                    _lazyCategorieVariazioni = new categoriaVariazioni[categorie.Count()];
-
                     int count = new[] { categorie.Count(), MaxStaticListLength }.Min();
+                    _lazyCategorieVariazioni = new categoriaVariazioni[count];
 
                     for (int i = 0; i < count; i++)
                     {
@@ -776,6 +784,10 @@ namespace Due.OrderMan.DAL
             }
 
             categoriaVariazioni[] catVars = GetCategorieVariazioni(cat);
+            if (catVars == null)
+            {
+                return false;
+            }
             foreach (categoriaVariazioni catVar in catVars)
             {
                 if (catVar == categoriaVar || catVar.id == categoriaVar.id)
@@ -801,6 +813,10 @@ namespace Due.OrderMan.DAL
             }
 
             categoriaVariazioni[] categorieVariazioni = GetCategorieVariazioni(cat);
+            if (categorieVariazioni == null)
+            {
+                return false;
+            }
             foreach (categoriaVariazioni catVar in categorieVariazioni)
             {
                 foreach (Variazione catVarVar in catVar.variazioni)
@@ -1046,9 +1062,8 @@ namespace Due.OrderMan.DAL
                 return null;
             }
 
-            _lazySale = new Sala[this.Pizzeria.sale.Count()];
-
             int count = Due_MathUtils.Min(this.Pizzeria.sale.Count(), MaxStaticListLength);
+            _lazySale = new Sala[count];
             for (int s = 0; s < count; s++)
             {
                 object idx = s + 1;
@@ -1069,9 +1084,8 @@ namespace Due.OrderMan.DAL
                     return;
                 }
 
-                _lazySale = new Sala[this.Pizzeria.sale.Count()];
-
                 int count = Due_MathUtils.Min(this.Pizzeria.sale.Count(), MaxStaticListLength);
+                _lazySale = new Sala[count];
                 for (int s = 0; s < count; s++)
                 {
                     object idx = s + 1;
