@@ -48,6 +48,7 @@ namespace Due.Stats.Cubes
                 {
                     _lazyGui = new Due_ConfigurableCubeHostWindow(this);
                     _lazyGui.FormClosed += new FormClosedEventHandler(Gui_FormClosed);
+                    _lazyGui.FormClosing += new FormClosingEventHandler(Gui_FormClosing);
                 }
                 return _lazyGui;
             }
@@ -356,6 +357,16 @@ namespace Due.Stats.Cubes
             File.Delete(path);
         }
 
+        private void Gui_FormClosing(object sender, FormClosingEventArgs e)
+        {
+            if (!this.GuiOpensAsModal && !e.Cancel && e.CloseReason == CloseReason.UserClosing)
+            {
+                e.Cancel = true;
+                ((Form)sender).Hide();
+                Gui_FormClosed(sender, new FormClosedEventArgs(e.CloseReason));
+            }
+        }
+
         private void Gui_FormClosed(object sender, FormClosedEventArgs e)
         {
             if (_enableSaveSettings)
@@ -480,7 +491,7 @@ namespace Due.Stats.Cubes
             child.DisplayField = parent.DisplayField;
             child.DisplayFieldType = typeof(string);
             child.DisplayName = displayName;
-            child.IDField = child.IDField;
+            child.IDField = parent.IDField;
             child.IDFieldType = null;
             child.Origin = THierarchyOrigin.TableField;
             child.ParentFieldType = null;

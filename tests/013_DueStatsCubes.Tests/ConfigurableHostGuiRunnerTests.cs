@@ -58,6 +58,12 @@ namespace Due.Stats.Cubes.Tests
                 Assert.Equal("Vendite", runner.GuiWindow.Text);
                 Assert.Equal(ByDepartmentAndWaiter, SalesTable.Read(GridOf(runner)));
                 runner.GuiWindow.Close();
+
+                // A window closed by the user opens again with the same cube.
+                runner.Show(null);
+                Assert.True(runner.GuiWindow.Visible);
+                Assert.Equal(ByDepartmentAndWaiter, SalesTable.Read(GridOf(runner)));
+                runner.GuiWindow.Close();
             }
             finally
             {
