@@ -33,7 +33,7 @@ namespace Due.Communication
                 result = "00" + result.Substring(1);
             }
 
-            Regex leadingNumbersPattern = new Regex(@"^[0-9]");
+            Regex leadingNumbersPattern = new Regex(@"[^0-9]");
 
             result = leadingNumbersPattern.Replace(result, string.Empty);
 
