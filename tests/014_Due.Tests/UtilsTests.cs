@@ -54,5 +54,21 @@ namespace Due.Tests
             Assert.Equal("Warning", Due.Data.Due_StorageAlertLevel.UnderAlertQty.ToString());
             Assert.Equal(Due.Data.Due_StorageAlertLevel.Excedeed, Due.Data.Due_StorageAlertLevel.OutOfStorage);
         }
+
+        [Fact]
+        public void PhoneNumberIsCleanedBeforeItIsValidatedAndKept()
+        {
+            var phone = new Due.Communication.Due_TelephoneNumber();
+            phone.Value = "+39 0544 123456";
+            Assert.Equal("00390544123456", phone.ToString());
+            Assert.Equal("0544123456", Due.Communication.Due_CommunicationUtils.CleanPhoneNumber("0544/123456"));
+        }
+
+        [Fact]
+        public void EmptyArgumentValueAfterAnInvalidArgumentGivesTheInvalidFlag()
+        {
+            Hashtable args = Due_ApplicationArgumentsUtils.Parse(new[] { "stray", "/user=" });
+            Assert.Equal("true", args["Invalid"]);
+        }
     }
 }

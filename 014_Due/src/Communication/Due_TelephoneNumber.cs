@@ -25,7 +25,7 @@ namespace Due.Communication
                     throw new ArgumentException("Impossibile impostare un numero di telefono nullo", "value");
                 }
                 //clean...
-                Due_CommunicationUtils.CleanPhoneNumber(value);
+                value = Due_CommunicationUtils.CleanPhoneNumber(value);
 
                 //validate...
                 if (!Due_CommunicationUtils.IsValidPhoneNumber(value))
