@@ -66,6 +66,8 @@ namespace Due.Compression
         {
             _log.InfoFormat("Compressing folder '{0}' into file '{1}' at compression level {2}...", folderToCompress, destinationFile, compressionLevel);
             ZipOutputStream zStream = new ZipOutputStream(File.Create(destinationFile.FullName));
+            try
+            {
 
             if (Due_StringUtils.HasContent(comment))
             {
@@ -77,7 +79,11 @@ namespace Due.Compression
             CompressFolder(folderToCompress, folderToCompress, zStream, DirectoriesNotBackupedRegex, FilesNotBackupedRegex);
 
             zStream.Finish();
-            zStream.Close();
+            }
+            finally
+            {
+                zStream.Close();
+            }
 
             _log.InfoFormat("Completed compression of folder '{0}' into file '{1}' at compression level {2}...", folderToCompress, destinationFile, compressionLevel);
 
@@ -97,6 +103,8 @@ namespace Due.Compression
         {
             _log.InfoFormat("Compressing file '{0}' into file '{1}' at compression level {2}...", sourceFile, destinationFile, compressionLevel);
             ZipOutputStream zStream = new ZipOutputStream(File.Create(destinationFile.FullName));
+            try
+            {
             if (Due_StringUtils.HasContent(comment))
             {
                 zStream.SetComment(comment);
@@ -106,7 +114,11 @@ namespace Due.Compression
             AddFileToArchive(zStream, null, sourceFile.FullName);
 
             zStream.Finish();
-            zStream.Close();
+            }
+            finally
+            {
+                zStream.Close();
+            }
 
             _log.InfoFormat("Completed compression of file '{0}' into file '{1}' at compression level {2}...", sourceFile, destinationFile, compressionLevel);
         }
@@ -138,7 +150,8 @@ namespace Due.Compression
                     ZipEntry entry;
                     while ((entry = zipStream.GetNextEntry()) != null)
                     {
-                        FileStream destinationStream = File.Create(destinationFile.FullName);
+                        using (FileStream destinationStream = File.Create(destinationFile.FullName))
+                        {
                         long size = entry.Size;
 
                         if (_log.IsDebugEnabled)
@@ -160,6 +173,7 @@ namespace Due.Compression
                             }
                         }
                         destinationStream.Close();
+                        }
                     }
                 }
             }
