@@ -27,6 +27,14 @@ namespace Due.Tests
             Assert.Equal("ab", crypto.Decrypt(crypto.Encrypt("ab", TestKey), TestKey));
             Assert.Null(crypto.Encrypt(null, TestKey));
         }
+
+        [Fact]
+        public void TextOfEightToElevenCharactersDecryptsWhole()
+        {
+            var crypto = new Due_CryptographyManager();
+            Assert.Equal("Tavolo 12", crypto.Decrypt(crypto.Encrypt("Tavolo 12", TestKey), TestKey));
+            Assert.Equal("Coperti: 10", crypto.Decrypt(crypto.Encrypt("Coperti: 10", TestKey), TestKey));
+        }
     }
 
     public class CompressionTests

@@ -63,14 +63,19 @@ namespace Due.Crypto
                     btDataToDecrypt[i] = Convert.ToByte(st, 16);
                 }
             }
-            RC2CryptoServiceProvider myRc2 = new RC2CryptoServiceProvider();
-            myRc2.Key = key;
-            myRc2.IV = new byte[8];
-            byte[] result =
-            myRc2.CreateDecryptor().TransformFinalBlock(
-            btDataToDecrypt, 0, btDataToDecrypt.Length);
+            byte[] result;
+            using (RC2CryptoServiceProvider myRc2 = new RC2CryptoServiceProvider())
+            {
+                myRc2.Key = key;
+                myRc2.IV = new byte[8];
+                using (ICryptoTransform decryptor = myRc2.CreateDecryptor())
+                {
+                    result = decryptor.TransformFinalBlock(
+                    btDataToDecrypt, 0, btDataToDecrypt.Length);
+                }
+            }
             sDecrMessage = System.Text.Encoding.Default.GetString(result, 0, result.Length);
-            if (sDecrMessage.Length - CRYPTO_CONST.Length < 4)
+            if (sDecrMessage.Length - CRYPTO_CONST.Length < 4 && sDecrMessage.EndsWith(CRYPTO_CONST, StringComparison.Ordinal))
             {
                 int idx = sDecrMessage.Length - CRYPTO_CONST.Length;
                 if (idx >= 0)
@@ -103,12 +108,17 @@ namespace Due.Crypto
 
             btDataToEncrypt = System.Text.Encoding.Default.GetBytes(eText);
 
-            RC2CryptoServiceProvider myRc2 = new RC2CryptoServiceProvider();
-            myRc2.Key = Key;
-            myRc2.IV = new byte[8];
-            byte[] result =
-              myRc2.CreateEncryptor().TransformFinalBlock
-                (btDataToEncrypt, 0, btDataToEncrypt.Length);
+            byte[] result;
+            using (RC2CryptoServiceProvider myRc2 = new RC2CryptoServiceProvider())
+            {
+                myRc2.Key = Key;
+                myRc2.IV = new byte[8];
+                using (ICryptoTransform encryptor = myRc2.CreateEncryptor())
+                {
+                    result = encryptor.TransformFinalBlock
+                      (btDataToEncrypt, 0, btDataToEncrypt.Length);
+                }
+            }
             encrMessage = "";
             long i;
             for (i = 0; i <= (result.Length - 1); i++)
