@@ -97,7 +97,7 @@ namespace Due.Crypto
             // Create a new instance of the MD5CryptoServiceProvider object.
             using (MD5 md5Hasher = GetNewMD5())
             {
-                using (FileStream fs = new FileStream(filePath, FileMode.Open))
+                using (FileStream fs = new FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.Read))
                 {
 
                     // Compute the hash of the fileStream.
