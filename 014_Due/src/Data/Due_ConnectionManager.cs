@@ -78,9 +78,10 @@ namespace Due.Data
 			{
                 if (_delegatedProvider == null) { throw new InvalidOperationException("Cannot get the connection string, since no delegated provider has been set"); }
 
-				IDbConnection retVal = _delegatedProvider.GetNewConnection();
-
-				return retVal == null ? null : retVal.ConnectionString;
+				using (IDbConnection retVal = _delegatedProvider.GetNewConnection())
+				{
+					return retVal == null ? null : retVal.ConnectionString;
+				}
 			}
 		}
 
@@ -93,9 +94,10 @@ namespace Due.Data
 			{
                 if (_delegatedProvider == null) { throw new InvalidOperationException("Cannot get the connection type, since no delegated provider has been set"); }
 
-				IDbConnection conn = _delegatedProvider.GetNewConnection();
-
-				return conn == null ? null : conn.GetType().AssemblyQualifiedName;
+				using (IDbConnection conn = _delegatedProvider.GetNewConnection())
+				{
+					return conn == null ? null : conn.GetType().AssemblyQualifiedName;
+				}
 			}
 		}
 
@@ -132,6 +134,7 @@ namespace Due.Data
 				_log.Error(errorMessage);
 				throw new InvalidOperationException(errorMessage);
 			}
+			conn.Dispose();
 
 			_log.Debug("Copying connection type " + ConnectionType + " to configuration....");
 			ConfigManager.ManagerConfigurationSettings[ConnectionTypeAbsoluteConfigKey] = ConnectionType;

@@ -67,14 +67,15 @@ namespace Due.Data
                     throw new InvalidOperationException("Cannot get the connection string, since no delegated provider has been set");
                 }
 
-                IDbConnection conn = _delegatedProvider.GetNewConnection();
-
-                if (conn == null)
+                using (IDbConnection conn = _delegatedProvider.GetNewConnection())
                 {
-                    return(null);
+                    if (conn == null)
+                    {
+                        return(null);
+                    }
+
+                    return (conn.ConnectionString);
                 }
-                
-                return (conn.ConnectionString);
             }
         }
         /// <summary>
@@ -89,14 +90,15 @@ namespace Due.Data
                     throw new InvalidOperationException("Cannot get the connection type, since no delegated provider has been set");
                 }
 
-                IDbConnection conn = _delegatedProvider.GetNewConnection();
-                
-                if (conn == null)
+                using (IDbConnection conn = _delegatedProvider.GetNewConnection())
                 {
-                    return (null);
-                }
+                    if (conn == null)
+                    {
+                        return (null);
+                    }
 
-                return (conn.GetType().AssemblyQualifiedName);
+                    return (conn.GetType().AssemblyQualifiedName);
+                }
             }
         }
 
@@ -131,6 +133,7 @@ namespace Due.Data
                 _log.Error(message);
                 throw new InvalidOperationException(message);
             }
+            conn.Dispose();
             _log.Debug("Copying connection type " + ConnectionType + " to configuration....");
             ConfigManager.ManagerConfigurationSettings[ConnectionTypeAbsoluteConfigKey] = ConnectionType;
             _log.Debug("Copying connection string to configuration....");
