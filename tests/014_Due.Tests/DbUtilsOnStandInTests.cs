@@ -123,6 +123,28 @@ namespace Due.Tests
         }
 
         [Fact]
+        public void ResultWithRepeatedColumnNamesBecomesATable()
+        {
+            using (var conn = Open())
+            {
+                using (var cmd = Due_DbUtils.GetNewCommand(conn, "SELECT 1 AS Id, 2 AS Id", CommandType.Text))
+                using (var reader = (SqlDataReader)cmd.ExecuteReader())
+                {
+                    DataTable table = Due_DataSetUtils.ToDataSet(reader).Tables[0];
+                    Assert.Equal(new[] { "Id", "Id1" }, new[] { table.Columns[0].ColumnName, table.Columns[1].ColumnName });
+                    Assert.Equal(2, Convert.ToInt32(table.Rows[0][1]));
+                }
+                using (var cmd = Due_DbUtils.GetNewCommand(conn, "SELECT 1 AS Id, 2 AS Id", CommandType.Text))
+                using (var reader = (SqlDataReader)cmd.ExecuteReader())
+                {
+                    DataTable table = reader.ToDataTable();
+                    Assert.Equal(2, table.Columns.Count);
+                    Assert.Equal(2, Convert.ToInt32(table.Rows[0]["Id1"]));
+                }
+            }
+        }
+
+        [Fact]
         public void ReadsColumnTypesOfATable()
         {
             using (var conn = Open())

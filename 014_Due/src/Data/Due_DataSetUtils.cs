@@ -122,6 +122,12 @@ namespace Due.Data
 			return dataTable;
 		}
 
+		private static bool IsColumnNameTaken(DataTable table, string name)
+		{
+			int index = table.Columns.IndexOf(name);
+			return index >= 0 && table.Columns[index].ColumnName == name;
+		}
+
 		#endregion
 
 		/// <summary>
@@ -146,10 +152,15 @@ namespace Due.Data
 						for (int i = 0; i < row.FieldCount; i++)
 						{
 							string name = row.GetName(i);
+							string uniqueName = name;
+							for (int n = 1; IsColumnNameTaken(retVal, uniqueName); n++)
+							{
+								uniqueName = name + n;
+							}
 
 							Type t = row.GetFieldType(i);
 
-							retVal.Columns.Add(new DataColumn(name, t));
+							retVal.Columns.Add(new DataColumn(uniqueName, t));
 						}
 						isFirstCycle = false;
 					}
@@ -189,8 +200,13 @@ namespace Due.Data
 					{
 						DataRow dataRow = schemaTable.Rows[i];
 						string columnName = (string)dataRow["ColumnName"];
+						string uniqueColumnName = columnName;
+						for (int n = 1; IsColumnNameTaken(dt, uniqueColumnName); n++)
+						{
+							uniqueColumnName = columnName + n;
+						}
 						// Add the column definition to the data table
-						DataColumn column = new DataColumn(columnName, (Type)dataRow["DataType"]);
+						DataColumn column = new DataColumn(uniqueColumnName, (Type)dataRow["DataType"]);
 						dt.Columns.Add(column);
 					}
 
