@@ -70,7 +70,7 @@ namespace Due.OrderMan.DAL
             {
                 if (TipoDB == tipoDb.Db_Sql)
                 {
-                    return string.Format(Due_DbUtils.SqlConnectionStringPatternADONET, ManagerConfigurationSettings["OrderManConnectionDBServer"], ManagerConfigurationSettings["OrderManConnectionDBName"], ManagerConfigurationSettings["OrderManConnectionUsername"], ManagerConfigurationSettings["OrderManConnectionPassword"]);
+                    return Due_DbUtils.GetNewSqlConnectionString(ManagerConfigurationSettings["OrderManConnectionDBServer"], ManagerConfigurationSettings["OrderManConnectionDBName"], ManagerConfigurationSettings["OrderManConnectionUsername"], ManagerConfigurationSettings["OrderManConnectionPassword"]);
                 }
 
                 return string.Format(Due_DbUtils.AccessConnectionStringPatternADONET, ManagerConfigurationSettings["OrderManConnectionDBPath"], "admin", string.Empty);

@@ -44,27 +44,26 @@ namespace Due.Data
 		}
 		public static string GetNewSqlConnectionString(string server, string uid, string pwd)
 		{
-			return string.Format(Due_DbUtils.SqlConnectionNoInitialCatalogStringPatternADONET, server, uid, pwd);
+			return new SqlConnectionStringBuilder
+			{
+				DataSource = server ?? string.Empty,
+				UserID = uid ?? string.Empty,
+				Password = pwd ?? string.Empty
+			}.ConnectionString;
 		}
 		public static string GetNewSqlConnectionString(string server, string dbName, string uid, string pwd)
 		{
-			return string.Format(Due_DbUtils.SqlConnectionStringPatternADONET, new object[]
+			return new SqlConnectionStringBuilder
 			{
-				server,
-				dbName,
-				uid,
-				pwd
-			});
+				DataSource = server ?? string.Empty,
+				InitialCatalog = dbName ?? string.Empty,
+				UserID = uid ?? string.Empty,
+				Password = pwd ?? string.Empty
+			}.ConnectionString;
 		}
 		public static string GetNewSqlConnectionString(string server, string dbName, string uid, string pwd, int? timeout)
 		{
-			string text = string.Format(Due_DbUtils.SqlConnectionStringPatternADONET, new object[]
-			{
-				server,
-				dbName,
-				uid,
-				pwd
-			});
+			string text = Due_DbUtils.GetNewSqlConnectionString(server, dbName, uid, pwd);
 			if (timeout.HasValue)
 			{
 				text = text + ";Connection Timeout=" + timeout;
@@ -100,7 +99,7 @@ namespace Due.Data
 			}
 			if (conn is SqlConnection)
 			{
-				return new SqlConnection(conn.ConnectionString);
+				return (SqlConnection)((ICloneable)conn).Clone();
 			}
 			if (conn is OleDbConnection)
 			{
@@ -128,7 +127,7 @@ namespace Due.Data
 				SqlConnection sqlConnection = entityConnection.StoreConnection as SqlConnection;
 				if (sqlConnection != null)
 				{
-					SqlConnection result = new SqlConnection(sqlConnection.ConnectionString);
+					SqlConnection result = (SqlConnection)((ICloneable)sqlConnection).Clone();
 					return result;
 				}
 				return null;
@@ -221,7 +220,7 @@ namespace Due.Data
 			}
 			if (conn is OleDbConnection)
 			{
-				return (OleDbConnection)conn;
+				return (OleDbConnection)((ICloneable)conn).Clone();
 			}
 			if (conn is SqlConnection)
 			{
@@ -390,7 +389,7 @@ namespace Due.Data
 					{
 						throw new ArgumentNullException("context", "Cannot save changes, since the context is now null");
 					}
-					context.SaveChanges(SaveOptions.DetectChangesBeforeSave);
+					context.SaveChanges(saveOptions);
 					flag = true;
 					Due_DbUtils._log.Info("TrySaveChanges: OK");
 				}
@@ -805,7 +804,7 @@ namespace Due.Data
 				text += "+'%'";
 				if (i < fields.Length - 1)
 				{
-					text += " OR ";
+					text += " " + op + " ";
 				}
 			}
 			return text;
@@ -1582,12 +1581,19 @@ namespace Due.Data
 			{
 				throw new ArgumentException("Cannot check a database existence without a valid database name", "databaseName");
 			}
-			IDbCommand dbCommand = conn.CreateCommand();
-			dbCommand.CommandText = "select count(*) from sys.databases where name=@name";
-			dbCommand.CommandTimeout = 3600;
-			IDbDataParameter nameParameter = dbCommand.AddParameter("@name", DbType.String, ParameterDirection.Input);
-			nameParameter.Value = databaseName;
-			int num = (int)dbCommand.ExecuteScalar();
+			int num;
+			using (IDbCommand dbCommand = conn.CreateCommand())
+			{
+				dbCommand.CommandText = "select count(*) from sys.databases where name=@name";
+				dbCommand.CommandTimeout = 3600;
+				IDbDataParameter nameParameter = dbCommand.AddParameter("@name", DbType.String, ParameterDirection.Input);
+				nameParameter.Value = databaseName;
+				if (conn.State != System.Data.ConnectionState.Open)
+				{
+					conn.Open();
+				}
+				num = (int)dbCommand.ExecuteScalar();
+			}
 			if (num == 0)
 			{
 				return false;
@@ -1892,11 +1898,13 @@ namespace Due.Data
 				text2 = sqlInstanceName.Substring(num + 1);
 			}
 			empty = string.Equals(text2, "MSSQLSERVER", StringComparison.OrdinalIgnoreCase) ? "MSSQLSERVER" : "MSSQL$" + text2;
-			ServiceController serviceController = new ServiceController(empty, text);
-			serviceController.Stop();
-			serviceController.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds((double)waitForStopSeconds));
-			serviceController.Start();
-			serviceController.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds((double)waitForStartSeconds));
+			using (ServiceController serviceController = new ServiceController(empty, text))
+			{
+				serviceController.Stop();
+				serviceController.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds((double)waitForStopSeconds));
+				serviceController.Start();
+				serviceController.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds((double)waitForStartSeconds));
+			}
 		}
 		public static SqlConnection GetNewSqlConnection(IDbConnection sourceConnection, string dbName)
 		{
@@ -1904,7 +1912,7 @@ namespace Due.Data
 			{
 				throw new ArgumentNullException("sourceConnection", "Cannot create a new SqlConnection using a null source connection");
 			}
-			string connectionString = (sourceConnection is EntityConnection) ? ((EntityConnection)sourceConnection).StoreConnection.ConnectionString : sourceConnection.ConnectionString;
+			string connectionString = sourceConnection.GetNewSqlConnection().ConnectionString;
 			string server;
 			string text;
 			string username;
@@ -1921,7 +1929,7 @@ namespace Due.Data
 			{
 				throw new ArgumentNullException("sourceConnection", "Cannot create a new SqlConnection using a null source connection");
 			}
-			string connectionString = (sourceConnection is EntityConnection) ? ((EntityConnection)sourceConnection).StoreConnection.ConnectionString : sourceConnection.ConnectionString;
+			string connectionString = sourceConnection.GetNewSqlConnection().ConnectionString;
 			string server;
 			string username;
 			string password;

@@ -10,7 +10,7 @@ namespace Due.Data
         {
             get
             {
-                return String.Format(Due_DbUtils.SqlConnectionStringPatternADONET, Due_SettingsHandler.CurrentSettingsForManagers["OrderManConnectionDBServer"],
+                return Due_DbUtils.GetNewSqlConnectionString(Due_SettingsHandler.CurrentSettingsForManagers["OrderManConnectionDBServer"],
                     Due_SettingsHandler.CurrentSettingsForManagers["OrderManConnectionDBName"],
                     Due_SettingsHandler.CurrentSettingsForManagers["OrderManConnectionUsername"],
                     Due_SettingsHandler.CurrentSettingsForManagers["OrderManConnectionPassword"]);
