@@ -108,12 +108,12 @@ namespace Due.MEF
 
 		protected virtual void LoadGuis()
 		{
-			LoadManagers();
+			var managers = Managers;
 		}
 
 		protected virtual void LoadConfigGuis()
 		{
-			LoadManagers();
+			var managers = Managers;
 		}
 
 		protected Uri GetDefaultLocalHelpUri()
