@@ -50,7 +50,16 @@ namespace Due.Net
 
                 // Starts the download
                 _log.Info(string.Format("Downloading product full setup package from {0}", sourceUrl));
-                client.DownloadFileAsync(new Uri(sourceUrl), destinationPath, resetEvent);
+                var previousContext = SynchronizationContext.Current;
+                SynchronizationContext.SetSynchronizationContext(null);
+                try
+                {
+                    client.DownloadFileAsync(new Uri(sourceUrl), destinationPath, resetEvent);
+                }
+                finally
+                {
+                    SynchronizationContext.SetSynchronizationContext(previousContext);
+                }
 
                 // Wait for manual reset event to be signaled by the download completion or failure.
                 resetEvent.WaitOne();
