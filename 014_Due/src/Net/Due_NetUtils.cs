@@ -52,7 +52,7 @@ namespace Due.Net
         {
             DateTime timeout = DateTime.Now + maxRetriesTime;
             bool isUnlimited = maxRetriesTime == TimeSpan.Zero;
-            Socket socket;
+            Socket socket = null;
             do
             {
                 try
@@ -91,6 +91,13 @@ namespace Due.Net
 
                     _log.Warn("SendMessage - ignoring exception");
                     //vado a ritentare
+                }
+                finally
+                {
+                    if (socket != null)
+                    {
+                        socket.Close();
+                    }
                 }
             }
             while (DateTime.Now <= timeout); //finchè il tempo di elaborazione non è emcaduto
