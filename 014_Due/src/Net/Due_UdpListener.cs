@@ -76,6 +76,18 @@ namespace Due.Net
             catch (Exception ex)
             {
                 _log.Error("ReceiveCallback", ex);
+
+                if (IsWorking)
+                {
+                    try
+                    {
+                        this.Stop();
+                    }
+                    catch (Exception stopEx)
+                    {
+                        _log.Error("ReceiveCallback", stopEx);
+                    }
+                }
             }
         }
 
