@@ -26,7 +26,7 @@ namespace Due.Sys.Diagnosys
             bld.AppendLine("-DateTime.Ticks = " + DateTime.Now.Ticks);
 
 
-            bld.AppendLine("-Exe path = " + Assembly.GetExecutingAssembly().Location);
+            bld.AppendLine("-Exe path = " + (Assembly.GetEntryAssembly() ?? Assembly.GetExecutingAssembly()).Location);
             bld.AppendLine("-Environment.UserDomainName = " + Environment.UserDomainName);
             bld.AppendLine("-Environment.UserName = " + Environment.UserName);
             bld.AppendLine("-Environment.Version = " + Environment.Version);
