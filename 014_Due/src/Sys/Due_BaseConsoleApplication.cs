@@ -182,7 +182,7 @@ namespace Due.Sys
          if (entryAssembly != null)
          {
             string assemblyName = entryAssembly.GetName().Name + "Resources";
-            if (File.Exists(assemblyName))
+            if (File.Exists(Path.Combine(Path.GetDirectoryName(entryAssembly.Location), assemblyName + ".dll")))
             {
                Assembly theAssembly = Assembly.Load(assemblyName);
                string className = assemblyName + ".Resources";
