@@ -238,7 +238,7 @@ namespace Due.Sys
         {
             return GetType().Name + "(" + Key + ")";
         }
-        private static Due_IConfigurationManager _lazyConfigManager;
+        private Due_IConfigurationManager _lazyConfigManager;
         private NameValueCollection _settings;
     }
 }
