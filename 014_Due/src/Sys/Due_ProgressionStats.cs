@@ -113,7 +113,7 @@ namespace Due.Sys
                 try
                 {
                     if (Due_MathUtils.IsSimilar(this.ProcessedMinusOffset, 0, 0.001)) { return TimeSpan.MaxValue; }
-                    double seconds = (this.ElapsedTime.TotalSeconds / this.ProcessedMinusOffset) * this.Total;
+                    double seconds = (this.ElapsedTime.TotalSeconds / this.ProcessedMinusOffset) * (this.Total - this.ProcessedOffset);
                     return TimeSpan.FromSeconds(seconds);
                 }
                 catch (Exception exc)
