@@ -11,19 +11,27 @@ namespace Due.Sys
 
             ServiceController[] s = ServiceController.GetServices();
 
-            foreach (ServiceController item in s)
+            try
             {
-                foreach (string name in names)
+                foreach (ServiceController item in s)
                 {
-                    if (item.ServiceName.Equals(name, StringComparison.CurrentCulture) == false)
-                        continue;
-                    
-                    if (item.CanStop == false)
-                        continue;
+                    foreach (string name in names)
+                    {
+                        if (item.ServiceName.Equals(name, StringComparison.CurrentCulture) == false)
+                            continue;
+                        
+                        if (item.CanStop == false)
+                            continue;
 
-                    item.Stop();
-                    retVal++;
+                        item.Stop();
+                        retVal++;
+                    }
                 }
+            }
+            finally
+            {
+                foreach (ServiceController sc in s)
+                    sc.Dispose();
             }
 
             return retVal;
@@ -35,16 +43,27 @@ namespace Due.Sys
 
             ServiceController[] s = ServiceController.GetServices();
 
-            foreach (ServiceController item in s)
+            try
             {
-                foreach (string name in names)
+                foreach (ServiceController item in s)
                 {
-                    if (item.ServiceName.Equals(name, StringComparison.CurrentCulture) == false)
-                        continue;
+                    foreach (string name in names)
+                    {
+                        if (item.ServiceName.Equals(name, StringComparison.CurrentCulture) == false)
+                            continue;
 
-                    item.Start();
-                    retVal++;
+                        if (item.Status == ServiceControllerStatus.Running)
+                            continue;
+
+                        item.Start();
+                        retVal++;
+                    }
                 }
+            }
+            finally
+            {
+                foreach (ServiceController sc in s)
+                    sc.Dispose();
             }
 
             return retVal;
