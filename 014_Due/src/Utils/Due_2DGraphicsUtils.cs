@@ -65,7 +65,7 @@ namespace Due.Utils
             Size imageSize = GetImageSize(pixelCount, xCoordinates, yCoordinates);
 
             // genero la nmz bitmap
-            Bitmap retVal = new Bitmap(imageSize.Width, imageSize.Height);
+            Bitmap retVal = new Bitmap(Math.Max(1, imageSize.Width), Math.Max(1, imageSize.Height));
 
             // disegno pixel
             DrawPixels(pixelCount, xCoordinates, yCoordinates, retVal, color);
@@ -109,7 +109,7 @@ namespace Due.Utils
                 {
                     Color c = bitmap.GetPixel(x,y);
 
-                    if (c != backGroundColor)
+                    if (c.ToArgb() != backGroundColor.ToArgb())
                     {
                         hasContent = true;
 
