@@ -53,7 +53,7 @@ namespace Due.Utils
                         {
                             if (stopIfEmptyValue)
                             {
-                                argTable.Add("Invalid", "true");
+                                argTable["Invalid"] = "true";
                                 return argTable;
                             }
                         }
