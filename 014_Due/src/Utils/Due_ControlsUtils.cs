@@ -49,7 +49,7 @@ namespace Due.Utils
 
             foreach (string style in styles)
             {
-                string[] nameValue = style.Split(new char[] { ':' });
+                string[] nameValue = style.Split(new char[] { ':' }, 2);
 
                 if (nameValue.Length < 2)
                     continue;
