@@ -49,6 +49,7 @@ namespace Due.Utils
       var properties = o.GetType().GetProperties();
       foreach (PropertyInfo pi in properties)
       {
+        if (pi.GetIndexParameters().Length > 0) continue;
         result[pi.Name] = pi.GetValue(o, null);
       }
 

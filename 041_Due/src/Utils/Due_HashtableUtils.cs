@@ -50,6 +50,7 @@ namespace Due.Utils
             PropertyInfo[] pis = o.GetType().GetProperties();
             foreach (PropertyInfo pi in pis)
             {
+                if (pi.GetIndexParameters().Length > 0) continue;
                 ht[pi.Name] = pi.GetValue(o, null);
             }
 
