@@ -23,7 +23,7 @@ namespace Due.Utils
         /// Prepares the process to open the default mail reader through a mailto uri. You should be careful with long bodies cause there is a length limit on the arguments passed to Process.Start.
         /// Creating a StartInfo with uri "mailto:recipient@example.com?subject=Hello%20again&amp;body=test" will start the user's default mail client, pre-loaded with the email 
         /// address of the recipient, the subject and body of the email message. The invalid characters % (0x25), & (0x26), : (0x3A), TAB (0x09), CRLF (0x0D0A), and ? (0x3F) are replaced as described 
-        /// in the following table: % - %25, &amp; - %26, : - %3A, TAB - %0D, ? - %3F, CRLF - %0A0D, " - %22, SPACE - %20
+        /// in the following table: % - %25, &amp; - %26, : - %3A, TAB - %09, ? - %3F, CRLF - %0D%0A, " - %22, SPACE - %20
         /// </summary>
         /// <param name="process"></param>
         /// <param name="to"></param> 
@@ -36,7 +36,7 @@ namespace Due.Utils
         /// Prepares the process to open the default mail reader through a mailto uri. You should be careful with long bodies cause there is a length limit on the arguments passed to Process.Start.
         /// Creating a StartInfo with uri "mailto:recipient@example.com?subject=Hello%20again&amp;body=test" will start the user's default mail client, pre-loaded with the email 
         /// address of the recipient, the subject and body of the email message. The invalid characters % (0x25), & (0x26), : (0x3A), TAB (0x09), CRLF (0x0D0A), and ? (0x3F) are replaced as described 
-        /// in the following table: % - %25, &amp; - %26, : - %3A, TAB - %0D, ? - %3F, CRLF - %0A0D, " - %22, SPACE - %20
+        /// in the following table: % - %25, &amp; - %26, : - %3A, TAB - %09, ? - %3F, CRLF - %0D%0A, " - %22, SPACE - %20
         /// </summary>
         /// <param name="process"></param>
         /// <param name="to"></param>
@@ -48,7 +48,7 @@ namespace Due.Utils
 
         /// <summary>
         /// The invalid characters % (0x25), &amp; (0x26), : (0x3A), TAB (0x09), CRLF (0x0D0A), and ? (0x3F) are replaced as described in the following table: 
-        /// % - %25, &amp; - %26, : - %3A, TAB - %0D, ? - %3F, CRLF - %0A0D, " - %22, SPACE - %20
+        /// % - %25, &amp; - %26, : - %3A, TAB - %09, ? - %3F, CRLF - %0D%0A, " - %22, SPACE - %20
         /// </summary>
         /// <param name="process"></param>
         /// <param name="to"></param>
@@ -61,7 +61,7 @@ namespace Due.Utils
 
         /// <summary>
         /// The invalid characters % (0x25), &amp; (0x26), : (0x3A), TAB (0x09), CRLF (0x0D0A), and ? (0x3F) are replaced as described in the following table: 
-        /// % - %25, &amp; - %26, : - %3A, TAB - %0D, ? - %3F, CRLF - %0A0D, " - %22, SPACE - %20
+        /// % - %25, &amp; - %26, : - %3A, TAB - %09, ? - %3F, CRLF - %0D%0A, " - %22, SPACE - %20
         /// </summary>
         /// <param name="process"></param>
         /// <param name="to"></param>
@@ -75,7 +75,7 @@ namespace Due.Utils
 
         /// <summary>
         /// The invalid characters % (0x25), &amp; (0x26), : (0x3A), TAB (0x09), CRLF (0x0D0A), and ? (0x3F) are replaced as described in the following table: 
-        /// % - %25, &amp; - %26, : - %3A, TAB - %0D, ? - %3F, CRLF - %0A0D, " - %22, SPACE - %20
+        /// % - %25, &amp; - %26, : - %3A, TAB - %09, ? - %3F, CRLF - %0D%0A, " - %22, SPACE - %20
         /// </summary>
         /// <param name="process"></param>
         /// <param name="to"></param>
@@ -94,7 +94,7 @@ namespace Due.Utils
 
         /// <summary>
         /// The invalid characters % (0x25), &amp; (0x26), : (0x3A), TAB (0x09), CRLF (0x0D0A), and ? (0x3F) are replaced as described in the following table: 
-        /// % - %25, &amp; - %26, : - %3A, TAB - %0D, ? - %3F, CRLF - %0A0D, " - %22, SPACE - %20
+        /// % - %25, &amp; - %26, : - %3A, TAB - %09, ? - %3F, CRLF - %0D%0A, " - %22, SPACE - %20
         /// </summary>
         /// <param name="process"></param>
         /// <param name="to"></param>
@@ -114,7 +114,7 @@ namespace Due.Utils
 
         /// <summary>
         /// The invalid characters % (0x25), &amp; (0x26), : (0x3A), TAB (0x09), CRLF (0x0D0A), and ? (0x3F) are replaced as described in the following table: 
-        /// % - %25, &amp; - %26, : - %3A, TAB - %0D, ? - %3F, CRLF - %0A0D, " - %22, SPACE - %20
+        /// % - %25, &amp; - %26, : - %3A, TAB - %09, ? - %3F, CRLF - %0D%0A, " - %22, SPACE - %20
         /// </summary>
         /// <param name="process"></param>
         /// <param name="to"></param>
@@ -129,7 +129,7 @@ namespace Due.Utils
 
         /// <summary>
         /// The invalid characters % (0x25), &amp; (0x26), : (0x3A), TAB (0x09), CRLF (0x0D0A), and ? (0x3F) are replaced as described in the following table: 
-        /// % - %25, &amp; - %26, : - %3A, TAB - %0D, ? - %3F, CRLF - %0A0D, " - %22, SPACE - %20
+        /// % - %25, &amp; - %26, : - %3A, TAB - %09, ? - %3F, CRLF - %0D%0A, " - %22, SPACE - %20
         /// </summary>
         /// <param name="process"></param>
         /// <param name="to"></param>
@@ -176,7 +176,8 @@ namespace Due.Utils
             return argument.Replace('%'.ToString(), "%25").
                             Replace('&'.ToString(), "%26").
                             Replace(':'.ToString(), "%3A").
-                            Replace('\t'.ToString(), "%0D").
+                            Replace('\t'.ToString(), "%09").
+                            Replace('\r'.ToString(), "%0D").
                             Replace('\n'.ToString(), "%0A").
                             Replace('?'.ToString(), "%3F").
                             Replace('\"'.ToString(), "%22").
