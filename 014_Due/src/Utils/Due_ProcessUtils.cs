@@ -50,6 +50,8 @@ namespace Due.Utils
 				{
 					if (throwOnError)
 						throw exc;
+					_log.Warn("Unable to kill process " + killedId, exc);
+					continue;
 				}
 				killedIds.Add(killedId);
 			}
