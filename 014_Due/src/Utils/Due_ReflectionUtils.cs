@@ -545,7 +545,7 @@ namespace Due.Utils
             // Messaggio in formato human readable
             string result = String.Empty;
             
-            if (exc.Message == "SqlException")
+            if (exc is SqlException)
             {
                 result += exc.GetReadableMessage() + Due_StringUtils.ReturnNewLine;
             }
@@ -677,10 +677,10 @@ namespace Due.Utils
                 {
                     object value = p.GetValue(o, null);
 
-                    if (o.GetType().IsEnum) { sb.Append(value.ToString(string.Empty)); }
+                    if (value is Enum) { sb.Append(value.ToString(string.Empty)); }
 
-                    else if (o.GetType() == typeof(string)) { sb.Append("\"" + value + "\""); }
-                    else if (o.GetType().IsPrimitive) { sb.Append(value.ToString(string.Empty)); }
+                    else if (value is string) { sb.Append("\"" + value + "\""); }
+                    else if (value != null && value.GetType().IsPrimitive) { sb.Append(value.ToString(string.Empty)); }
 
                     else if (recursionMaxDepth > depth)
                     {

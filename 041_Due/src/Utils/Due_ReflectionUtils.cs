@@ -314,7 +314,7 @@ namespace Due.Utils
 
             string s = string.Empty;
 
-            if (exc.Message == "SqlException")
+            if (exc is SqlException)
             {
                 // Per implementare la logica del CONNECT o DROP
                 s += GetReadableMessage(exc) + Due_StringUtils.ReturnNewLine;
@@ -382,11 +382,11 @@ namespace Due.Utils
                 {
                     object propValue = propInfo.GetValue(o, null);
 
-                    if (o.GetType().IsEnum)
+                    if (propValue is Enum)
                         sb.Append(Due_StringUtils.ToString(propValue, string.Empty));
-                    else if (o.GetType() == typeof(System.String))
+                    else if (propValue is System.String)
                         sb.Append("\"" + propValue + "\"");
-                    else if (o.GetType().IsPrimitive)
+                    else if (propValue != null && propValue.GetType().IsPrimitive)
                         sb.Append(Due_StringUtils.ToString(propValue, string.Empty));
                     else if (recursionMaxDepth > depth)
                     {
