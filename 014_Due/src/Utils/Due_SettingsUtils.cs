@@ -194,7 +194,7 @@ namespace Due.Utils
             string[] names = settings.AllKeys;
             foreach (string n in names)
             {
-                if (n == key) { return true; }
+                if (string.Equals(n, key, StringComparison.InvariantCultureIgnoreCase)) { return true; }
             }
             return false;
         }

@@ -209,12 +209,11 @@ namespace Due.Utils
 		/// </summary>
 		public static bool HasSetting(NameValueCollection settings, string key)
 		{
-			// Keys are compared by exact, case-sensitive equality. A key stored with different
-			// casing reports false here even when a case-insensitive collection's indexer would
-			// find it. A null collection throws on AllKeys.
+			// Keys are compared ignoring case, as a case-insensitive collection's indexer finds them.
+			// A null collection throws on AllKeys.
 			foreach (string item in settings.AllKeys)
 			{
-				if (item == key)
+				if (string.Equals(item, key, StringComparison.InvariantCultureIgnoreCase))
 				{
 					return true;
 				}
