@@ -107,7 +107,8 @@ namespace Due.Web.DCB
 					{
 						foreach (XmlNode itemNode in items)
 						{
-							XmlElement guiItemItem = (XmlElement)itemNode;
+							XmlElement guiItemItem = itemNode as XmlElement;
+							if (guiItemItem == null) continue;
 							AddListItem(newDDL, guiItemItem);
 						} // foreach
 					} // if

@@ -50,7 +50,8 @@ namespace Due.Web.DCB
 
 			foreach (XmlNode groupNode in groupsEl.ChildNodes)
 			{
-				XmlElement groupEl = (XmlElement)groupNode;
+				XmlElement groupEl = groupNode as XmlElement;
+				if (groupEl == null) continue;
 				if (Due_DynamicControlBuilderUtils.IsVisible(groupEl))
 				{
 					this.AddGuiGroup(ownerControl, groupEl);
@@ -78,7 +79,8 @@ namespace Due.Web.DCB
 				// Add group gui items
 				foreach (XmlNode guiItemNode in guiItemsEl.ChildNodes)
 				{
-					XmlElement guiItemEl = (XmlElement)guiItemNode;
+					XmlElement guiItemEl = guiItemNode as XmlElement;
+					if (guiItemEl == null) continue;
 					this.AddGuiItem(ownerControl, guiItemEl, id);
 				} // foreach gui item
 			} // if there are items to add
@@ -183,7 +185,8 @@ namespace Due.Web.DCB
 			
 			foreach (XmlNode validator in validators)
 			{
-				XmlElement validatorItemEl = (XmlElement)validator;
+				XmlElement validatorItemEl = validator as XmlElement;
+				if (validatorItemEl == null) continue;
 				this.AddValidator(ownerControl, validatorItemEl, groupId, ctrlToValidate);
 			} // foreach validator
 		}
