@@ -260,9 +260,10 @@ namespace Due.Web.DCB
 		/// <history revision="19/10/2009">Commentato codice</history>
 		internal static string GetParameterValueById(XmlElement parametersEl, string id)
 		{
-			foreach (XmlElement parameterNode in parametersEl)
+			foreach (XmlNode childNode in parametersEl)
 			{
-				if (GetId(parameterNode) == id)
+				XmlElement parameterNode = childNode as XmlElement;
+				if (parameterNode != null && GetId(parameterNode) == id)
 				{
 					// Read the parameter value
 					return parameterNode.InnerText;
