@@ -139,7 +139,7 @@ namespace Due.Windows
 					return 0;
 				}
 
-				return WindowsFinder.FindWindowHandleByNames(null, prc.MainWindowTitle);
+				return prc.MainWindowHandle.ToInt32();
 			}
 
 			//Non è stato trovato nessun parametro per cercare la finestra
