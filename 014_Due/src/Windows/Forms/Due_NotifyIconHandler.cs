@@ -106,8 +106,16 @@ namespace Due.Windows.Forms
 			if (_notifyIcon == null) return;
 
 			_notifyIcon.Visible = false;
+			_notifyIcon.Click -= this.OnClick;
 			_notifyIcon.Dispose();
 			_notifyIcon = null;
+
+			if (_window != null)
+			{
+				_window.StateChanged -= this.OnStateChanged;
+				_window.IsVisibleChanged -= this.OnIsVisibleChanged;
+				_window = null;
+			}
 		}
 
 		/// <summary>
