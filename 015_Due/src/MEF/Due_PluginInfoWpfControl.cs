@@ -43,11 +43,17 @@ namespace Due.MEF
                 // a display step fails.
                 this._plugin = value;
 
-                // A null plugin shows a placeholder name and returns before the other labels and
-                // the diagnostic panel are updated, so those keep what they showed before.
+                // A null plugin shows a placeholder name, clears the other labels and the
+                // diagnostic panel, and returns.
                 if (_plugin == null)
                 {
                     this.NameValLBL.Text = "Nessun plugin specificato";
+                    this.DisplayNameValLBL.Text = string.Empty;
+                    this.DescriptionValLBL.Text = string.Empty;
+                    this.LoadingDateValLBL.Text = string.Empty;
+                    this.VersionValLBL.Text = string.Empty;
+                    this.AssemblyValLBL.Text = string.Empty;
+                    this.DiagnosticWpfControl1.Diagnosable = this._plugin;
                     return;
                 }
 
