@@ -175,22 +175,22 @@ namespace Due.Sys
         /// </summary>
         public static bool TraceStartWorkingThread(string key, Due_BaseManager val, bool isExclusive)
         {
-            var wt = GetWorkingThreadTraceByKey(key);
             var updated = false;
+            lock (_workingThreads)
+            {
+                var wt = GetWorkingThreadTraceByKey(key);
 
-            if (wt != null)
-            {
-                wt.Value = val;
-                wt.IsExclusive = isExclusive;
-                updated = true;
-            }
-            else
-            {
-                lock (_workingThreads)
+                if (wt != null)
+                {
+                    wt.Value = val;
+                    wt.IsExclusive = isExclusive;
+                    updated = true;
+                }
+                else
                 {
                     _workingThreads.Add(new Due_WorkingThreadTracking { Key = key, Value = val, IsExclusive = isExclusive });
+                    updated = false;
                 }
-                updated = false;
             }
 
             // Runs on both paths, since adding an entry or changing IsExclusive can change the
