@@ -35,6 +35,7 @@ namespace Due.Sys
         private static Due_ConfigurationManager _lazyConfigurationManager;
         private static Due_UXManager _lazyUXManager;
         private static readonly ILog _log = LogManager.GetLogger(typeof (Due_UserWpfControl));
+        private Due_UXMode? _uxModeAtUnload;
         public event PropertyChangedEventHandler PropertyChanged;
 
         private void NotifyPropertyChanged(string propertyName)
@@ -61,6 +62,34 @@ namespace Due.Sys
             }
 
             this.IsVisibleChanged += this.Due_UserWpfControl_IsVisibleChanged;
+            this.Loaded += this.Due_UserWpfControl_Loaded;
+            this.Unloaded += this.Due_UserWpfControl_Unloaded;
+        }
+
+        private void Due_UserWpfControl_Loaded(object sender, RoutedEventArgs e)
+        {
+            if (this.UXManager != null)
+            {
+                this.UXManager.UXModeChanged -= this.UXManager_UXModeChanged;
+                this.UXManager.UXModeChanged += this.UXManager_UXModeChanged;
+
+                // A mode change that came while the control was unloaded is applied now.
+                if (this._uxModeAtUnload.HasValue && this._uxModeAtUnload.Value != this.UXManager.UserExperienceMode)
+                {
+                    this.ApplyUXRules(this.UXManager.UserExperienceMode);
+                }
+            }
+
+            this._uxModeAtUnload = null;
+        }
+
+        private void Due_UserWpfControl_Unloaded(object sender, RoutedEventArgs e)
+        {
+            if (this.UXManager != null)
+            {
+                this.UXManager.UXModeChanged -= this.UXManager_UXModeChanged;
+                this._uxModeAtUnload = this.UXManager.UserExperienceMode;
+            }
         }
 
         public Due_ErrorsManager ErrorsManager
