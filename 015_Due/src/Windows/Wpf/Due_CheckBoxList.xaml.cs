@@ -34,7 +34,7 @@ namespace Due.Windows.Wpf
         /// <summary>
         /// Resolved once, from the type of the first item handled, and then reused both for later
         /// items and for the entries inside SelectedItems. All of them must therefore share that
-        /// property. The cache is not cleared when DisplayPropertyPath changes.
+        /// property. The property is looked up again when DisplayPropertyPath changes.
         /// </summary>
         private PropertyInfo DisplayPropertyPathPropertyInfo;
         
@@ -65,20 +65,27 @@ namespace Due.Windows.Wpf
         {
             // Only a new value that implements INotifyCollectionChanged gets a handler. A plain
             // IList is still updated when boxes are clicked, but the boxes will not refresh when
-            // that list changes elsewhere. Replacing the collection does not detach the handler
-            // from the old one.
+            // that list changes elsewhere. Replacing the collection detaches the handler from the
+            // old one.
+            Due_CheckBoxList cb = (Due_CheckBoxList)obj;
+            INotifyCollectionChanged oldCollection = args.OldValue as INotifyCollectionChanged;
+            if (oldCollection != null)
+            {
+                oldCollection.CollectionChanged -= cb.OnSelectedItemsCollectionChanged;
+            }
             INotifyCollectionChanged newCollection = args.NewValue as INotifyCollectionChanged;
             if (newCollection != null)
             {
-                newCollection.CollectionChanged += (sender, e) =>
-                    {
-                        Due_CheckBoxList cb = (Due_CheckBoxList)obj;
-                        
-                        //non viene scatenato nessun cambiamento per cui CheckBox non viene notificato dei cambiamenti
-                        //Quindi bisogna notificarlo a mano
-                        RebindAllCheckbox(cb.host);
-                    };
+                newCollection.CollectionChanged -= cb.OnSelectedItemsCollectionChanged;
+                newCollection.CollectionChanged += cb.OnSelectedItemsCollectionChanged;
             }
+        }
+
+        private void OnSelectedItemsCollectionChanged(object sender, NotifyCollectionChangedEventArgs e)
+        {
+            //non viene scatenato nessun cambiamento per cui CheckBox non viene notificato dei cambiamenti
+            //Quindi bisogna notificarlo a mano
+            RebindAllCheckbox(host);
         }
 
         /// <summary>
@@ -115,6 +122,24 @@ namespace Due.Windows.Wpf
         public Due_CheckBoxList()
         {
             InitializeComponent();
+            Loaded += (s, e) =>
+            {
+                INotifyCollectionChanged collection = SelectedItems as INotifyCollectionChanged;
+                if (collection != null)
+                {
+                    collection.CollectionChanged -= OnSelectedItemsCollectionChanged;
+                    collection.CollectionChanged += OnSelectedItemsCollectionChanged;
+                    RebindAllCheckbox(host);
+                }
+            };
+            Unloaded += (s, e) =>
+            {
+                INotifyCollectionChanged collection = SelectedItems as INotifyCollectionChanged;
+                if (collection != null)
+                {
+                    collection.CollectionChanged -= OnSelectedItemsCollectionChanged;
+                }
+            };
         }
         
         public object ItemsSource
@@ -147,7 +172,7 @@ namespace Due.Windows.Wpf
 
                 // When the path is ".", this lookup finds no property. That is harmless, because
                 // the "." branch never uses the cached value.
-                if(DisplayPropertyPathPropertyInfo==null)
+                if(DisplayPropertyPathPropertyInfo==null || DisplayPropertyPathPropertyInfo.Name != DisplayPropertyPath)
                     DisplayPropertyPathPropertyInfo =
                         item.GetType().GetProperty(DisplayPropertyPath,BindingFlags.Public | BindingFlags.Instance );
 
@@ -178,7 +203,7 @@ namespace Due.Windows.Wpf
                     object obj =
                         this.SelectedItems.Cast<object>().
                             Where(k =>
-                                  itemIdentifier.Equals(this.DisplayPropertyPath == "."
+                                  object.Equals(itemIdentifier, this.DisplayPropertyPath == "."
                                                             ? k
                                                             : DisplayPropertyPathPropertyInfo.
                                                                   GetValue(k, null))).FirstOrDefault();
@@ -195,7 +220,7 @@ namespace Due.Windows.Wpf
                     object obj =
                         this.SelectedItems.Cast<object>().
                             Where(k =>
-                                  itemIdentifier.Equals(this.DisplayPropertyPath == "."
+                                  object.Equals(itemIdentifier, this.DisplayPropertyPath == "."
                                                             ? k
                                                             : DisplayPropertyPathPropertyInfo.
                                                                   GetValue(k, null))).FirstOrDefault();
