@@ -100,10 +100,12 @@ namespace Due.Windows.Wpf
          if (ErrorDescriptor.Title.HasContent())
             messageHeadLBL.Content = ErrorDescriptor.Title;
 
-         // A message identical to the title is not repeated in the body, and messageLBL then keeps
-         // its earlier text.
+         // A message identical to the title is not repeated in the body, and messageLBL is then
+         // left empty.
          if (ErrorDescriptor.Message != ErrorDescriptor.Title)
             messageLBL.Text = ErrorDescriptor.Message;
+         else
+            messageLBL.Text = string.Empty;
 
          if (ErrorDescriptor.Error != null)
          {
@@ -112,10 +114,15 @@ namespace Due.Windows.Wpf
             // exception.
             if (ErrorDescriptor.ExtendedMessage != ErrorDescriptor.Error.ToString())
                exceptionHeadValLBL.Text = ErrorDescriptor.ExtendedMessage;
+            else
+               exceptionHeadValLBL.Text = string.Empty;
             exceptionTB.Text = ErrorDescriptor.Error.GetExtendedDescription();
          }
          else
+         {
             exceptionHeadValLBL.Text = ErrorDescriptor.ExtendedMessage;
+            exceptionTB.Text = string.Empty;
+         }
 
          // Both tabs are first shown or hidden together. The next two lines then narrow this, so
          // each tab ends up visible only when its own text box has content.
