@@ -25,14 +25,18 @@ namespace Due.Windows.Wpf
             MethodBase.GetCurrentMethod().DeclaringType);
 
         public static readonly DependencyProperty FileSystemPathProperty =
-                              DependencyProperty.Register("FileSystemPath", typeof(string), typeof(Due_FileSystemPathExplorer), new UIPropertyMetadata(string.Empty));
+                              DependencyProperty.Register("FileSystemPath", typeof(string), typeof(Due_FileSystemPathExplorer), new UIPropertyMetadata(string.Empty, OnFileSystemPathChanged));
+
+        private static void OnFileSystemPathChanged(DependencyObject d, DependencyPropertyChangedEventArgs e)
+        {
+            ((Due_FileSystemPathExplorer)d).FileSystemPathLBL.Content = e.NewValue;
+        }
 
         public string FileSystemPath
         {
             get { return (string)GetValue(FileSystemPathProperty); }
-            // Only this CLR setter updates the label. A value that arrives through a binding, a
-            // style or a direct SetValue changes the property but leaves the displayed text as it
-            // was.
+            // The property changed callback updates the label, so a value that arrives through a
+            // binding, a style or a direct SetValue is shown as well.
             set { 
                 SetValue(FileSystemPathProperty, value);
                 this.FileSystemPathLBL.Content = value;
@@ -62,7 +66,12 @@ namespace Due.Windows.Wpf
         }
 
         public static readonly DependencyProperty CaptionProperty =
-                              DependencyProperty.Register("Caption", typeof(string), typeof(Due_FileSystemPathExplorer), new UIPropertyMetadata(string.Empty));
+                              DependencyProperty.Register("Caption", typeof(string), typeof(Due_FileSystemPathExplorer), new UIPropertyMetadata(string.Empty, OnCaptionChanged));
+
+        private static void OnCaptionChanged(DependencyObject d, DependencyPropertyChangedEventArgs e)
+        {
+            ((Due_FileSystemPathExplorer)d).CaptionLBL.Content = e.NewValue;
+        }
 
         public string Caption 
         {
