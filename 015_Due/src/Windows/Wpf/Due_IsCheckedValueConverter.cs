@@ -1,9 +1,9 @@
 /*
  * A multi-binding converter that returns true when values[0] matches an entry in values[1].
  * Matching uses either the objects themselves, when the property name is ".", or the values of a
- * named public instance property read by reflection. The PropertyInfo is cached and refreshed only
- * when the item's runtime type changes. That cache lives on the converter instance, so every
- * binding sharing the instance shares it.
+ * named public instance property read by reflection. The PropertyInfo is cached and refreshed when
+ * the item's runtime type or the property name changes. That cache lives on the converter
+ * instance, so every binding sharing the instance shares it.
  */
 using System;
 using System.Windows.Data;
@@ -59,9 +59,14 @@ namespace Due.Windows.Wpf
          IEnumerable items = values[1] as IEnumerable;
          object item = values[0];
 
-         // Reflection runs only when the item's type differs from the last one, so a list of
-         // same-typed items does a single lookup.
-         if (item.GetType() != ObjectType)
+         if (items == null || item == null)
+         {
+            return false;
+         }
+
+         // Reflection runs only when the item's type or the property name differs from the last
+         // one, so a list of same-typed items does a single lookup.
+         if (item.GetType() != ObjectType || PropertyInfo == null || PropertyInfo.Name != propertyName)
          {
             PropertyInfo = item.GetType().GetProperty(propertyName,
                BindingFlags.Instance | BindingFlags.Public);
