@@ -108,7 +108,10 @@ namespace Due.Windows.Wpf
                 // SetValue directly and skips this step, so colouring then waits for the first
                 // focus or key event.
                 SetValue(TargetControlProperty, value);
-                SetColorByTag();
+                if (value != null)
+                {
+                    SetColorByTag();
+                }
             }
         }
 
@@ -176,15 +179,16 @@ namespace Due.Windows.Wpf
         {
             // Tab commits only when an item is highlighted, which needs an arrow key or list pick
             // after Suggest reset the selection to -1; otherwise Tab moves focus normally. Unlike
-            // SetTextAndHide, this path sets the text but leaves Tag and itemsSelected as they
-            // are.
+            // SetTextAndHide, this path sets the text and Tag but leaves itemsSelected as it
+            // is.
             if (e.Key == Key.Tab && lstBox.SelectedItem != null)
             {
                 pop.IsOpen = false;
-                // With DisplayMemberPath set, reflection reads that name as one property on the
-                // item's runtime type, e.g. a path of "Name" writes item.Name.ToString(); with
-                // none, the item's own ToString() is used.
-                TargetControl.Text = string.IsNullOrEmpty(DisplayMemberPath) ? lstBox.SelectedItem.ToString() : lstBox.SelectedItem.GetType().GetProperty(DisplayMemberPath).GetValue(lstBox.SelectedItem, null).ToString();
+                // With DisplayMemberPath set, reflection reads that path on the item, e.g. a path
+                // of "Name" writes item.Name; with none, the item's own ToString() is used.
+                TargetControl.Text = GetDisplayText(lstBox.SelectedItem);
+                TargetControl.Tag = lstBox.SelectedItem;
+                SetColorByTag();
 
                 if (MovesFocus)
                 {
@@ -288,7 +292,7 @@ namespace Due.Windows.Wpf
             //sets the text when the item is selected 
             if (lstBox.SelectedItem != null)
             {
-                TargetControl.Text = string.IsNullOrEmpty(DisplayMemberPath) ? lstBox.SelectedItem.ToString() : lstBox.SelectedItem.GetType().GetProperty(DisplayMemberPath).GetValue(lstBox.SelectedItem, null).ToString();
+                TargetControl.Text = GetDisplayText(lstBox.SelectedItem);
 
                 // Tag holds the committed item itself, and a non-null Tag is what SetColorByTag
                 // reads as a valid pick; Suggest clears it again on the next text-changing key.
@@ -302,6 +306,29 @@ namespace Due.Windows.Wpf
                     TargetControl.MoveFocus(new TraversalRequest(FocusNavigationDirection.Next));
                 }
             }
+        }
+
+        /// <summary>
+        /// Reads the item's text along DisplayMemberPath, following dotted parts; a missing
+        /// property or null value gives an empty string.
+        /// </summary>
+        private string GetDisplayText(object item)
+        {
+            if (string.IsNullOrEmpty(DisplayMemberPath))
+            {
+                return item.ToString();
+            }
+            object value = item;
+            foreach (string part in DisplayMemberPath.Split('.'))
+            {
+                if (value == null)
+                {
+                    break;
+                }
+                PropertyInfo prop = value.GetType().GetProperty(part);
+                value = prop == null ? null : prop.GetValue(value, null);
+            }
+            return Convert.ToString(value);
         }
 
         /// <summary>
@@ -349,7 +376,10 @@ namespace Due.Windows.Wpf
             }
             //This is essential so that the Suggest method is called when Back tab (Shift+Tab) moves focus 
             //onto the Target control from the control after it.
-            Suggest();
+            if (TargetControl.Tag == null)
+            {
+                Suggest();
+            }
         }
 
         /// <summary>
