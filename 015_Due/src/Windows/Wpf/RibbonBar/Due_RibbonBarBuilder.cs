@@ -271,7 +271,10 @@ namespace Due.Windows.Wpf.RibbonBar
                 var ico = Icon.ExtractAssociatedIcon(f.FullName);
                 if (ico != null)
                 {
-                    rdmi.ImageSource = ico.ToImageSource();
+                    using (ico)
+                    {
+                        rdmi.ImageSource = ico.ToImageSource();
+                    }
                 }
 
                 // The handler reads the file from the per-iteration rdmi item, not from the loop
