@@ -209,7 +209,7 @@ namespace CalvaViaUploader.BusinessLogic
                     if (valore.ChiaveRemota != null)
                     {
                         logger.Warn("Il dato ulteriore '" + valore.ChiaveLocale + "' è associato alla chiave di PrestaShop '" + valore.ChiaveRemota + "' , ma il web service non ha restituito dati.");
-                        if (valore.Definizione.TipoRappresentazione == (byte)TipiRappresentazioneDatoAggiuntivo.SI_NO)
+                        if (valore.Definizione.TipoRappresentazione == (byte)TipiRappresentazioneDatoAggiuntivo.SI_NO && valore.Valore.Count > 0)
                         {
                             bool isTrue = IsTrue(valore);
                             assKey.RemoveAssociationKey(tableName, isTrue, (int)valore.ChiaveRemota);
@@ -260,7 +260,7 @@ namespace CalvaViaUploader.BusinessLogic
                 string tableName = GetEntityString(valore);
                 if (valore.ChiaveRemota != null)
                 {                   
-                    if (valore.Definizione.TipoRappresentazione == (byte)TipiRappresentazioneDatoAggiuntivo.SI_NO)
+                    if (valore.Definizione.TipoRappresentazione == (byte)TipiRappresentazioneDatoAggiuntivo.SI_NO && valore.Valore.Count > 0)
                     {
                         bool isTrue = IsTrue(valore);
                         assKey.RemoveAssociationKey(tableName, isTrue, (int)valore.ChiaveRemota);
