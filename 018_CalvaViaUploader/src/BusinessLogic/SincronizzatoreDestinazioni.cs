@@ -15,6 +15,7 @@ namespace CalvaViaUploader.BusinessLogic
     private RepositoryDestinazioni repositoryDest;
     private AddressFactory addressFactory;
     private AssociationKeyRepository assKey;
+    private static readonly ILog logger = LogManager.GetLogger(typeof(SincronizzatoreDestinazioni).Name);
 
     public SincronizzatoreDestinazioni()
     {
@@ -131,6 +132,7 @@ namespace CalvaViaUploader.BusinessLogic
               }
               catch (Exception ex)
               {
+                logger.Error("Impossibile eliminare in remoto la destinazione con id <" + dest.ChiaveLocale + ">.", ex);
               }
 
 
