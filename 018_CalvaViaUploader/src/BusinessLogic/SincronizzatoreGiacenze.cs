@@ -162,7 +162,7 @@ namespace CalvaViaUploader.BusinessLogic
                     comm.CommandType = CommandType.Text;
                     comm.CommandText = "SELECT CAST(CASE WHEN ISNULL(VariantiAttive, 0) > 0 THEN 1 ELSE 0 END AS BIT) AS ProdottoConVarianti FROM tabArticoli WHERE idArticolo = @idArticolo";
                     comm.Parameters.AddWithValue("@idArticolo", idProdottoLocale);
-                    prodottoConVarianti = (bool)comm.ExecuteScalar();
+                    prodottoConVarianti = comm.ExecuteScalar() as bool? ?? false;
                 }
             }
             return prodottoConVarianti;
