@@ -113,7 +113,11 @@ namespace CalvaViaUploader.BusinessLogic
 
         private void Aggiorna(RepositoryPrezziVendita.Listino listino, group gruppoListino)
         {
-            gruppoListino.name[0].Value = listino.Name;
+            foreach (PrestaSharp.Entities.AuxEntities.language lingua in gruppoListino.name)
+            {
+                if (lingua.id == Program.LanguageId.Value)
+                    lingua.Value = listino.Name;
+            }
             gruppoListino.price_display_method = Convert.ToInt32(listino.TipoPrezzo);
             groupFactory.Update(gruppoListino);
             Program.SyncOccured();
@@ -139,6 +143,7 @@ namespace CalvaViaUploader.BusinessLogic
                 specificPriceFactory.Delete(remoteIdPrezzo);
                 Program.SyncOccured();
                 assKey.RemoveAssociationKey("PrezzoVendita", remoteIdPrezzo);
+                assKey.RemoveAssociationKey("PrezzoVenditaDefault", remoteIdPrezzo);
             }
         }
 
