@@ -79,7 +79,18 @@ namespace CalvaViaUploader.BusinessLogic
     private void AggiornaGruppo(RepositoryValoriVarianti.ValoreVariante valoreVariante)
     {
       var valoreDaAggiornare = this.productOptionValueFactory.Get(valoreVariante.remoteId.Value);
-      valoreDaAggiornare.name[0].Value = valoreVariante.name;
+      if (valoreDaAggiornare == null)
+      {
+        // il valore remoto non esiste più: lo ricreo e aggiorno l'associazione
+        assKey.RemoveAssociationKey("OptionValue", valoreVariante.remoteId.Value);
+        this.AggiugiGruppo(valoreVariante);
+        return;
+      }
+      foreach (language lingua in valoreDaAggiornare.name)
+      {
+        if (lingua.id == Program.LanguageId.Value)
+          lingua.Value = valoreVariante.name;
+      }
       this.productOptionValueFactory.Update(valoreDaAggiornare);
     }
   }
