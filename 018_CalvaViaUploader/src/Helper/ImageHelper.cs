@@ -42,6 +42,10 @@ namespace CalvaViaUploader.Helper
                 image.Save(tempImageFilePath, ImageFormat.Png);
             }
             string targetImageFilePath = Path.ChangeExtension(tempImageFilePath, "png");
+            if (File.Exists(targetImageFilePath))
+            {
+                File.Delete(targetImageFilePath);
+            }
             File.Move(tempImageFilePath, targetImageFilePath);
             return targetImageFilePath;
         }
