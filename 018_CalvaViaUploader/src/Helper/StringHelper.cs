@@ -61,7 +61,7 @@ namespace CalvaViaUploader.Helper
             for (int i = 0; i < str.Length; i++)
             {
                 // If we find an A-Z or a space we append it.
-                if ((str[i] >= '0' && str[i] <= '9') || (str[i] >= 'A' && str[i] <= 'z') || (str[i] == ' ' || str[i] == '-'))
+                if ((str[i] >= '0' && str[i] <= '9') || (str[i] >= 'A' && str[i] <= 'Z') || (str[i] >= 'a' && str[i] <= 'z') || (str[i] == ' ' || str[i] == '-' || str[i] == '_'))
                 {
                     result.Append(str[i]);
                 }
