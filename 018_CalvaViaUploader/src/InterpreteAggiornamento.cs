@@ -311,7 +311,7 @@ namespace CalvaViaUploader
                         {
                             foreach (PrestaSharp.Entities.product_feature_value feature in listProductFeatureValue)
                             {
-                                if (feature.value[0].Value.ToLower() == um.ToLower())
+                                if (um != null && feature.value[0].Value.ToLower() == um.ToLower())
                                 {
                                     productFeatureConUM = new global::Prestashop.Net.Api.Model.FeaturesAssociations.FeatureAssociation();
                                     productFeatureConUM.FeatureRemoteId = idUM;
@@ -464,7 +464,7 @@ namespace CalvaViaUploader
 
                                 if (ImageHelper.RespectSizeLimit(convertedImagePath))
                                 {
-                                    string imageToSave = Path.GetTempFileName() + Path.GetExtension(convertedImagePath);
+                                    string imageToSave = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + Path.GetExtension(convertedImagePath));
                                     if (File.Exists(imageToSave))
                                         File.Delete(imageToSave);
 
@@ -537,6 +537,7 @@ namespace CalvaViaUploader
                                         Program.SyncOccured();
                                         logger.Info("FINE impostazione Immagine di Copertina al Prodotto in PrestaShop");
                                     }
+                                    File.Delete(imageToSave);
                                 }
                             }
                             else if ((!string.IsNullOrWhiteSpace(imagePath)) && (!File.Exists(imagePath)))
@@ -604,12 +605,13 @@ namespace CalvaViaUploader
                                     if (ImageHelper.RespectSizeLimit(imagePath))
                                     {
                                         logger.Info("INIZIO aggiornamento Immagine del Prodotto in PrestaShop");
-                                        string imageToSave = Path.GetTempFileName() + Path.GetExtension(imagePath);
+                                        string imageToSave = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + Path.GetExtension(imagePath));
                                         if (File.Exists(imageToSave))
                                             File.Delete(imageToSave);
 
                                         File.Copy(imagePath, imageToSave);
                                         imageFactory.UpdateProductImage(remoteId.Value, info.remoteId.Value, imageToSave);
+                                        File.Delete(imageToSave);
                                         Program.ImageUploaded();
                                         logger.Info("FINE aggiornamento Immagine del Prodotto in PrestaShop");
                                     }
@@ -650,13 +652,14 @@ namespace CalvaViaUploader
                                     if (ImageHelper.RespectSizeLimit(imagePath))
                                     {
                                         logger.Info("INIZIO inserimento Immagine del Prodotto in PrestaShop");
-                                        string imageToSave = Path.GetTempFileName() + Path.GetExtension(imagePath);
+                                        string imageToSave = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + Path.GetExtension(imagePath));
                                         if (File.Exists(imageToSave))
                                             File.Delete(imageToSave);
 
                                         File.Copy(imagePath, imageToSave);
 
                                         PrestaSharp.Entities.image pImage = imageFactory.AddProductImage(remoteId.Value, imageToSave);
+                                        File.Delete(imageToSave);
                                         Program.ImageUploaded();
                                         logger.Info("FINE inserimento Immagine del Prodotto in PrestaShop");
                                         logger.Info("INIZIO inserimento Association Key Immagine del Prodotto");
@@ -735,16 +738,17 @@ namespace CalvaViaUploader
                                 if (ImageHelper.RespectSizeLimit(imagePath))
                                 {
                                     logger.Info("INIZIO aggiornamento Immagine del Prodotto in PrestaShop");
-                                    string imageToSave = Path.GetTempFileName() + Path.GetExtension(imagePath);
+                                    string imageToSave = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + Path.GetExtension(imagePath));
                                     if (File.Exists(imageToSave))
                                         File.Delete(imageToSave);
 
                                     File.Copy(imagePath, imageToSave);
 
                                     PrestaSharp.Entities.image pImage = imageFactory.AddProductImage(remoteId.Value, imageToSave);
+                                    File.Delete(imageToSave);
                                     Program.ImageUploaded();
                                     logger.Info("INIZIO inserimento Association Key Immagine del Prodotto");
-                                    associationKeyRepository.SetAssociationKey(IDArticolo, System.Convert.ToInt32(pImage.id), "ImmagineArticolo", imagePath);
+                                    associationKeyRepository.SetAssociationKey(IDArticolo, System.Convert.ToInt32(pImage.id), "ImmagineArticolo", path);
                                     logger.Info("FINE inserimento Association Key Immagine del Prodotto");
 
                                     logger.Info("FINE aggiornamento Immagine del Prodotto in PrestaShop");
@@ -959,7 +963,8 @@ namespace CalvaViaUploader
                         int attempts = 1;
                         global::System.ApplicationException exceptionAttemps = null;
                         // recuperiamo il customer da aggiornare associandolo alla destinazione/address
-                        customerToUpdate = customerFactory.Get(customerRemoteId);
+                        if (!Clienti_CreaUnClientePerDestinazione)
+                            customerToUpdate = customerFactory.Get(customerRemoteId);
                         while (!objectCreated && attempts <= 3)
                         {
                             try
@@ -1019,6 +1024,7 @@ namespace CalvaViaUploader
                                     customerRemoteId = System.Convert.ToInt32(nuovoCliente.id.Value);
                                     sd.Aggiungi(System.Convert.ToInt32(AggWeb.Codice1), customerInfo, customerRemoteId);
                                     repositoryCustomer.SetAssociationKey(customerInfo.Id.Value, customerRemoteId);
+                                    customerToUpdate = customerFactory.Get(customerRemoteId);
 
                                 }
                                 else
@@ -1053,6 +1059,9 @@ namespace CalvaViaUploader
                         logger.Info("INIZIO aggiornamento DESTINAZIONE in PrestaShop");
                         SincronizzatoreDestinazioni sd = new SincronizzatoreDestinazioni();
                         sd.SincronizzaDestinazioniCliente(customerInfo, customerRemoteId, System.Convert.ToInt32(AggWeb.Codice1), null, false);
+                        Prestashop.Net.Api.Model.Address indirizzo = new AddressDal(Program.Host, Program.APIKey).Get(DestinationRemoteId.Value);
+                        if (indirizzo != null)
+                            customerToUpdate = customerFactory.Get(indirizzo.CustomerId);
                         logger.Info("FINE aggiornamento DESTINAZIONE in PrestaShop");
                     }
 
@@ -1484,6 +1493,11 @@ namespace CalvaViaUploader
                             // recuperiamo la chiave di prestashop dal db
                             AssociationKeyRepository repositoryAssociation = new AssociationKeyRepository(connString);
                             int? _RemoteId = repositoryAssociation.GetRemoteIdBy(System.Convert.ToInt32(AggWeb.Codice1), "addresses");
+                            if (!_RemoteId.HasValue)
+                            {
+                                logger.Warn("La DESTINAZIONE " + AggWeb.Codice1 + " non è presente su PrestaShop");
+                                return true;
+                            }
                             int remoteId = _RemoteId.Value;
                             AddressDal addressDal = new AddressDal(Program.Host, Program.APIKey);
                             Prestashop.Net.Api.Model.Address destinazione = null;
@@ -1513,12 +1527,17 @@ namespace CalvaViaUploader
                             // recuperiamo la chiave di prestashop dal db
                             AssociationKeyRepository repositoryAssociation = new AssociationKeyRepository(connString);
                             int? _RemoteId = repositoryAssociation.GetRemoteIdBy(System.Convert.ToInt32(AggWeb.Codice1), "addresses");
+                            if (!_RemoteId.HasValue)
+                            {
+                                logger.Warn("La DESTINAZIONE " + AggWeb.Codice1 + " non è presente su PrestaShop");
+                                return true;
+                            }
                             int remoteId = _RemoteId.Value;
                             // disattiva il cliente
                             try
                             {
                                 PrestaSharp.Factories.CustomerFactory customerFactory = new PrestaSharp.Factories.CustomerFactory(Program.Host, Program.APIKey, string.Empty);
-                                PrestaSharp.Entities.customer c = customerFactory.Get(System.Convert.ToInt32(AggWeb.Codice2));
+                                PrestaSharp.Entities.customer c = customerFactory.Get(new AddressDal(Program.Host, Program.APIKey).Get(remoteId).CustomerId);
                                 c.active = 0;
                                 customerFactory.Update(c);
                             }
@@ -1583,6 +1602,12 @@ namespace CalvaViaUploader
                 logger.Info("INIZIO sincronizzazione Giacenze");
                 sincro.SincronizzaGiacenzeProdotto(int.Parse(AggWeb.Codice2));
                 logger.Info("FINE sincronizzazione Giacenze");
+            }
+            else
+            {
+                errore = true;
+                logger.Warn("Tipo di operazione non supportato: " + TipoOperazione + ", tipo di dato: " + idTipoDato);
+                throw new BusinessLogic.SynchException("Tipo di operazione non supportato: " + TipoOperazione + ", tipo di dato: " + idTipoDato);
             }
             #endregion
             #endregion
