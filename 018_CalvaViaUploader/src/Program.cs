@@ -331,6 +331,7 @@ namespace CalvaViaUploader
                 {
                     // Recupero le modifiche da sincronizzare.
                     aggWeb = RepositoryModificheDaSincronizzare.GetInfoAggiornamenti();
+                    id = aggWeb.Id;
 
                     // Se la modifica fa parte delle modifiche da skippare, segnalo l'aggiornamento come già processato.
                     if (RepositoryModificheDaSincronizzare.listaDaSkippare.Contains(aggWeb.Id))
@@ -405,6 +406,7 @@ namespace CalvaViaUploader
             catch (Exception exception)
             {
                 logger.Error(exception);
+                UpdateBatchStatus("ERRORE: " + exception.Message);
             }
         }
 
@@ -697,6 +699,7 @@ namespace CalvaViaUploader
                 string msg = "'Categorie_InviaDataInserimento' non è stato configurato correttamente.";
 
                 logger.Warn(msg);
+                categorie_InviaDataInserimento = true;
             }
             Categorie_InviaDataInserimento = categorie_InviaDataInserimento;
 
@@ -707,6 +710,7 @@ namespace CalvaViaUploader
                 string msg = "'Categorie_InviaDataAggiornamento' non è stato configurato correttamente.";
 
                 logger.Warn(msg);
+                categorie_InviaDataAggiornamento = true;
             }
             Categorie_InviaDataAggiornamento = categorie_InviaDataAggiornamento;
 

@@ -170,6 +170,46 @@ namespace CalvaViaUploader.Tests
         }
 
         [Fact]
+        public void RepeatedChangesOfOneProductAreAllTakenAndTheProductUploaded()
+        {
+            // the first of the two is passed over as superseded by the second
+            Sql("INSERT INTO tabWeb_Aggiornamenti (idTipoDato, idTipoOperazione, Codice1, Codice2) VALUES (1, 1, '100', '100'), (1, 1, '100', '100')");
+
+            Run("/carica_dati_aggiornati=1");
+
+            Assert.Equal("Pagnotta integrale", ShopStore.Value(shop.Store.Get("products", 1), "name"));
+            Assert.Equal(0L, Convert.ToInt64(Sql("SELECT COUNT(*) FROM tabWeb_Aggiornamenti WHERE Processato = 0")));
+        }
+
+        [Fact]
+        public void ChangeOfAnUnsupportedKindIsRecordedAsAnError()
+        {
+            Sql("INSERT INTO tabWeb_Aggiornamenti (idTipoDato, idTipoOperazione, Codice1, Codice2) VALUES (7, 3, '1', '1')");
+
+            Run("/carica_dati_aggiornati=1");
+
+            Assert.Equal(1L, Convert.ToInt64(Sql("SELECT COUNT(*) FROM tabWeb_Aggiornamenti WHERE Processato = 1 AND errore = 1")));
+            Assert.Equal(1L, Convert.ToInt64(Sql("SELECT numeroErrori FROM tabWeb_BatchAggiornamenti")));
+        }
+
+        [Fact]
+        public void CustomersAddressReachesTheShopBesideAnAddressWithoutCountry()
+        {
+            Sql("INSERT INTO tabClienti (RagioneSociale1, RagioneSociale2, Indirizzo, CAP, Paese, Stato, WebUsername, StatoCliente, Sesso) VALUES ('Mario', 'Rossi', 'Via Roma 1', '20100', 'Milano', 'Italia', 'mario.rossi@example.com', 1, 'M')");
+            var mario = Convert.ToInt32(Sql("SELECT idCliente FROM tabClienti"));
+            Sql(string.Format("INSERT INTO tabDestinazioni (idCliente, Indirizzo, CAP, Citta, Provincia, Stato) VALUES ({0}, 'Via Roma 1', '20100', 'Milano', 'MI', 'Italia');" +
+                "INSERT INTO tabDestinazioni (idCliente, Indirizzo, CAP, Citta, Provincia, Stato) VALUES ({0}, 'Via Verdi 2', '20100', 'Milano', 'MI', NULL);" +
+                "INSERT INTO tabWeb_Aggiornamenti (idTipoDato, idTipoOperazione, Codice1, Codice2) VALUES (12, 1, '{0}', '{0}')", mario));
+
+            Run("/carica_dati_aggiornati=1");
+
+            var address = shop.Store.Get("addresses", 1);
+            Assert.NotNull(address);
+            Assert.Equal("Via Roma 1", ShopStore.Value(address, "address1"));
+            Assert.Equal("1", ShopStore.Value(address, "id_customer"));
+        }
+
+        [Fact]
         public void DownloadWritesTheShopsOrderWithCustomerAddressAndRows()
         {
             Sql("INSERT INTO AssociationKey (Entity, LocalKey, RemoteKey) VALUES ('articoli', 100, 1)");
