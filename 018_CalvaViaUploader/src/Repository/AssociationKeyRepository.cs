@@ -243,11 +243,12 @@ namespace CalvaViaUploader.Repository
                 conn.Open();
                 using (SqlCommand comm = conn.CreateCommand())
                 {
-                    string query = "UPDATE [dbo].[AssociationKey] set [idVariante1]=@idVariante1, [idVariante2]=@idVariante2, [idVariante3]=@idVariante3 where [Entity] = @Entity and [RemoteKey] = @RemoteKey and [LocalKey] = @LocalKey";
+                    string query = "UPDATE [dbo].[AssociationKey] set [idVariante1]=@idVariante1, [idVariante2]=@idVariante2, [idVariante3]=@idVariante3, [PercorsoImmagine]=@PercorsoImmagine where [Entity] = @Entity and [RemoteKey] = @RemoteKey and [LocalKey] = @LocalKey";
                     comm.CommandText = query;
                     comm.Parameters.AddWithValue("@idVariante1", idVariante1);
                     comm.Parameters.AddWithValue("@idVariante2", idVariante2);
                     comm.Parameters.AddWithValue("@idVariante3", idVariante3);
+                    comm.Parameters.AddWithValue("@PercorsoImmagine", percorso);
                     comm.Parameters.AddWithValue("@Entity", Entity);
                     comm.Parameters.AddWithValue("@RemoteKey", idWeb);
                     comm.Parameters.AddWithValue("@LocalKey", idDB);
