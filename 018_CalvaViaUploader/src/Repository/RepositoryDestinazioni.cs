@@ -138,7 +138,7 @@ namespace CalvaViaUploader.Repository
                             if (stato == null)
                             {
                                 logger.Warn("Non ho reperito la nazione per la destinazione con id <" + address.id + ">");
-                                return null;
+                                continue;
                             }
                             long idLanguage = (long)Program.LanguageId.Value;
                             string isoCodeNazione = null;
@@ -370,7 +370,7 @@ namespace CalvaViaUploader.Repository
 
                     command.CommandType = System.Data.CommandType.StoredProcedure;
                     command.CommandText = "prestashop_interface.getDestinazioniCliente";
-                    command.Parameters.AddWithValue("@idCustomer", idClienteLocale);
+                    command.Parameters.AddWithValue("@idCliente", idClienteLocale);
 
                     using (SqlDataReader reader = command.ExecuteReader())
                     {
