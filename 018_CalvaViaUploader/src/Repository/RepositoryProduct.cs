@@ -436,7 +436,7 @@ namespace CalvaViaUploader.Repository
                                 {
                                     lang.id = Program.Languages[cultureName.Substring(0, 2)];
                                 }
-                                lang.Value = (reader["Descrizione"] as string).Replace("\r\n", "");
+                                lang.Value = (reader["Descrizione"] as string ?? string.Empty).Replace("\r\n", "");
                                 ret.Add(lang);
                             }
                         }
