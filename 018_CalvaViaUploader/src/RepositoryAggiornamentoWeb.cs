@@ -81,7 +81,7 @@ namespace CalvaViaUploader
                 //Prendo tutti gli aggiornamenti non processati
                 List<tabWeb_Aggiornamenti> listaAggiornamenti = new List<tabWeb_Aggiornamenti>();
                 var prova = dataContext.tabWeb_Aggiornamenti;
-                listaAggiornamenti = prova.Where(w => w.Processato == false).ToList();
+                listaAggiornamenti = prova.Where(w => w.Processato == false).OrderBy(w => w.id).ToList();
                 ////
                 //   PRODOTTI
                 //
@@ -146,7 +146,7 @@ namespace CalvaViaUploader
                 ////
                 //   CLIENTI
                 //
-                List<tabWeb_Aggiornamenti> listaClienti = listaAggiornamenti.Where(p => p.Codice2 != null && p.idTipoDato == (int)TipoDato.Cliente)
+                List<tabWeb_Aggiornamenti> listaClienti = listaAggiornamenti.Where(p => p.Codice1 != null && p.idTipoDato == (int)TipoDato.Cliente)
                                                                 .GroupBy(p => p.Codice1)
                                                                 .Select(grp => grp.First())
                                                                 .ToList();
@@ -208,7 +208,7 @@ namespace CalvaViaUploader
                 ////
                 //   CATEGORIE
                 //
-                List<tabWeb_Aggiornamenti> listaCat = listaAggiornamenti.Where(p => p.Codice2 != null && p.idTipoDato == (int)TipoDato.Categoria)
+                List<tabWeb_Aggiornamenti> listaCat = listaAggiornamenti.Where(p => p.Codice1 != null && p.idTipoDato == (int)TipoDato.Categoria)
                                                                 .GroupBy(p => p.Codice1)
                                                                 .Select(grp => grp.First())
                                                                 .ToList();
