@@ -31,7 +31,9 @@ namespace BrineRo
                     e.Open();
                     string query = utilityFatturaPa.sqlRecuperoRigheFattura(idfattura);
                     int i = 1;
-                    OleDbDataReader dr = new OleDbCommand(query, e).ExecuteReader();
+                    using (OleDbCommand cmd = new OleDbCommand(query, e))
+                    using (OleDbDataReader dr = cmd.ExecuteReader())
+                    {
                     while (dr.Read())
                     {
                         if (!string.IsNullOrEmpty(dr["Barcode"].ToString()))
@@ -41,12 +43,16 @@ namespace BrineRo
                         }
                         i++;
                     }
+                    }
                     query = utilityFatturaPa.sqlTotaliRiepilogo(idfattura);
-                    dr = new OleDbCommand(query, e).ExecuteReader();
+                    using (OleDbCommand cmd = new OleDbCommand(query, e))
+                    using (OleDbDataReader dr = cmd.ExecuteReader())
+                    {
                     while (dr.Read())
                     {
                         Riepilogo.Add(new DatiRiepilogo(dr["aliquotaiva"].ToString(), dr["TotaleImponibile"].ToString(), dr["TotaleIva"].ToString(),
                             dr["Scissione"].ToString()));
+                    }
                     }
                 }
                 Log.save_Log.saveEndLog();
