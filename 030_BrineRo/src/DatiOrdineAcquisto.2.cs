@@ -21,7 +21,7 @@ namespace BrineRo
             get { return IdDocumento_; }
             set
             {
-                if (value.Length < IdDocuemntoMax)
+                if (value.Length <= IdDocuemntoMax)
                 {
                     IdDocumento_ = value;
                 }
@@ -36,7 +36,7 @@ namespace BrineRo
             get { return CodiceCIG_; }
             set
             {
-                if (value.Length < CodiceCIGMax)
+                if (value.Length <= CodiceCIGMax)
                 {
                     CodiceCIG_ = value;
                 }
