@@ -28,18 +28,21 @@ namespace BrineRo
                 {
                     e.Open();
                     string query = utilityFatturaPa.sqlRecuperoModalitàPagamento(idfattura);
-                    OleDbDataReader dr = new OleDbCommand(query, e).ExecuteReader();
-                    int i = 1;
-                    while (dr.Read())
+                    using (OleDbCommand cmd = new OleDbCommand(query, e))
+                    using (OleDbDataReader dr = cmd.ExecuteReader())
                     {
-                        if (i > 1 && CondizioniPagamento != "TP01")
+                        int i = 1;
+                        while (dr.Read())
                         {
-                            CondizioniPagamento = "TP01";
+                            if (i > 1 && CondizioniPagamento != "TP01")
+                            {
+                                CondizioniPagamento = "TP01";
+                            }
+                            string modalità = Codifiche.getCodiceModalitaPagamentoPAFromIdgestionale(int.Parse(dr["idTipologiaPagamento"].ToString()));
+                            string importy = utilityFatturaPa.convertNun(Convert.ToDouble(dr["ImportoPagamento"].ToString()));
+                            dettaglioPagamento.Add(new DettaglioPagamento(importy, modalità));
+                            i++;
                         }
-                        string modalità = Codifiche.getCodiceModalitaPagamentoPAFromIdgestionale(int.Parse(dr["idTipologiaPagamento"].ToString()));
-                        string importy = utilityFatturaPa.convertNun(Convert.ToDouble(dr["ImportoPagamento"].ToString()));
-                        dettaglioPagamento.Add(new DettaglioPagamento(importy, modalità));
-                        i++;
                     }
                 }
                 Log.save_Log.saveEndLog();
