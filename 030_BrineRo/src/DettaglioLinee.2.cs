@@ -77,7 +77,7 @@ namespace BrineRo
                 {
                     string trimValue = utilityFatturaPa.convertNun(Convert.ToDouble(value.ToString()));
 
-                    if (trimValue.Length >= 4 && trimValue.Length <= 6)
+                    if (trimValue.Length >= QuantitaLimitMin && trimValue.Length <= QuantitaLimitMax)
                     {
                         quantita_ = trimValue;
                         save_Log.saveEndLog();

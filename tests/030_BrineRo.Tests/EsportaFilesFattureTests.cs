@@ -136,6 +136,51 @@ public class EsportaFilesFattureTests
     }
 
     [Fact]
+    public void AThousandPiecesAnOrderReferenceAndACigOfTheirFullLengthAreExported()
+    {
+        FatturaPADatabase.NewCompany("RF01");
+        int td01 = FatturaPADatabase.AddCausale("TD01");
+        int company = FatturaPADatabase.AddCustomer("Cliente Uno Spa", false, "IT09876543210", "09876543210", "ABC123", "Via Verdi 2", "00184", "Roma", "RM", "Italia");
+        int invoice = FatturaPADatabase.AddInvoice(td01, company, "", new DateTime(2024, 3, 7), 17, 550m, null, "ORD-2024-00000000001", "CIG=ABCDE12345FGHIJ");
+        FatturaPADatabase.AddLine(invoice, "800400", "Grissini", 1000, 500m, 10m, "10", "PZ");
+        FatturaPADatabase.AddPayment(invoice, 5, 550m);
+        string dir = FatturaPADatabase.NewFolder();
+
+        bool exported = false;
+        var boxes = FatturaPADatabase.DismissingMessageBoxes(() =>
+            exported = new FatturaElettronica().EsportaFilesFatture(FatturaPADatabase.OleDbConnectionString, invoice.ToString(), dir, ""));
+
+        Assert.True(exported);
+        Assert.Empty(boxes);
+        XElement body = XDocument.Load(Path.Combine(dir, "IT01234567890_00017.xml")).Root.Element("FatturaElettronicaBody");
+        Assert.Equal(new[] { "1000.00" }, Values(body, "DatiBeniServizi/DettaglioLinee", "Quantita"));
+        Assert.Equal("ORD-2024-00000000001", Value(body, "DatiGenerali/DatiOrdineAcquisto/IdDocumento"));
+        Assert.Equal("ABCDE12345FGHIJ", Value(body, "DatiGenerali/DatiOrdineAcquisto/CodiceCIG"));
+    }
+
+    [Fact]
+    public void ACustomerWithoutAddressStopsTheExportWithTheAddressMessage()
+    {
+        FatturaPADatabase.NewCompany("RF01");
+        int td01 = FatturaPADatabase.AddCausale("TD01");
+        int company = FatturaPADatabase.AddCustomer("Cliente Uno Spa", false, "IT09876543210", "09876543210", "ABC123", "", "00184", "Roma", "RM", "Italia");
+        int invoice = FatturaPADatabase.AddInvoice(td01, company, "", new DateTime(2024, 3, 9), 19, 11m, null, null, null);
+        FatturaPADatabase.AddLine(invoice, "800100", "Pizza margherita", 2, 10m, 10m, "10", "PZ");
+        FatturaPADatabase.AddPayment(invoice, 5, 11m);
+        string dir = FatturaPADatabase.NewFolder();
+
+        bool exported = true;
+        var boxes = FatturaPADatabase.DismissingMessageBoxes(() =>
+            exported = new FatturaElettronica().EsportaFilesFatture(FatturaPADatabase.OleDbConnectionString, invoice.ToString(), dir, ""));
+
+        Assert.False(exported);
+        Assert.Single(boxes);
+        Assert.Contains("Verificare l'indirizzo del cliente", boxes[0]);
+        Assert.EndsWith("Errore nella fattura: 2024/19", boxes[0]);
+        Assert.Empty(Directory.GetFiles(dir, "*.xml"));
+    }
+
+    [Fact]
     public void AWrongTaxRegimeStopsTheExportWithTheSettingsMessageAndTheInvoiceReference()
     {
         FatturaPADatabase.NewCompany("RF99");
