@@ -25,7 +25,8 @@ namespace BrineRo
                 cspParams.KeyContainerName = rsaKeyTmp;
 
                 // Create a new RSA signing key and save it in the container. 
-                RSACryptoServiceProvider rsaKey = new RSACryptoServiceProvider(cspParams);
+                using (RSACryptoServiceProvider rsaKey = new RSACryptoServiceProvider(cspParams))
+                {
 
 
 
@@ -47,6 +48,7 @@ namespace BrineRo
                 success = true;
                 Log.save_Log.saveEndLog();
                 return success;
+                }
             }
             catch (Exception e)
             {
@@ -105,6 +107,7 @@ namespace BrineRo
             catch(Exception e)
             {
                 Log.save_Log.saveErrorLog(e.ToString());
+                throw;
             }
         }
     }
