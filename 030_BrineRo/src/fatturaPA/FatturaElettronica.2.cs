@@ -55,7 +55,11 @@ namespace fatturaPA
                             string SqlText = "select Bollettario as 'Bolelttario',CAST(YEAR(DataDocumento)as nvarchar(MAX)) as 'Anno',CAST(NumeroDocumento as nvarchar(MAX)) as 'Numero'" +
                             "from tabtestatefatture where IdTestata = " + idFatt;
                             System.Data.OleDb.OleDbDataReader cmd = new System.Data.OleDb.OleDbCommand(SqlText, DbConnection).ExecuteReader();
-                            cmd.Read();
+                            if (!cmd.Read())
+                            {
+                                dataFatt = new string[] { "", "", idFatt.ToString() };
+                                throw new Exception(string.Format("Fattura con Id {0} non trovata", idFatt));
+                            }
                             dataFatt[0] = cmd[0].ToString();
                             dataFatt[1] = cmd[1].ToString();
                             dataFatt[2] = cmd[2].ToString();
@@ -72,8 +76,8 @@ namespace fatturaPA
                         #endregion
 
                         #region firmo il file xml
-                        if (!string.IsNullOrEmpty(rsaKEy))
-                            BrineRo.XmlSign.FirmaXml(sNomeFile, rsaKEy);
+                        if (!string.IsNullOrEmpty(rsaKEy) && !BrineRo.XmlSign.FirmaXml(sNomeFile, rsaKEy))
+                            throw new Exception("Errore nella firma del file");
                         #endregion
                         ExportEseguito = true;
                     }
@@ -157,9 +161,10 @@ namespace fatturaPA
                 ns.Add("p", "http://www.fatturapa.gov.it/sdi/fatturapa/v1.1");
                 ns.Add("xsi", "http://www.w3.org/2001/XMLSchema-instance");
 
-                TextWriter textWriter = new StreamWriter(nameFile);
-                serializer.Serialize(textWriter, tmp,ns);
-                textWriter.Close();
+                using (TextWriter textWriter = new StreamWriter(nameFile))
+                {
+                    serializer.Serialize(textWriter, tmp,ns);
+                }
                 save_Log.saveEndLog();
             }
             catch (Exception e)
