@@ -109,7 +109,13 @@ namespace fatturaPA
                             // stands for the single placeholder.
                             cmd.Parameters.AddWithValue("?", idFattura);
                             OleDbDataReader dr = cmd.ExecuteReader();
-                            dr.Read();
+                            if (!dr.Read())
+                            {
+                                infoFattura[0] = "";
+                                infoFattura[1] = "";
+                                infoFattura[2] = idFattura.ToString();
+                                throw new Exception(string.Format("Fattura con Id {0} non trovata", idFattura));
+                            }
                             infoFattura[0] = dr[0].ToString();
                             infoFattura[1] = dr[1].ToString();
                             infoFattura[2] = dr[2].ToString();
@@ -264,9 +270,11 @@ namespace fatturaPA
 
                 // StreamWriter replaces any existing file with the same name and writes UTF-8; the
                 // file is complete only after Close.
-                TextWriter Writer = new StreamWriter(nameFile);
-                ser.Serialize(Writer, tmp, ns);
-                Writer.Close();
+                using (TextWriter Writer = new StreamWriter(nameFile))
+                {
+                    ser.Serialize(Writer, tmp, ns);
+                    Writer.Close();
+                }
 
                 save_Log.saveEndLog();
             }
