@@ -47,7 +47,7 @@ namespace BrineRo
             catch (Exception e)
             {
                 Log.save_Log.saveErrorLog(e.ToString());
-                return toReturn;
+                throw;
             }
         }
 
@@ -61,7 +61,7 @@ namespace BrineRo
             try
             {
 
-                if (str.Length > limitMin)
+                if (str.Length >= limitMin)
                 {
                     if (str.Length > limitMax)
                     {
@@ -86,7 +86,7 @@ namespace BrineRo
             catch (Exception e)
             {
                 Log.save_Log.saveErrorLog(e.ToString());
-                return toReturn;
+                throw;
             }
         }
 
