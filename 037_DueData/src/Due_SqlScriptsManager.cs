@@ -90,6 +90,11 @@ namespace Due.Data
 				_log.Error(msg, ex);
 				throw new InvalidOperationException(msg, ex);
 			}
+			finally
+			{
+				if (sqlCurTransConn != null)
+					sqlCurTransConn.Dispose();
+			}
 		}
 
 		private void LogOnHandler(EventHandler<Due_EventArgs> messageHandler, string msg)
