@@ -201,8 +201,10 @@ namespace Due.Data
 
         public string ExecuteFullBackup(string connectionString, string dbName, string targetFilePath)
         {
-            var conn = new SqlConnection(connectionString);
-            return ExecuteFullBackup(conn, dbName, targetFilePath);
+            using (var conn = new SqlConnection(connectionString))
+            {
+                return ExecuteFullBackup(conn, dbName, targetFilePath);
+            }
         }
 
         public string ExecuteFullBackup(SqlConnection conn)
@@ -307,6 +309,8 @@ namespace Due.Data
             backupMgr.ContinueAfterError = continueAfterError;
 //Do verify after backup. can make it slow.
             backupMgr.Checksum = checksum;
+
+            backupMgr.CompressionOption = compressionOption;
 
 
             _log.InfoFormat("Starting backup {0}\\{1} ", conn.DataSource, dbName);
@@ -488,7 +492,7 @@ namespace Due.Data
                 conn.Open();
             }
 
-            var backupFilePath = ExecuteFullBackup(conn);
+            var backupFilePath = ExecuteFullBackup(conn, sourceDbName, null);
             _log.Info("CloneDatabase: backupFilePath=" + backupFilePath);
             _log.Info("CloneDatabase: backupFilePath=" + backupFilePath);
             var errorMessage = ExecuteRestore(conn, destinationDbName, backupFilePath);

@@ -124,6 +124,7 @@ namespace Microsoft.SqlServer.Management.Smo
         public BackupActionType Action { get; set; }
         public BackupTruncateLogType LogTruncation { get; set; }
         public bool Incremental { get; set; }
+        public BackupCompressionOptions CompressionOption { get; set; }
 
         public void SqlBackup(Server srv)
         {

@@ -79,6 +79,22 @@ namespace Due.Data.Tests
         }
 
         [Fact]
+        public void CloneCopiesTheRequestedSourceNotTheConnectionsDatabase()
+        {
+            string db = NewDatabaseWithOneRow(StandIn.NewDbName()), clone = StandIn.NewDbName();
+            try
+            {
+                using (var conn = new SqlConnection(StandIn.ConnectionString("master")))
+                    new Due_SqlServerBackupRestoreManager().CloneDatabase(conn, db, clone);
+                Assert.Equal("Rossi", StandIn.Scalar(clone, "SELECT nome FROM Clienti WHERE id = 1"));
+            }
+            finally
+            {
+                StandIn.Drop(db, clone);
+            }
+        }
+
+        [Fact]
         public void OnlyDatabasesMatchingTheNameAreBackedUp()
         {
             string prefix = "DD_R" + Guid.NewGuid().ToString("N").Substring(0, 6);
