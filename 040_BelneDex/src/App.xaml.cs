@@ -299,9 +299,11 @@ namespace BelneDex
 			
 			if (e.Args.Length == 1 && System.IO.File.Exists(e.Args[0]))
 			{
-				Uri uri = new Uri(e.Args[0], UriKind.Relative);
-				ResourceDictionary dictionary = (ResourceDictionary)LoadComponent(uri);
-				Resources.MergedDictionaries.Add(dictionary);
+				using (System.IO.FileStream stream = System.IO.File.OpenRead(e.Args[0]))
+				{
+					ResourceDictionary dictionary = (ResourceDictionary)System.Windows.Markup.XamlReader.Load(stream);
+					Resources.MergedDictionaries.Add(dictionary);
+				}
 			}
 
 			if (_log.IsInfoEnabled)
