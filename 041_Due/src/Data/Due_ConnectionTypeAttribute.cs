@@ -16,7 +16,7 @@ namespace Due.Data
                     throw new ArgumentNullException("value", "Cannot set a null connection type");
 
                 if (!typeof(IDbConnection).IsAssignableFrom(value))
-                    throw new ArgumentException(String.Format("'{0}' doesn't inherit from '{1}'", value.GetType().AssemblyQualifiedName, typeof(IDbConnection).AssemblyQualifiedName), "value");
+                    throw new ArgumentException(String.Format("'{0}' doesn't inherit from '{1}'", value.AssemblyQualifiedName, typeof(IDbConnection).AssemblyQualifiedName), "value");
 
                 this._connectionType = value;
             }
