@@ -206,6 +206,12 @@ namespace Due.Data
 			return ret;
 		}
 
+		private static bool IsColumnNameTaken(DataTable table, string name)
+		{
+			int index = table.Columns.IndexOf(name);
+			return index >= 0 && table.Columns[index].ColumnName == name;
+		}
+
 		/// <summary>
 		/// Ricava una '<see cref="DataTable"/>' dal <paramref name="reader"/>
 		/// </summary>
@@ -230,6 +236,11 @@ namespace Due.Data
 							i++)
 						{
 							string colName = elm.GetName(i);
+							string baseColName = colName;
+							for (int suffix = 1; IsColumnNameTaken(ret, colName); suffix++)
+							{
+								colName = baseColName + suffix;
+							}
 							Type colType = elm.GetFieldType(i);
 
 							ret.Columns.Add(new DataColumn(colName, colType));
@@ -279,8 +290,13 @@ namespace Due.Data
 					{
 						DataRow dataRow = schemaTable.Rows[i];
 						// Columns are added in schema row order, which matches the reader ordinals
-						// used below. A repeated column name makes Columns.Add throw.
+						// used below. A repeated column name gets a numeric suffix.
 						string columnName = (string)dataRow["ColumnName"];
+						string baseColumnName = columnName;
+						for (int suffix = 1; IsColumnNameTaken(dataTable, columnName); suffix++)
+						{
+							columnName = baseColumnName + suffix;
+						}
 
 						DataColumn column = new DataColumn(columnName, (Type)dataRow["DataType"]);
 
