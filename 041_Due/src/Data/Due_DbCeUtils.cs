@@ -157,7 +157,7 @@ namespace Due.Data
 
                 try
                 {
-                    cmd.CommandType = CommandType.StoredProcedure;
+                    cmd.CommandType = CommandType.Text;
                     cmd.Parameters.AddRange(parameters);
 
                     cmd.ExecuteNonQuery();
