@@ -13,7 +13,7 @@ namespace Due.Sys
     /// </summary>
     public class Due_BaseManager : Due_LocalizedDiagnosableObject, Due_IBaseManager, Due_INotConfigurableManager, Due_IHasSettingsCollection, Due_ISettingsRetriever
     {
-        private static Due_IConfigurationManager _lazyConfigManager;
+        private Due_IConfigurationManager _lazyConfigManager;
         
         /// <summary>
         /// Get or sets the instance of the configuration manager
@@ -226,13 +226,13 @@ namespace Due.Sys
                 // Test the configuration manager
                 desclist.Add(new Due_DiagnosysDescriptor(this, "Configuration Manager", "Test if a valid configuration manager is available", delegate(object sender, Due_DiagnosysResultArgs e)
                 {
-                    e.Result = ConfigManager != null ? Due_DiagnosysResult.Ok : Due_DiagnosysResult.Failed;
+                    e.Result = ConfigManager != null ? Due_DiagnosysResult.Succeeded : Due_DiagnosysResult.Failed;
                 }));
 
                 // Test for the availability of a typed set of configuration settings
                 desclist.Add(new Due_DiagnosysDescriptor(this, "Manager Configuration Settings", "Test if a valid set of configuration settings is available", delegate(object sender, Due_DiagnosysResultArgs e)
                 {
-                    e.Result = ManagerConfigurationSettings != null ? Due_DiagnosysResult.Ok : Due_DiagnosysResult.Failed;
+                    e.Result = ManagerConfigurationSettings != null ? Due_DiagnosysResult.Succeeded : Due_DiagnosysResult.Failed;
                 }));
             }
             catch (Exception ex)

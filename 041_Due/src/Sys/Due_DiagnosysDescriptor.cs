@@ -61,7 +61,7 @@ namespace Due.Sys
         {
             get
             {
-                if (this.Result == Due_DiagnosysResult.None)
+                if (this.Result == Due_DiagnosysResult.NotExecuted)
                     return String.Empty;
 
                 string s = TestName + ":" + TestDescription;
@@ -78,7 +78,7 @@ namespace Due.Sys
                 var sb = new StringBuilder();
                 sb.AppendFormat("{0}: {2}", this.TestName, this.Target, this.Result);
 
-                if (this.Result != Due_DiagnosysResult.None)
+                if (this.Result != Due_DiagnosysResult.NotExecuted)
                 {
                     String testDesc = this.TestDescription;
                     if (testDesc.HasContent())

@@ -25,7 +25,7 @@ namespace Due.Sys
             {
                 desclist.Add(new Due_DiagnosysDescriptor(this, "To String", "Test if a valid string representation can be generated", delegate(object sender, Due_DiagnosysResultArgs e)
                 {
-                    e.Result = this.ToString() != null ? Due_DiagnosysResult.Ok : Due_DiagnosysResult.Failed;
+                    e.Result = this.ToString() != null ? Due_DiagnosysResult.Succeeded : Due_DiagnosysResult.Failed;
                 }));
             }
             catch (Exception ex)
