@@ -106,6 +106,7 @@ namespace Due.Sys
 				}
 
 				StringBuilder sb = new StringBuilder();
+				bool first = true;
 
 				for (int i = 0; i < this.Count; i++)
 				{
@@ -114,12 +115,13 @@ namespace Due.Sys
 					// Items whose Result is not Failed add neither text nor a separator.
 					if (item.Result == Due_DiagnosysResult.Failed)
 					{
-						sb.Append(item.ShortDescription);
-
-						if (i < this.Count - 1)
+						if (!first)
 						{
 							sb.Append("\r\n");
 						}
+
+						first = false;
+						sb.Append(item.ShortDescription);
 					}
 				}
 
