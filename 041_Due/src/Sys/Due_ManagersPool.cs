@@ -40,7 +40,7 @@ namespace Due.Sys
                     switch (behaviourOnInsert)
                     {
                         case Due_ManagersPoolBehaviourOnInsert.IgnoreAndDontAdd:
-                            return GetManager<T>();
+                            return (T)(object)alreadyExistingManager;
                         case Due_ManagersPoolBehaviourOnInsert.Overwrite:
                             RemoveManager(managerInstance);
                             return AddManager<T>(managerInstance);
