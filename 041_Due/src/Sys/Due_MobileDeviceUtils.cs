@@ -57,8 +57,8 @@ namespace Due.Sys
 
         public static Boolean IsDevicePopupMenuFontItalic()
         {
-            object value = Registry.GetValue("HKEY_LOCAL_MACHINE\\System\\GWE\\Menu\\PopFnt", "It", 1);
-            return Due_MathUtils.ToInt32NotNullable(value, 1) == 0;
+            object value = Registry.GetValue("HKEY_LOCAL_MACHINE\\System\\GWE\\Menu\\PopFnt", "It", 0);
+            return Due_MathUtils.ToInt32NotNullable(value, 0) == 1;
         }
 
         public static int GetDevicePopupMenuFontWeight()
@@ -108,8 +108,8 @@ namespace Due.Sys
 
         public static Boolean IsDeviceMenuFontItalic()
         {
-            object value = Registry.GetValue("HKEY_LOCAL_MACHINE\\System\\GWE\\Menu\\BarFnt", "It", 1);
-            return Due_MathUtils.ToInt32NotNullable(value, 1) == 0;
+            object value = Registry.GetValue("HKEY_LOCAL_MACHINE\\System\\GWE\\Menu\\BarFnt", "It", 0);
+            return Due_MathUtils.ToInt32NotNullable(value, 0) == 1;
         }
 
         public static int GetDeviceMenuFontWeight()
@@ -153,8 +153,8 @@ namespace Due.Sys
 
         public static Boolean IsDeviceSystemFontItalic()
         {
-            object value = Registry.GetValue("HKEY_LOCAL_MACHINE\\System\\GDI\\SysFnt", "It", 1);
-            return Due_MathUtils.ToInt32NotNullable(value, 1) == 0;
+            object value = Registry.GetValue("HKEY_LOCAL_MACHINE\\System\\GDI\\SysFnt", "It", 0);
+            return Due_MathUtils.ToInt32NotNullable(value, 0) == 1;
         }
 
         public static int GetDeviceSystemFontWeight()
