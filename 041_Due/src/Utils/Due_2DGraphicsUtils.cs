@@ -74,7 +74,7 @@ namespace Due.Utils
 
             var sizeImage = GetImageSize(pixelCount, xCoordinates, yCoordinates);
 
-            var bmp = new Bitmap(sizeImage.Width, sizeImage.Height);
+            var bmp = new Bitmap(Math.Max(1, sizeImage.Width), Math.Max(1, sizeImage.Height));
 
             DrawPixels(pixelCount, xCoordinates, yCoordinates, bmp, color);
 
