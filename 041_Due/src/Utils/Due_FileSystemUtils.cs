@@ -79,7 +79,7 @@ namespace Due.Utils
             }
             if (!fileToSearch.HasContent())
             {
-                throw new ArgumentNullException("Cannot search a null or empty file", "candidatePaths");
+                throw new ArgumentNullException("fileToSearch", "Cannot search a null or empty file");
             }
             string candidatePath;
             foreach (string folder in candidatePaths)
