@@ -395,7 +395,7 @@ namespace Due.Utils
 
 		public static bool? ToBoolNullable(this object sourceVal, bool? def)
 		{
-			if (sourceVal == null)
+			if (sourceVal == null || sourceVal == DBNull.Value)
 				return def;
 			else
 			{

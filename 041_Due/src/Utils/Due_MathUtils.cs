@@ -452,12 +452,12 @@ namespace Due.Utils
 		}
 
 		/// <summary>
-		/// Only null maps to def here. Any other value, DBNull included, is true only when its text
+		/// Null and DBNull map to def here. Any other value is true only when its text
 		/// is "1" or "true" in any casing, and false otherwise.
 		/// </summary>
 		public static bool? ToBoolNullable(object sourceVal, bool? def)
 		{
-			if (sourceVal == null)
+			if (sourceVal == null || sourceVal == DBNull.Value)
 			{
 				return def;
 			}
