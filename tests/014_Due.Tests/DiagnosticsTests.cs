@@ -64,5 +64,19 @@ namespace Due.Tests
             Assert.Equal(1, list.FailedCount);
             Assert.Equal("B:ko", list.FailedShortDescription);
         }
+
+        [Fact]
+        public void FailedSummaryJoinsOnlyTheFailedItems()
+        {
+            var list = new Due_DiagnosysDescriptorsList
+            {
+                new Due_DiagnosysDescriptor(this, "A", "ko", Due_DiagnosysResult.Failed),
+                new Due_DiagnosysDescriptor(this, "B", "ok", Due_DiagnosysResult.Succeeded),
+                new Due_DiagnosysDescriptor(this, "C", "ko", Due_DiagnosysResult.Failed),
+                new Due_DiagnosysDescriptor(this, "D", "ok", Due_DiagnosysResult.Succeeded),
+            };
+
+            Assert.Equal("A:ko\r\nC:ko", list.FailedShortDescription);
+        }
     }
 }

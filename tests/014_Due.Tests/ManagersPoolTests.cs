@@ -14,6 +14,13 @@ namespace Due.Tests
         [Due_ManagerPoolability(false)]
         private class NotPoolableManager : Due_BaseManager { }
 
+        private class KeyedManager : Due_BaseManager
+        {
+            private readonly string _key;
+            public KeyedManager(string key) { _key = key; }
+            public override string Key { get { return _key; } }
+        }
+
         [Fact]
         public void RegisteredManagerIsFoundByTypeAndByKey()
         {
@@ -36,6 +43,15 @@ namespace Due.Tests
             Assert.Same(first, Due_ManagersPool.AddManager(second, Due_ManagersPoolBehaviourOnInsert.IgnoreAndDontAdd));
             Assert.Same(second, Due_ManagersPool.AddManager(second, Due_ManagersPoolBehaviourOnInsert.Overwrite));
             Assert.Same(second, Due_ManagersPool.GetManager<Due_CompressionManager>());
+        }
+
+        [Fact]
+        public void IgnoredInsertGivesBackTheManagerHeldUnderTheSameKey()
+        {
+            Due_ManagersPool.AddManager(new KeyedManager("first"));
+            var held = Due_ManagersPool.AddManager(new KeyedManager("second"));
+
+            Assert.Same(held, Due_ManagersPool.AddManager(new KeyedManager("second"), Due_ManagersPoolBehaviourOnInsert.IgnoreAndDontAdd));
         }
 
         [Fact]
