@@ -107,14 +107,13 @@ Module StartupModule
     End Function
 
     Public Function Sleep2(ByVal millisecondi As Long) As Boolean
-        Dim FineCiclo As Long
         Dim TimerApplicazione As Long
 
         Try
             TimerApplicazione = GetTickCount()
-            FineCiclo = TimerApplicazione + millisecondi
             ' This waits on the tick count while pumping messages, so the form keeps repainting.
-            ' For example, a start of 5000 with 1400 ms gives an end of 6400.
+            ' The time passed is taken modulo 2^32, so a wrap of the tick count does not make the
+            ' wait endless: a start of 5000 with 1400 ms ends at 6400, one at 4294967000 ends at 1104.
             While ((CLng(GetTickCount()) - TimerApplicazione) And &HFFFFFFFFL) < millisecondi
                 Thread.Sleep(0)
                 Application.DoEvents()
