@@ -464,7 +464,7 @@ namespace CalvaViaUploader
 
                                 if (ImageHelper.RespectSizeLimit(convertedImagePath))
                                 {
-                                    string imageToSave = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + Path.GetExtension(convertedImagePath));
+                                    string imageToSave = ImageHelper.GetTempFilePath(convertedImagePath);
                                     if (File.Exists(imageToSave))
                                         File.Delete(imageToSave);
 
@@ -605,7 +605,7 @@ namespace CalvaViaUploader
                                     if (ImageHelper.RespectSizeLimit(imagePath))
                                     {
                                         logger.Info("INIZIO aggiornamento Immagine del Prodotto in PrestaShop");
-                                        string imageToSave = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + Path.GetExtension(imagePath));
+                                        string imageToSave = ImageHelper.GetTempFilePath(imagePath);
                                         if (File.Exists(imageToSave))
                                             File.Delete(imageToSave);
 
@@ -652,7 +652,7 @@ namespace CalvaViaUploader
                                     if (ImageHelper.RespectSizeLimit(imagePath))
                                     {
                                         logger.Info("INIZIO inserimento Immagine del Prodotto in PrestaShop");
-                                        string imageToSave = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + Path.GetExtension(imagePath));
+                                        string imageToSave = ImageHelper.GetTempFilePath(imagePath);
                                         if (File.Exists(imageToSave))
                                             File.Delete(imageToSave);
 
@@ -738,7 +738,7 @@ namespace CalvaViaUploader
                                 if (ImageHelper.RespectSizeLimit(imagePath))
                                 {
                                     logger.Info("INIZIO aggiornamento Immagine del Prodotto in PrestaShop");
-                                    string imageToSave = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + Path.GetExtension(imagePath));
+                                    string imageToSave = ImageHelper.GetTempFilePath(imagePath);
                                     if (File.Exists(imageToSave))
                                         File.Delete(imageToSave);
 
@@ -1606,8 +1606,9 @@ namespace CalvaViaUploader
             else
             {
                 errore = true;
-                logger.Warn("Tipo di operazione non supportato: " + TipoOperazione + ", tipo di dato: " + idTipoDato);
-                throw new BusinessLogic.SynchException("Tipo di operazione non supportato: " + TipoOperazione + ", tipo di dato: " + idTipoDato);
+                string messaggio = "Tipo di operazione non supportato: " + TipoOperazione + ", tipo di dato: " + idTipoDato;
+                logger.Warn(messaggio);
+                throw new BusinessLogic.SynchException(messaggio);
             }
             #endregion
             #endregion

@@ -178,25 +178,29 @@ Public Class FrmMessaggio_popUp
             listaMittenti.Remove(cursoreMessaggi)
             listaIdMessaggi.Remove(cursoreMessaggi)
 
-            'vedo se ho almeno un messaggio e lo visualizzo
-            If listaMessaggi.Count > 0 Then
-                ' The cursor goes back to the first message rather than keeping its place. With 3
-                ' messages and the cursor on 2, deleting leaves "1 di 2".
-                cursoreMessaggi = 1
-                txtMittente.Text = listaMittenti(1)
-                txtTesto.Text = listaMessaggi(1)
-                'imposto visualizzazione text box
-                Label2.Text = "Nuovo messaggio (1 di " & listaMessaggi.Count & ")"
-            Else
-                txtMittente.Text = ""
-                txtTesto.Text = ""
-                'imposto visualizzazione text box
-                Label2.Text = "Nessun messaggio in lista"
-            End If
+            MostraPrimoMessaggio()
 
         Catch ex As Exception
             _log.Error("cmdElimina_Click: " & Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
         End Try
+    End Sub
+
+    Private Sub MostraPrimoMessaggio()
+        'vedo se ho almeno un messaggio e lo visualizzo
+        If listaMessaggi.Count > 0 Then
+            ' The cursor goes back to the first message rather than keeping its place. With 3
+            ' messages and the cursor on 2, deleting leaves "1 di 2".
+            cursoreMessaggi = 1
+            txtMittente.Text = listaMittenti(1)
+            txtTesto.Text = listaMessaggi(1)
+            'imposto visualizzazione text box
+            Label2.Text = "Nuovo messaggio (1 di " & listaMessaggi.Count & ")"
+        Else
+            txtMittente.Text = ""
+            txtTesto.Text = ""
+            'imposto visualizzazione text box
+            Label2.Text = "Nessun messaggio in lista"
+        End If
     End Sub
 
     Private Sub cmdRispondi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRispondi.Click
@@ -223,17 +227,7 @@ Public Class FrmMessaggio_popUp
             Finally
                 Me.Enabled = True
                 If modVistaMessaggi <> 0 Then
-                    If listaMessaggi.Count > 0 Then
-                        cursoreMessaggi = 1
-                        txtMittente.Text = listaMittenti(1)
-                        txtTesto.Text = listaMessaggi(1)
-                        Label2.Text = "Nuovo messaggio (1 di " & listaMessaggi.Count & ")"
-                    Else
-                        cursoreMessaggi = 0
-                        txtMittente.Text = ""
-                        txtTesto.Text = ""
-                        Label2.Text = "Nessun messaggio in lista"
-                    End If
+                    MostraPrimoMessaggio()
                 End If
                 Me.Refresh()
             End Try

@@ -146,14 +146,11 @@ namespace Due.OrderMan.Core
 		/// <param name="item"></param>
 		public bool Remove(KeyValuePair<int, Due_OrderManDevice> item)
 		{
-			// Removes only when the stored device matches item.Value, and the Removed event
-			// carries the device that was stored under that key.
-			Due_OrderManDevice stored;
-			if (_internalList.TryGetValue(item.Key, out stored) &&
-				EqualityComparer<Due_OrderManDevice>.Default.Equals(stored, item.Value) &&
-				_internalList.Remove(item.Key))
+			// Removes only a pair that Contains finds, so the Removed event carries the device
+			// that was stored under that key.
+			if (Contains(item) && _internalList.Remove(item.Key))
 			{
-				OnRemoved(stored);
+				OnRemoved(item.Value);
 				return true;
 			}
 

@@ -128,6 +128,17 @@ namespace Due.Data
 			return index >= 0 && table.Columns[index].ColumnName == name;
 		}
 
+		// A repeated column name gets the first free numeric suffix: a second "Id" becomes "Id1".
+		private static string UniqueColumnName(DataTable table, string name)
+		{
+			string uniqueName = name;
+			for (int n = 1; IsColumnNameTaken(table, uniqueName); n++)
+			{
+				uniqueName = name + n;
+			}
+			return uniqueName;
+		}
+
 		#endregion
 
 		/// <summary>
@@ -152,15 +163,10 @@ namespace Due.Data
 						for (int i = 0; i < row.FieldCount; i++)
 						{
 							string name = row.GetName(i);
-							string uniqueName = name;
-							for (int n = 1; IsColumnNameTaken(retVal, uniqueName); n++)
-							{
-								uniqueName = name + n;
-							}
 
 							Type t = row.GetFieldType(i);
 
-							retVal.Columns.Add(new DataColumn(uniqueName, t));
+							retVal.Columns.Add(new DataColumn(UniqueColumnName(retVal, name), t));
 						}
 						isFirstCycle = false;
 					}
@@ -200,13 +206,8 @@ namespace Due.Data
 					{
 						DataRow dataRow = schemaTable.Rows[i];
 						string columnName = (string)dataRow["ColumnName"];
-						string uniqueColumnName = columnName;
-						for (int n = 1; IsColumnNameTaken(dt, uniqueColumnName); n++)
-						{
-							uniqueColumnName = columnName + n;
-						}
 						// Add the column definition to the data table
-						DataColumn column = new DataColumn(uniqueColumnName, (Type)dataRow["DataType"]);
+						DataColumn column = new DataColumn(UniqueColumnName(dt, columnName), (Type)dataRow["DataType"]);
 						dt.Columns.Add(column);
 					}
 

@@ -30,6 +30,14 @@ namespace CalvaViaUploader.Helper
             return finfo.Length < 8388608L;
         }
 
+        /// <summary>
+        /// A new path in the temp folder with the image's extension; no file is created there.
+        /// </summary>
+        public static string GetTempFilePath(string imageFilePath)
+        {
+            return Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + Path.GetExtension(imageFilePath));
+        }
+
         public static string ConvertToPng(string sourceImageFilePath)
         {
             if (!File.Exists(sourceImageFilePath))

@@ -212,6 +212,17 @@ namespace Due.Data
 			return index >= 0 && table.Columns[index].ColumnName == name;
 		}
 
+		// A repeated column name gets the first free numeric suffix: a second "Id" becomes "Id1".
+		private static string UniqueColumnName(DataTable table, string name)
+		{
+			string uniqueName = name;
+			for (int n = 1; IsColumnNameTaken(table, uniqueName); n++)
+			{
+				uniqueName = name + n;
+			}
+			return uniqueName;
+		}
+
 		/// <summary>
 		/// Ricava una '<see cref="DataTable"/>' dal <paramref name="reader"/>
 		/// </summary>
@@ -235,12 +246,7 @@ namespace Due.Data
 							i < elm.FieldCount;
 							i++)
 						{
-							string colName = elm.GetName(i);
-							string baseColName = colName;
-							for (int suffix = 1; IsColumnNameTaken(ret, colName); suffix++)
-							{
-								colName = baseColName + suffix;
-							}
+							string colName = UniqueColumnName(ret, elm.GetName(i));
 							Type colType = elm.GetFieldType(i);
 
 							ret.Columns.Add(new DataColumn(colName, colType));
@@ -291,12 +297,7 @@ namespace Due.Data
 						DataRow dataRow = schemaTable.Rows[i];
 						// Columns are added in schema row order, which matches the reader ordinals
 						// used below. A repeated column name gets a numeric suffix.
-						string columnName = (string)dataRow["ColumnName"];
-						string baseColumnName = columnName;
-						for (int suffix = 1; IsColumnNameTaken(dataTable, columnName); suffix++)
-						{
-							columnName = baseColumnName + suffix;
-						}
+						string columnName = UniqueColumnName(dataTable, (string)dataRow["ColumnName"]);
 
 						DataColumn column = new DataColumn(columnName, (Type)dataRow["DataType"]);
 

@@ -260,20 +260,25 @@ namespace Due.OrderMan.Max
 
         #region controls View
 
+        // Opens the device's channel for the action and closes it again, also when the action throws.
+        private void OnOpenedDevice(Action action)
+        {
+            Channel.OpenDevice(_device, OpenDeviceModes.ForceResetAll);
+            try
+            {
+                action();
+            }
+            finally
+            {
+                Channel.CloseDevice(_device);
+            }
+        }
+
         private void DeviceResetBTN_Click(object sender, RoutedEventArgs e)
         {
             try
             {
-                Channel.OpenDevice(_device, OpenDeviceModes.ForceResetAll);
-
-                try
-                {
-                    OrderManManagerMax.ResetDevice(_device, false);
-                }
-                finally
-                {
-                    Channel.CloseDevice(_device);
-                }
+                OnOpenedDevice(() => OrderManManagerMax.ResetDevice(_device, false));
             }
             catch (Exception exc)
             {
@@ -285,15 +290,7 @@ namespace Due.OrderMan.Max
         {
             try
             {
-                Channel.OpenDevice(_device, OpenDeviceModes.ForceResetAll);
-                try
-                {
-                    OrderManManagerMax.ResetDevice(_device, true);
-                }
-                finally
-                {
-                    Channel.CloseDevice(_device);
-                }
+                OnOpenedDevice(() => OrderManManagerMax.ResetDevice(_device, true));
             }
             catch (Exception exc)
             {
@@ -305,15 +302,7 @@ namespace Due.OrderMan.Max
         {
             try
             {
-                Channel.OpenDevice(_device, OpenDeviceModes.ForceResetAll);
-                try
-                {
-                    Display.DeviceWaitsForInput(_device, true);
-                }
-                finally
-                {
-                    Channel.CloseDevice(_device);
-                }
+                OnOpenedDevice(() => Display.DeviceWaitsForInput(_device, true));
             }
             catch (Exception exc)
             {
@@ -341,16 +330,7 @@ namespace Due.OrderMan.Max
         {
             try
             {
-                Channel.OpenDevice(_device, OpenDeviceModes.ForceResetAll);
-
-                try
-                {
-                    OrderManManagerMax.SetMenuCard(_device, "FullActive");
-                }
-                finally
-                {
-                    Channel.CloseDevice(_device);
-                }
+                OnOpenedDevice(() => OrderManManagerMax.SetMenuCard(_device, "FullActive"));
             }
             catch (Exception exc)
             {
@@ -362,16 +342,7 @@ namespace Due.OrderMan.Max
         {
             try
             {
-                Channel.OpenDevice(_device, OpenDeviceModes.ForceResetAll);
-
-                try
-                {
-                    OrderManManagerMax.SetMenuCard(_device, "FullDeactive");
-                }
-                finally
-                {
-                    Channel.CloseDevice(_device);
-                }
+                OnOpenedDevice(() => OrderManManagerMax.SetMenuCard(_device, "FullDeactive"));
             }
             catch (Exception exc)
             {
