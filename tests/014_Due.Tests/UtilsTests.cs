@@ -70,5 +70,28 @@ namespace Due.Tests
             Hashtable args = Due_ApplicationArgumentsUtils.Parse(new[] { "stray", "/user=" });
             Assert.Equal("true", args["Invalid"]);
         }
+
+        class CountSource { public int Items { get; set; } public string Name { get; set; } }
+        class ListTarget { public System.Collections.Generic.List<string> Items { get { return new System.Collections.Generic.List<string>(); } } public string Name { get; set; } }
+
+        [Fact]
+        public void CopyPropertiesPassesOverAReadOnlyPropertyOfAnotherType()
+        {
+            var target = new ListTarget();
+            Due_ReflectionUtils.CopyProperties(new CountSource { Items = 3, Name = "Rossi" }, target);
+            Assert.Equal("Rossi", target.Name);
+        }
+
+        [Fact]
+        public void ConcatTakesAnyEnumerable()
+        {
+            Assert.Equal(new[] { 1, 2, 3 }, Due_StringUtils.Concat<int>(new System.Collections.Generic.List<int> { 1, 2 }, new[] { 3 }));
+        }
+
+        [Fact]
+        public void EncodeTo64KeepsAccentedLetters()
+        {
+            Assert.Equal("Caffè", System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(Due_StringUtils.EncodeTo64("Caffè"))));
+        }
     }
 }

@@ -58,7 +58,7 @@ namespace Due.Utils
             List<T> lst = new List<T>();
             foreach (IEnumerable<T> range in args)
             {
-                T[] tt=(T[])range;
+                T[] tt = range == null ? null : new List<T>(range).ToArray();
                 if (tt != null && tt.Length > 0)
                 {
                     foreach (T t in tt)
@@ -196,7 +196,7 @@ namespace Due.Utils
         public static string EncodeTo64(string toEncode)
         {
 
-            byte[] toEncodeAsBytes = System.Text.Encoding.ASCII.GetBytes(toEncode);
+            byte[] toEncodeAsBytes = System.Text.Encoding.UTF8.GetBytes(toEncode);
             string returnValue = System.Convert.ToBase64String(toEncodeAsBytes);
             return returnValue;
         }
@@ -461,7 +461,7 @@ namespace Due.Utils
         public static string ToString(string src, string defaultValIfNull, int maxLength, int minLength, char fillChar)
         {
             string returnVal = ToString(src, defaultValIfNull, maxLength);
-            if (returnVal.Length < minLength)
+            if (returnVal != null && returnVal.Length < minLength)
             {
                 returnVal = returnVal.PadRight(minLength, fillChar);
             }
