@@ -134,6 +134,10 @@ namespace Due.CF.Components
             {
                 components.Dispose();
             }
+            if (disposing && (timer1 != null))
+            {
+                timer1.Dispose();
+            }
             base.Dispose(disposing);
         }
 
