@@ -135,12 +135,12 @@ namespace Due.CF.Components
 
         /// <summary>
         /// Chooses one of three formats. Text with percentage is used when ShowPercentage is on,
-        /// Maximum is non-zero and Text has content. Percentage only is used when Text has none.
-        /// Text only is used otherwise.
+        /// Maximum is non-zero and differs from Minimum, and Text has content. Percentage only is
+        /// used when Text has none. Text only is used otherwise.
         /// </summary>
         private void UpdateText()
         {
-            if ((ShowPercentage) && (Maximum != 0))
+            if ((ShowPercentage) && (Maximum != 0) && (Maximum != Minimum))
             {
                 var nominator = (this.Value - this.Minimum);
                 var denominator = (this.Maximum - this.Minimum);
@@ -180,21 +180,25 @@ namespace Due.CF.Components
             }
             // Subtracting one from width and height keeps the one-pixel border inside the client
             // area.
-            gfx.DrawRectangle(new Pen(BorderColor, 1), 0, 0, this.ClientSize.Width - 1, this.ClientSize.Height - 1);
+            using (Pen borderPen = new Pen(BorderColor, 1))
+                gfx.DrawRectangle(borderPen, 0, 0, this.ClientSize.Width - 1, this.ClientSize.Height - 1);
             // The bar spans Value/Maximum of the width less four pixels for border and margin:
             // Value 50, Maximum 100 and width 200 give 98 pixels.
             int barLength = (int)(((double)Value / (double)Maximum) * (this.ClientSize.Width - 4));
             // The BackColor layer starts one pixel in and the ForeColor layer two pixels in, with
             // the same length. This leaves a thin BackColor edge around the filled part, and the
             // area beyond the bar is not filled here.
-            gfx.FillRectangle(new SolidBrush(BackColor), 1, 1, barLength, this.ClientSize.Height - 2);
-            gfx.FillRectangle(new SolidBrush(ForeColor), 2, 2, barLength, this.ClientSize.Height - 4);
+            using (SolidBrush backBrush = new SolidBrush(BackColor))
+                gfx.FillRectangle(backBrush, 1, 1, barLength, this.ClientSize.Height - 2);
+            using (SolidBrush foreBrush = new SolidBrush(ForeColor))
+                gfx.FillRectangle(foreBrush, 2, 2, barLength, this.ClientSize.Height - 4);
             // Only the three top alignments draw the caption; any other TextAlign value draws no
             // text.
+            using (SolidBrush textBrush = new SolidBrush(TextColor))
             switch (TextAlign)
             {
                 case ContentAlignment.TopLeft:
-                    gfx.DrawString(RenderedText, this.Font, new SolidBrush(TextColor), this.ClientRectangle);
+                    gfx.DrawString(RenderedText, this.Font, textBrush, this.ClientRectangle);
                     break;
                 case ContentAlignment.TopCenter:
                     {
@@ -204,7 +208,7 @@ namespace Due.CF.Components
                         int center = this.Width / 2 - ((int)size.Width / 2);
                         Rectangle orginalRectangle = this.ClientRectangle;
                         Rectangle centerdRectangle = new Rectangle(orginalRectangle.Left + center, this.ClientRectangle.Top, (int)size.Width, this.ClientRectangle.Height);
-                        gfx.DrawString(RenderedText, this.Font, new SolidBrush(TextColor), centerdRectangle);
+                        gfx.DrawString(RenderedText, this.Font, textBrush, centerdRectangle);
                     }
                     break;
                 case ContentAlignment.TopRight:
@@ -215,7 +219,7 @@ namespace Due.CF.Components
                         int rigth = this.Width - (int)size.Width;
                         Rectangle orginalRectangle = this.ClientRectangle;
                         Rectangle rigthRectangle = new Rectangle(orginalRectangle.Left + rigth, this.ClientRectangle.Top, (int)size.Width, this.ClientRectangle.Height);
-                        gfx.DrawString(RenderedText, this.Font, new SolidBrush(TextColor), rigthRectangle);
+                        gfx.DrawString(RenderedText, this.Font, textBrush, rigthRectangle);
                     }
                     break;
             }

@@ -22,6 +22,13 @@ namespace DueCFComponents.Tests
             Assert.Equal("Sync", bar.RenderedText);
         }
 
+        [Fact]
+        public void ProgressBarWithMinimumEqualToMaximumShowsNoPercentage()
+        {
+            var bar = new Due_ProgressBar { Minimum = 5, Maximum = 5, Value = 5, Text = "Sync" };
+            Assert.Equal("Sync", bar.RenderedText);
+        }
+
         [Theory]
         [InlineData(85, "LightGreen")]
         [InlineData(70, "LightGreen")]
