@@ -163,9 +163,9 @@ namespace Due.CF.Components
                 {
                     if (!IsDisposed) { ExecuteSetupGuiNoData(); }
                 }
-                catch
+                catch (Exception exNoData)
                 {
-                    if (ex is ObjectDisposedException)
+                    if (exNoData is ObjectDisposedException)
                     {
                         Stop();
                     }
