@@ -21,7 +21,8 @@ namespace Due.CF.Components
             switch (TextAlign)
             {
                 case ContentAlignment.TopLeft:
-                    gfx.DrawString(Text, this.Font, new SolidBrush(ForeColor), this.ClientRectangle);
+                    using (SolidBrush brush = new SolidBrush(ForeColor))
+                        gfx.DrawString(Text, this.Font, brush, this.ClientRectangle);
                     break;
                 case ContentAlignment.TopCenter:
                     {
@@ -31,7 +32,8 @@ namespace Due.CF.Components
                         int center = this.Width / 2 - ((int)size.Width / 2);
                         Rectangle orginalRectangle = this.ClientRectangle;
                         Rectangle centerdRectangle = new Rectangle(orginalRectangle.Left + center, this.ClientRectangle.Top, (int)size.Width, this.ClientRectangle.Height);
-                        gfx.DrawString(Text, this.Font, new SolidBrush(ForeColor), centerdRectangle);
+                        using (SolidBrush brush = new SolidBrush(ForeColor))
+                            gfx.DrawString(Text, this.Font, brush, centerdRectangle);
                     }
                     break;
                 case ContentAlignment.TopRight:
@@ -41,7 +43,8 @@ namespace Due.CF.Components
                         int rigth = this.Width - (int)size.Width;
                         Rectangle orginalRectangle = this.ClientRectangle;
                         Rectangle rigthRectangle = new Rectangle(orginalRectangle.Left + rigth, this.ClientRectangle.Top, (int)size.Width, this.ClientRectangle.Height);
-                        gfx.DrawString(Text, this.Font, new SolidBrush(ForeColor), rigthRectangle);
+                        using (SolidBrush brush = new SolidBrush(ForeColor))
+                            gfx.DrawString(Text, this.Font, brush, rigthRectangle);
                     }
 
                     break;
