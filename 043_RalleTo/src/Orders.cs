@@ -58,7 +58,10 @@ namespace RalleTo
         private void ProcessOrderFilter(String DateTimeInterval, Boolean mustBillToAThirdParty, int? thirdPartyCustomerIdForBilling, int? thirdPartyCustomerAddressIdForBilling, Boolean overwriteOrders, String b2b, bool? moduloPanifici)
         {
             bool isEdited = false;
+            moduloPanifici = moduloPanifici ?? false;
             DataClassesCalvaViaDataContext db = new DataClassesCalvaViaDataContext(ConnectionStringDB);
+            try
+            {
             var factory = new OrderFactory(BaseUrl, Account, Password);
             List<order> productsList;
 
@@ -113,6 +116,11 @@ namespace RalleTo
                     try
                     {
                         deliveryAddress_ = deliveryFactory.GetByFilter(filtersDel).First();
+                    }
+                    catch (Exception) { }
+
+                    try
+                    {
                         invoiceAddress_ = invoiceFactory.GetByFilter(filterInv).First();
                     }
                     catch (Exception) { }
@@ -126,16 +134,21 @@ namespace RalleTo
                     try
                     {
                         deliveryState = stateFactory.Get(deliveryAddress_.id_state);
+                    }
+                    catch (Exception) { }
+
+                    try
+                    {
                         invoiceState = stateFactory.Get(invoiceAddress_.id_state);
                     }
                     catch (Exception) { }
 
                     country countryD = null;
-                    if (deliveryState != null)
-                        countryD = countryFactory.Get(deliveryState.id_country);
+                    if (deliveryAddress_ != null)
+                        countryD = countryFactory.Get(Convert.ToInt64(deliveryAddress_.id_country));
                     country countryI = null;
-                    if (invoiceState != null)
-                        countryI = countryFactory.Get(invoiceState.id_country);
+                    if (invoiceAddress_ != null)
+                        countryI = countryFactory.Get(Convert.ToInt64(invoiceAddress_.id_country));
 
                     string countryIInname = null;
                     string countryDinName = null;
@@ -454,7 +467,11 @@ namespace RalleTo
 
                 }
             }
-
+            }
+            finally
+            {
+                db.Dispose();
+            }
         }
 
         private void valorizzaQTAeUM(int? idOrdine, int? idDetailOrder, int? productId, string ean13p, int? quantity)

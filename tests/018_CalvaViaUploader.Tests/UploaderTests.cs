@@ -236,6 +236,22 @@ namespace CalvaViaUploader.Tests
         }
 
         [Fact]
+        public void DownloadTakesTheCountryOfAnAddressWithoutState()
+        {
+            shop.Store.Add("countries", System.Xml.Linq.XElement.Parse("<country><id/><id_zone>1</id_zone><iso_code>SM</iso_code><contains_states>0</contains_states><active>1</active><name><language id=\"1\">San Marino</language><language id=\"2\">San Marino</language></name></country>"));
+            shop.Store.Add("customers", System.Xml.Linq.XElement.Parse("<customer><id/><lastname>Rossi</lastname><firstname>Mario</firstname><email>mario.rossi@example.com</email></customer>"));
+            shop.Store.Add("addresses", System.Xml.Linq.XElement.Parse("<address><id/><id_customer>1</id_customer><id_country>2</id_country><lastname>Rossi</lastname><firstname>Mario</firstname><address1>Via Giacomini 5</address1><postcode>47890</postcode><city>San Marino</city></address>"));
+            var order = "<order><id/><id_address_delivery>1</id_address_delivery><id_address_invoice>1</id_address_invoice><id_customer>1</id_customer><id_carrier>2</id_carrier><current_state>2</current_state><payment>Bonifico bancario</payment><total_paid_tax_incl>5.00</total_paid_tax_incl><total_paid_tax_excl>4.10</total_paid_tax_excl><conversion_rate>1</conversion_rate></order>";
+            shop.Store.Add("orders", System.Xml.Linq.XElement.Parse(order));
+            shop.Store.Add("orders", System.Xml.Linq.XElement.Parse(order));
+
+            Run("/scarica_ordini=1");
+
+            Assert.Equal("San Marino", (string)Sql("SELECT Stato FROM tabClienti"));
+            Assert.Equal("San Marino", (string)Sql("SELECT Stato FROM tabDestinazioni"));
+        }
+
+        [Fact]
         public void WrongApiKeyStopsTheBatchBeforeAnyUpload()
         {
             Sql("INSERT INTO tabWeb_Aggiornamenti (idTipoDato, idTipoOperazione, Codice1, Codice2) VALUES (1, 1, '100', '100')");
