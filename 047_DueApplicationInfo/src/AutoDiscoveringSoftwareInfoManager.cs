@@ -739,11 +739,13 @@ namespace Due.ApplicationInfo
                     
                     try
                     {
-                        var registryKeyForOption = Registry.CurrentUser.OpenSubKey("Software\\SELVARIO\\DUE\\Options");
-                        var registryValue = (registryKeyForOption.GetValue(
-                            @"kPersonal_ChiaviRegistroMultiAzienda", "0") as string).ToLower();
-                        isMultipleCompaniesManagementEnabled
-                            = registryValue.Equals("1") || registryValue.Equals("true");
+                        using (var registryKeyForOption = Registry.CurrentUser.OpenSubKey("Software\\SELVARIO\\DUE\\Options"))
+                        {
+                            var registryValue = (registryKeyForOption.GetValue(
+                                @"kPersonal_ChiaviRegistroMultiAzienda", "0") as string).ToLower();
+                            isMultipleCompaniesManagementEnabled
+                                = registryValue.Equals("1") || registryValue.Equals("true");
+                        }
 
                     }
                     catch
@@ -761,8 +763,10 @@ namespace Due.ApplicationInfo
             if (!IsMultipleCompaniesManagementEnabled)
             {
                 isMultipleCompaniesManagementEnabled = null;
-                var registryKeyForOption = Registry.CurrentUser.OpenSubKey("Software\\SELVARIO\\DUE\\Options", true);
-                registryKeyForOption.SetValue(@"kPersonal_ChiaviRegistroMultiAzienda", "1", RegistryValueKind.String);
+                using (var registryKeyForOption = Registry.CurrentUser.CreateSubKey("Software\\SELVARIO\\DUE\\Options"))
+                {
+                    registryKeyForOption.SetValue(@"kPersonal_ChiaviRegistroMultiAzienda", "1", RegistryValueKind.String);
+                }
             }
         }
 
@@ -773,8 +777,9 @@ namespace Due.ApplicationInfo
                 _log.Info("Discovering installed companies...");
                 installedCompanies = new List<InstalledCompanyInfo>();
 
-                var registryKeyForOption = Registry.CurrentUser.OpenSubKey("Software\\SELVARIO\\DUE\\Options");
-                var subKeyNames = registryKeyForOption.GetSubKeyNames();
+                string[] subKeyNames;
+                using (var registryKeyForOption = Registry.CurrentUser.OpenSubKey("Software\\SELVARIO\\DUE\\Options"))
+                    subKeyNames = registryKeyForOption != null ? registryKeyForOption.GetSubKeyNames() : new string[0];
 
                 var softwareMainDirectoryPath = ProductExecutableFolderPath;
                 foreach (var subKeyName in subKeyNames)

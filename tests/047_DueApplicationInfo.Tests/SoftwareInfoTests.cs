@@ -1,6 +1,7 @@
 using System;
 using System.IO;
 using System.Linq;
+using Microsoft.Win32;
 using Mono.Data.Sqlite;
 using Xunit;
 
@@ -95,6 +96,30 @@ namespace Due.ApplicationInfo.Tests
                 info.EnableMultipleCompaniesManagement();
                 Assert.Equal("1", Installation.MultiCompanyOption());
                 Assert.True(new AutoDiscoveringSoftwareInfoManager().IsMultipleCompaniesManagementEnabled);
+            }
+        }
+
+        [Fact]
+        public void WithoutTheOptionsKeyNoCompanyIsListedAndEnablingMultiCompanyCreatesIt()
+        {
+            using (var inst = new Installation("Due"))
+            {
+                inst.AddExecutable("due.exe");
+                inst.Register();
+                // a new user: the setup never wrote ...\DUE\Options
+                Registry.CurrentUser.DeleteSubKeyTree(@"Software\SELVARIO\DUE\Options", false);
+
+                var auto = new AutoDiscoveringSoftwareInfoManager();
+                var specific = new Due_SpecificSoftwareInfoManager(1, "due", "Due");
+                Assert.Empty(auto.GetInstalledCompanies());
+                Assert.Empty(specific.GetInstalledCompanies());
+
+                auto.EnableMultipleCompaniesManagement();
+                Assert.Equal("1", Installation.MultiCompanyOption());
+
+                Registry.CurrentUser.DeleteSubKeyTree(@"Software\SELVARIO\DUE\Options", false);
+                specific.EnableMultipleCompaniesManagement();
+                Assert.Equal("1", Installation.MultiCompanyOption());
             }
         }
 
