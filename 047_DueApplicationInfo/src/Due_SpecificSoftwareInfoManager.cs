@@ -564,12 +564,14 @@ namespace Due.ApplicationInfo
                 {
                     try
                     {
-                        RegistryKey optionsKey = Registry.CurrentUser.OpenSubKey(@"Software\SELVARIO\DUE\Options");
-                        string value
-                                = (optionsKey.GetValue("kPersonal_ChiaviRegistroMultiAzienda", "0") as string).ToLower();
+                        using (RegistryKey optionsKey = Registry.CurrentUser.OpenSubKey(@"Software\SELVARIO\DUE\Options"))
+                        {
+                            string value
+                                    = (optionsKey.GetValue("kPersonal_ChiaviRegistroMultiAzienda", "0") as string).ToLower();
 
-                        isMultipleCompaniesManagementEnabled
-                                = value.Equals("1") || value.Equals("true");
+                            isMultipleCompaniesManagementEnabled
+                                    = value.Equals("1") || value.Equals("true");
+                        }
                     }
                     catch
                     {
@@ -586,8 +588,8 @@ namespace Due.ApplicationInfo
             if (!IsMultipleCompaniesManagementEnabled)
             {
                 isMultipleCompaniesManagementEnabled = null;
-                RegistryKey optionsKey = Registry.CurrentUser.OpenSubKey(@"Software\SELVARIO\DUE\Options", true);
-                optionsKey.SetValue("kPersonal_ChiaviRegistroMultiAzienda", "1", RegistryValueKind.String);
+                using (RegistryKey optionsKey = Registry.CurrentUser.CreateSubKey(@"Software\SELVARIO\DUE\Options"))
+                    optionsKey.SetValue("kPersonal_ChiaviRegistroMultiAzienda", "1", RegistryValueKind.String);
             }
         }
 
@@ -599,8 +601,9 @@ namespace Due.ApplicationInfo
 
                 installedCompanies = new List<InstalledCompanyInfo>();
 
-                RegistryKey optionsKey = Registry.CurrentUser.OpenSubKey(@"Software\SELVARIO\DUE\Options");
-                string[] subKeyNames = optionsKey.GetSubKeyNames();
+                string[] subKeyNames;
+                using (RegistryKey optionsKey = Registry.CurrentUser.OpenSubKey(@"Software\SELVARIO\DUE\Options"))
+                    subKeyNames = optionsKey == null ? new string[0] : optionsKey.GetSubKeyNames();
                 string installationAbsolutePath = ProductExecutableFolderPath;
 
                 foreach (string subKeyName in subKeyNames)
