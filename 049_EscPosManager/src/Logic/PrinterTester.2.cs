@@ -51,6 +51,7 @@ namespace EscPosManager.Logic
             {
                 for (int i = 0; i <= retries; i++)
                 {
+                    if (client != null) client.Close();
                     client = new TcpClient();
                     client.ExclusiveAddressUse = false;
                     IAsyncResult result = client.BeginConnect(p.IP, Convert.ToInt16(p.Port), null, null);
@@ -112,14 +113,18 @@ namespace EscPosManager.Logic
                         }
                         catch (Exception e)
                         {
-                            ret = e.Message;
-                            Log("Errore nel metodo returnFirstAvailablePrinter: " + e.InnerException.StackTrace);
+                            ret = null;
+                            Log("Errore nel metodo returnFirstAvailablePrinter: " + (e.InnerException ?? e).StackTrace);
                         }
                         if (ret != null)
+                        {
+                            client.Close();
                             return p;
+                        }
                     }
                 }
             }
+            if (client != null) client.Close();
             return null;
         }
 
@@ -142,6 +147,7 @@ namespace EscPosManager.Logic
                 status.PrinterName = p.Name != null ? p.Name : "<Nome non disponibile>";
                 for (int i = 0; i <= retries; i++)
                 {
+                    if (client != null) client.Close();
                     client = new TcpClient();
                     client.ExclusiveAddressUse = false;
                     Log("checkStatus -> connessione alla stampante " + p.Name);
@@ -311,10 +317,11 @@ namespace EscPosManager.Logic
                     catch (Exception ex)
                     {
                         String m = ex.Message;
-                        Log("Errore nel metodo checkStatus: " + ex.InnerException.StackTrace);
+                        Log("Errore nel metodo checkStatus: " + (ex.InnerException ?? ex).StackTrace);
                     }
                 }
             }
+            if (client != null) client.Close();
             return result;
         }
 
@@ -377,7 +384,7 @@ namespace EscPosManager.Logic
             }
             catch (Exception e)
             {
-                Log("Errore nel metodo performCheck: " + e.InnerException.StackTrace);
+                Log("Errore nel metodo performCheck: " + (e.InnerException ?? e).StackTrace);
             }
             if (esiti.Count > 0)
             {

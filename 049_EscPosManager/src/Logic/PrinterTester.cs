@@ -73,6 +73,7 @@ namespace EscPosManager.Logic
             {
                 for (int numeroTentativo = 0; numeroTentativo <= numeroTentativi; numeroTentativo++)
                 { 
+                    if (socket != null) socket.Close();
                     socket = new TcpClient();
                     socket.ExclusiveAddressUse = false;
                     // Convert.ToInt16 throws for a non-numeric port or one above 32767, and
@@ -145,6 +146,7 @@ namespace EscPosManager.Logic
                         // A non-null esitoRicezione ends the whole search with this printer.
                         if (esitoRicezione != null)
                         {
+                            socket.Close();
                             return currentPrinter;
                         }
                         else
@@ -154,6 +156,7 @@ namespace EscPosManager.Logic
                     }
                 }
             }
+            if (socket != null) socket.Close();
 
             return null;
         }
@@ -180,6 +183,7 @@ namespace EscPosManager.Logic
                 esito.PrinterName = currentPrinter.Name != null ? currentPrinter.Name : "<Nome non disponibile>";
                 for (int numeroTentativo = 0; numeroTentativo <= numeroTentativi; numeroTentativo++)
                 {
+                    if (socket != null) socket.Close();
                     socket = new TcpClient();
                     socket.ExclusiveAddressUse = false;
                     // This Log call sits outside any try, so if the log file cannot be opened the
@@ -335,6 +339,7 @@ namespace EscPosManager.Logic
                     }
                 }
             }
+            if (socket != null) socket.Close();
 
             return listaEsiti;
         }
