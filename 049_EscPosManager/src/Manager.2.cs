@@ -21,6 +21,7 @@ namespace EscPosManager
         private object isDebug = Registry.GetValue("HKEY_CURRENT_USER\\Software\\SELVARIO\\DUE\\Options", "LoggerDebug", "0");
         PrinterTester tester = new PrinterTester();
         private SortedList listaEsitiJobs = new SortedList();
+        private readonly object esitiLock = new object();
         public SortedList ListaEsitiJobs { get { return listaEsitiJobs; } set { listaEsitiJobs = value; } }
 
         public Manager()
@@ -125,7 +126,7 @@ namespace EscPosManager
             }
             catch (Exception exc)
             {
-                Log("Metodo bg_DoWork. ERRORE: " + exc.InnerException.StackTrace);
+                Log("Metodo bg_DoWork. ERRORE: " + (exc.InnerException ?? exc).StackTrace);
             }
         }
 
@@ -134,7 +135,7 @@ namespace EscPosManager
          */
         private void manageEsiti(JobStatus ret)
         {
-            lock (new object())
+            lock (esitiLock)
             {
                 if (listaEsitiJobs.ContainsKey(ret.JobName))
                 {
@@ -146,7 +147,7 @@ namespace EscPosManager
 
         public bool removeJobFromList(String job)
         {
-            lock (new Object())
+            lock (esitiLock)
             {
                 if (listaEsitiJobs.ContainsKey(job))
                 {
