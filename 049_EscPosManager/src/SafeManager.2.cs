@@ -16,6 +16,7 @@ namespace EscPosManager
         
         private static readonly SafeManager _manager;
         private SortedList listaEsitiJobs = new SortedList();
+        private readonly object esitiLock = new object();
 
         public SortedList ListaEsitiJobs { get { return listaEsitiJobs; } set { listaEsitiJobs = value; } }
 
@@ -124,7 +125,7 @@ namespace EscPosManager
          */
         private void manageEsiti(JobStatus ret)
         {
-            lock (new object())
+            lock (esitiLock)
             {
                 if (listaEsitiJobs.ContainsKey(ret.JobName))
                 {
@@ -136,7 +137,7 @@ namespace EscPosManager
 
         public bool removeJobFromList(String job)
         {
-            lock (new Object())
+            lock (esitiLock)
             {
                 if (listaEsitiJobs.ContainsKey(job))
                 {
