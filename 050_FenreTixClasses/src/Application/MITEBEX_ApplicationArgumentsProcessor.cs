@@ -96,7 +96,7 @@ namespace FenreTix.Classes.Application
                     string argval = splittedArgument[1];
                     if (string.IsNullOrEmpty(argname) == false)
                     {
-                        this.ht.Add(argname, argval);
+                        this.ht[argname] = argval;
                         System.Console.WriteLine(argname + " = " + argval);
                     }
                 }
