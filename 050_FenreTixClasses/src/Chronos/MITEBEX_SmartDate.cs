@@ -69,12 +69,14 @@ namespace FenreTix.Classes.Chronos
 
 		public bool setDate(long n)
 		{
+			if (!this.editableBySetMethods) return false;
 			this.dateTicks = MITEBEX_Utils.SafeCastToLong(n, DateTime.Now.Ticks);
 			return true;
 		}
 
 		public bool setDate(DateTime n)
 		{
+			if (!this.editableBySetMethods) return false;
 			this.dateTicks = n.Ticks;
 			return true;
 		}
