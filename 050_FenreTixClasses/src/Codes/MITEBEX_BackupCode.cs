@@ -4,6 +4,7 @@ using System;
 using System.ComponentModel;
 using System.Linq;
 using System.Runtime.Serialization;
+using System.Xml;
 
 namespace FenreTix.Classes.Codes {
 	[Serializable]
@@ -87,6 +88,15 @@ namespace FenreTix.Classes.Codes {
 			: base(info, context) {}
 
 		#endregion
+
+		public override void FromXmlNode (XmlNode nodo) {
+			// the value cannot be set: rebuild the item code and the token from the stored value
+			MITEBEX_StringCode stored = new MITEBEX_StringCode();
+			stored.FromXmlNode(nodo);
+			string backupCode = stored.Value;
+			int lastSplitterPos = backupCode.LastIndexOf(BACKUP_CONCATENATION_CHAR);
+			Initialize(new MITEBEX_StringCode(backupCode.Substring(0, lastSplitterPos)), backupCode.Substring(lastSplitterPos + 1));
+		}
 
 		public static string GetToken (string backupCode) {
 			if(!MITEBEX_Utils.HasReadableContent(backupCode)) {
