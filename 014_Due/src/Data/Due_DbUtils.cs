@@ -1204,7 +1204,7 @@ namespace Due.Data
 			{
 				string name = Due_DbUtils.GetSqlParameterName(current.Key);
 				DbType type = Due_DbUtils.GetDbType(current.Value);
-				object value = current.Value;
+				object value = current.Value ?? DBNull.Value;
 				cmd.AddParameter(name, type, ParameterDirection.Input, value);
 			}
 		}

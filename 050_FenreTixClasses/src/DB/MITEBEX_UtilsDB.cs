@@ -280,7 +280,7 @@ namespace FenreTix.Classes.DB
                 // Names get an @ prefix only when missing; for example "id" becomes "@id" and
                 // "@id" stays unchanged.
                 name = (pair.Key.StartsWith("@")?pair.Key:"@"+pair.Key);
-                AddParameter(cmd, name, type, System.Data.ParameterDirection.Input, pair.Value);
+                AddParameter(cmd, name, type, System.Data.ParameterDirection.Input, pair.Value ?? (object)DBNull.Value);
             }
         }
 
