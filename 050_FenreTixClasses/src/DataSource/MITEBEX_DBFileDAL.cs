@@ -317,14 +317,14 @@ namespace FenreTix.Classes.DataSource
                     {
                         _dbDAL.DeleteData(key, identity);
                     }
-                    if (Behaviour.IsDataDeletingToFsEnabled && CheckDataExistence(key, identity))
+                    if (Behaviour.IsDataDeletingToFsEnabled && base.ExecuteCheckDataExistence(key, identity))
                     {
                         base.ExecuteDeleteData(key, identity);
                     }
                     break;
                 case MITEBEX_DbFsPrecedence.FsHasPrecedenceOverDb:
                     /* cancellazione prima su Fs e poi su DB'*/
-                    if (Behaviour.IsDataDeletingToFsEnabled && CheckDataExistence(key, identity))
+                    if (Behaviour.IsDataDeletingToFsEnabled && base.ExecuteCheckDataExistence(key, identity))
                     {
                         base.ExecuteDeleteData(key, identity);
                     }

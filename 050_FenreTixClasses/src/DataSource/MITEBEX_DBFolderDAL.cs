@@ -229,13 +229,13 @@ namespace FenreTix.Classes.DataSource
                     {
                         _dbDAL.DeleteData(key, identity);
                     }
-                    if (_behaviour.IsDataDeletingToFsEnabled && CheckDataExistence(key, identity))
+                    if (_behaviour.IsDataDeletingToFsEnabled && base.ExecuteCheckDataExistence(key, identity))
                     {
                         base.ExecuteDeleteData(key, identity);
                     }
                     break;
                 case MITEBEX_DbFsPrecedence.FsHasPrecedenceOverDb:
-                    if (_behaviour.IsDataDeletingToFsEnabled && CheckDataExistence(key, identity))
+                    if (_behaviour.IsDataDeletingToFsEnabled && base.ExecuteCheckDataExistence(key, identity))
                     {
                         base.ExecuteDeleteData(key, identity);
                     }

@@ -265,12 +265,12 @@ namespace FenreTix.Classes.DataSource
                     if (_behaviour.IsDataDeletingToDbEnabled && _dbDAL.CheckDataExistence(key, identity))
                         _dbDAL.DeleteData(key, identity);
 
-                    if (_behaviour.IsDataDeletingToFsEnabled && base.CheckDataExistence(key, identity))
+                    if (_behaviour.IsDataDeletingToFsEnabled && base.ExecuteCheckDataExistence(key, identity))
                         base.ExecuteDeleteData(key, identity);
                     break;
 
                 case MITEBEX_DbFsPrecedence.FsDb:
-                    if (_behaviour.IsDataDeletingToFsEnabled && base.CheckDataExistence(key, identity))
+                    if (_behaviour.IsDataDeletingToFsEnabled && base.ExecuteCheckDataExistence(key, identity))
                         base.ExecuteDeleteData(key, identity);
 
                     if (_behaviour.IsDataDeletingToDbEnabled && _dbDAL.CheckDataExistence(key, identity))
