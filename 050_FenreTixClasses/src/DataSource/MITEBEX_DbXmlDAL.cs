@@ -491,6 +491,8 @@ namespace FenreTix.Classes.DataSource
 			{
 				IDbCommand cmd = connection.CreateCommand(GetAllResourcesCodesCommand);
 
+				cmd.AddParameter("@PK", DbType.String, ParameterDirection.Input, itemCode.Value);
+
 				connection.Open();
 				IDataReader rows = cmd.ExecuteReader();
 				while (rows.Read())
@@ -731,6 +733,7 @@ namespace FenreTix.Classes.DataSource
 			IDictionary<String, Object> parameters, MITEBEX_IIdentityProfile identity)
 		{
 		    IDbConnection connection = GetNewConnection();
+			bool keepOpen = false;
 
 			try
 			{
@@ -746,7 +749,9 @@ namespace FenreTix.Classes.DataSource
 						case "ExecuteNonQuery":
 							return cmd.ExecuteNonQuery();
 						case "ExecuteReader":
-							return cmd.ExecuteReader();
+							IDataReader reader = cmd.ExecuteReader(CommandBehavior.CloseConnection);
+							keepOpen = true;
+							return reader;
 						case "ExecuteScalar":
 							return cmd.ExecuteScalar();
 						default:
@@ -756,7 +761,7 @@ namespace FenreTix.Classes.DataSource
 			}
 			finally
 			{
-				if (connection.State != ConnectionState.Closed)
+				if (!keepOpen && connection.State != ConnectionState.Closed)
 					connection.Close();
 			}
 		}
