@@ -247,9 +247,17 @@ namespace FenreTix.Classes.DataSource
             MITEBEX_IBackupCode backupCode = null;
             if (File.Exists(filePath))
             {
-                string backupToken = System.DateTime.Now.Ticks.ToString().PadLeft(19, '0');
+                long backupTicks = System.DateTime.Now.Ticks;
+                string backupToken = backupTicks.ToString().PadLeft(19, '0');
                 backupCode = key.GetBackupCodeForToken(backupToken);
                 string backUpFullFilePath = this.GetDateTimeBasedBackupFullFileName(backupCode);
+                while (File.Exists(backUpFullFilePath))
+                {
+                    backupTicks++;
+                    backupToken = backupTicks.ToString().PadLeft(19, '0');
+                    backupCode = key.GetBackupCodeForToken(backupToken);
+                    backUpFullFilePath = this.GetDateTimeBasedBackupFullFileName(backupCode);
+                }
                 MITEBEX_Utils.EnsureFolderForFile(backUpFullFilePath);
                 File.Copy(filePath, backUpFullFilePath, false);
             }
