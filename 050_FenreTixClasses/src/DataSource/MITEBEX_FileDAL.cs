@@ -77,7 +77,8 @@ namespace FenreTix.Classes.DataSource
 
         protected override MITEBEX_ICode[] ExecuteGetAllKeys()
         {
-            string[] filenames = Directory.GetFiles(this.RepositoryBaseFolderPath);
+            string[] filenames = Directory.GetFiles(this.RepositoryBaseFolderPath, "*" + this.ItemFileExtension)
+                .Where(f => f.EndsWith(this.ItemFileExtension, StringComparison.OrdinalIgnoreCase)).ToArray();
             MITEBEX_ICode[] ret = new MITEBEX_ICode[filenames.Length];
             int index = 0;
             foreach (string filename in filenames)
@@ -157,7 +158,7 @@ namespace FenreTix.Classes.DataSource
         public override MITEBEX_ICode FindResourceByCode(MITEBEX_ICode itemCode, MITEBEX_ICode resourceCode, bool generateNewResourceCodeIfNotFound)
         {
             string resourceFilename = this.GetResourceFileFullPathForItemKey(itemCode, resourceCode);
-            if (File.Exists(resourceFilename))
+            if (File.Exists(resourceFilename) || generateNewResourceCodeIfNotFound)
             {
                 return new MITEBEX_FSResource(new FileInfo(resourceFilename), resourceCode.Value);
             }
