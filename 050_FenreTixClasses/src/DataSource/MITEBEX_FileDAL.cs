@@ -132,7 +132,7 @@ namespace FenreTix.Classes.DataSource
         {
             string backupFileName = this.GetDateTimeBasedBackupFullFileName(backupKey);
             XmlDocument doc = MITEBEX_UtilsXml.GetDomFromFile(backupFileName);
-            return doc;
+            return doc.DocumentElement;
         }
 
         public override void DeleteBackupData(MITEBEX_IBackupCode backupKey)

@@ -262,7 +262,7 @@ namespace FenreTix.Classes.DataSource
         {
             string fileFullPath = GetDateTimeBasedBackupFullFileName(backupKey);
             var dom = MITEBEX_UtilsXml.GetDomFromFile(fileFullPath);
-            return dom;
+            return dom.DocumentElement;
         }
         
         /// <summary>
