@@ -185,10 +185,10 @@ namespace FenreTix.Classes.DesignPatterns.Adapter
             string dataTableName = GetDataTableName(t);
             DataTable dt = new DataTable(dataTableName);
 
-            // Enums, string, int, long, float and bool take the single-column path. Every other
-            // type, including double, decimal and DateTime, takes the complex path, which creates
+            // Enums, string, int, long, float, double and bool take the single-column path. Every
+            // other type, including decimal and DateTime, takes the complex path, which creates
             // columns only for attributed properties.
-            if (t.IsEnum || t == typeof(string) || t == typeof(int) || t == typeof(long) || t == typeof(float) || t == typeof(long) || t == typeof(bool))
+            if (t.IsEnum || t == typeof(string) || t == typeof(int) || t == typeof(long) || t == typeof(float) || t == typeof(double) || t == typeof(bool))
             {
                 FillDataTable_SimpleType<T>(items, t, dt);
                 return dt;
