@@ -58,7 +58,7 @@ namespace FenreTix.Classes.DesignPatterns.Observer {
       List<MITEBEX_ObserverNotificationRule> rules = new List<MITEBEX_ObserverNotificationRule>();
 
       foreach (MITEBEX_ObserverNotificationRule rule in this) {
-        if (rule.SourceTarget.Code == key)
+        if (object.Equals(rule.SourceTarget.Code, key))
           rules.Add(rule);
       }
 
@@ -74,7 +74,7 @@ namespace FenreTix.Classes.DesignPatterns.Observer {
       List<MITEBEX_ObserverNotificationRule> rules = new List<MITEBEX_ObserverNotificationRule>();
 
       foreach (MITEBEX_ObserverNotificationRule rule in this) {
-        if (rule.DestinationTarget.Code == key)
+        if (object.Equals(rule.DestinationTarget.Code, key))
           rules.Add(rule);
       }
 
