@@ -71,7 +71,7 @@ namespace FenreTix.Classes.DesignPatterns.Observer
                 return false;
             }
 
-            return l1.Code == l2.Code;
+            return object.Equals(l1.Code, l2.Code);
         }
 
         public override bool Equals(object obj)
@@ -84,7 +84,7 @@ namespace FenreTix.Classes.DesignPatterns.Observer
                 return false;
             }
             return
-                this.Code == val.Code;
+                object.Equals(this.Code, val.Code);
         }
         public override string ToString()
         {
