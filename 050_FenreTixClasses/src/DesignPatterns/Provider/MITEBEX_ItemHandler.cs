@@ -104,6 +104,7 @@ namespace FenreTix.Classes.DesignPatterns.Provider
                 if (this._objectInstance != null)
                 {
                     this._objectInstance.Code = value;
+                    this._initialCodeString = value;
                 }
                 else
                 {
@@ -136,6 +137,7 @@ namespace FenreTix.Classes.DesignPatterns.Provider
                     }
 
                     this._objectInstance = fgo;
+                    this._objectInstance.ParentItemHandler = this;
 
                     MITEBEX_ItemHandler.Check(this);
 
