@@ -89,7 +89,16 @@ namespace FenreTix.Classes.DesignPatterns.Provider
             p.WorkerReportsProgress = true;
             p.WorkerSupportsCancellation = true;
             p.DoWork += GetItemAsync_DoWork;
-            p.RunWorkerCompleted += GetItemAsync_RunWorkerCompleted;
+            p.RunWorkerCompleted += (s, e) =>
+            {
+                if (e.Error != null)
+                {
+                    if (feedbackDelegate != null)
+                        feedbackDelegate(this, null, e.Error);
+                }
+                else
+                    GetItemAsync_RunWorkerCompleted(s, e);
+            };
             p.RunWorkerAsync(wrapper);
             return null;
         }
@@ -422,10 +431,13 @@ namespace FenreTix.Classes.DesignPatterns.Provider
                 throw new MITEBEX_ArgumentNullException(924, "itemHandler", "The given itemContainer is null !");
             if (!IsItemSupportedByCache(itemHandler))
                 throw new MITEBEX_ArgumentException(925, "The given item is not supported by the cache !", "itemHandler");
-            if (!_cache.ContainsKey(itemHandler.Code))
-                _cache.Add(itemHandler.Code, itemHandler);
-            else
-                _cache[itemHandler.Code] = itemHandler;
+            lock (_cache)
+            {
+                if (!_cache.ContainsKey(itemHandler.Code))
+                    _cache.Add(itemHandler.Code, itemHandler);
+                else
+                    _cache[itemHandler.Code] = itemHandler;
+            }
         }
 
         public bool IsItemSupportedByCache(MITEBEX_IItemHandler itemHandler)
@@ -568,6 +580,8 @@ namespace FenreTix.Classes.DesignPatterns.Provider
                 foreach (var factory in Factories)
                 {
                     requestedType = factory.GetRequestedObjectTypeFromKey(code);
+                    if (requestedType != null)
+                        break;
                 }
                 if (requestedType == null)
                     return null;
