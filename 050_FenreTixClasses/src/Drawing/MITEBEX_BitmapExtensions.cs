@@ -30,31 +30,41 @@ namespace FenreTix.Classes.Drawing
         }
         public static void SaveJPG100(this System.Drawing.Bitmap bmp, string filename)
         {
-            EncoderParameters encoderParameters = GetJPEG100EncodeParameters();
-            bmp.Save(filename, GetEncoder(ImageFormat.Jpeg), encoderParameters);
+            using (EncoderParameters encoderParameters = GetJPEG100EncodeParameters())
+            {
+                bmp.Save(filename, GetEncoder(ImageFormat.Jpeg), encoderParameters);
+            }
         }
         public static void SaveJPG100(this System.Drawing.Bitmap bmp, Stream stream)
         {
-            EncoderParameters encoderParameters = GetJPEG100EncodeParameters();
-            bmp.Save(stream, GetEncoder(ImageFormat.Jpeg), encoderParameters);
+            using (EncoderParameters encoderParameters = GetJPEG100EncodeParameters())
+            {
+                bmp.Save(stream, GetEncoder(ImageFormat.Jpeg), encoderParameters);
+            }
         }
         /// <summary>
         /// The quality passes straight through to GetJPEGEncodeParameters.
         /// </summary>
         public static void SaveJPG(this System.Drawing.Bitmap bmp, Stream stream,int quality)
         {
-            EncoderParameters encoderParameters = GetJPEGEncodeParameters(quality);
-            bmp.Save(stream, GetEncoder(ImageFormat.Jpeg), encoderParameters);
+            using (EncoderParameters encoderParameters = GetJPEGEncodeParameters(quality))
+            {
+                bmp.Save(stream, GetEncoder(ImageFormat.Jpeg), encoderParameters);
+            }
         }
         public static void SavePNG(this System.Drawing.Bitmap bmp, string filename)
         {
-            EncoderParameters encoderParameters = GetPNGEncodeParameters();
-            bmp.Save(filename, GetEncoder(ImageFormat.Png), encoderParameters);
+            using (EncoderParameters encoderParameters = GetPNGEncodeParameters())
+            {
+                bmp.Save(filename, GetEncoder(ImageFormat.Png), encoderParameters);
+            }
         }
         public static void SavePNG(this System.Drawing.Bitmap bmp, Stream stream)
         {
-            EncoderParameters encoderParameters = GetPNGEncodeParameters();
-            bmp.Save(stream, GetEncoder(ImageFormat.Png), encoderParameters);
+            using (EncoderParameters encoderParameters = GetPNGEncodeParameters())
+            {
+                bmp.Save(stream, GetEncoder(ImageFormat.Png), encoderParameters);
+            }
         }
         /// <summary>
         /// Same one-parameter shape as the JPEG set, with Quality fixed at 100L.
