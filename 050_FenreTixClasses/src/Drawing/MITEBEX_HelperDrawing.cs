@@ -68,6 +68,8 @@ namespace FenreTix.Classes.Drawing
                 newImgSize.Width,
                 newImgSize.Height);
 
+            gph.Dispose();
+
             return bmp;
         }
 
