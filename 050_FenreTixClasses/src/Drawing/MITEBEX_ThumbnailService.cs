@@ -66,7 +66,10 @@ namespace FenreTix.Classes.Drawing
             {
                 try
                 {
-                    bmp.SaveJPG100(dst.FullName);
+                    using (FileStream fs = new FileStream(dst.FullName, FileMode.Create))
+                    {
+                        bmp.SaveJPG(fs, JPGQualityLevel);
+                    }
                 }
                 catch (Exception x)
                 {
@@ -88,7 +91,7 @@ namespace FenreTix.Classes.Drawing
         {
             using (Image img = Image.FromFile(src.FullName))
             {
-                switch (src.Extension.ToLower())
+                switch (dst.Extension.ToLower())
                 {
                     case ".jpg":
                     case ".jpeg"://JPEG -which is the same because Windows just try to guess the type !-
@@ -155,7 +158,7 @@ namespace FenreTix.Classes.Drawing
 
         public void GenerateJPGThumbnail(Image srcImg, Stream dst, Color backColor, Size newSize)
         {
-            if (backColor == Color.Transparent)
+            if (backColor.A != 255)
             {
                 backColor = this.JPGTransparentColor;
             }
