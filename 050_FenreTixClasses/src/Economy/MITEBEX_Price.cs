@@ -79,8 +79,10 @@ namespace FenreTix.Classes.Economy
         #region base operators
         public static MITEBEX_Price operator +(MITEBEX_Price l1, MITEBEX_Price l2)
 		{
-			if (ReferenceEquals (l1, null) || ReferenceEquals (l2, null))
-				return Free;
+			if (ReferenceEquals (l1, null))
+				return new MITEBEX_Price (l2);
+			if (ReferenceEquals (l2, null))
+				return new MITEBEX_Price (l1);
 
 			if (MITEBEX_Utils.HasReadableContent(l1.CurrencySymbol) && MITEBEX_Utils.HasReadableContent(l2.CurrencySymbol) && l1.CurrencySymbol != l2.CurrencySymbol)
 				throw new MITEBEX_InvalidOperationException (3245093344, string.Format ("Cannot sum prices with different currencies: '{0}' + '{1}'", l1, l2));
@@ -90,8 +92,10 @@ namespace FenreTix.Classes.Economy
 
 		public static MITEBEX_Price operator -(MITEBEX_Price l1, MITEBEX_Price l2)
 		{
-			if (ReferenceEquals (l1, null) || ReferenceEquals (l2, null))
-				return Free;
+			if (ReferenceEquals (l1, null))
+				return new MITEBEX_Price ();
+			if (ReferenceEquals (l2, null))
+				return new MITEBEX_Price (l1);
 
 			if (MITEBEX_Utils.HasReadableContent(l1.CurrencySymbol) && MITEBEX_Utils.HasReadableContent(l2.CurrencySymbol) && l1.CurrencySymbol != l2.CurrencySymbol)
 				throw new MITEBEX_InvalidOperationException (2146864, string.Format ("Cannot subtract prices with different currencies: '{0}' - '{1}'", l1, l2));
@@ -102,7 +106,7 @@ namespace FenreTix.Classes.Economy
 		public static MITEBEX_Price operator *(MITEBEX_Price l1, MITEBEX_Price l2)
 		{
 			if (ReferenceEquals (l1, null) || ReferenceEquals (l2, null))
-				return Free;
+				return new MITEBEX_Price ();
 
 			if (l1.CurrencySymbol != l2.CurrencySymbol)
 				throw new MITEBEX_InvalidOperationException (2514864, string.Format ("Cannot multiply prices with different currencies: '{0}' - '{1}'", l1, l2));
@@ -113,7 +117,7 @@ namespace FenreTix.Classes.Economy
 		public static MITEBEX_Price operator *(MITEBEX_Price l1, Double val)
 		{
 			if (ReferenceEquals (l1, null))
-				return Free;
+				return new MITEBEX_Price ();
 
 			return new MITEBEX_Price (l1.Value * val, l1.CurrencySymbol);
 		}
@@ -121,7 +125,7 @@ namespace FenreTix.Classes.Economy
 		public static MITEBEX_Price operator /(MITEBEX_Price l1, MITEBEX_Price l2)
 		{
 			if (ReferenceEquals (l1, null) || ReferenceEquals (l2, null))
-				return Free;
+				return new MITEBEX_Price ();
 
 			if (l1.CurrencySymbol != l2.CurrencySymbol)
 				throw new MITEBEX_InvalidOperationException (2516734864, string.Format ("Cannot divide prices with different currencies: '{0}' - '{1}'", l1, l2));
@@ -132,7 +136,7 @@ namespace FenreTix.Classes.Economy
 		public static MITEBEX_Price operator /(MITEBEX_Price l1, double val)
 		{
 			if (ReferenceEquals (l1, null))
-				return Free;
+				return new MITEBEX_Price ();
 
 			return new MITEBEX_Price (l1.Value / val, l1.CurrencySymbol);
 		}
