@@ -125,7 +125,7 @@ namespace FenreTix.Classes.Economy
 
         public override int GetHashCode()
         {
-            return this.ToString().GetHashCode();
+            return base.ToString().GetHashCode();
         }
 
 
