@@ -78,7 +78,7 @@ namespace FenreTix.Classes.Economy
             if (nodo == null)
                 throw new MITEBEX_ArgumentNullException(456778990111705L, "nodo", "Unable to deserialize because the given xml node is null");
 
-            Method = SerializationProcessor.FromParentXmlNode(nodo, Method, _methodTagName, MITEBEX_RoundingMethod.MidpointRoundingAwayFromZero);
+            Method = SerializationProcessor.FromParentXmlNode(nodo, Method, _methodTagName, MITEBEX_RoundingMethod.None);
             Parameter1 = SerializationProcessor.FromParentXmlNode_Double(nodo, _parameter1TagName, 0);
             Parameter2 = SerializationProcessor.FromParentXmlNode_Double(nodo, _parameter2TagName, 0);
         }
