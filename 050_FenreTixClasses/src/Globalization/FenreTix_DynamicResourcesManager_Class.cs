@@ -107,7 +107,7 @@ namespace FenreTix.Classes.Globalization
 
 		public MITEBEX_IDynamicResourcesManager_SearchResult[] GetLocalizedObject(string id, bool ignoreApplicationAssembly, bool stopAtFirstOccurrency)
 		{
-			if (UsesResourcesCache)
+			if (UsesResourcesCache && stopAtFirstOccurrency && !ignoreApplicationAssembly)
 			{
 				string newId = GetFullLocalizedIdForCachedItems(id, CurrentCultureName);
 				_log.Info("Searching for cached resource '" + newId + "'... [ignoreApplicationAssembly=" + ignoreApplicationAssembly + ",stopAtFirstOccurrency=" + stopAtFirstOccurrency + "]");
@@ -138,7 +138,7 @@ namespace FenreTix.Classes.Globalization
 				
 				if (stopAtFirstOccurrency)
 				{
-					if (UsesResourcesCache)
+					if (UsesResourcesCache && !ignoreApplicationAssembly)
 					{
 						try
 						{
