@@ -74,7 +74,7 @@ namespace FenreTix.Classes.Globalization
         {
             try
             {
-                return resManager.GetString(id, currentCultureInfo);
+                return resManager.GetString(id, currentCultureInfo) ?? def;
             }
             catch (Exception ex )
             {
@@ -100,7 +100,7 @@ namespace FenreTix.Classes.Globalization
         {
             try
             {
-                return (System.Drawing.Icon)resManager.GetObject(id, currentCultureInfo);
+                return (System.Drawing.Icon)resManager.GetObject(id, currentCultureInfo) ?? def;
             }
             catch (Exception ex)
             {
@@ -126,7 +126,7 @@ namespace FenreTix.Classes.Globalization
         {
             try
             {
-                return (System.Drawing.Image)resManager.GetObject(id, currentCultureInfo);
+                return (System.Drawing.Image)resManager.GetObject(id, currentCultureInfo) ?? def;
             }
             catch (Exception ex)
             {
@@ -152,7 +152,7 @@ namespace FenreTix.Classes.Globalization
         {
             try
             {
-                return resManager.GetObject(id, currentCultureInfo);
+                return resManager.GetObject(id, currentCultureInfo) ?? def;
             }
             catch (Exception ex)
             {
