@@ -270,6 +270,8 @@ namespace FenreTix.Classes.Membership
 
 				if (muc == null || muc.Count == 0)
 				{
+					ds.Tables.Add(dt);
+
 					return ds;
 				}
 				else
@@ -345,6 +347,11 @@ namespace FenreTix.Classes.Membership
 			
 			MembershipUser u = this.Provider.GetUser(username, false);
 			
+			if (u == null)
+			{
+				return false;
+			}
+
 			u.IsApproved = isApproved;
 			u.Comment = comment;
 			u.Email = email;
