@@ -31,7 +31,8 @@ namespace FenreTix.Classes.Messaging
 		private DateTime _spoolerLastStartTime = DateTime.MinValue;
 		private DateTime _spoolerLastStopTime = DateTime.MinValue;
 		private int _spoolerWaitTimeMilliSeconds = 1500; // 1.5s
-		private static System.Threading.Timer _spooler = null;
+		private System.Threading.Timer _spooler = null;
+		private readonly object _syncRoot = new object();
 
 		protected MITEBEX_IDAL _repositoryDataSource;	
 
@@ -84,7 +85,7 @@ namespace FenreTix.Classes.Messaging
 		}
 		public TimeSpan SpoolerLastActivityTimeSpan
 		{
-			get { return _spoolerLastStopTime.Date - _spoolerLastStartTime.Date; }
+			get { return _spoolerLastStopTime - _spoolerLastStartTime; }
 		}
 		public TimeSpan ExpectedRemainingTimeForDequeueCompletion
 		{
@@ -148,16 +149,22 @@ namespace FenreTix.Classes.Messaging
 
 		protected void EnqueueMessage(MITEBEX_Event evt)
 		{
-			_totalMessagesQueued++;
-			OnMessageEnqueuing(evt);
-			_queue.Enqueue(evt);
-			OnMessageEnqueued(evt);
-			StartSpooler();
+			lock (_syncRoot)
+			{
+				_totalMessagesQueued++;
+				OnMessageEnqueuing(evt);
+				_queue.Enqueue(evt);
+				OnMessageEnqueued(evt);
+				StartSpooler();
+			}
 		}
 		public void ClearQueue()
 		{
-			_queue.Clear();
-			StopSpooler();
+			lock (_syncRoot)
+			{
+				_queue.Clear();
+				StopSpooler();
+			}
 		}
 
 		public void StartSpooler()
@@ -188,6 +195,7 @@ namespace FenreTix.Classes.Messaging
 			{
 				// Stop the spooler
 				_spooler.Change(Timeout.Infinite, Timeout.Infinite);
+				_spooler.Dispose();
 				_spooler = null;
 				_spoolerLastStopTime = DateTime.Now;
 
@@ -206,10 +214,13 @@ namespace FenreTix.Classes.Messaging
 		private void SpoolerLoop(object stateInfo)
 		{
 			// Stop the spooler if I've nothing more to send
-			if (_queue.Count == 0)
+			lock (_syncRoot)
 			{
-				StopSpooler();
-				return;
+				if (_queue.Count == 0)
+				{
+					StopSpooler();
+					return;
+				}
 			}
 
 			// If enabled send the emails awaiting
@@ -219,7 +230,12 @@ namespace FenreTix.Classes.Messaging
 				try
 				{
 					// Getting the first event from the inner queue
-					currentEvent = _queue.Dequeue();
+					lock (_syncRoot)
+					{
+						if (_queue.Count == 0)
+							return;
+						currentEvent = _queue.Dequeue();
+					}
 
 					// Save event
 					_log.Info("Sending email with CodeString = " + currentEvent.Code);
@@ -235,7 +251,7 @@ namespace FenreTix.Classes.Messaging
 				}
 				catch (Exception exc)
 				{
-					_totalMessagesErrors++;
+					Interlocked.Increment(ref _totalMessagesErrors);
 					// Save event
 					_log.Error("Errore inatteso, l'invio dell'email è fallito. Lo spooler continuerà ad eseguire la coda di invio corrente. Tracker Event: " + MITEBEX_Utils.SafeCastToString(currentEvent), exc);
 					// When an error occurs continue to spool
@@ -267,7 +283,7 @@ namespace FenreTix.Classes.Messaging
 		}
 		private void OnMessageSent(MITEBEX_Event m)
 		{
-			_totalMessagesSent++;
+			Interlocked.Increment(ref _totalMessagesSent);
 			if (MessageSent != null)
 				MessageSent(this, m);
 		}
