@@ -11,6 +11,7 @@ namespace FenreTix.Classes.Messaging
 		{
 			StringBuilder sb = new StringBuilder();
 			sb.Append(string.Format("mailto:{0}", MITEBEX_Utils.SafeCastToString(mailToCsvList).Replace("&", "_")));
+			int headerStart = sb.Length;
 
 			if (MITEBEX_Utils.HasReadableContent(ccCsvList))
 				sb.Append(string.Format("&cc={0}", ccCsvList.Replace("&", "_")));
@@ -23,6 +24,8 @@ namespace FenreTix.Classes.Messaging
 			if (MITEBEX_Utils.HasReadableContent(attachedFilePath))
 				sb.Append(string.Format("&Attach=\"{0}\"", attachedFilePath.Replace("&", "_")));
 					
+			if (sb.Length > headerStart)
+				sb[headerStart] = '?';
 			Process p = new Process();
 
 			p.StartInfo.FileName = sb.ToString();
