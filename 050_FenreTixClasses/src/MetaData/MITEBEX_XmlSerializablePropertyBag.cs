@@ -44,6 +44,7 @@ namespace FenreTix.Classes.MetaData
             string propertyName, fullKey;
             foreach (PropertyInfo p in properties)
             {
+                if (p.GetIndexParameters().Length > 0) continue;
                 propertyName = p.Name;
                 fullKey = key + "." + propertyName;
                 this[fullKey] = MITEBEX_Utils.SafeCastToString(p.GetValue(obj, null));
@@ -74,7 +75,7 @@ namespace FenreTix.Classes.MetaData
             XmlNode root = dom.DocumentElement;
             foreach (XmlNode node in root.ChildNodes)
             {
-                Add(node.Name, MITEBEX_Utils.SafeCastToString(node));
+                Add(node.Name, node.InnerText);
             }
         }
 
