@@ -252,6 +252,8 @@ namespace FenreTix.Classes.Notifications
 
             try
             {
+                base.FromXmlNode(nodo);
+
                 _rules = SerializationProcessor.FromParentXmlNode(nodo, _rules, _rulesTagName);
                 _sourceTargetsProviderKey = SerializationProcessor.FromParentXmlNode(nodo, _sourceTargetsProviderKey, _sourceTargetsProviderKeyTagName, string.Empty);
                 _destinationTargetsProviderKey = SerializationProcessor.FromParentXmlNode(nodo, _destinationTargetsProviderKey, _destinationTargetsProviderKeyTagName, string.Empty);
