@@ -27,7 +27,7 @@ namespace FenreTix.Classes.Globalization
             
             MITEBEX_Service x = new MITEBEX_GlobalizationService(Host);
             x.Code = new MITEBEX_StringCode(x.GetType().Name);
-            ConnectSubSystemToHost(x, Identity);
+            ConnectSubSystemToHost(x, identity);
 
             _log.Info("Generated " + x);
 

@@ -129,7 +129,7 @@ namespace FenreTix.Classes.Plugins
                 _log.Info("Creator instance assigned to: " + sssDescription);
 
                 MITEBEX_IDAL pluginDataSource = Host.GetPluginDataSource(this);
-                sss.Initialize(sss.Code, pluginDataSource, Identity);
+                sss.Initialize(sss.Code, pluginDataSource, identity);
                 Host.Attach(sss);
 
                 _log.Info("Attached ServiceSubSystem: " + sssDescription);

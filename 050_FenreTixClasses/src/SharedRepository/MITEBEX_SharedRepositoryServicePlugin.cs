@@ -16,7 +16,7 @@ namespace FenreTix.Classes.SharedRepository
             _log.Info("Generating Shared Repository...");
             MITEBEX_SharedRepositoryService rep = new MITEBEX_SharedRepositoryService(Host);
             rep.Code = new MITEBEX_StringCode(rep.GetType().Name);
-            ConnectSubSystemToHost(rep, Identity);
+            ConnectSubSystemToHost(rep, identity);
         }
     }
 }
