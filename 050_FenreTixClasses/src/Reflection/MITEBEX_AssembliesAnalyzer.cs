@@ -74,7 +74,16 @@ namespace FenreTix.Classes.Reflection
                 Type[] all = ConcatenateTypesLists(null, GetTypesFromAssembly(a, nameSpaceIniziaPer));
                 AssemblyName[] references = a.GetReferencedAssemblies();
                 foreach (AssemblyName n in references)
-                    all = ConcatenateTypesLists(all, GetTypesFromAssembly(Assembly.Load(n), nameSpaceIniziaPer));
+                {
+                    try
+                    {
+                        all = ConcatenateTypesLists(all, GetTypesFromAssembly(Assembly.Load(n), nameSpaceIniziaPer));
+                    }
+                    catch (Exception ex)
+                    {
+                        _log.Error("Error loading a referenced assembly", ex);
+                    }
+                }
 
                 return all;
             }
