@@ -163,7 +163,7 @@ namespace FenreTix.Classes.Reflection
                 return string.Empty;
             }
 
-            return Path.GetFullPath(Path.GetDirectoryName(a.GetName().CodeBase));
+            return Path.GetFullPath(Path.GetDirectoryName(new Uri(a.GetName().CodeBase).LocalPath));
         }
 
         /// <summary>
@@ -176,7 +176,7 @@ namespace FenreTix.Classes.Reflection
                 return string.Empty;
             }
 
-            return Path.GetFullPath(Path.GetDirectoryName(n.CodeBase));
+            return Path.GetFullPath(Path.GetDirectoryName(new Uri(n.CodeBase).LocalPath));
         }
     }
 }
