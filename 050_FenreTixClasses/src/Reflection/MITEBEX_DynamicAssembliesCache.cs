@@ -96,8 +96,6 @@ namespace FenreTix.Classes.Reflection
                 return null;
             }
 
-            OnAssemblyCached(new MITEBEX_DynamicAssembliesCacheEventArgs(szResult));
-
             return szResult;
         }
 
