@@ -72,7 +72,10 @@ namespace FenreTix.Classes.Scheduling
             {
                 _log.Debug("Adding callback '" + key + "' to " + callback);
             }
-            _callbacks.Add(new MITEBEX_CallbackItem(callback, key));
+            lock (this)
+            {
+                _callbacks.Add(new MITEBEX_CallbackItem(callback, key));
+            }
         }
 
         private void OnTimer(object stateInfo)
