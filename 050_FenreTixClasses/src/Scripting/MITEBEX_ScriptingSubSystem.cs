@@ -85,7 +85,7 @@ namespace FenreTix.Classes.Scripting
             for (int c = 0; c < scriptNode.ChildNodes.Count; c++)
             {
                 XmlNode nodo = scriptNode.ChildNodes[c];
-                executionLog.Add(new MITEBEX_Event("Executing command " + tag + "[" + c + "] -> " + scriptNode.Name, string.Empty));
+                executionLog.Add(new MITEBEX_Event("Executing command " + tag + "[" + c + "] -> " + nodo.Name, string.Empty));
                 ExecuteXmlScript(identity, nodo, executionLog);
             }
 
