@@ -26,6 +26,13 @@ namespace FenreTix.Classes.Security
             foreach (string entity in entities)
                 authList.AddEntity(entity, action);
         }
+
+        private MITEBEX_IAuthorizationSet GetOrAddMapping(string mappingKey)
+        {
+            if (!this.ContainsKey(mappingKey))
+                this.Add(mappingKey, new MITEBEX_AuthorizationSet());
+            return this[mappingKey];
+        }
         #endregion
 
         #region Instance protocol
@@ -56,22 +63,22 @@ namespace FenreTix.Classes.Security
 
         public void AllowUsers(string mappingKey, IEnumerable<string> users)
         {
-            SetAuthorizations(mappingKey, this[mappingKey].UsersRules, users, MITEBEX_AuthorizationAction.Allow);
+            SetAuthorizations(mappingKey, GetOrAddMapping(mappingKey).UsersRules, users, MITEBEX_AuthorizationAction.Allow);
         }
 
         public void DenyUsers(string mappingKey, IEnumerable<string> users)
         {
-            SetAuthorizations(mappingKey, this[mappingKey].UsersRules, users, MITEBEX_AuthorizationAction.Deny);
+            SetAuthorizations(mappingKey, GetOrAddMapping(mappingKey).UsersRules, users, MITEBEX_AuthorizationAction.Deny);
         }
 
         public void AllowRoles(string mappingKey, IEnumerable<string> roles)
         {
-            SetAuthorizations(mappingKey, this[mappingKey].RolesRules, roles, MITEBEX_AuthorizationAction.Allow);
+            SetAuthorizations(mappingKey, GetOrAddMapping(mappingKey).RolesRules, roles, MITEBEX_AuthorizationAction.Allow);
         }
 
         public void DenyRoles(string mappingKey, IEnumerable<string> roles)
         {
-            SetAuthorizations(mappingKey, this[mappingKey].RolesRules, roles, MITEBEX_AuthorizationAction.Deny);
+            SetAuthorizations(mappingKey, GetOrAddMapping(mappingKey).RolesRules, roles, MITEBEX_AuthorizationAction.Deny);
         }
 
         public MITEBEX_AuthorizationAction GetUserAuthorization(string mappingKey, string username, IEnumerable<string> userRoles)
