@@ -42,7 +42,7 @@ namespace FenreTix.Classes.Security
 			        StringBuilder sout = new StringBuilder();
 			        foreach (byte b in data)
 			        {
-			            sout.Append(b.ToString());
+			            sout.Append(b.ToString("x2"));
 			        }
 			        hash = sout.ToString();
 			    }
@@ -57,7 +57,7 @@ namespace FenreTix.Classes.Security
 			StringBuilder sout = new StringBuilder();
 			foreach (byte b in data)
 			{
-				sout.Append(b.ToString());
+				sout.Append(b.ToString("x2"));
 			}
 			string hash = sout.ToString();
 			
