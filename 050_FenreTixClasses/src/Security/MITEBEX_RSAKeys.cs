@@ -47,8 +47,10 @@ namespace FenreTix.Classes.Security
 
         public override void Setup()
         {
-            RSACryptoServiceProvider rsa = ((MITEBEX_RSAEncryptionProvider)EncryptionDecryptionProvider).GetRsaProvider();
-            SetDecryptionKey(rsa);
+            using (RSACryptoServiceProvider rsa = ((MITEBEX_RSAEncryptionProvider)EncryptionDecryptionProvider).GetRsaProvider())
+            {
+                SetDecryptionKey(rsa);
+            }
         }
         public static string ParameterKey_Modulus
         {
