@@ -34,7 +34,7 @@ namespace FenreTix.Classes.Security
         {
             if (ContainsEntity(string.Empty))
             {
-                this[string.Empty].AuthorizationAction = action;
+                if (forceNewValue) this[string.Empty].AuthorizationAction = action;
                 return;
             }
             Add(new MITEBEX_Authorization(string.Empty, action));                
