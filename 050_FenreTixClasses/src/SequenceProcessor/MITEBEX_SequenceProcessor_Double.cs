@@ -65,29 +65,35 @@ namespace FenreTix.Classes.SequenceProcessor
         }
         public List<double> ProcessSequence()
         {
-            isWorking = true;
-            if(OuterProcessingFunction == null)
-            {
-                throw new MITEBEX_InvalidOperationException(693L, "An outer processing function was not specified !");
-            }
-            if(ProcessingSequenceStarted != null)
-            {
-                ProcessingSequenceStarted(this, new MITEBEX_SequenceProcessorEventArgs<double>(this, null, -1));
-            }
             List<double> dest = new List<double>();
-            for(int cnt = 0 ; cnt < Count ; cnt++)
+            isWorking = true;
+            try
             {
-                if(ProcessingItemStarted != null)
+                if(OuterProcessingFunction == null)
                 {
-                    ProcessingItemStarted(this, new MITEBEX_SequenceProcessorEventArgs<double>(this, dest, cnt));
+                    throw new MITEBEX_InvalidOperationException(693L, "An outer processing function was not specified !");
                 }
-                OuterProcessingFunction(this, dest, cnt);
-                if(ProcessingItemFinished != null)
+                if(ProcessingSequenceStarted != null)
                 {
-                    ProcessingItemFinished(this, new MITEBEX_SequenceProcessorEventArgs<double>(this, dest, cnt));
+                    ProcessingSequenceStarted(this, new MITEBEX_SequenceProcessorEventArgs<double>(this, null, -1));
+                }
+                for(int cnt = 0 ; cnt < Count ; cnt++)
+                {
+                    if(ProcessingItemStarted != null)
+                    {
+                        ProcessingItemStarted(this, new MITEBEX_SequenceProcessorEventArgs<double>(this, dest, cnt));
+                    }
+                    OuterProcessingFunction(this, dest, cnt);
+                    if(ProcessingItemFinished != null)
+                    {
+                        ProcessingItemFinished(this, new MITEBEX_SequenceProcessorEventArgs<double>(this, dest, cnt));
+                    }
                 }
             }
-            isWorking = false;
+            finally
+            {
+                isWorking = false;
+            }
             if(ProcessingSequenceFinished != null)
             {
                 ProcessingSequenceFinished(this, new MITEBEX_SequenceProcessorEventArgs<double>(this, dest, -1));
