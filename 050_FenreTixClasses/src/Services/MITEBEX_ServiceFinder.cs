@@ -194,7 +194,7 @@ namespace FenreTix.Classes.Services
 		{
 			//~~~~~~~~~~~~~~ Verifying step boundaries ~~~~~~~~~~~~~~~~~~~~~~
 			Steps++;
-			if(Steps >= MaxSteps && MaxSteps > 0) 
+			if(Steps > MaxSteps && MaxSteps > 0) 
 			{
 				if(_log.IsErrorEnabled)_log.Error(GetType().Name + ": Exceeded maximum number of steps " + string.Format("{0}" , MaxSteps));
 				return false;
