@@ -100,7 +100,7 @@ namespace FenreTix.Classes.Services
         protected override bool IsMatch(MITEBEX_IService s)
         //================================================================================
         {
-            if (base.IsMatch(s) == true) return true;
+            if (base.IsMatch(s) == false) return false;
             
             MethodInfo info = FindMethodInfoInType(s.GetType());
 
