@@ -113,7 +113,7 @@ namespace FenreTix.Classes.Text
         public string ToString(string lineBreak)
         {
             StringBuilder _sb = new StringBuilder();
-            _sb.Append(_title.ToString());          
+            if (_title != null) _sb.Append(_title.ToString());
             if (_body != null && _body.ToString().Length > 0)
             {
                 _sb.Append(lineBreak);
