@@ -40,6 +40,9 @@ namespace FenreTix.Classes.Text
                 return string.Empty;
             }
 
+            if (string.IsNullOrEmpty(Before))
+                return src;
+
             return src.Replace(Before, After);
         }
     } 
