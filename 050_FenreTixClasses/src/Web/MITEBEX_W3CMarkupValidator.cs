@@ -3,7 +3,7 @@
  * and loading the SOAP reply into a DataSet. Validate drives the flow: it needs Url set, calls
  * RetrieveData, then fills the doctype, charset, errors and warnings from fixed tables of that
  * DataSet. Results stay in fields until Dispose clears them. The error and warning collections are
- * added to on each Validate call without being emptied first.
+ * emptied and refilled on each Validate call.
  */
 using System;
 using System.Data;
@@ -86,6 +86,8 @@ namespace FenreTix.Classes.Web
 				// Tables are taken by position: the second holds metadata, the fifth errors and
 				// the eighth warnings. This relies on the table layout that ReadXml infers from
 				// the reply.
+				_errors.Clear();
+				_warnings.Clear();
 				ParseMetaData(set.Tables[1]);
 				ParseErrors(set.Tables[4], _errors);
 				ParseErrors(set.Tables[7], _warnings);
