@@ -1,8 +1,10 @@
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Runtime.Serialization;
 using System.Security.Cryptography;
 using System.Security.Cryptography.Xml;
+using System.Text;
 using System.Web;
 using System.Xml;
 using FenreTix.Classes.Codes;
@@ -55,6 +57,44 @@ public class XmlSerializationTests
     }
 
     [Fact]
+    public void Base64XmlDeclaresTheEncodingOfItsBytes()
+    {
+        var bag = new MITEBEX_XmlSerializablePropertyBag();
+        bag.Add("dish", "Caffè");
+        var doc = new XmlDocument();
+        doc.Load(new MemoryStream(Convert.FromBase64String(bag.ToXmlString(MITEBEX_EncodingXml.BASE64))));
+        Assert.Contains("Caffè", doc.DocumentElement.InnerText);
+    }
+
+    [Fact]
+    public void BagTakesTheReadablePropertiesOfAnObjectWithAnIndexer()
+    {
+        var bag = new MITEBEX_XmlSerializablePropertyBag();
+        Assert.Equal(new[] { "dish.Length" }, bag.AddObjectProperties("dish", "pasta"));
+        Assert.Equal("5", bag["dish.Length"]);
+    }
+
+    private class Courses : MITEBEX_XmlSerializableStringList
+    {
+        public override bool AllowDuplicatedItems() { return true; }
+    }
+
+    [Fact]
+    public void ListMovesTheItemAtTheIndexAndTakesBackItsOwnValue()
+    {
+        var courses = new Courses();
+        courses.Add("pasta");
+        courses.Add("water");
+        courses.Add("pasta");
+        Assert.Equal(1, courses.MoveUp(2));
+        Assert.Equal(new[] { "pasta", "pasta", "water" }, courses.ToArray());
+
+        var unique = new MITEBEX_XmlSerializableStringList(new[] { "pasta", "water" });
+        unique[1] = "water";
+        Assert.Equal("water", unique[1]);
+    }
+
+    [Fact]
     public void SerializerTellsAMissingNodeFromANullOneAndFailsOnBadValues()
     {
         var p = MITEBEX_XmlSerializerDeserializer.Instance;
@@ -73,6 +113,13 @@ public class XmlSerializationTests
 
 public class FolderDalTests
 {
+    internal static XmlElement Order(string table)
+    {
+        var doc = new XmlDocument();
+        doc.LoadXml("<order><table>" + table + "</table></order>");
+        return doc.DocumentElement;
+    }
+
     [Fact]
     public void SaveModesGuardOverwritesAndKeepBackups()
     {
@@ -102,6 +149,51 @@ public class FolderDalTests
         Assert.False(dal.CheckDataExistence(key, sa));
         Assert.Empty(dal.GetAllKeys());
     }
+
+    [Fact]
+    public void BackupDataLoadsAsTheItemElementLikeTheItemItself()
+    {
+        var sa = MITEBEX_IdentityProfile.CreateSuperAdministrator();
+        var key = new MITEBEX_StringCode("ord1");
+        string folder;
+        var folderDal = ServiceTreeTests.NewFolderDal(new MITEBEX_RootService(), out folder);
+        var fileDal = new MITEBEX_FileDAL(new MITEBEX_RootService(), Path.Combine(Path.GetTempPath(), "fenretix_" + Path.GetRandomFileName()), MITEBEX_FSDALAutoConfigMode.RelativePathMustBeResolvedAgainstBinPath);
+        fileDal.ItemFileExtension = ".xml";
+        fileDal.BackupFileExtension = ".bak";
+        fileDal.CodeType = typeof(MITEBEX_StringCode);
+        foreach (MITEBEX_FSDAL dal in new MITEBEX_FSDAL[] { folderDal, fileDal })
+        {
+            dal.SaveData(Order("4"), key, MITEBEX_DataSourceSaveMode.AllowOverwrite, sa);
+            var backups = dal.SaveData(Order("5"), key, MITEBEX_DataSourceSaveMode.AllowOverwriteWithBackup, sa);
+            var backup = dal.LoadBackupData(backups[0]);
+            Assert.Equal("order", backup.Name);
+            Assert.Equal("4", backup["table"].InnerText);
+        }
+    }
+
+    [Fact]
+    public void FileDeleteOfTheDbFileDalsRemovesTheFileWhenFileLoadingIsOff()
+    {
+        var sa = MITEBEX_IdentityProfile.CreateSuperAdministrator();
+        var key = new MITEBEX_StringCode("ord1");
+        var fileDal = new MITEBEX_DBFileDAL(new MITEBEX_RootService(), Path.Combine(Path.GetTempPath(), "fenretix_" + Path.GetRandomFileName()), MITEBEX_FSDALAutoConfigMode.RelativePathMustBeResolvedAgainstBinPath);
+        var folderDal = new MITEBEX_DBFolderDAL(new MITEBEX_RootService(), Path.Combine(Path.GetTempPath(), "fenretix_" + Path.GetRandomFileName()), MITEBEX_FSDALAutoConfigMode.RelativePathMustBeResolvedAgainstBinPath);
+        foreach (var dal in new Tuple<MITEBEX_FSDAL, MITEBEX_DbFsDALBehaviour>[] { Tuple.Create((MITEBEX_FSDAL)fileDal, fileDal.Behaviour), Tuple.Create((MITEBEX_FSDAL)folderDal, folderDal.Behaviour) })
+        {
+            dal.Item1.ItemFileExtension = ".xml";
+            dal.Item1.BackupFileExtension = ".bak";
+            dal.Item1.CodeType = typeof(MITEBEX_StringCode);
+            dal.Item2.IsDataSavingToDbEnabled = false;
+            dal.Item2.IsDataDeletingToDbEnabled = false;
+            dal.Item2.IsDataLoadingFromDbEnabled = false;
+            dal.Item1.SaveData(Order("4"), key, MITEBEX_DataSourceSaveMode.AllowOverwrite, sa);
+            Assert.True(File.Exists(dal.Item1.GetFileFullPathForItemKey(key)));
+
+            dal.Item2.IsDataLoadingFromFsEnabled = false;
+            dal.Item1.DeleteData(key, sa);
+            Assert.False(File.Exists(dal.Item1.GetFileFullPathForItemKey(key)));
+        }
+    }
 }
 
 public class SecurityTests
@@ -128,6 +220,17 @@ public class SecurityTests
     }
 
     [Fact]
+    public void RulesForANewMappingKeyAreKeptUnderThatKey()
+    {
+        var mapping = new MITEBEX_AuthorizationMapping();
+        mapping.AllowUsers("menu", new[] { "anna" });
+        mapping.DenyRoles("till", new[] { "waiters" });
+
+        Assert.Equal(MITEBEX_AuthorizationAction.Allow, mapping.EvaluateAuthorization("menu", new MITEBEX_IdentityProfile("anna", "waiters")));
+        Assert.Equal(MITEBEX_AuthorizationAction.Deny, mapping.EvaluateAuthorization("till", new MITEBEX_IdentityProfile("bob", "waiters")));
+    }
+
+    [Fact]
     public void EncryptionTestHandlersRoundTripADocumentWithNewKeys()
     {
         // .NET Framework names this algorithm; Mono's CryptoConfig does not, and EncryptedXml can't decrypt without it
@@ -138,6 +241,17 @@ public class SecurityTests
             handler.ProcessRequest(new HttpContext(new HttpRequest("", "http://127.0.0.1/", ""), new HttpResponse(answer)));
             Assert.Equal(handler.GetType().Name + " OK", handler.GetType().Name + " " + answer);
         }
+    }
+
+    [Fact]
+    public void Md5OfBytesAndFilesIsTheHexOfStrings()
+    {
+        var md5 = new MITEBEX_HashServiceMD5(new MITEBEX_RootService());
+        string file = Path.GetTempFileName();
+        File.WriteAllText(file, "abc");
+        Assert.Equal("900150983cd24fb0d6963f7d28e17f72", md5.GetHashedString("abc"));
+        Assert.Equal(md5.GetHashedString("abc"), md5.GetBytesHash(Encoding.UTF8.GetBytes("abc")));
+        Assert.Equal(md5.GetHashedString("abc"), md5.GetFileHash(file));
     }
 }
 
@@ -158,6 +272,26 @@ public class EconomyAndCodesTests
         Assert.Equal(total, back);
     }
 
+    [Fact]
+    public void APricePlusOrMinusAMissingPriceKeepsItsValue()
+    {
+        var price = new MITEBEX_Price(2.5, "€");
+        Assert.Equal(2.5, (price + null).Value);
+        Assert.Equal(2.5, (null + price).Value);
+        Assert.Equal(2.5, (price - null).Value);
+        Assert.Equal(0, MITEBEX_Price.Free.Value);
+    }
+
+    [Fact]
+    public void RoundingReadFromAnEmptyNodeLeavesThePriceAsItIs()
+    {
+        var dom = new XmlDocument();
+        dom.LoadXml("<rounding/>");
+        var r = new MITEBEX_Rounding();
+        r.FromXmlNode(dom.DocumentElement);
+        Assert.Equal(1.224, r.Apply(1.224));
+    }
+
     private class OrderCode : MITEBEX_PrefixedTimeCode
     {
         public OrderCode() { }
@@ -175,6 +309,20 @@ public class EconomyAndCodesTests
         Assert.Equal(a.Value, new OrderCode(a.Value).Value);
         var wrongPrefix = Assert.Throws<MITEBEX_ArgumentException>(() => new OrderCode("XYZ" + a.Value.Substring(3)));
         Assert.Equal(1213, wrongPrefix.Code);
+    }
+
+    [Fact]
+    public void BackupCodeComesBackFromItsSerializedForm()
+    {
+        var code = new MITEBEX_BackupCode(new MITEBEX_StringCode("ord.1"), "0000637000000000000");
+        var info = new SerializationInfo(typeof(MITEBEX_BackupCode), new FormatterConverter());
+        var context = new StreamingContext(StreamingContextStates.All);
+        code.GetObjectData(info, context);
+
+        var back = new MITEBEX_BackupCode(info, context);
+        Assert.Equal("ord.1.0000637000000000000", back.Value);
+        Assert.Equal("ord.1", back.ItemCode.Value);
+        Assert.Equal("0000637000000000000", back.BackupToken);
     }
 }
 

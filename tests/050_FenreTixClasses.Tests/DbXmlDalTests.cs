@@ -1,4 +1,6 @@
 using System;
+using System.Collections.Generic;
+using System.Data;
 using System.Xml;
 using FenreTix.Classes.Codes;
 using FenreTix.Classes.DataSource;
@@ -48,5 +50,31 @@ public class DbXmlDalTests
         Assert.False(dal.CheckDataExistence(key, sa));
         var missing = Assert.Throws<MITEBEX_InvalidOperationException>(() => dal.LoadData(key, sa));
         Assert.Equal(8882002, missing.Code);
+    }
+
+    [Fact]
+    public void DbScriptInReaderModeGivesARowsReaderStillOpen()
+    {
+        var dal = NewDal();
+        var sa = MITEBEX_IdentityProfile.CreateSuperAdministrator();
+        string code = "ord-" + Guid.NewGuid().ToString("N");
+        dal.SaveData(FolderDalTests.Order("9"), new MITEBEX_StringCode(code), MITEBEX_DataSourceSaveMode.AllowOverwrite, sa);
+
+        using (var reader = (IDataReader)dal.ExecuteScript("XmlItems_GetAllCodes", "StoredProcedure", "ExecuteReader", null, sa))
+        {
+            var codes = new List<string>();
+            while (reader.Read())
+                codes.Add(reader.GetString(0));
+            Assert.Contains(code, codes);
+        }
+        dal.DeleteData(new MITEBEX_StringCode(code), sa);
+    }
+
+    [Fact]
+    public void ANullParameterReachesTheProcedureAsDbNull()
+    {
+        var dal = NewDal();
+        object count = dal.ExecuteScript("XmlItems_CheckDataExistence", "StoredProcedure", "ExecuteScalar", new Dictionary<string, object> { { "PK", null } }, MITEBEX_IdentityProfile.CreateSuperAdministrator());
+        Assert.Equal(0, Convert.ToInt32(count));
     }
 }

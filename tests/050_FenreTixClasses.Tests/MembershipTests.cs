@@ -8,18 +8,26 @@ using Xunit;
 
 public class MembershipTests
 {
-    [Fact]
-    public void UsersAndRolesKeptInXmlFilesShowInTheUsersDataSet()
+    // users and roles kept in xml files in a new folder, the role subsystem attached to the root
+    private static MITEBEX_MembershipSubSystem NewMembership(out MITEBEX_XmlMembershipProvider users, out MITEBEX_XmlRoleProvider roles)
     {
         string folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName());
-        var users = new MITEBEX_XmlMembershipProvider();
+        users = new MITEBEX_XmlMembershipProvider();
         users.Initialize("users", new NameValueCollection { { "xmlFileName", Path.Combine(folder, "Users.xml") } });
-        var roles = new MITEBEX_XmlRoleProvider();
+        roles = new MITEBEX_XmlRoleProvider();
         roles.Initialize("roles", new NameValueCollection { { "xmlFileName", Path.Combine(folder, "Roles.xml") } });
 
         var root = new MITEBEX_RootService();
         root.Attach(new MITEBEX_RoleSubSystem(root, roles));
-        var membership = new MITEBEX_MembershipSubSystem(root, users);
+        return new MITEBEX_MembershipSubSystem(root, users);
+    }
+
+    [Fact]
+    public void UsersAndRolesKeptInXmlFilesShowInTheUsersDataSet()
+    {
+        MITEBEX_XmlMembershipProvider users;
+        MITEBEX_XmlRoleProvider roles;
+        var membership = NewMembership(out users, out roles);
 
         MembershipCreateStatus status;
         membership.CreateUser("anna", "pw1", "anna@example.org", null, null, true, null, out status);
@@ -38,5 +46,16 @@ public class MembershipTests
         Assert.Equal("anna@example.net", row["email"]);
         Assert.Equal("waiters", row["rolesCSV"]);
         Assert.Equal("sala 1", row["comment"]);
+    }
+
+    [Fact]
+    public void UsersDataSetHasItsTableAlsoWithNoUsers()
+    {
+        MITEBEX_XmlMembershipProvider users;
+        MITEBEX_XmlRoleProvider roles;
+        var membership = NewMembership(out users, out roles);
+
+        var ds = membership.GetAllUsersDataSet(MITEBEX_IdentityProfile.CreateSuperAdministrator());
+        Assert.Equal(0, ds.Tables["usersTable"].Rows.Count);
     }
 }

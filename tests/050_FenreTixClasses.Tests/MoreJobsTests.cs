@@ -41,4 +41,23 @@ public class ThumbnailTests
                 Assert.Equal(new Size(50, 50), thumb.Size);
         }
     }
+
+    [Fact]
+    public void ThumbnailOfAPngIntoAJpgFileIsAJpeg()
+    {
+        string dir = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName());
+        Directory.CreateDirectory(dir);
+        var src = new FileInfo(Path.Combine(dir, "photo.png"));
+        using (var bmp = new Bitmap(200, 100))
+        {
+            using (var g = Graphics.FromImage(bmp)) g.Clear(Color.Red);
+            bmp.Save(src.FullName, System.Drawing.Imaging.ImageFormat.Png);
+        }
+        var dst = new FileInfo(Path.Combine(dir, "thumb.jpg"));
+        new MITEBEX_ThumbnailService(new MITEBEX_RootService()).GenerateThumbnail(src, dst, Color.White, new Size(50, 50));
+
+        byte[] head = File.ReadAllBytes(dst.FullName);
+        Assert.Equal(0xFF, head[0]);
+        Assert.Equal(0xD8, head[1]);
+    }
 }

@@ -33,6 +33,15 @@ class Tables : MITEBEX_AbstractFactory
     public override Type GetRequestedObjectTypeFromKey(MITEBEX_ICode key) { return typeof(Table); }
 }
 
+// a factory that names the Table type but makes none
+class NoTables : MITEBEX_AbstractFactory
+{
+    public NoTables(MITEBEX_IDAL ds) : base(ds) { }
+    public override void InitializeSupportedBasicTypesArray() { SupportedBasicTypes = new[] { typeof(Table) }; }
+    public override MITEBEX_IFactoryGeneratedObject GetNewItemInstanceFromType(Type itemType, MITEBEX_IIdentityProfile identity) { return null; }
+    public override Type GetRequestedObjectTypeFromKey(MITEBEX_ICode key) { return null; }
+}
+
 public class ProviderTests
 {
     [Fact]
@@ -54,5 +63,19 @@ public class ProviderTests
         Assert.Equal("6", updated.Seats);
         Assert.Equal("6", dal.LoadData(new MITEBEX_StringCode("TAV-12"), sa).SelectSingleNode("seats").InnerText);
         Assert.Single(dal.GetAllKeys());
+    }
+
+    [Fact]
+    public void AnXmlDocumentIsCreatedByTheFactoryThatKnowsItEvenIfNotTheLast()
+    {
+        string folder;
+        var dal = ServiceTreeTests.NewFolderDal(new MITEBEX_RootService(), out folder);
+        var provider = new MITEBEX_Provider(new MITEBEX_IAbstractFactory[] { new Tables(dal), new NoTables(dal) });
+        var doc = new XmlDocument();
+        doc.LoadXml("<table><code><codeValue>TAV-3</codeValue></code><seats>2</seats></table>");
+
+        var created = provider.CreateOrUpdateByXmlDocument(doc, null, MITEBEX_IdentityProfile.CreateSuperAdministrator(), MITEBEX_DataSourceSaveMode.DontAllowOverwrite);
+        Assert.NotNull(created);
+        Assert.Equal("TAV-3", created.CodeString);
     }
 }

@@ -63,4 +63,13 @@ public class ServiceTreeTests
         Assert.NotNull(again.FindService<MITEBEX_SharedRepositoryService>());
         Assert.Equal(3, dal.GetAllKeys().Length);
     }
+
+    [Fact]
+    public void FinderWithAOneStepLimitStillChecksTheStartService()
+    {
+        var root = new MITEBEX_RootService();
+        var finder = new MITEBEX_ServiceFinder();
+        finder.MaxSteps = 1;
+        Assert.Same(root, finder.FindService(root, s => s == root));
+    }
 }

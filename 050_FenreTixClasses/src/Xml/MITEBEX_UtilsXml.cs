@@ -214,7 +214,7 @@ namespace FenreTix.Classes.Xml
                 Int32 indexEnd = i + 6;
                 StringBuilder buff = new StringBuilder();
                 Int32 j;
-                for (j = indexStart; j < indexEnd; j++)
+                for (j = indexStart; j < indexEnd && j < srcLen; j++)
                 {
                     buff.Append(src[j]);
                     if (src[j] == ';')
@@ -246,7 +246,7 @@ namespace FenreTix.Classes.Xml
                         i += 5;
                         break;
                     default:
-
+                        result.Append(c);
                         break;
                 }
             }
@@ -632,7 +632,7 @@ namespace FenreTix.Classes.Xml
         public static String GetEncodedXmlDom(String outerXml, Boolean intesta, MITEBEX_EncodingXml e)
         {
             // Concat the header if is needed
-            String xmlString = intesta ? getIntestazione(e) + outerXml : outerXml;
+            String xmlString = intesta ? getIntestazione(e == MITEBEX_EncodingXml.BASE64 ? MITEBEX_EncodingXml.UTF8 : e) + outerXml : outerXml;
 
             // enncode if is needed
             String encodedETRANSDocStr;
@@ -705,13 +705,15 @@ namespace FenreTix.Classes.Xml
 
                 XmlUrlResolver resolver = new XmlUrlResolver();
                 Uri uri = new Uri(nomeFile);
-                Stream stream = (Stream)resolver.GetEntity(uri, null, typeof(Stream));
-                XmlTextReader tmpReader = new XmlTextReader(stream);
-                tmpReader.XmlResolver = null;
-
                 XmlDocument returnXmlDoc = new XmlDocument();
-                returnXmlDoc.XmlResolver = null;
-                returnXmlDoc.Load(tmpReader);
+                using (Stream stream = (Stream)resolver.GetEntity(uri, null, typeof(Stream)))
+                using (XmlTextReader tmpReader = new XmlTextReader(stream))
+                {
+                    tmpReader.XmlResolver = null;
+
+                    returnXmlDoc.XmlResolver = null;
+                    returnXmlDoc.Load(tmpReader);
+                }
 
 
                 if (_log.IsDebugEnabled) { _log.Debug("DOM loaded from remote file " + nomeFile); }
@@ -989,25 +991,28 @@ namespace FenreTix.Classes.Xml
             if (node.ParentNode == null)
                 return "";
 
-            return String.Format("{0}/{1}[{2}]", GetNodeXPath(node.ParentNode), node.ParentNode != null ? node.ParentNode.Name : "node()", GetNodePosition(node));
+            return String.Format("{0}/{1}[{2}]", GetNodeXPath(node.ParentNode), node.Name, GetNodePosition(node));
         }
 
         /// <summary>
-        /// Gets the position of current node in its parent node's child nodes list.
+        /// Gets the position of current node among its parent node's child nodes of the same name.
         /// </summary>
         /// <param name="child">Node to get position of.</param>
         /// <returns>
-        /// 1-based position of current node in its parent node's child nodes list.
+        /// 1-based position of current node among its parent node's child nodes of the same name.
         /// </returns>
         /// <exception cref="InvalidOperationException">Occurs when <paramref name="child"/> 
         /// is not present in its parent's ChildNodes.</exception>
         static int GetNodePosition(XmlNode child)
         {
+            int position = 0;
             for (int i = 0; i < child.ParentNode.ChildNodes.Count; i++)
             {
+                if (child.ParentNode.ChildNodes[i].Name == child.Name)
+                    position++;
                 if (child.ParentNode.ChildNodes[i] == child)
                 {
-                    return i + 1;
+                    return position;
                 }
             }
             throw new InvalidOperationException("Child node somehow not found in its parent's ChildNodes property.");
