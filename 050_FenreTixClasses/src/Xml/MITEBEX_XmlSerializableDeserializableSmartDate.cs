@@ -192,7 +192,7 @@ namespace FenreTix.Classes.Xml
         /// <returns>data come stringa</returns>
         public override string ToString()
         {
-            return Date.ToLongTimeString();
+            return Date.ToString();
         }
 
         /// <summary>
