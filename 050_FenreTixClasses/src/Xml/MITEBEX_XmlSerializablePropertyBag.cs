@@ -131,7 +131,10 @@ namespace FenreTix.Classes.Xml
             T value;
             _internalList.TryGetValue(key, out value);
             bool removed = _internalList.Remove(key);
-            OnRemove(new KeyValuePair<K, T>(key, value));
+            if (removed)
+            {
+                OnRemove(new KeyValuePair<K, T>(key, value));
+            }
             return removed;
         }
 
@@ -169,6 +172,7 @@ namespace FenreTix.Classes.Xml
                     return;
                 }
                 _internalList[key] = value;
+                OnChange();
             }
         }
 
@@ -231,7 +235,10 @@ namespace FenreTix.Classes.Xml
         public bool Remove(KeyValuePair<K, T> item)
         {
             bool removed = ((ICollection<KeyValuePair<K, T>>)_internalList).Remove(item);
-            OnRemove(item);
+            if (removed)
+            {
+                OnRemove(item);
+            }
             return removed;
         }
 
