@@ -285,7 +285,8 @@ namespace FenreTix.Classes.Xml
             {
                 // Validation happens before PreAssign, so a rejected value raises neither assign
                 // event.
-                CheckItemValue(value);
+                if (!Equals(this.internalList[index], value))
+                    CheckItemValue(value);
                 // The assign events carry the index, not the items, and Changed is not raised for
                 // a replacement.
                 OnPreAssign(index);
@@ -583,7 +584,7 @@ namespace FenreTix.Classes.Xml
             // After the remove the list is one item shorter, so inserting at the old Count-1 lands
             // at the end. Example: [A,B,C,D] with MoveByStep(1, 1) gives target 2; removing B
             // leaves [A,C,D], and inserting at 2 gives [A,C,B,D].
-            internalList.Remove(item);
+            internalList.RemoveAt(index);
             // Works on the inner list directly, so the move skips CheckItemValue and raises no
             // Added, Removed or Changed events.
             internalList.Insert(destIndex, item);
@@ -626,7 +627,7 @@ namespace FenreTix.Classes.Xml
             var hashCode = base.GetHashCode();
             foreach (var t in this)
             {
-                hashCode = hashCode + t.GetHashCode();
+                hashCode = hashCode + (t == null ? 0 : t.GetHashCode());
             }
 			return hashCode;
 		}
