@@ -125,14 +125,19 @@ namespace GALVONIA.Drawing
 
 		public static System.Drawing.Image ConvertToFourColorGrayScale(string imageFile)
 		{
-			return ConvertToFourColorGrayScale(new Bitmap(imageFile), false);
+			using (Bitmap source = new Bitmap(imageFile))
+			{
+				return ConvertToFourColorGrayScale(source, false);
+			}
 		}
 
 		public static System.Drawing.Image ConvertToFourColorGrayScale(Bitmap image, bool storeGrayScale)
 		{
 			try
 			{
-				Bitmap colorList = new Bitmap(ConvertToGrayScale(image));
+				System.Drawing.Image gray = ConvertToGrayScale(image);
+				Bitmap colorList = new Bitmap(gray);
+				gray.Dispose();
 				if(storeGrayScale)
 				{
 					colorList.Save(Path.Combine(Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName), "gray.bmp"), ImageFormat.Bmp);
@@ -161,6 +166,7 @@ namespace GALVONIA.Drawing
 						ret.SetPixel(width, height, targetColor);
 					}
 				}
+				colorList.Dispose();
 				return ret;
 			}
 			catch(Exception e)
@@ -179,7 +185,9 @@ namespace GALVONIA.Drawing
 		{
 			try
 			{
-				Bitmap colorList = new Bitmap(ConvertToGrayScale(image));
+				System.Drawing.Image gray = ConvertToGrayScale(image);
+				Bitmap colorList = new Bitmap(gray);
+				gray.Dispose();
 				if(storeGrayScale)
 				{
 					colorList.Save(Path.Combine(Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName), "gray.bmp"), ImageFormat.Bmp);
@@ -208,6 +216,7 @@ namespace GALVONIA.Drawing
 						ret.SetPixel(width, height, targetColor);
 					}
 				}
+				colorList.Dispose();
 				return ret;
 			}
 			catch(Exception e)
@@ -230,7 +239,9 @@ namespace GALVONIA.Drawing
 				{
 					OMColors = new OMColorFilter(_whiteLevel, 0, 0, _lightGrayLevel);
 				}
-				Bitmap preview = new Bitmap(ConvertToOMColor(image, OMColors, storeGrayScale));
+				System.Drawing.Image omImage = ConvertToOMColor(image, OMColors, storeGrayScale);
+				Bitmap preview = new Bitmap(omImage);
+				omImage.Dispose();
 				if(storePreview)
 				{
 					preview.Save(Path.Combine(Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName), "prev.bmp"), ImageFormat.Bmp);
@@ -304,6 +315,7 @@ namespace GALVONIA.Drawing
 						}
 					}
 				}
+				preview.Dispose();
 				return bytes;
 			}
 			catch (Exception e)
