@@ -162,8 +162,9 @@ No arguments displays this help.
 								sb.Append("Converting file: ");
 								sb.Append(finfo.Name);
                  
-								Bitmap bitmap = new Bitmap(filename);
-								byte[] bytes = BitmapConverter.ConvertToOMIcon(bitmap, OMColorMode, storePreview, storeColor);
+								byte[] bytes;
+								using(Bitmap bitmap = new Bitmap(filename))
+									bytes = BitmapConverter.ConvertToOMIcon(bitmap, OMColorMode, storePreview, storeColor);
 								if(storePreview)
 								{
 									try	{
@@ -246,10 +247,10 @@ No arguments displays this help.
 				string path = file.Substring(0, last+1);
 				if(path.Length == 0)
 				{
-					path = Path.GetDirectoryName(Assembly.GetCallingAssembly().GetModules()[0].FullyQualifiedName);
+					path = Directory.GetCurrentDirectory();
 				}
 				string searchstring = _defaultSearchPattern;
-				if(last < file.Length)
+				if(last < file.Length - 1)
 				{
 					searchstring = file.Substring(last+1);
 				}          

@@ -84,6 +84,30 @@ public class Img2OmIconTests
     }
 
     [Fact]
+    public void ABareFileNameIsTakenFromTheWorkingFolder()
+    {
+        string dir = NewDir();
+        MakeBitmap(dir, "cassa.bmp");
+        string old = Directory.GetCurrentDirectory();
+        Directory.SetCurrentDirectory(dir);
+        try { Run("-f", "cassa.bmp"); }
+        finally { Directory.SetCurrentDirectory(old); }
+
+        Assert.True(File.Exists(Path.Combine(dir, "cassa.om.icon")));
+    }
+
+    [Fact]
+    public void AFolderEndingInASeparatorConvertsItsBitmaps()
+    {
+        string dir = NewDir();
+        MakeBitmap(dir, "menu.bmp");
+
+        Run("-f", dir + Path.DirectorySeparatorChar);
+
+        Assert.True(File.Exists(Path.Combine(dir, "menu.om.icon")));
+    }
+
+    [Fact]
     public void MissingFolderSaysNoFilesAndMissingFileNameShowsHelp()
     {
         Assert.Contains("No files found.", Run("-f", Path.Combine(NewDir(), "*.bmp")));
