@@ -20,8 +20,18 @@ namespace CalteRel
             
             bkgWorker.DoWork += new DoWorkEventHandler(ExecuteWork);
             bkgWorker.ProgressChanged += new ProgressChangedEventHandler(UpdateGui);
+            bkgWorker.RunWorkerCompleted += new RunWorkerCompletedEventHandler(WorkCompleted);
          
-            bkgWorker.RunWorkerAsync(new DoWorkArguments() { softwareType = TypeWS, pcType = TypeWs, customerName = customer, destinationPath = destinationPath, isSend=false, directory=directory, mailAttachFile=attachedFile});
+            bkgWorker.RunWorkerAsync(new DoWorkArguments() { softwareType = TypeWS, pcType = TypeWs, customerName = customer, destinationPath = destinationPath, isSend=send, directory=directory, mailAttachFile=attachedFile});
+        }
+
+        private void WorkCompleted(object sender, RunWorkerCompletedEventArgs e)
+        {
+            if (e.Error != null)
+            {
+                waitForm.Close();
+                MessageBox.Show(e.Error.Message);
+            }
         }
 
         private void ExecuteWork(object sender, DoWorkEventArgs e)
