@@ -38,7 +38,7 @@ namespace CalteRel
 
                         string sqlCmd = "BACKUP DATABASE [{0}] TO DISK = '{1}{0}-{2}.bak'";
 
-                        sqlCmd = String.Format(sqlCmd, DBconnection.Database, _pathToSave + "\\db\\", DateTime.Now.ToString("ddMMyyyy"));
+                        sqlCmd = String.Format(sqlCmd, DBconnection.Database, (_pathToSave + "\\db\\").Replace("'", "''"), DateTime.Now.ToString("ddMMyyyy"));
 
                         using (OleDbCommand Dbcmd = new OleDbCommand(sqlCmd, DBconnection))
                         {
@@ -95,7 +95,7 @@ namespace CalteRel
 
                         string sqlCmd = "BACKUP DATABASE [{0}] TO DISK = '{1}{0}-{2}.bak'";
 
-                        sqlCmd = String.Format(sqlCmd, con.Database, _pathToSave + "\\db\\", DateTime.Now.ToString("ddMMyyyy"));
+                        sqlCmd = String.Format(sqlCmd, con.Database, (_pathToSave + "\\db\\").Replace("'", "''"), DateTime.Now.ToString("ddMMyyyy"));
 
                         using (OleDbCommand cmd = new OleDbCommand(sqlCmd, con))
                         {
@@ -115,7 +115,7 @@ namespace CalteRel
 
                         string sqlCmd = "BACKUP DATABASE [{0}] TO DISK = '{1}{0}-{2}.bak'";
 
-                        sqlCmd = String.Format(sqlCmd, con.Database, _pathToSave + "\\db\\", DateTime.Now.ToString("ddMMyyyy"));
+                        sqlCmd = String.Format(sqlCmd, con.Database, (_pathToSave + "\\db\\").Replace("'", "''"), DateTime.Now.ToString("ddMMyyyy"));
 
                         using (OleDbCommand cmd = new OleDbCommand(sqlCmd, con))
                         {
@@ -138,7 +138,7 @@ namespace CalteRel
 
                         string sqlCmd = "BACKUP DATABASE [{0}] TO DISK = '{1}{0}-{2}.bak'";
 
-                        sqlCmd = String.Format(sqlCmd, con.Database, _pathToSave + "\\db\\", DateTime.Now.ToString("ddMMyyyy"));
+                        sqlCmd = String.Format(sqlCmd, con.Database, (_pathToSave + "\\db\\").Replace("'", "''"), DateTime.Now.ToString("ddMMyyyy"));
 
                         using (OleDbCommand cmd = new OleDbCommand(sqlCmd, con))
                         {
@@ -222,13 +222,15 @@ namespace CalteRel
                     using (OleDbCommand Dbcmd = new OleDbCommand(sqlCmd, DBconnection))
                     {
                         Dbcmd.CommandTimeout = 30000;
-                        OleDbDataReader rdr = Dbcmd.ExecuteReader();
-                        rdr.Read();
+                        using (OleDbDataReader rdr = Dbcmd.ExecuteReader())
+                        {
+                            rdr.Read();
 
-                        nameBackup = rdr.GetString(0).ToString();
+                            nameBackup = rdr.GetString(0).ToString();
 
-                        rdr.Read();
-                        ldfBackup = rdr.GetString(0).ToString();
+                            rdr.Read();
+                            ldfBackup = rdr.GetString(0).ToString();
+                        }
                     }
 
                     //Ripristiniamo a partire dal file di backup

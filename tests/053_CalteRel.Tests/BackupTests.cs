@@ -116,6 +116,27 @@ public class BackupTests : IDisposable
     }
 
     [Fact]
+    public void ABackupTakesTheAttachedFile()
+    {
+        string attached = Path.Combine(dir, "scontrino.txt");
+        File.WriteAllText(attached, "scontrino non stampato");
+        RunUntilClosed(new waitForm("EasyPOS", "Server", "Rossi", attached, destination, false));
+
+        using (ZipFile zip = ZipFile.Read(Path.Combine(destination, "Rossi_EasyPOS_" + DateTime.Now.ToString("ddMMyyyy") + ".zip")))
+            Assert.Contains("AttachedFile/scontrino.txt", zip.Entries.Select(e => e.FileName));
+    }
+
+    [Fact]
+    public void ABackupIntoAFolderWithAnApostropheHoldsTheDatabase()
+    {
+        string folder = Path.Combine(dir, "Backup dell'utente");
+        RunUntilClosed(new waitForm("EasyPOS", "Server", "Rossi", "", folder, false));
+
+        using (ZipFile zip = ZipFile.Read(Path.Combine(folder, "Rossi_EasyPOS_" + DateTime.Now.ToString("ddMMyyyy") + ".zip")))
+            Assert.Contains("db/" + database + "-" + DateTime.Now.ToString("ddMMyyyy") + ".bak", zip.Entries.Select(e => e.FileName));
+    }
+
+    [Fact]
     public void ABackupIsSentToTheFtpServerAndAnnouncedByMail()
     {
         string zipPath = Backup();
