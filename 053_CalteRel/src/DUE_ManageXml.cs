@@ -130,32 +130,34 @@ namespace CalteRel
             try
             {
                 DUE_Log.savelog("Start createXML");
-                XmlTextWriter writer = new XmlTextWriter(_pathdirectory + @"\Analysis.xml", Encoding.UTF8);
+                using (XmlTextWriter writer = new XmlTextWriter(_pathdirectory + @"\Analysis.xml", Encoding.UTF8))
+                {
 
-                //utilizziamo l'indentazione per la struttura
-                writer.Formatting = Formatting.Indented;
+                    //utilizziamo l'indentazione per la struttura
+                    writer.Formatting = Formatting.Indented;
 
-                // scriviamo la dichiarazione del documento
-                writer.WriteStartDocument();
+                    // scriviamo la dichiarazione del documento
+                    writer.WriteStartDocument();
 
-                //radice del documento
-                writer.WriteStartElement("CalteRel");
+                    //radice del documento
+                    writer.WriteStartElement("CalteRel");
 
-                writer.WriteElementString("SWType", _typeSW);
-                writer.WriteElementString("WSType", _typeWS);
-                writer.WriteElementString("LicenseKey", _licenseKey);
-                writer.WriteElementString("Analysis", _analysis);
-                writer.WriteElementString("VersionExe", _versioExe);
-                writer.WriteElementString("Cliente", _nameclient);
-                writer.WriteElementString("Rivenditore", _rivenditore);
-                writer.WriteElementString("Date", DateTime.Now.ToString("dd/MM/yyyy"));
-                writer.WriteElementString("Attach", _namefileAttach);
+                    writer.WriteElementString("SWType", _typeSW);
+                    writer.WriteElementString("WSType", _typeWS);
+                    writer.WriteElementString("LicenseKey", _licenseKey);
+                    writer.WriteElementString("Analysis", _analysis);
+                    writer.WriteElementString("VersionExe", _versioExe);
+                    writer.WriteElementString("Cliente", _nameclient);
+                    writer.WriteElementString("Rivenditore", _rivenditore);
+                    writer.WriteElementString("Date", DateTime.Now.ToString("dd/MM/yyyy"));
+                    writer.WriteElementString("Attach", _namefileAttach);
 
-                //Chiudiamo il documento
+                    //Chiudiamo il documento
 
-                writer.WriteEndElement();
-                writer.WriteEndDocument();
-                writer.Close();
+                    writer.WriteEndElement();
+                    writer.WriteEndDocument();
+                    writer.Close();
+                }
                 DUE_Log.savelog("End createXML");
             }
             catch (System.Exception ex)
@@ -185,20 +187,22 @@ namespace CalteRel
                 {
                     Directory.CreateDirectory(pathdir);
                 }
-                XmlTextWriter writer = new XmlTextWriter(_pathdirectory, Encoding.UTF8);
+                using (XmlTextWriter writer = new XmlTextWriter(_pathdirectory, Encoding.UTF8))
+                {
 
-                //utilizziamo l'indentazione per la struttura
-                writer.Formatting = Formatting.Indented;
+                    //utilizziamo l'indentazione per la struttura
+                    writer.Formatting = Formatting.Indented;
 
-                // scriviamo la dichiarazione del documento
-                writer.WriteStartDocument();
-                writer.WriteStartElement(_root);
-                writer.WriteElementString(_node, _content);
+                    // scriviamo la dichiarazione del documento
+                    writer.WriteStartDocument();
+                    writer.WriteStartElement(_root);
+                    writer.WriteElementString(_node, _content);
                 
-                //Chiudiamo il documento
-                writer.WriteEndElement();
-                writer.WriteEndDocument();
-                writer.Close();
+                    //Chiudiamo il documento
+                    writer.WriteEndElement();
+                    writer.WriteEndDocument();
+                    writer.Close();
+                }
                 DUE_Log.savelog("End createXML");
             }
             catch (System.Exception ex)
@@ -263,27 +267,29 @@ namespace CalteRel
             try
             {
                 DUE_Log.savelog("Start createXML");
-                XmlTextWriter writer = new XmlTextWriter(_pathfile + _nameFile, Encoding.UTF8);
-
-                //utilizziamo l'indentazione per la struttura
-                writer.Formatting = Formatting.Indented;
-
-                // scriviamo la dichiarazione del documento
-                writer.WriteStartDocument();
-                writer.WriteStartElement(_root);
-                
-                foreach (KeyValuePair<string, string> pair in _dictionary)
+                using (XmlTextWriter writer = new XmlTextWriter(_pathfile + _nameFile, Encoding.UTF8))
                 {
-                    writer.WriteStartElement("File");
-                    writer.WriteAttributeString("Name", pair.Key);
-                    writer.WriteElementString("Path",pair.Value);
-                    writer.WriteEndElement();
+
+                    //utilizziamo l'indentazione per la struttura
+                    writer.Formatting = Formatting.Indented;
+
+                    // scriviamo la dichiarazione del documento
+                    writer.WriteStartDocument();
+                    writer.WriteStartElement(_root);
+                
+                    foreach (KeyValuePair<string, string> pair in _dictionary)
+                    {
+                        writer.WriteStartElement("File");
+                        writer.WriteAttributeString("Name", pair.Key);
+                        writer.WriteElementString("Path",pair.Value);
+                        writer.WriteEndElement();
                 }
 
                 //Chiudiamo il documento
                 writer.WriteEndElement();
                 writer.WriteEndDocument();
                 writer.Close();
+                }
                 DUE_Log.savelog("End createXML");
             }
             catch (System.Exception ex)
