@@ -21,8 +21,18 @@ namespace CalteRel
 
             bkgWorker.DoWork += new DoWorkEventHandler(ExecuteRestoreWork);
             bkgWorker.ProgressChanged += new ProgressChangedEventHandler(updateGuiRestoreWait);
+            bkgWorker.RunWorkerCompleted += new RunWorkerCompletedEventHandler(restoreWorkCompleted);
 
             bkgWorker.RunWorkerAsync(new DoWorkArguments() { destinationPath = pathZip });
+        }
+
+        private void restoreWorkCompleted(object sender, RunWorkerCompletedEventArgs e)
+        {
+            if (e.Error != null)
+            {
+                MessageBox.Show(e.Error.Message);
+                this.waitRestoreForm.Close();
+            }
         }
 
         private void ExecuteRestoreWork(object sender, DoWorkEventArgs e)

@@ -22,6 +22,7 @@ namespace CalteRel
 
             bkgWorker.DoWork += new DoWorkEventHandler(ExecuteSendWork);
             bkgWorker.ProgressChanged += new ProgressChangedEventHandler(updateGuiSendWait);
+            bkgWorker.RunWorkerCompleted += new RunWorkerCompletedEventHandler(sendWorkCompleted);
 
             bkgWorker.RunWorkerAsync(new DoWorkArguments() { softwareType = _typeSW, customerName = customerName, destinationPath = destinationPath, mailAttachFile = attachedFile, isSend=true });
 
@@ -43,6 +44,15 @@ namespace CalteRel
             bkgWorker.ReportProgress(0, "completeSend");
 
             bkgWorker.ReportProgress(0, "closeForm");
+        }
+
+        private void sendWorkCompleted(object sender, RunWorkerCompletedEventArgs e)
+        {
+            if (e.Error != null)
+            {
+                MessageBox.Show(e.Error.Message);
+                this.waitSendForm.Close();
+            }
         }
 
         private void updateGuiSendWait(object sender, ProgressChangedEventArgs e)
