@@ -55,7 +55,7 @@ namespace CalteRel
         {
             InitializeComponent();
             BackUpBgW backupInstance = new BackUpBgW();
-            backupInstance.executeBackUpBgW(softwareType, typeWorkStation, customerName, "", pathToSave, this,send);
+            backupInstance.executeBackUpBgW(softwareType, typeWorkStation, customerName, p, pathToSave, this,send);
         }
 
         public void RegistryStarted()
