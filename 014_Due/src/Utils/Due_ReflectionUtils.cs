@@ -297,6 +297,7 @@ namespace Due.Utils
         public static string GetDescription(Enum value)
         {
             FieldInfo fi = GetEnumField(value);
+            if (fi == null) return value.ToString();
             return GetDescription(fi);
         }
 

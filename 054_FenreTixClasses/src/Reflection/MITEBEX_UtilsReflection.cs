@@ -203,7 +203,7 @@ namespace FenreTix.Classes.Reflection
         Type[] asTypes = appoAss.GetTypes();
         foreach (Type appoType in asTypes)
         {
-          if (appoType.IsTypeDerivedFromType(baseClassType)) return appoType;
+          if (!appoType.IsAbstract && appoType.IsTypeDerivedFromType(baseClassType)) return appoType;
         }
         return null;
       }
@@ -228,7 +228,7 @@ namespace FenreTix.Classes.Reflection
     /// <exception cref="MITEBEX_ArgumentNullException">Thrown if at least one of the given type references is null</exception>
     public static List<KeyValuePair<ConstructorInfo, ConstructorInfo>> FindIdenticalConstructors(Type t1, Type t2)
     {
-      return FindIdenticalConstructors(t1, t2, BindingFlags.Default);
+      return FindIdenticalConstructors(t1, t2, BindingFlags.Public | BindingFlags.Instance);
     }
 
     /// <summary>
@@ -305,6 +305,7 @@ namespace FenreTix.Classes.Reflection
     public static String GetDescription(this Enum value)
     {
       FieldInfo fi = value.GetEnumField();
+      if (fi == null) return value.ToString();
       return fi.GetDescription();
     }
 
@@ -447,7 +448,7 @@ namespace FenreTix.Classes.Reflection
       {
         String realName = names[counterNames];
         String descriptionName = ((Enum)Enum.Parse(tt, names[counterNames])).GetDescription();
-        sl.Add(descriptionName, realName);
+        if (!sl.ContainsKey(descriptionName)) sl.Add(descriptionName, realName);
       }
       return sl;
     }
