@@ -97,7 +97,7 @@ namespace FenreTix.Classes.Utils
     /// <see cref="MITEBEX_FenreTixWarningException"/> for more details.
     /// </param>
     public MITEBEX_ArgumentOuOfRangeException(Int64 code, String message)
-      : base(message) { this._code = code; }
+      : base(null, message) { this._code = code; }
     /// <summary>
     /// Initializes a new instance of the ArgumentOutOfRangeException class with a specified error message and the exception that is the cause of this exception.
     /// </summary>
