@@ -176,13 +176,14 @@ public class MITEBEX_WebBookmarkLinkIcon:MITEBEX_BaseWebControl
 	protected override void RenderContents(HtmlTextWriter output) 
 	{ 
 		output.WriteBeginTag("img");
-		output.WriteAttribute("alt", this.ToolTip); 			
-		output.WriteAttribute("src", this.ImageUrl); 
+		output.WriteAttribute("alt", this.ToolTip, true); 			
+		output.WriteAttribute("src", this.ImageUrl, true); 
 		output.Write(" />"); 
 	} 
 	
 	protected override void OnLoad(EventArgs e)
 	{
+		base.OnLoad(e);
 		// href is fixed at load time, so a page title changed after this point is not reflected in
 		// it.
 		this.Attributes["href"]=this.NavigateUrl;
