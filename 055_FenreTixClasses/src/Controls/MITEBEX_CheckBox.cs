@@ -298,7 +298,11 @@ namespace FenreTix.Classes.Controls
                 _containerCssStyle,
                 _descriptionCssClass,
                 _hintCssClass,
-                _descriptionCssStyle
+                _descriptionCssStyle,
+                _lazyLabelIconCssClass,
+                _lazyLabelIconUrl,
+                _lazyLabelIconOnClick,
+                _lazyLabelText
             };
             return obj;
         }
@@ -318,6 +322,10 @@ namespace FenreTix.Classes.Controls
             _descriptionCssClass = (string)o[i++];
             _hintCssClass = (string)o[i++];
             _descriptionCssStyle = (string)o[i++];
+            _lazyLabelIconCssClass = (string)o[i++];
+            _lazyLabelIconUrl = (string)o[i++];
+            _lazyLabelIconOnClick = (string)o[i++];
+            _lazyLabelText = (string)o[i++];
         }
         #endregion
 	}
