@@ -172,7 +172,7 @@ namespace FenreTix.Classes.Controls
 				var sb = new string[culturesList.Items.Count];
 				for (int i = 0; i < culturesList.Items.Count; i++)
 				{
-					sb[i] = culturesList.Items[i].Text;
+					sb[i] = culturesList.Items[i].Value;
 				}
 				return sb;
 			}
@@ -184,7 +184,7 @@ namespace FenreTix.Classes.Controls
 				foreach (var cultureName in value)
 				{
 					var ci = new CultureInfo(cultureName);
-					var name = ((CultureInfo)MITEBEX_Utils.GetFirstNotNullReference(ci.Parent, ci)).NativeName;
+					var name = ((CultureInfo)MITEBEX_Utils.GetFirstNotNullReference(ci.IsNeutralCulture ? ci : ci.Parent, ci)).NativeName;
 					var value1 = cultureName;
 					var item = new ListItem(name, value1);
 					culturesList.Items.Add(item);
@@ -202,7 +202,7 @@ namespace FenreTix.Classes.Controls
 		{
 			get
 			{
-				return SelectedCultureName != null ? new CultureInfo(SelectedCultureName) : null;
+				return !string.IsNullOrEmpty(SelectedCultureName) ? new CultureInfo(SelectedCultureName) : null;
 			}
 		}
 
