@@ -554,7 +554,8 @@ namespace FenreTix.Classes.Controls
             return new[]
                        {
                            parentBag, _friendlyName, _hint,
-                           _containerCssClass, _containerCssStyle, _descriptionCssClass, _hintCssClass,_descriptionCssStyle
+                           _containerCssClass, _containerCssStyle, _descriptionCssClass, _hintCssClass,_descriptionCssStyle,
+                           _lazyLabelText, _lazyLabelIconCssClass, _lazyLabelIconUrl, _lazyLabelIconOnClick
                        };
         }
 
@@ -569,7 +570,11 @@ namespace FenreTix.Classes.Controls
             _containerCssStyle = (string)stateBag[i++];
             _descriptionCssClass = (string)stateBag[i++];
             _hintCssClass = (string)stateBag[i++];
-            _descriptionCssStyle =(string) stateBag[i];
+            _descriptionCssStyle =(string) stateBag[i++];
+            _lazyLabelText = (string)stateBag[i++];
+            _lazyLabelIconCssClass = (string)stateBag[i++];
+            _lazyLabelIconUrl = (string)stateBag[i++];
+            _lazyLabelIconOnClick = (string)stateBag[i];
         }
         #endregion
     }
