@@ -73,7 +73,7 @@ namespace FenreTix.Classes.Controls
                 output.AddAttribute(HtmlTextWriterAttribute.Class, ContainerCssClass);
             }
 
-            output.AddAttribute(HtmlTextWriterAttribute.Id, "njcfbc");
+            output.AddAttribute(HtmlTextWriterAttribute.Id, ClientID + "_njcfbc");
             output.RenderBeginTag(HtmlTextWriterTag.Div);
 
             //Render only when a movie is set

@@ -92,7 +92,7 @@ namespace FenreTix.Classes.Controls
                 output.AddAttribute(HtmlTextWriterAttribute.Class, ContainerCssClass);
             }
 
-            output.AddAttribute(HtmlTextWriterAttribute.Id, "njcfbc");
+            output.AddAttribute(HtmlTextWriterAttribute.Id, ClientID + "_njcfbc");
             output.RenderBeginTag(HtmlTextWriterTag.Div);
 
             //Render only when an image is set

@@ -65,7 +65,7 @@ namespace FenreTix.Classes.Controls.Rating
             //Div container
             if (!string.IsNullOrEmpty(ContainerCssClass))
                 output.AddAttribute(HtmlTextWriterAttribute.Class, ContainerCssClass);
-            output.AddAttribute(HtmlTextWriterAttribute.Id, "njcrdc");
+            output.AddAttribute(HtmlTextWriterAttribute.Id, ClientID + "_njcrdc");
             output.RenderBeginTag(HtmlTextWriterTag.Div);
             //Table
             RenderDistributionValuesTable(output, RatingsDistribution);
