@@ -171,6 +171,20 @@ namespace FenreTix.Classes.Controls
         {
             EnsureChildControls();
         }
+
+        protected override void OnPreRender(EventArgs e)
+        {
+            // files added after the editors were created, e.g. in an event handler, get their editor too
+            foreach (string fN in _fileNames)
+            {
+                if (FindControl(GetEditorID(fN)) == null)
+                {
+                    AddNewEditor(fN);
+                }
+            }
+
+            base.OnPreRender(e);
+        }
         #endregion
 
         #region Public Methods
