@@ -469,6 +469,10 @@ namespace FenreTix.Classes.Controls
                                 false);
                         }
 
+                        output.AddAttribute(
+                            HtmlTextWriterAttribute.Width,
+                            ButtonsWidth.ToString(),
+                            false);
                         output.RenderBeginTag(HtmlTextWriterTag.Td);
                         output.Write(IncreaseLink);
                         output.RenderEndTag();
