@@ -90,7 +90,7 @@ namespace FenreTix.Classes.Controls
             try
             {
                 string vscriptFunction = "function load_" + this.ClientID + "() {try{if (GBrowserIsCompatible()) {var map = new GMap2(document.getElementById('" + this.ClientID + "'));map.setCenter(new GLatLng(37.4419, -122.1419), 13);}}catch(ecc0){window.status=ecc0.message;}}\r\nload_" + this.ClientID + "();";
-                string SCRIPT_KEY = this.GetType().Name + "_StartupScript";
+                string SCRIPT_KEY = this.GetType().Name + "_StartupScript_" + this.ClientID;
                 if (!this.Page.ClientScript.IsStartupScriptRegistered(this.GetType(), SCRIPT_KEY))
                 {
                     this.Page.ClientScript.RegisterStartupScript(this.GetType(), SCRIPT_KEY, vscriptFunction, true);
