@@ -488,6 +488,7 @@ namespace FenreTix.Classes.Controls {
 		#region Construction
 		public MITEBEX_Label()
 			: base() {
+			DefaultActivationText = "CLICK";
 		}
 		#endregion
 
@@ -547,7 +548,7 @@ namespace FenreTix.Classes.Controls {
 			#region Description Rendering
 			if(MITEBEX_Utils.HasReadableContent(_description)) {
 				output.AddAttribute(HtmlTextWriterAttribute.Id, this.ClientID + "_Desc");
-				output.AddAttribute(HtmlTextWriterAttribute.Alt, _descriptionHint, true);
+				output.AddAttribute(HtmlTextWriterAttribute.Title, _descriptionHint, true);
 				output.AddAttribute(HtmlTextWriterAttribute.Class, _descriptionCssClass);
 				output.RenderBeginTag(HtmlTextWriterTag.Span);
 				output.Write(_description);
@@ -670,7 +671,7 @@ namespace FenreTix.Classes.Controls {
 		#region ...JavascriptCode
 		private void RenderContentsAsJavaScriptCode(HtmlTextWriter output) {
 			output.AddAttribute(HtmlTextWriterAttribute.Id, this.ClientID + "_JsA");
-			output.AddAttribute(HtmlTextWriterAttribute.Href, "JavaScript:" + MITEBEX_Utils.SafeCastToJSString(this.Text));
+			output.AddAttribute(HtmlTextWriterAttribute.Href, "JavaScript:" + this.Text);
 			output.RenderBeginTag(HtmlTextWriterTag.A);
 			output.Write(ActivationText);
 			output.RenderEndTag();
