@@ -125,7 +125,8 @@ namespace FenreTix.Classes.Controls
             object[] obj = 
             { 
                 base.SaveViewState(), 
-                _textOnEmpty
+                _textOnEmpty,
+                GetDescription()
             };
             return obj;
         }
@@ -139,6 +140,7 @@ namespace FenreTix.Classes.Controls
             base.LoadViewState(o[i++]);
            
             _textOnEmpty = (string) o[i++];
+            SetDescription((string) o[i++]);
         }
     }
 }

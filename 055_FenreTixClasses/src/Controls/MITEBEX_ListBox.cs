@@ -195,6 +195,7 @@ namespace FenreTix.Classes.Controls {
 					_containerCssStyle,
 					_descriptionCssClass,
 					_descriptionCssStyle,
+					GetDescription(),
 					};
 			return state;
 		}
@@ -208,6 +209,7 @@ namespace FenreTix.Classes.Controls {
 			_containerCssStyle = (string)state[i++];
 			_descriptionCssClass = (string)state[i++];
 			_descriptionCssStyle = (string)state[i++];
+			SetDescription((string)state[i++]);
 		}
 		#endregion
 	}
