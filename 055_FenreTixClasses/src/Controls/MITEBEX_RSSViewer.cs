@@ -1,4 +1,5 @@
 using System;
+using System.Web;
 using System.Web.UI;
 using System.Web.UI.WebControls;
 using System.ComponentModel;
@@ -412,7 +413,7 @@ namespace FenreTix.Classes.Controls
                 }
                 catch (Exception ex)
                 {
-                    System.Console.WriteLine(ex.ToString());
+                    _log.Error("Error", ex);
                 }
             }
 
@@ -436,7 +437,7 @@ namespace FenreTix.Classes.Controls
                 }
                 catch (Exception ex)
                 {
-                    System.Console.WriteLine(ex.ToString());
+                    _log.Error("Error", ex);
                 }
             }
 
@@ -458,11 +459,11 @@ namespace FenreTix.Classes.Controls
             {
                 try
                 {
-                    oLit.Text = MITEBEX_Utils.SafeCastToString(oDataView["title"]);
+                    oLit.Text = HttpUtility.HtmlEncode(MITEBEX_Utils.SafeCastToString(oDataView["title"]));
                 }
                 catch (Exception ex)
                 {
-                    System.Console.WriteLine(ex.ToString());
+                    _log.Error("Error", ex);
                 }
             }
 
