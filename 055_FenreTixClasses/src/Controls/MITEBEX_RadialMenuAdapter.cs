@@ -41,6 +41,7 @@ namespace FenreTix.Classes.Controls
             if (Extender.AdapterEnabled)
             {
                 writer.AddAttribute("id", "menu");
+                writer.RenderBeginTag(HtmlTextWriterTag.Div);
             }
             else
             {
@@ -52,6 +53,7 @@ namespace FenreTix.Classes.Controls
         {
             if (Extender.AdapterEnabled)
             {
+                writer.RenderEndTag();
                 return;
             }
             base.RenderEndTag(writer);
