@@ -169,6 +169,7 @@ namespace FenreTix.Classes.Controls
             {
                 base.SaveViewState(),
                 ((IStateManager)SearchButtonStyle).SaveViewState(),
+                ((IStateManager)SearchStringTBStyle).SaveViewState(),
             };
 
             return state;
@@ -189,6 +190,7 @@ namespace FenreTix.Classes.Controls
 
             base.LoadViewState(state[i++]);
             ((IStateManager)SearchButtonStyle).LoadViewState(state[i++]);
+            ((IStateManager)SearchStringTBStyle).LoadViewState(state[i++]);
         }
 
         /// <summary>
