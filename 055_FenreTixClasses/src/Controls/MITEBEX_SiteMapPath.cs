@@ -47,7 +47,9 @@ namespace FenreTix.Classes.Controls
                     {
                         itemTemplate = NodeTemplate;
                     }
-                    itemStyle = NodeStyle;
+                    itemStyle = new Style();
+                    itemStyle.CopyFrom(NodeStyle);
+                    itemStyle.CopyFrom(RootNodeStyle);
                     break;
                 case SiteMapNodeItemType.Parent:
                     itemTemplate = NodeTemplate;
