@@ -434,6 +434,10 @@ namespace FenreTix.Classes.Controls
 				_descriptionCssClass, 
 				_hintCssClass, 
 				_descriptionCssStyle,
+				_lazyLabelText,
+				_lazyLabelIconCssClass,
+				_lazyLabelIconUrl,
+				_lazyLabelIconOnClick,
 			};
 			return o;
 		}
@@ -449,6 +453,10 @@ namespace FenreTix.Classes.Controls
 			_descriptionCssClass = (string)o[o_index++];
 			_hintCssClass = (string)o[o_index++];
 			_descriptionCssStyle = (string)o[o_index++];
+			_lazyLabelText = (string)o[o_index++];
+			_lazyLabelIconCssClass = (string)o[o_index++];
+			_lazyLabelIconUrl = (string)o[o_index++];
+			_lazyLabelIconOnClick = (string)o[o_index++];
 		}
 		#endregion
 	}
