@@ -12,7 +12,7 @@ namespace FenreTix.Classes.Controls
     /// </summary>
     [ParseChildren(false)]
     [PersistChildren(true)]
-    [ToolboxData("<{0}:MITEBEX_ToolBox runat=String.EmptyserverString.Empty> </{0}:MITEBEX_ToolBox>")]
+    [ToolboxData("<{0}:MITEBEX_ToolBox runat=\"server\"> </{0}:MITEBEX_ToolBox>")]
     public class MITEBEX_ToolBox : MITEBEX_BaseBoxedWebControl
     {
         /// <summary>
