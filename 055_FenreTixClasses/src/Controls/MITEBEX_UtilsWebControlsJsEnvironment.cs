@@ -72,7 +72,7 @@ namespace FenreTix.Classes.Controls
 		{
 			// An exception from window.open is caught and its message is shown in window.status,
 			// so the script around it keeps running.
-			return "try{window.open('"+url+"','','"+options+"');}catch(e){window.status=e.message;}";
+			return "try{window.open('"+MITEBEX_Utils.SafeCastToJSString(url)+"','','"+MITEBEX_Utils.SafeCastToJSString(options)+"');}catch(e){window.status=e.message;}";
 		}
 		
 		public static string GetJsCodeForGetWindowAlert(string txt)
