@@ -125,6 +125,8 @@ namespace FenreTix.Classes.Controls
 			set
 			{
 				this._skinName = value;
+				if (System.Web.HttpContext.Current != null)
+					this._imgPath = System.Web.HttpContext.Current.Request.ApplicationPath + this._skinName + "/Images/";
 			}
 		}
 
@@ -281,7 +283,7 @@ namespace FenreTix.Classes.Controls
 				{
 					String theId = this.ID;
 
-					this.Style["margin"] = this.Margin.ToString();
+					this.Style["margin"] = this.Margin.ToString() + "px";
 					this.Style["display"] = this.Closed ? "none" : string.Empty;
 
 					Unit theWidth = this.Width;
