@@ -416,7 +416,7 @@ namespace FenreTix.Classes.Controls
 					}
 				}
 			}
-			return true;
+			return item != null;
 		}
 		#endregion
 
