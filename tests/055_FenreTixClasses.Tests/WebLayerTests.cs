@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Net;
@@ -111,6 +112,91 @@ public class WebLayerTests : IClassFixture<WebSite>
         Assert.Equal("known true", "known " + Soap(browser, "IsAuthenticated", ""));
         Soap(browser, "LogOut", "");
         Assert.Equal("logged out false", "logged out " + Soap(browser, "IsAuthenticated", ""));
+    }
+
+    [Fact]
+    public void WebServiceLoginLastsTheFormsTimeoutOfTheSite()
+    {
+        var browser = _site.NewBrowser();
+        Assert.Equal("login true", "login " + Soap(browser, "Login", "<username>anna</username><password>pw1</password>"));
+
+        Assert.True(int.Parse(Soap(browser, "TicketMinutesLeft", "")) >= 20);   // forms timeout: 30 minutes
+    }
+
+    [Fact]
+    public void WebServiceForgetsTheUserOfASessionWhoseTicketIsGone()
+    {
+        var cookies = new CookieContainer();
+        var browser = new HttpClient(new HttpClientHandler { CookieContainer = cookies }) { BaseAddress = _site.BaseUrl };
+        Assert.Equal("login true", "login " + Soap(browser, "Login", "<username>anna</username><password>pw1</password>"));
+        Assert.Equal("known true", "known " + Soap(browser, "IsAuthenticated", ""));
+
+        // the same session, without the forms ticket
+        var sessionOnly = new CookieContainer();
+        foreach (Cookie c in cookies.GetCookies(_site.BaseUrl))
+            if (c.Name == "ASP.NET_SessionId") sessionOnly.Add(c);
+        Assert.Equal(1, sessionOnly.Count);
+        var sameSession = new HttpClient(new HttpClientHandler { CookieContainer = sessionOnly }) { BaseAddress = _site.BaseUrl };
+        Assert.Equal("no ticket false", "no ticket " + Soap(sameSession, "IsAuthenticated", ""));
+    }
+
+    [Fact]
+    public void RatingShowsItsPercentagesAgainAfterAPostBack()
+    {
+        var browser = _site.NewBrowser();
+        HttpResponseMessage response;
+        string first = Get(browser, "Rating.aspx", out response);
+        Assert.Equal(2, Regex.Matches(first, ">50%<").Count);   // the first and the last of five stars
+
+        var fields = Regex.Matches(first, "<input type=\"hidden\" name=\"([^\"]*)\" id=\"[^\"]*\" value=\"([^\"]*)\"").Cast<Match>()
+            .Select(m => new KeyValuePair<string, string>(m.Groups[1].Value, WebUtility.HtmlDecode(m.Groups[2].Value))).ToList();
+        fields.Add(new KeyValuePair<string, string>("Post", "Post"));
+        response = browser.PostAsync("Rating.aspx", new FormUrlEncodedContent(fields)).Result;
+        string html = response.Content.ReadAsStringAsync().Result;
+
+        Assert.Equal(HttpStatusCode.OK, response.StatusCode);
+        Assert.Equal(2, Regex.Matches(html, ">50%<").Count);
+    }
+
+    // Posts Postback.aspx back with the hidden fields of its last answer, as a click on the button.
+    private static string PostBack(HttpClient browser, string html, string button)
+    {
+        var fields = Regex.Matches(html, "<input type=\"hidden\" name=\"([^\"]*)\" id=\"[^\"]*\" value=\"([^\"]*)\"").Cast<Match>()
+            .Select(m => new System.Collections.Generic.KeyValuePair<string, string>(m.Groups[1].Value, WebUtility.HtmlDecode(m.Groups[2].Value)))
+            .Concat(new[] { new System.Collections.Generic.KeyValuePair<string, string>(button, button) });
+        var response = browser.PostAsync("Postback.aspx", new FormUrlEncodedContent(fields)).Result;
+        string answer = response.Content.ReadAsStringAsync().Result;
+        Assert.True(response.StatusCode == HttpStatusCode.OK, answer);
+        return answer;
+    }
+
+    [Fact]
+    public void DescriptionsSetOnTheFirstRequestStayAfterAPostBack()
+    {
+        var browser = _site.NewBrowser();
+        HttpResponseMessage response;
+        string html = PostBack(browser, Get(browser, "Postback.aspx", out response), "Post");
+
+        Assert.Contains("Waiter name", html);
+        Assert.Contains("Smoking area", html);
+        Assert.Contains("Dining room", html);
+        Assert.Contains("Free tables", html);
+        Assert.Contains("Open orders", html);
+    }
+
+    [Fact]
+    public void FolderEditorShowsAFileAddedInAClickHandlerBesideTheOneItHas()
+    {
+        File.WriteAllText(Path.Combine(_site.Root, "App_Data", "menu.txt"), "Margherita 7.50");
+        File.WriteAllText(Path.Combine(_site.Root, "App_Data", "drinks.txt"), "Chinotto 2.50");
+        var browser = _site.NewBrowser();
+        HttpResponseMessage response;
+        string html = PostBack(browser, Get(browser, "Postback.aspx", out response), "AddMenu");
+        Assert.Contains("Margherita 7.50", html);
+
+        html = PostBack(browser, html, "AddDrinks");
+        Assert.Contains("Margherita 7.50", html);
+        Assert.Contains("Chinotto 2.50", html);
     }
 }
 

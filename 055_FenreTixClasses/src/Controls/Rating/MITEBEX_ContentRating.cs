@@ -146,10 +146,14 @@ namespace FenreTix.Classes.Controls.Rating
                     noCookie = new HttpCookie("Rate");
                     // set the time when this cookie will expire
                     noCookie.Expires = DateTime.Now.AddMonths(6);
-                    noCookie.Values.Add(cookieKey,cookieVal);
+                    HttpCookie oldCookie = Context.Request.Cookies["Rate"];
+                    if (oldCookie != null)
+                        noCookie.Values.Add(oldCookie.Values);
+                    noCookie.Values[cookieKey] = cookieVal;
 
                     // Insert the cookie into the Response.Cookies
-                    Context.Response.Cookies.Add(noCookie);
+                    if (Context.Request.Browser.Cookies)
+                        Context.Response.Cookies.Add(noCookie);
 
                     OnRated(myEventArgs);
                     rtn = true; // Let the page know we have handled the event.
@@ -559,6 +563,7 @@ namespace FenreTix.Classes.Controls.Rating
                 if (ViewState["RateItems"] != null)
                 {
                     int[] viewRateItems = (int[])ViewState["RateItems"];
+                    _dataSource = viewRateItems;
                     CreateControlHierarchy(viewRateItems);
                 }
                 else
@@ -606,17 +611,17 @@ namespace FenreTix.Classes.Controls.Rating
                 {
                     output.Write(DesignModeBodyContent);
                 }
-                else
+                else if (InnerTable != null)
                     InnerTable.RenderControl(output);
             }
             catch (Exception ex)
             {
                 _log.Error("Error", ex);
-                //Want to see the error in production to help debugging if it happens
+                //Error details are shown only in the designer; production relies on the log
                 if (DesignMode)
                     output.Write(ex.ToString());
                 else
-                    output.Write("<code style=\"visibility:hidden\">" + ex.ToString() + "</code>");
+                    output.Write("<code style=\"visibility:hidden\">Error</code>");
             }
         }
     }
