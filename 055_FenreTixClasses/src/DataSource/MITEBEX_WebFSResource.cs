@@ -73,11 +73,10 @@ namespace FenreTix.Classes.DataSource {
                 vuriPathStr, 
                 _uriPathTagName);
 
-            // A non-blank string must be an absolute URI, because UriKind.Absolute makes the Uri
-            // constructor throw UriFormatException on a relative or malformed one, such as
-            // "images/a.png".
+            // A non-blank string may be an absolute or a relative URI, such as "images/a.png";
+            // UriKind.RelativeOrAbsolute accepts both forms.
             if (FenreTix.Classes.Utils.MITEBEX_Utils.HasReadableContent(vuriPathStr))
-                _uriPath = new Uri(vuriPathStr, UriKind.Absolute);
+                _uriPath = new Uri(vuriPathStr, UriKind.RelativeOrAbsolute);
             else
                 _uriPath = null;
         }
