@@ -38,7 +38,8 @@ namespace FenreTix.Classes.RSS
 				throw new MITEBEX_ArgumentNullException(207,
 				                                    "key", "The given key is null !");
 			}
-			if (!key.Value.StartsWith("http://", StringComparison.InvariantCultureIgnoreCase))
+			if (!key.Value.StartsWith("http://", StringComparison.InvariantCultureIgnoreCase)
+			    && !key.Value.StartsWith("https://", StringComparison.InvariantCultureIgnoreCase))
 			{
 				throw new MITEBEX_ArgumentException(208,
 				                                "The given key is not a valid URL !",
