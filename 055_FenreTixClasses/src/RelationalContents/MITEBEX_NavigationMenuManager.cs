@@ -146,7 +146,7 @@ namespace FenreTix.Classes.RelationalContents
 
             XmlNode nodeNewParent = GetSiteMapNode(dataPathOfNewParentNode);
 
-            if (nodeParent != null)
+            if (nodeParent != null && nodeNewParent != null)
             {
                 nodeNewParent.PrependChild(nodeToMove);
             }
@@ -192,6 +192,10 @@ namespace FenreTix.Classes.RelationalContents
         {
             XmlNode parentNode = GetMenuNodeByAttributeValue(parentNodeAttributeName, parentNodeAttributeValue); 
 
+            if (parentNode == null)
+                throw new MITEBEX_InvalidOperationException(257,
+                    string.Format("Cannot find a parent node with @{0}='{1}'", parentNodeAttributeName, parentNodeAttributeValue));
+
             // Import itemNode into _menuDom
             XmlNode itemNode = _menuDom.ImportNode(menuItemNode, true);
 
@@ -201,6 +205,10 @@ namespace FenreTix.Classes.RelationalContents
         public void AddMenuItemOnTopToParentByAttributeValue(XmlNode menuItemNode, string parentNodeAttributeName, string parentNodeAttributeValue)
         {
             XmlNode parentNode = GetMenuNodeByAttributeValue(parentNodeAttributeName, parentNodeAttributeValue);
+
+            if (parentNode == null)
+                throw new MITEBEX_InvalidOperationException(257,
+                    string.Format("Cannot find a parent node with @{0}='{1}'", parentNodeAttributeName, parentNodeAttributeValue));
 
             // Import itemNode into _menuDom
             XmlNode itemNode = _menuDom.ImportNode(menuItemNode, true);
@@ -257,6 +265,9 @@ namespace FenreTix.Classes.RelationalContents
         public void RemoveMenuItem(MenuItem itemToremove, bool preserveChildNodes)
         {
             XmlNode node = GetSiteMapNode(itemToremove.DataPath);
+
+            if (node == null)
+                return;
 
             RemoveMenuItem(node, preserveChildNodes);
         }
