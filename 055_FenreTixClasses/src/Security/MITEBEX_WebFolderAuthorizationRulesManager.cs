@@ -180,6 +180,7 @@ namespace FenreTix.Classes.Security
                 List<AuthorizationRule> reply = new List<AuthorizationRule>();
                 foreach (XmlNode rulesNode in authorizationNode.ChildNodes)
                 {
+                    if (rulesNode.NodeType != XmlNodeType.Element || (rulesNode.Name != "allow" && rulesNode.Name != "deny")) continue;
                     AuthorizationRule tempRule;
                     tempRule = new AuthorizationRule((rulesNode.Name == "allow") ? AuthorizationRuleAction.Allow : AuthorizationRuleAction.Deny);
 
@@ -353,7 +354,7 @@ namespace FenreTix.Classes.Security
                 AuthorizationRuleAction action = (authorizationAction == MITEBEX_AuthorizationAction.Allow) ? AuthorizationRuleAction.Allow : AuthorizationRuleAction.Deny;
                 AuthorizationRule userAction = new AuthorizationRule(action);
                 userAction.Users.Add(username);
-                tempList.Add(userAction);
+                tempList.Insert(0, userAction);
             }
 
             this.SetAuthorizationRules(tempList.ToArray());
@@ -441,7 +442,7 @@ namespace FenreTix.Classes.Security
                 int indexof = r.Users.IndexOf(username);
                 if (indexof >= 0)
                 {
-                    if (r.Users.Count > 1)
+                    if (r.Users.Count > 1 || r.Roles.Count > 0)
                     {
                         r.Users.Remove(username);
                         reply.Add(r);
@@ -518,7 +519,7 @@ namespace FenreTix.Classes.Security
                 AuthorizationRuleAction action = (authorizationAction == MITEBEX_AuthorizationAction.Allow) ? AuthorizationRuleAction.Allow : AuthorizationRuleAction.Deny;
                 AuthorizationRule userAction = new AuthorizationRule(action);
                 userAction.Roles.Add(role);
-                tempList.Add(userAction);
+                tempList.Insert(0, userAction);
             }
 
             this.SetAuthorizationRules(tempList.ToArray());
@@ -608,7 +609,7 @@ namespace FenreTix.Classes.Security
                 int indexof = r.Roles.IndexOf(role);
                 if (indexof >= 0)
                 {
-                    if (r.Roles.Count > 1)
+                    if (r.Roles.Count > 1 || r.Users.Count > 0)
                     {
                         r.Roles.Remove(role);
                         reply.Add(r);
