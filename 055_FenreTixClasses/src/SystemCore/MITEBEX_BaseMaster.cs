@@ -66,10 +66,9 @@ namespace FenreTix.Classes.SystemCore
 		{
 			if (ecc0 != null) {
 				// log4net receives the exception only while a core is attached; the string
-				// overload below always runs, with the full ToString text including the stack
-				// trace.
+				// overload below always runs, with a fixed message.
 				if (this.SystemCore != null) _log.Error("LogError", ecc0);
-				LogError(ecc0.ToString());
+				LogError("Unexpected error");
 			}
 			else {
 				// A null exception still produces output, with a fixed message.
@@ -86,7 +85,7 @@ namespace FenreTix.Classes.SystemCore
 				// Clearing discards the output buffered so far before the message is written as an
 				// HTML comment.
 				Response.Clear();
-				Response.Write("<!--" + message + "-->");
+				Response.Write("<!--" + HttpUtility.HtmlEncode(message) + "-->");
 			}
 		}
 

@@ -330,7 +330,7 @@ namespace FenreTix.Classes.SystemCore
                     }
                 }
 
-                LogError(ex.ToString());
+                LogError("Unexpected error");
             }
             else
             {
