@@ -310,7 +310,7 @@ namespace FenreTix.Classes.SystemCore
 
         protected void SafeRedirect(Uri u)
         {
-            SafeRedirect(u.AbsolutePath);
+            SafeRedirect(u.AbsoluteUri);
         }
 
         protected void SafeRedirect(string url)

@@ -359,7 +359,13 @@ namespace FenreTix.Classes.SystemCore
         {
             get
             {
-                return this.SupportedCultures.GetCultureFallBack(CultureInfo.CurrentCulture.Name);
+                MITEBEX_ICultureNamesList cultures = this.SupportedCultures;
+                if (cultures == null)
+                {
+                    return CultureInfo.CurrentCulture.Name;
+                }
+
+                return cultures.GetCultureFallBack(CultureInfo.CurrentCulture.Name);
             }
         }
 
@@ -751,7 +757,7 @@ namespace FenreTix.Classes.SystemCore
         /// <param name="u">The url.</param>
         protected void SafeRedirect(Uri u)
         {
-            this.SafeRedirect(u.AbsolutePath);
+            this.SafeRedirect(u.AbsoluteUri);
         }
 
         /// <summary>
