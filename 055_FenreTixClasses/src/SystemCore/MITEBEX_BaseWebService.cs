@@ -75,6 +75,10 @@ namespace FenreTix.Classes.SystemCore
                         Session["Identity"] = MITEBEX_IdentityProfileFactory.GetNewInstance(Context.User, (MITEBEX_IService)SystemCore, false);
                     }
                 }
+                else
+                {
+                    Session["Identity"] = null;
+                }
 
                 return (MITEBEX_IIdentityProfile)Session["Identity"];
             }
@@ -270,7 +274,8 @@ namespace FenreTix.Classes.SystemCore
                 string cookiestr;
                 System.Web.HttpCookie ck;
 
-                tkt = new System.Web.Security.FormsAuthenticationTicket(1, username, DateTime.Now, DateTime.Now.AddSeconds(30), false, "");
+                System.Web.Security.FormsAuthentication.Initialize();
+                tkt = new System.Web.Security.FormsAuthenticationTicket(1, username, DateTime.Now, DateTime.Now.Add(System.Web.Security.FormsAuthentication.Timeout), false, "");
                 cookiestr = System.Web.Security.FormsAuthentication.Encrypt(tkt);
                 ck = new HttpCookie(System.Web.Security.FormsAuthentication.FormsCookieName, cookiestr);
                 Context.Response.Cookies.Add(ck);

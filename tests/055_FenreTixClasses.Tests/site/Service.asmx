@@ -11,4 +11,12 @@ public class ExampleService : MITEBEX_BaseWebService
     {
         return SystemCore != null;
     }
+
+    // Whole minutes left on the caller's forms ticket (0 without one).
+    [WebMethod(EnableSession = true)]
+    public int TicketMinutesLeft()
+    {
+        var id = Context.User == null ? null : Context.User.Identity as System.Web.Security.FormsIdentity;
+        return id == null ? 0 : (int)(id.Ticket.Expiration - System.DateTime.Now).TotalMinutes;
+    }
 }
