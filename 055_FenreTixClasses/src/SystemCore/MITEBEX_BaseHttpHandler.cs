@@ -202,7 +202,7 @@ namespace FenreTix.Classes.SystemCore
             {
                 if (_lazyApplicationLocationDescriptor == null)
                 {
-                    _lazyApplicationLocationDescriptor = this.SystemCore.FindService<MITEBEX_ApplicationLocationDescriptor>();
+                    _lazyApplicationLocationDescriptor = this.FindService<MITEBEX_ApplicationLocationDescriptor>();
                 }
                 return _lazyApplicationLocationDescriptor;
             }

@@ -124,7 +124,7 @@ namespace FenreTix.Classes.Web
             get 
             {
                 if (_lazyApplicationLocationDescriptor == null)
-                    _lazyApplicationLocationDescriptor = SystemCore.FindService<MITEBEX_ApplicationLocationDescriptor>();
+                    _lazyApplicationLocationDescriptor = FindService<MITEBEX_ApplicationLocationDescriptor>();
 
                 return _lazyApplicationLocationDescriptor;
             }
