@@ -77,20 +77,21 @@ namespace Prestashop.Net.Api.Dal
             catch (WebException ex)
             {
 
-                HttpWebResponse response = ((HttpWebResponse)ex.Response);
+                using (HttpWebResponse response = ((HttpWebResponse)ex.Response))
+                {
+                    if (response == null)
+                    {
+                        throw new ServiceException(string.Format("Generic exception. Status [{0}]", ex.Status), ex);
+                    }
 
-                if (response == null)
-                {
-                    throw new ServiceException(string.Format("Generic exception. Status [{0}]", ex.Status), ex);
-                }
-
-                if (response.StatusCode == HttpStatusCode.NotFound)
-                {
-                    throw new ResourceNotFoundServiceException("Resource has not been found.");
-                }
-                else
-                {
-                    throw new ServiceException(string.Format("Generic exception. Status [{0}, {1}]", response.StatusCode, response.StatusDescription), ex);
+                    if (response.StatusCode == HttpStatusCode.NotFound)
+                    {
+                        throw new ResourceNotFoundServiceException("Resource has not been found.");
+                    }
+                    else
+                    {
+                        throw new ServiceException(string.Format("Generic exception. Status [{0}, {1}]", response.StatusCode, response.StatusDescription), ex);
+                    }
                 }
             }
         }
