@@ -27,7 +27,7 @@ namespace Prestashop.Net.Api.Dal
                 new GetRequest("addresses", new System.Tuple<string, object>("filter[id]", addressId), new System.Tuple<string, object>("display", "full" )), host, apiKey);
             // The lookup asks for a full list filtered on the id. Anything but exactly one match,
             // whether none or several, yields null.
-            if (response.Addresses.Count != 1)
+            if (response == null || response.Addresses == null || response.Addresses.Count != 1)
             {
                 return null;
             }

@@ -26,7 +26,7 @@ namespace Prestashop.Net.Api.Dal
         {
             Response response = PerformGetRequest(
                 new GetRequest("carriers", new System.Tuple<string, object>("filter[id]", carrierId), new System.Tuple<string, object>("display", "full")), host, apiKey);
-            if (response.Carriers.Count != 1)
+            if (response == null || response.Carriers == null || response.Carriers.Count != 1)
             {
                 return null;
             }

@@ -25,7 +25,7 @@ namespace Prestashop.Net.Api.Dal
         {
             Response response = PerformGetRequest(
                 new GetRequest("currencies", new System.Tuple<string, object>("filter[id]", currencyId), new System.Tuple<string, object>("display", "full")), host, apiKey);
-            if (response.Currencies.Count != 1)
+            if (response == null || response.Currencies == null || response.Currencies.Count != 1)
             {
                 return null;
             }

@@ -26,7 +26,7 @@ namespace Prestashop.Net.Api.Dal
         {
             Response response = PerformGetRequest(
                 new GetRequest("customers", new System.Tuple<string, object>("filter[id]", customerId), new System.Tuple<string, object>("display", "full")), host, apiKey);
-            if (response.Customers.Count != 1)
+            if (response == null || response.Customers == null || response.Customers.Count != 1)
             {
                 return null;
             }

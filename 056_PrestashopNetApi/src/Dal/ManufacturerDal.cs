@@ -38,7 +38,7 @@ namespace Prestashop.Net.Api.Dal
                 new GetRequest("manufacturers",  new System.Tuple<string, object>("display", "full"), new System.Tuple<string, object>("filter[id]", manufacturerId)), host, apiKey);
             // Zero and several matches both give null, so a caller cannot tell a missing id from a
             // duplicate one.
-            if (response.Manufacturers.Count != 1)
+            if (response == null || response.Manufacturers == null || response.Manufacturers.Count != 1)
             {
                 return null;
             }

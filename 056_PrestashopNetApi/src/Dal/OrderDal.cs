@@ -46,7 +46,7 @@ namespace Prestashop.Net.Api.Dal
         {
             Response response = PerformGetRequest(
                 new GetRequest("order_details", new System.Tuple<string, object>("filter[id]", orderRowId), new Tuple<string, object>("display", "full" )), host, apiKey);
-            if (response.OrderRows.Count != 1)
+            if (response == null || response.OrderRows == null || response.OrderRows.Count != 1)
             {
                 return null;
             }

@@ -38,7 +38,7 @@ namespace Prestashop.Net.Api.Dal
         {
             Response response = PerformGetRequest(
                 new GetRequest("suppliers",  new System.Tuple<string, object>("display", "full"), new System.Tuple<string, object>("filter[id]", supplierId)), host, apiKey);
-            if (response.Suppliers.Count != 1)
+            if (response == null || response.Suppliers == null || response.Suppliers.Count != 1)
             {
                 return null;
             }
