@@ -25,6 +25,17 @@ namespace Prestashop.Net.Api.Dal
 
         private static readonly log4net.ILog logger = log4net.LogManager.GetLogger(typeof(CombinationDal).Name);
 
+        private static XmlSerializer idCombinationSerializer;
+
+        private static XmlSerializer GetIdCombinationSerializer()
+        {
+            if (idCombinationSerializer == null)
+            {
+                idCombinationSerializer = new XmlSerializer(typeof(RicercaIdCombination), new Type[] { typeof(IdCombination) });
+            }
+            return idCombinationSerializer;
+        }
+
         #endregion
 
         #region Constructors
@@ -151,7 +162,7 @@ namespace Prestashop.Net.Api.Dal
                 using (StringReader reader = new StringReader(response.Content))
                 using (XmlReader node = System.Xml.XmlReader.Create(reader))
                 {
-                    XmlSerializer serializer = new XmlSerializer(typeof(RicercaIdCombination), new Type[] { typeof(IdCombination) });
+                    XmlSerializer serializer = GetIdCombinationSerializer();
                     RicercaIdCombination tempResult = (RicercaIdCombination)serializer.Deserialize(node);
                     foreach (IdCombination value in tempResult.combination)
                     {
@@ -184,7 +195,7 @@ namespace Prestashop.Net.Api.Dal
                 using (StringReader reader = new StringReader(response.Content))
                 using (XmlReader node = System.Xml.XmlReader.Create(reader))
                 {
-                    XmlSerializer serializer = new XmlSerializer(typeof(RicercaIdCombination), new Type[] { typeof(IdCombination) });
+                    XmlSerializer serializer = GetIdCombinationSerializer();
                     RicercaIdCombination tempResult = (RicercaIdCombination)serializer.Deserialize(node);
                     foreach (IdCombination value in tempResult.combination)
                     {
