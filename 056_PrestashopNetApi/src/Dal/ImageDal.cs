@@ -66,7 +66,7 @@ namespace Prestashop.Net.Api.Dal
         }
         /// <summary>
         /// Uploads a file from disk: the whole file is read into memory, attached as a multipart
-        /// file and posted, e.g. entityId 42 posts to images/products/42.
+        /// file and posted, e.g. the product type with entityId 42 posts to images/products/42.
         /// </summary>
         public void Insert(ImageType imageType, long entityId, string pathImage)
         {
@@ -83,7 +83,7 @@ namespace Prestashop.Net.Api.Dal
                 // so only files under 2 GB can be read this way.
                 fileData = br.ReadBytes(Convert.ToInt32(fs.Length));
             }
-            var request = new RestRequest("images/products/"+entityId.ToString(), Method.POST);
+            var request = new RestRequest(string.Format("images/{0}/{1}", EnumExtension.GetStringValue(imageType), entityId), Method.POST);
             // The part is always named image with the file name newImage.jpg, whatever the source
             // file is called.
             request.AddFile("image", fileData, "newImage.jpg");
@@ -92,6 +92,7 @@ namespace Prestashop.Net.Api.Dal
             // The API key is sent as the basic-auth user name.
             client.Authenticator = new HttpBasicAuthenticator(apiKey, "");
             var response = client.Execute(request);
+            EnsureSuccess(response);
 
         }
         /// <summary>
@@ -135,6 +136,7 @@ namespace Prestashop.Net.Api.Dal
             var client = new RestClient(host);
             client.Authenticator = new HttpBasicAuthenticator(apiKey, "");
             var response = client.Execute(request);
+            EnsureSuccess(response);
 
         }
 
@@ -196,7 +198,7 @@ namespace Prestashop.Net.Api.Dal
                     // The serializer expects a prestashop root holding an image element whose
                     // declination children each carry an id attribute; a child with id 7 adds 7 to
                     // the list.
-                    XmlSerializer formatter = new XmlSerializer(typeof(prestashop), new System.Type[] { typeof(declination) });
+                    XmlSerializer formatter = imageListSerializer;
 
                     prestashop content = (prestashop)formatter.Deserialize(contentReader);
 
@@ -241,7 +243,7 @@ namespace Prestashop.Net.Api.Dal
                 using (StringReader strReader = new StringReader(response.Content))
                 using (XmlReader contentReader = XmlReader.Create(strReader))
                 {
-                    XmlSerializer formatter = new XmlSerializer(typeof(prestashop), new System.Type[] { typeof(declination) });
+                    XmlSerializer formatter = imageListSerializer;
 
                     prestashop content = (prestashop)formatter.Deserialize(contentReader);
 
@@ -265,6 +267,16 @@ namespace Prestashop.Net.Api.Dal
         {
             // Perform image deletion.
             PerformDeleteRequest(new DeleteRequest(string.Format("images/categories/{0}", optionId)), host, apiKey);
+        }
+
+        private static readonly XmlSerializer imageListSerializer = new XmlSerializer(typeof(prestashop), new System.Type[] { typeof(declination) });
+
+        private static void EnsureSuccess(IRestResponse response)
+        {
+            if (response.ResponseStatus != ResponseStatus.Completed)
+                throw new WebException("Image upload failed.", response.ErrorException);
+            if ((int)response.StatusCode < 200 || (int)response.StatusCode > 299)
+                throw new WebException("Image upload failed with status " + response.StatusCode + ".");
         }
 
         #endregion
