@@ -15,6 +15,7 @@ using PrestaSharp.Entities;
 using PrestaSharp.Factories;
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.Linq;
 
 #endregion
@@ -78,7 +79,7 @@ namespace Prestashop.Net.Api.Dal
             var response = PerformGetRequest(request, host, apiKey);
 
             // If the expected number of products is other than 1 then return null.
-            return response.Products.Count == 1 ? response.Products.First() : null;
+            return response != null && response.Products != null && response.Products.Count == 1 ? response.Products.First() : null;
         }
 
         /// <summary>
@@ -95,7 +96,7 @@ namespace Prestashop.Net.Api.Dal
             var response = PerformGetRequest(request, host, apiKey);
 
             // If the expected number of products is other than 1 then return null.
-            return response.Products.Count == 1 ? response.Products.First() : null;
+            return response != null && response.Products != null && response.Products.Count == 1 ? response.Products.First() : null;
         }
 
         /// <summary>
@@ -219,8 +220,8 @@ namespace Prestashop.Net.Api.Dal
             var taxFactory = new TaxFactory(host, apiKey);
             var filter = new Dictionary<string, string>();
             // The rate is written with three decimals, e.g. 22 becomes 22.000; the decimal
-            // separator comes from the current culture.
-            filter.Add("rate", rate.ToString("F3"));
+            // separator is always a dot, whatever the current culture.
+            filter.Add("rate", rate.ToString("F3", CultureInfo.InvariantCulture));
             filter.Add("active", "1");
             filter.Add("deleted", "0");
 
