@@ -23,6 +23,8 @@ namespace Prestashop.Net.Api.Dal
         #region Logger
 
         private static readonly log4net.ILog logger = log4net.LogManager.GetLogger(typeof(StockAvailableDal).Name);
+
+        private static readonly XmlSerializer stockIdSerializer = new XmlSerializer(typeof(prestashop), new Type[] { typeof(stockId) });
         #endregion
 
         #region Constructors
@@ -102,7 +104,7 @@ namespace Prestashop.Net.Api.Dal
                 using (StringReader reader = new StringReader(response.Content))
                 using (XmlReader node = System.Xml.XmlReader.Create(reader))
                 {
-                    XmlSerializer serializer = new XmlSerializer(typeof(prestashop), new Type[] { typeof(stockId) });
+                    XmlSerializer serializer = stockIdSerializer;
                     prestashop tempResult = (prestashop)serializer.Deserialize(node);
                     foreach (stockId value in tempResult.stockId)
                     {
@@ -130,7 +132,7 @@ namespace Prestashop.Net.Api.Dal
             using (StringReader reader = new StringReader(response.Content))
             using (XmlReader node = System.Xml.XmlReader.Create(reader))
             {
-                XmlSerializer serializer = new XmlSerializer(typeof(prestashop), new Type[] { typeof(stockId) });
+                XmlSerializer serializer = stockIdSerializer;
                 prestashop tempResult = (prestashop)serializer.Deserialize(node);
                 foreach (stockId value in tempResult.stockId)
                 {
