@@ -87,12 +87,12 @@ namespace Prestashop.Net.Api.Helper
 
         public static string DateToString(DateTime value)
         {
-            return value.ToString(DateFormat);
+            return value.ToString(DateFormat, CultureInfo.InvariantCulture);
         }
 
         internal static string BirthdayToString(this DateTime value)
         {
-            return value.ToString(BirthdayFormat);
+            return value.ToString(BirthdayFormat, CultureInfo.InvariantCulture);
         }
 
         internal static float? TryParseFloat(string value)
