@@ -25,13 +25,13 @@ namespace Prestashop.Net.Api.Model
         }
 
         [DataMember(Name = "id_tax_rules_group", Order = 4)]
-        private int TaxRulesGroupId { get; set; }
+        public int TaxRulesGroupId { get; set; }
 
         [DataMember(Name = "id_reference", Order = 5)]
-        private int ReferenceId { get; set; }
+        public int ReferenceId { get; set; }
 
         [DataMember(Name = "name", Order = 6)]
-        private string Name { get; set; }
+        public string Name { get; set; }
 
         [DataMember(Name = "active", Order = 7)]
         private int InternalIsActive { get; set; }
@@ -50,7 +50,7 @@ namespace Prestashop.Net.Api.Model
         }
 
         [DataMember(Name = "url", Order = 9)]
-        private string Url { get; set; }
+        public string Url { get; set; }
 
         [DataMember(Name = "shipping_handling", Order = 10)]
         private int InternalIsHandlingShipping { get; set; }
