@@ -175,7 +175,7 @@ namespace Prestashop.Net.Api.Model
         {
             get
             {
-                return int.Parse(InternalAvailableQuantity);
+                return string.IsNullOrEmpty(InternalAvailableQuantity) ? 0 : int.Parse(InternalAvailableQuantity);
             }
             set
             {
