@@ -5,6 +5,7 @@
  */
 using Prestashop.Net.Api.Helper;
 using System.Collections.Generic;
+using System.Runtime.Serialization;
 using System.Xml;
 using System.Xml.Schema;
 using System.Xml.Serialization;
@@ -22,10 +23,11 @@ namespace Prestashop.Net.Api.Model
 
         public void ReadXml(XmlReader reader)
         {
-            // Each combinations element found after the reader's current position becomes one
-            // item; if none are found, Items is unchanged.
-            while (reader.ReadToFollowing("combinations"))
-                Items.Add((Combination)SerializationHelper.Deserialize(reader.ReadSubtree(), typeof(Combination)));
+            // Each combination element found after the reader's current position becomes one
+            // item (read under that element name, as the Combination contract is named after the
+            // container); if none are found, Items is unchanged.
+            while (reader.ReadToFollowing("combination"))
+                Items.Add((Combination)new DataContractSerializer(typeof(Combination), "combination", "").ReadObject(reader.ReadSubtree()));
         }
 
         public void WriteXml(XmlWriter writer)
