@@ -1,6 +1,11 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
+using System.IO;
 using System.Linq;
+using System.Net;
+using System.Threading;
+using System.Xml.Linq;
 using Prestashop.Net.Api;
 using Prestashop.Net.Api.Dal;
 using Prestashop.Net.Api.Model;
@@ -33,6 +38,91 @@ namespace Prestashop.Net.Api.Tests
             Assert.Equal(2, dal.GetTaxIdByRate(10));
             Assert.Null(dal.GetTaxIdByRate(0));
             Assert.Throws<SynchException>(() => dal.GetTaxIdByRate(7));
+        }
+
+        [Fact]
+        public void TaxRuleGroupIsFoundByRateUnderItalianCulture()
+        {
+            var culture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT");
+            try
+            {
+                Assert.Equal(2, new ProductDal(shop.BaseUrl, Key).GetTaxIdByRate(10));
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = culture;
+            }
+        }
+
+        [Fact]
+        public void ProductIsReadBackWithItsCombinationsAndUpdateDate()
+        {
+            shop.Store.Add("products", XElement.Parse("<product><id/><name>Pagnotta</name><associations><combinations><combination><id>3</id></combination><combination><id>4</id></combination></combinations></associations></product>"));
+            ShopStore.SetValue(shop.Store.Get("products", 1), "date_upd", "2020-01-02 03:04:05");
+
+            var product = new ProductDal(shop.BaseUrl, Key).GetById(1);
+
+            Assert.Equal(new[] { 3, 4 }, product.Associations.Combinations.Items.Select(c => c.Id));
+            Assert.Equal(new DateTime(2020, 1, 2, 3, 4, 5), product.UpdateDate);
+        }
+
+        [Fact]
+        public void CategoryIsSentWithItsDateUnderThaiCulture()
+        {
+            var culture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("th-TH");
+            try
+            {
+                var pane = new CategoryDal(shop.BaseUrl, Key).Insert(new Category { ParentId = 2, IsActive = true, Name = Text("Pane"), LinkRewrite = Text("pane"), AdditionDate = new DateTime(2020, 1, 2, 3, 4, 5) });
+
+                Assert.Equal("2020-01-02 03:04:05", ShopStore.Value(shop.Store.Get("categories", pane.Id.Value), "date_add"));
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = culture;
+            }
+        }
+
+        [Fact]
+        public void CategoryImageFromAFileGoesToTheCategory()
+        {
+            var category = new CategoryDal(shop.BaseUrl, Key).Insert(new Category { ParentId = 2, IsActive = true, Name = Text("Pane"), LinkRewrite = Text("pane") });
+            var path = Path.GetTempFileName();
+            try
+            {
+                File.WriteAllBytes(path, new byte[] { 0xFF, 0xD8, 0xFF, 0xD9 });
+
+                new ImageDal(shop.BaseUrl, Key).Insert(ImageType.Category, category.Id.Value, path);
+
+                Assert.Single(shop.Store.ImageIds("categories", category.Id.Value));
+            }
+            finally
+            {
+                File.Delete(path);
+            }
+        }
+
+        [Fact]
+        public void RejectedImageUploadIsReported()
+        {
+            var path = Path.GetTempFileName();
+            try
+            {
+                File.WriteAllBytes(path, new byte[] { 0xFF, 0xD8, 0xFF, 0xD9 });
+
+                Assert.Throws<WebException>(() => new ImageDal(shop.BaseUrl, Key).Insert(ImageType.Product, 42, path));
+            }
+            finally
+            {
+                File.Delete(path);
+            }
+        }
+
+        [Fact]
+        public void AddressAskedWithAWrongKeyIsNull()
+        {
+            Assert.Null(new AddressDal(shop.BaseUrl, "WRONGKEY").Get(1));
         }
 
         [Fact]

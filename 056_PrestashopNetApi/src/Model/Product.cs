@@ -120,7 +120,7 @@ namespace Prestashop.Net.Api.Model
         {
             get
             {
-                if (this.InternalAvailableQuantity == null)
+                if (string.IsNullOrEmpty(this.InternalAvailableQuantity))
                 {
                     return 0;
                 }
@@ -366,7 +366,7 @@ namespace Prestashop.Net.Api.Model
             {
                 if (this.updateDate == null)
                 {
-                    return DateTime.Now;
+                    this.updateDate = SerializationHelper.ParseDate(this.InternalUpdateDate);
                 }
 
                 return this.updateDate.Value;
