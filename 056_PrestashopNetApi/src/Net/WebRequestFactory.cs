@@ -200,14 +200,17 @@ namespace Prestashop.Net.Api.Net
 
             // Write multipart with just the fields
             var preMultipart = string.Format("------{0}\r\nContent-Disposition: form-data; name=\"image\"; filename=\"image.jpg\" \r\nContent-Type: {1}; \r\n\r\n", boundary, DrawingHelper.GetContentType(request.Request));
-            httpPost.GetRequestStream().Write(encoding.GetBytes(preMultipart), 0, encoding.GetByteCount(preMultipart));
+            using (var requestStream = httpPost.GetRequestStream())
+            {
+                requestStream.Write(encoding.GetBytes(preMultipart), 0, encoding.GetByteCount(preMultipart));
 
-            // Write the actual file
-            httpPost.GetRequestStream().Write(imageBytes, 0, imageBytes.Length);
+                // Write the actual file
+                requestStream.Write(imageBytes, 0, imageBytes.Length);
 
-            // Finish off the multipart.
-            var postMultipart = string.Format("\r\n------{0}--", boundary);
-            httpPost.GetRequestStream().Write(encoding.GetBytes(postMultipart), 0, encoding.GetByteCount(postMultipart));
+                // Finish off the multipart.
+                var postMultipart = string.Format("\r\n------{0}--", boundary);
+                requestStream.Write(encoding.GetBytes(postMultipart), 0, encoding.GetByteCount(postMultipart));
+            }
             
             return httpPost;
         }
