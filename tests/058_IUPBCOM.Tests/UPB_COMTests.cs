@@ -93,6 +93,34 @@ public class UPB_COMTests
     }
 
     [Fact]
+    public void AReopenedBillKeepsItsVouchersAndTheNextBillGetsItsOwnAmount()
+    {
+        var com = new UPB_COM.UPB_COM();
+        Assert.False(ShowAndDrive(com, 20.0, 54, form =>
+        {
+            Read(form, "3000000000400300");
+            Click(form, "btnAnnulla");
+        }));
+        string[] rows = null;
+        Assert.True(ShowAndDrive(com, 20.0, 54, form =>
+        {
+            var list = (ListView)form.Controls.Find("lstBuoni", true)[0];
+            rows = list.Items.Cast<ListViewItem>().Select(i => i.SubItems[0].Text).ToArray();
+            Click(form, "btnOk");
+        }));
+        Assert.Equal(new[] { "3000000000400300" }, rows);
+        Assert.True(com.BruciaBuoni());
+
+        string total = null;
+        Assert.False(ShowAndDrive(com, 35.0, 55, form =>
+        {
+            total = form.Controls.Find("lblTotale", true)[0].Text;
+            Click(form, "btnAnnulla");
+        }));
+        Assert.Contains("Conto: " + 35m.ToString("N2"), total);
+    }
+
+    [Fact]
     public void AnInvalidCodeShowsTheMessageAndOkWithNoVoucherReturnsFalse()
     {
         var com = new UPB_COM.UPB_COM();

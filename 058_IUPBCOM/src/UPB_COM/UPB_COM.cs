@@ -22,7 +22,7 @@ namespace UPB_COM
 
         public bool ShowForm(double valoreConto, int reciptNumber, int cashierID)
         {
-            if (upbUserControl == null)
+            if (upbUserControl == null || upbUserControl.GetActualData().Count == 0)
                 upbUserControl = new UPBUserControl(Convert.ToDecimal(valoreConto), reciptNumber, cashierID);
 
             var dialogResult = upbUserControl.OpenForm();
