@@ -256,9 +256,16 @@ namespace UPBSimpleClient
             tcNCRUPBUVResult_v2 out_element = new tcNCRUPBUVResult_v2();
             tcNCRUPBUVData_v2 in_element = new tcNCRUPBUVData_v2();
             
-            UpbClient.Validazione(Code, _reciptNumber, TransNumber, _cashier, ref in_element, ref out_element);
-            string returnCode = UpbClient.Bruciatura(1);
-            UpbClient.Close();
+            string returnCode;
+            try
+            {
+                UpbClient.Validazione(Code, _reciptNumber, TransNumber, _cashier, ref in_element, ref out_element);
+                returnCode = UpbClient.Bruciatura(1);
+            }
+            finally
+            {
+                UpbClient.Close();
+            }
 
             return returnCode;
         }
@@ -271,8 +278,15 @@ namespace UPBSimpleClient
         {
             UPB UpbClient = new UPB();
 
-            string returnCode = UpbClient.Bruciatura(1, element.InElement, element.OutElement);
-            UpbClient.Close();
+            string returnCode;
+            try
+            {
+                returnCode = UpbClient.Bruciatura(1, element.InElement, element.OutElement);
+            }
+            finally
+            {
+                UpbClient.Close();
+            }
 
             return returnCode;
         }
@@ -284,8 +298,15 @@ namespace UPBSimpleClient
         private string Annullamento(ReportData element)
         {
             UPB UpbClient = new UPB();
-            string returnCode = UpbClient.Bruciatura(0, element.InElement, element.OutElement);
-            UpbClient.Close();
+            string returnCode;
+            try
+            {
+                returnCode = UpbClient.Bruciatura(0, element.InElement, element.OutElement);
+            }
+            finally
+            {
+                UpbClient.Close();
+            }
             return returnCode;
         }
 
