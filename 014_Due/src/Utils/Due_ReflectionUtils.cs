@@ -438,10 +438,10 @@ namespace Due.Utils
                     {
                         Type dstPropertyType = Nullable.GetUnderlyingType(dstProperty.PropertyType) ?? dstProperty.PropertyType;
 
-                        object copyValue = value == null ? null : Convert.ChangeType(value, dstPropertyType);
-
                         if (dstProperty.CanWrite) // Se la proprietà di destinazione accetta una scrittura
                         {
+                            object copyValue = value == null ? null : Convert.ChangeType(value, dstPropertyType);
+
                             // Imposto il valore della proprietà nell'oggetto di destinazione
                             dstProperty.SetValue(dst, copyValue, null);
                         }

@@ -252,9 +252,9 @@ namespace Due.Utils
                     object val = pInfo.GetValue(src, null);
                     if (val is IConvertible)
                     {
-                        object convertedVal = System.Convert.ChangeType(val, dstInfo.PropertyType, null);
                         if (dstInfo.CanWrite)
                         {
+                            object convertedVal = System.Convert.ChangeType(val, Nullable.GetUnderlyingType(dstInfo.PropertyType) ?? dstInfo.PropertyType, null);
                             dstInfo.SetValue(dst, convertedVal, null);
                         }
                     }
