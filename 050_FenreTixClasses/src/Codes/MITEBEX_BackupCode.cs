@@ -93,9 +93,8 @@ namespace FenreTix.Classes.Codes {
 			// the value cannot be set: rebuild the item code and the token from the stored value
 			MITEBEX_StringCode stored = new MITEBEX_StringCode();
 			stored.FromXmlNode(nodo);
-			string backupCode = stored.Value;
-			int lastSplitterPos = backupCode.LastIndexOf(BACKUP_CONCATENATION_CHAR);
-			Initialize(new MITEBEX_StringCode(backupCode.Substring(0, lastSplitterPos)), backupCode.Substring(lastSplitterPos + 1));
+			MITEBEX_BackupCode parsed = new MITEBEX_BackupCode(stored.Value);
+			Initialize(parsed.ItemCode, parsed.BackupToken);
 		}
 
 		public static string GetToken (string backupCode) {

@@ -248,16 +248,14 @@ namespace FenreTix.Classes.DataSource
             if (File.Exists(filePath))
             {
                 long backupTicks = System.DateTime.Now.Ticks;
-                string backupToken = backupTicks.ToString().PadLeft(19, '0');
-                backupCode = key.GetBackupCodeForToken(backupToken);
-                string backUpFullFilePath = this.GetDateTimeBasedBackupFullFileName(backupCode);
-                while (File.Exists(backUpFullFilePath))
+                string backUpFullFilePath;
+                do
                 {
-                    backupTicks++;
-                    backupToken = backupTicks.ToString().PadLeft(19, '0');
+                    // a backup made in the same tick moves on to the next free one
+                    string backupToken = (backupTicks++).ToString().PadLeft(19, '0');
                     backupCode = key.GetBackupCodeForToken(backupToken);
                     backUpFullFilePath = this.GetDateTimeBasedBackupFullFileName(backupCode);
-                }
+                } while (File.Exists(backUpFullFilePath));
                 MITEBEX_Utils.EnsureFolderForFile(backUpFullFilePath);
                 File.Copy(filePath, backUpFullFilePath, false);
             }

@@ -17,18 +17,15 @@ namespace FenreTix.Classes.Security
         #endregion
 
         #region Utilities
-        private void SetAuthorizations(string mappingKey, MITEBEX_IAuthorizationsList authList, IEnumerable<string> entities, MITEBEX_AuthorizationAction action)
+        private void SetAuthorizations(MITEBEX_IAuthorizationsList authList, IEnumerable<string> entities, MITEBEX_AuthorizationAction action)
         {
-            //se non c'è il mapping associato a quella chiave lo aggiunge in modo da poterci assoccciare le successive regole di accesso
-            if (!this.ContainsKey(mappingKey))
-                this.Add(mappingKey, new MITEBEX_AuthorizationSet());
-
             foreach (string entity in entities)
                 authList.AddEntity(entity, action);
         }
 
         private MITEBEX_IAuthorizationSet GetOrAddMapping(string mappingKey)
         {
+            //se non c'è il mapping associato a quella chiave lo aggiunge in modo da poterci assoccciare le successive regole di accesso
             if (!this.ContainsKey(mappingKey))
                 this.Add(mappingKey, new MITEBEX_AuthorizationSet());
             return this[mappingKey];
@@ -63,22 +60,22 @@ namespace FenreTix.Classes.Security
 
         public void AllowUsers(string mappingKey, IEnumerable<string> users)
         {
-            SetAuthorizations(mappingKey, GetOrAddMapping(mappingKey).UsersRules, users, MITEBEX_AuthorizationAction.Allow);
+            SetAuthorizations(GetOrAddMapping(mappingKey).UsersRules, users, MITEBEX_AuthorizationAction.Allow);
         }
 
         public void DenyUsers(string mappingKey, IEnumerable<string> users)
         {
-            SetAuthorizations(mappingKey, GetOrAddMapping(mappingKey).UsersRules, users, MITEBEX_AuthorizationAction.Deny);
+            SetAuthorizations(GetOrAddMapping(mappingKey).UsersRules, users, MITEBEX_AuthorizationAction.Deny);
         }
 
         public void AllowRoles(string mappingKey, IEnumerable<string> roles)
         {
-            SetAuthorizations(mappingKey, GetOrAddMapping(mappingKey).RolesRules, roles, MITEBEX_AuthorizationAction.Allow);
+            SetAuthorizations(GetOrAddMapping(mappingKey).RolesRules, roles, MITEBEX_AuthorizationAction.Allow);
         }
 
         public void DenyRoles(string mappingKey, IEnumerable<string> roles)
         {
-            SetAuthorizations(mappingKey, GetOrAddMapping(mappingKey).RolesRules, roles, MITEBEX_AuthorizationAction.Deny);
+            SetAuthorizations(GetOrAddMapping(mappingKey).RolesRules, roles, MITEBEX_AuthorizationAction.Deny);
         }
 
         public MITEBEX_AuthorizationAction GetUserAuthorization(string mappingKey, string username, IEnumerable<string> userRoles)
