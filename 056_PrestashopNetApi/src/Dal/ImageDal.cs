@@ -198,9 +198,7 @@ namespace Prestashop.Net.Api.Dal
                     // The serializer expects a prestashop root holding an image element whose
                     // declination children each carry an id attribute; a child with id 7 adds 7 to
                     // the list.
-                    XmlSerializer formatter = imageListSerializer;
-
-                    prestashop content = (prestashop)formatter.Deserialize(contentReader);
+                    prestashop content = (prestashop)imageListSerializer.Deserialize(contentReader);
 
                     // If the reply has no image element the array stays null, the loop throws, and
                     // the catch below returns the still empty list.
@@ -243,9 +241,7 @@ namespace Prestashop.Net.Api.Dal
                 using (StringReader strReader = new StringReader(response.Content))
                 using (XmlReader contentReader = XmlReader.Create(strReader))
                 {
-                    XmlSerializer formatter = imageListSerializer;
-
-                    prestashop content = (prestashop)formatter.Deserialize(contentReader);
+                    prestashop content = (prestashop)imageListSerializer.Deserialize(contentReader);
 
                     foreach (var item in content.image)
                     {

@@ -104,8 +104,7 @@ namespace Prestashop.Net.Api.Dal
                 using (StringReader reader = new StringReader(response.Content))
                 using (XmlReader node = System.Xml.XmlReader.Create(reader))
                 {
-                    XmlSerializer serializer = stockIdSerializer;
-                    prestashop tempResult = (prestashop)serializer.Deserialize(node);
+                    prestashop tempResult = (prestashop)stockIdSerializer.Deserialize(node);
                     foreach (stockId value in tempResult.stockId)
                     {
                         stockIds.Add(value.id);
@@ -132,8 +131,7 @@ namespace Prestashop.Net.Api.Dal
             using (StringReader reader = new StringReader(response.Content))
             using (XmlReader node = System.Xml.XmlReader.Create(reader))
             {
-                XmlSerializer serializer = stockIdSerializer;
-                prestashop tempResult = (prestashop)serializer.Deserialize(node);
+                prestashop tempResult = (prestashop)stockIdSerializer.Deserialize(node);
                 foreach (stockId value in tempResult.stockId)
                 {
                     stockIds.Add(value.id);

@@ -120,8 +120,7 @@ namespace Prestashop.Net.Api.Net
         /// <returns>Instance of UriBuilder with null or empty Query property</returns>
         private static UriBuilder GetBaseUriBuilder(string path, string host)
         {
-            var uriBuilder = new UriBuilder(host + path);
-            return uriBuilder;
+            return new UriBuilder(host + path);
         }
 
         private static bool LogXmlSerializedEntities
