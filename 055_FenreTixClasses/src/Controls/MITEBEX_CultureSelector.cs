@@ -185,8 +185,7 @@ namespace FenreTix.Classes.Controls
 				{
 					var ci = new CultureInfo(cultureName);
 					var name = ((CultureInfo)MITEBEX_Utils.GetFirstNotNullReference(ci.IsNeutralCulture ? ci : ci.Parent, ci)).NativeName;
-					var value1 = cultureName;
-					var item = new ListItem(name, value1);
+					var item = new ListItem(name, cultureName);
 					culturesList.Items.Add(item);
 				}
 			}

@@ -146,9 +146,7 @@ namespace FenreTix.Classes.Security
         public XmlDocument GetAuthorizationRulesXmlDocument()
         {
             this.EnsureWebConfigurationDescriptor();
-            XmlDocument doc1;
-            doc1 = MITEBEX_UtilsXml.GetDomFromFile(this.FileName);
-            return doc1;
+            return MITEBEX_UtilsXml.GetDomFromFile(this.FileName);
         }
 
         /// <summary>
