@@ -126,10 +126,10 @@ namespace FenreTix.Classes.Controls
         {
             get
             {
-                object obj2 = ViewState["ValidationExpression"];
-                if (obj2 != null)
+                object expression = ViewState["ValidationExpression"];
+                if (expression != null)
                 {
-                    return (string)obj2;
+                    return (string)expression;
                 }
                 return string.Empty;
             }

@@ -40,8 +40,8 @@ namespace FenreTix.Classes.Controls
             {
                 return true;
             }
-            bool flag = MITEBEX_Utils.SafeCastToBool(((SiteMapNode) e.DataItem)[this.VisibilityAttributeName], true);
-            if (flag)
+            bool visible = MITEBEX_Utils.SafeCastToBool(((SiteMapNode) e.DataItem)[this.VisibilityAttributeName], true);
+            if (visible)
             {
                 return this._visibility;
             }

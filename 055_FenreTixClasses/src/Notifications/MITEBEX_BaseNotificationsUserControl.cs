@@ -9,11 +9,11 @@ namespace FenreTix.Classes.Notifications
 	{
 		public MITEBEX_NotificationsService NotificationsService
 		{
-			get { return _nsss; }
-			set { _nsss = value; }
+			get { return _notificationsService; }
+			set { _notificationsService = value; }
 		}
 
-		private MITEBEX_NotificationsService _nsss;
+		private MITEBEX_NotificationsService _notificationsService;
 
 		public MITEBEX_IRoleSubSystem RoleSubSystem
 		{

@@ -162,16 +162,16 @@ namespace FenreTix.Classes.SystemCore
             return this.GetIdentity(context, false);
         }
 
-        private MITEBEX_GlobalizationService _lazyGss;
+        private MITEBEX_GlobalizationService _lazyGlobalizationService;
         protected MITEBEX_IGlobalizationService GlobalizationService
         {
             get
             {
-                if (_lazyGss == null)
+                if (_lazyGlobalizationService == null)
                 {
-                    _lazyGss = FindService<MITEBEX_GlobalizationService>();
+                    _lazyGlobalizationService = FindService<MITEBEX_GlobalizationService>();
                 }
-                return _lazyGss;
+                return _lazyGlobalizationService;
             }
         }
 

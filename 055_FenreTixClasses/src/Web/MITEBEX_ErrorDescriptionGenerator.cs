@@ -181,12 +181,12 @@ namespace FenreTix.Classes.Web
         {
             string str = string.Empty;
             Exception exception = objErr;
-            int num = 0;
+            int level = 0;
             for (; exception != null; exception = exception.InnerException)
             {
-                string infoHeading = string.Format(CultureInfo.InvariantCulture, "EXCEPTION (LEVEL {0})", num);
+                string infoHeading = string.Format(CultureInfo.InvariantCulture, "EXCEPTION (LEVEL {0})", level);
                 str += GetExceptionDescription(exception, convertBreakLines, infoHeading);
-                num++;
+                level++;
             }
             return str;
         }
@@ -215,8 +215,8 @@ namespace FenreTix.Classes.Web
         private static string GetInfoItem(string name, object value, bool htmlEncode, bool convertBreakLines)
         {
             string str = MITEBEX_Utils.SafeCastToString(value);
-            string str2 = htmlEncode ? (convertBreakLines ? MITEBEX_UtilsHTML.XHTMLEncode(str) : HttpUtility.HtmlEncode(str)) : str;
-            return ("<dd><strong>" + name + ":</strong> " + str2 + "</dd>");
+            string displayValue = htmlEncode ? (convertBreakLines ? MITEBEX_UtilsHTML.XHTMLEncode(str) : HttpUtility.HtmlEncode(str)) : str;
+            return ("<dd><strong>" + name + ":</strong> " + displayValue + "</dd>");
         }
 
         #endregion

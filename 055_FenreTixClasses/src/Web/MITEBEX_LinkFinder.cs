@@ -10,9 +10,9 @@ namespace FenreTix.Classes.Web
 
         #region Static Fields
 
-        private static Regex _m1RE = new Regex("(<a.*?>.*?</a>)", RegexOptions.Singleline);
-        private static Regex _m2RE = new Regex("href=\\\"(.*?)\\\"", RegexOptions.Singleline);
-        private static Regex _m3RE = new Regex("\\s*<.*?>\\s*", RegexOptions.Singleline);
+        private static Regex _linkRE = new Regex("(<a.*?>.*?</a>)", RegexOptions.Singleline);
+        private static Regex _hrefRE = new Regex("href=\\\"(.*?)\\\"", RegexOptions.Singleline);
+        private static Regex _tagRE = new Regex("\\s*<.*?>\\s*", RegexOptions.Singleline);
 
         #endregion
 
@@ -22,21 +22,20 @@ namespace FenreTix.Classes.Web
         {
             List<LinkItem> list = new List<LinkItem>();
 
-            MatchCollection mc = _m1RE.Matches(file);
+            MatchCollection mc = _linkRE.Matches(file);
 
             foreach (Match m in mc)
             {
                 string value = m.Groups[1].Value;
                 LinkItem newLinkItem = new LinkItem();
 
-                var m2 = _m2RE.Match(value);
-                if (m2.Success)
+                var hrefMatch = _hrefRE.Match(value);
+                if (hrefMatch.Success)
                 {
-                    newLinkItem.Href = m2.Groups[1].Value;
+                    newLinkItem.Href = hrefMatch.Groups[1].Value;
                 }
 
-                string text3 = _m3RE.Replace(value, string.Empty);
-                newLinkItem.Text = text3;
+                newLinkItem.Text = _tagRE.Replace(value, string.Empty);
                 list.Add(newLinkItem);
             }
             return list;
