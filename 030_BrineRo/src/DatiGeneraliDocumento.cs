@@ -1,242 +1,215 @@
-/*
- * Holds the general document data of an invoice and checks each value as it is set. The
- * constructor reads the document type, currency and date for one invoice id in a single query and
- * passes them through the checking properties. It then takes the number from
- * DatiTrasmissione.getProgressivoInvio, so the invoice number is the same code as the transmission
- * progressive. Every setter logs the underlying error and throws a new exception carrying only a
- * message for the user. The constructor rethrows that same text.
- */
-using Log;
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using System.Data.OleDb;
 using System.Xml.Serialization;
+
 
 namespace BrineRo
 {
     public class DatiGeneraliDocumento
     {
-        /// <summary>
-        /// XmlSerializer writes only public members, so this private backing field is never
-        /// emitted; the value appears in the XML through the public TipoDocumento property.
-        /// </summary>
-        [XmlElement]
-        string TipoDocumento_;
+        // financial data      tipo_documento
+        // TD01, TD02, TD03, TD04, TD05, TD06
+        private string TipoDocumento_;
 
-        [XmlElement]
-        string divisa_;
+        // financial data          tassonomia 1.1.2
+        // circa 200 valute
+        private string divisa_;
+        private const int numeroLimit = 20;
+        private const int importoTotaleDocucmentoLimit = 15;
 
-        /// <summary>
-        /// Formato ISO 8601:2004 AAAA-MM-GG incluso il trattino
-        /// </summary>
-        [XmlElement]
-        string data_;
-
-        [XmlElement]
-        string numero_;
-        /// <summary>
-        /// Limit passed to TrimString when Numero is set.
-        /// </summary>
-        const int numeroLimit = 20;
-
-        /// <summary>
-        /// Reference sections left null, like this one and DatiBollo, are left out of the XML by
-        /// XmlSerializer; the constructor never fills them.
-        /// </summary>
-        public DatiRitenuta DatiRitenuta;
-
-        public DatiBollo DatiBollo;
-
-        /// <summary>
-        /// With XmlElement on a list, each item is written as a repeated DatiCassaPrevidenziale
-        /// element with no wrapping element; a null list writes nothing.
-        /// </summary>
-        [XmlElement]
-        public List<DatiCassaPrevidenziale> DatiCassaPrevidenziale;
-
-        [XmlElement]
-        public List<ScontoMaggiorazione> ScontoMaggiorazione;
-
-        /// <summary>
-        /// Neither constructor sets these strings, so they stay out of the XML unless a caller
-        /// assigns them.
-        /// </summary>
-        public string ImportoTotaleDocumento;
-        public string Arrotondamento;
-        public string Causale;
-        public string Art73;
-
+        [XmlElement(Order = 1)]
         public string TipoDocumento
         {
-            get
-            {
-                return TipoDocumento_;
-            }
-
+            get { return TipoDocumento_; }
             set
             {
                 try
                 {
-                    // The code is upper-cased before the lookup, so lower-case codes from the
-                    // database are accepted and stored upper-case. A null value throws inside the
-                    // try and ends in the same message as an unknown code.
-                    string tipoDoc = value.ToString().ToUpper();
-                    if (Codifiche.TipoDocumentoList.Contains( tipoDoc))
+                    string tmp = value.ToString().ToUpper();
+                    if (Codifiche.TipoDocumentoList.Contains(tmp))
                     {
-                        TipoDocumento_ = tipoDoc;
+
+                        TipoDocumento_ = tmp;
                     }
                     else
                     {
-                        throw new Exception("Il codice del tipo documento inserito non è corretto \r\n verificare in \'Anagrafica->Dcoumenti->Causali documenti\' che le causali delle fatture abbiano il codice corretto");
+                        throw new Exception("Il codice del tipo documento inserito non è corretto \r\n verificare in 'Anagrafica->Dcoumenti->Causali documenti' che le causali delle fatture abbiano il codice corretto");
                     }
                 }
-                catch (Exception ex)
+                catch (System.Exception exc)
                 {
-                    Log.save_Log.saveErrorLog(ex.ToString());
-                    throw new Exception("Il codice del tipo documento inserito non è corretto \r\n verificare in \'Anagrafica->Dcoumenti->Causali documenti\' che le causali delle fatture abbiano il codice corretto");
-                }
-            }
-        }
-
-        public string Divisa
-        {
-            get
-            {
-                return divisa_;
-            }
-
-            set
-            {
-                try
-                {
-                    string codDivisa = value.ToString().ToUpper();
-                    if (Codifiche.CodiciDivisa.Contains(codDivisa))
-                    {
-                        divisa_ = codDivisa;
-                    }
-                    else
-                    {
-                        throw new Exception("Il codice inserito non appartiene ai codici possibili di valuta \n\rVerificare in \'impostaizoni->Azienda->Valute\' il codice ISO inserito");
-                    }
-                }
-                catch (Exception ex)
-                {
-                    Log.save_Log.saveErrorLog(ex.ToString());
-                    throw new Exception("Il codice inserito non appartiene ai codici possibili di valuta \n\rVerificare in \'impostaizoni->Azienda->Valute\' il codice ISO inserito");
+                    Log.save_Log.saveErrorLog(exc.ToString());
+                    throw new Exception("Il codice del tipo documento inserito non è corretto \r\n verificare in 'Anagrafica->Dcoumenti->Causali documenti' che le causali delle fatture abbiano il codice corretto");
                 }
             }
         }
 
         /// <summary>
-        /// Formato ISO 8601:2004 AAAA-MM-GG incluso il trattino
+        /// financial data         
         /// </summary>
-        public string Data
+        [XmlElement(Order = 2)]
+        public string Divisa
         {
-            get
-            {
-                return data_;
-            }
-
+            get { return divisa_; }
             set
             {
-                save_Log.saveStartLog();
-                // This runs outside the try, so a null value sends a NullReferenceException
-                // straight to the caller instead of the "Data non valida" message.
-                string data = value.ToString().ToUpper();
                 try
                 {
-                    // This only checks that convertDate gives a non-empty result; the stored value
-                    // is the upper-cased input, not the converted string. The constructor passes a
-                    // date that is already converted, so the converted form must itself convert to
-                    // a non-empty result.
-                    if (!string.IsNullOrEmpty(utilityFatturaPa.convertDate(data)))
+                    string tmp = value.ToString().ToUpper();
+                    if (Codifiche.CodiciDivisa.Contains(tmp))
                     {
-                        save_Log.saveEndLog();
-                        data_ = data;
+                        divisa_ = tmp;
                     }
                     else
                     {
-                        save_Log.saveEndLog();
-                        throw new Exception("String data non convertibile: " + data);
+                        throw new Exception("Il codice inserito non appartiene ai codici possibili di valuta \n\rVerificare in 'impostaizoni->Azienda->Valute' il codice ISO inserito");
                     }
                 }
-                catch (Exception ex)
+                catch (System.Exception exc)
                 {
-                    save_Log.saveErrorLog(ex.ToString());
+                    Log.save_Log.saveErrorLog(exc.ToString());
+                    throw new Exception("Il codice inserito non appartiene ai codici possibili di valuta \n\rVerificare in 'impostaizoni->Azienda->Valute' il codice ISO inserito");
+                }
+            }
+        }
+
+
+        [XmlElement(Order = 3)]
+        public string Data
+        {
+            get { return data_; }
+            set
+            {
+                Log.save_Log.saveStartLog();
+                string tmp = value.ToString().ToUpper();
+                try
+                {
+                    if (!string.IsNullOrEmpty(utilityFatturaPa.convertDate(tmp)))
+                    {
+                        Log.save_Log.saveEndLog();
+                        data_ = tmp;
+                    }
+                    else
+                    {
+                        Log.save_Log.saveEndLog();
+                        throw new Exception("String data non convertibile: " + tmp);
+                    }
+                }
+                catch (System.Exception exc)
+                {
+                    Log.save_Log.saveErrorLog(exc.ToString());
                     throw new Exception("Data non valida");
                 }
             }
         }
 
-        /// <summary>
-        /// Numero della fattura
-        /// </summary>
+        private string data_;
+
+
+        [XmlElement(Order = 4)]
         public string Numero
         {
-            get
-            {
-                return numero_;
-            }
-
+            get { return numero_; }
             set
             {
-                save_Log.saveStartLog();
-                string num = value.ToString().ToUpper();
-
+                Log.save_Log.saveStartLog();
+                string tmp = value.ToString().ToUpper();
                 try
                 {
-                    save_Log.saveEndLog();
-                    // Stores the result of TrimString with a limit of 20; the number gets no other
-                    // check.
-                    numero_ = utilityFatturaPa.TrimString(num, numeroLimit);
+                    Log.save_Log.saveEndLog();
+                    numero_ = utilityFatturaPa.TrimString(tmp, numeroLimit);
                 }
-                catch (Exception ex)
+                catch (System.Exception exc)
                 {
-                    save_Log.saveErrorLog(ex.ToString());
+                    Log.save_Log.saveErrorLog(exc.ToString());
                     throw new Exception("Errore nella creazionde del codice progressivo di invio");
                 }
             }
         }
 
+        private string numero_;
+
+        // financial data       "1-15"  stringa alfanumerica
+        [XmlElement(Order = 5)]
+        public string ImportoTotaleDocumento
+        {
+            get { return ImportoTotaleDocumento_; }
+            set
+            {
+                Log.save_Log.saveStartLog();
+                try
+                {
+                    if (value.ToString().Length <= importoTotaleDocucmentoLimit)
+                    {
+                        Log.save_Log.saveEndLog();
+                        ImportoTotaleDocumento_ = value.ToString();
+                    }
+                    else
+                    {
+                        Log.save_Log.saveEndLog();
+                        throw new Exception("Errore nell'importo totale del documento troppo lungo");
+                    }
+                }
+                catch (System.Exception exc)
+                {
+                    Log.save_Log.saveErrorLog(exc.ToString());
+                    throw new Exception("Errore nell'importo totale del documento");
+                }
+            }
+        }
+
+        [XmlIgnore]
+        public DatiRitenuta DatiRitenuta;               //   C
+
+        private string ImportoTotaleDocumento_;  //   O
+
+        [XmlIgnore]
+        public DatiBollo DatiBollo;       //   C
+
+        [XmlIgnore]
+        public List<DatiCassaPrevidenziale> DatiCassaPrevidenziale;             // C
+
+        [XmlIgnore]
+        public List<ScontoMaggiorazione> ScontoMaggiorazione;       //  C
+
+        [XmlIgnore]
+        public string Arrotondamento;                       //   O
+        [XmlIgnore]
+        public string Causale;                              // C
+        [XmlIgnore]
+        public string Art73;                                //  C 
+
         public DatiGeneraliDocumento()
         {
+
         }
 
         public DatiGeneraliDocumento(string sqlConnection, int idFattura)
         {
-            save_Log.saveStartLog();
-
+            Log.save_Log.saveStartLog();
             try
             {
-                using (var cnt = new OleDbConnection(sqlConnection))
+
+                using (OleDbConnection e = new OleDbConnection(sqlConnection))
                 {
-                    cnt.Open();
-                    var sqlSelect = utilityFatturaPa.sqlRcuperoDatiGeneraliFattura(idFattura);
-                    // Only the first row is used; if the query returns no row, reading a column
-                    // throws and control ends in the catch below. The column names, including
-                    // TipoDocuemnto, must match the ones sqlRcuperoDatiGeneraliFattura returns.
-                    var dr = new OleDbCommand(sqlSelect, cnt).ExecuteReader();
-
+                    e.Open();
+                    string query = utilityFatturaPa.sqlRcuperoDatiGeneraliFattura(idFattura);
+                    OleDbDataReader dr = new OleDbCommand(query, e).ExecuteReader();
                     dr.Read();
-
-                    this.TipoDocumento = (dr["TipoDocuemnto"]).ToString();
-
-                    this.Divisa = (dr["Divisa"]).ToString();
-
+                    this.TipoDocumento = dr["TipoDocuemnto"].ToString();
+                    this.Divisa = dr["Divisa"].ToString();
                     this.Data = utilityFatturaPa.convertDate(dr["Data"].ToString());
-
-                    // This opens a second connection while this one is still open.
                     this.Numero = DatiTrasmissione.getProgressivoInvio(sqlConnection, idFattura);
+                    this.ImportoTotaleDocumento = utilityFatturaPa.convertNun(Convert.ToDouble(dr["TotaleIvatoScontato"].ToString()));
                 }
-
-                save_Log.saveEndLog();
+                Log.save_Log.saveEndLog();
             }
-            catch (Exception ex)
+            catch (System.Exception exc)
             {
-                // Only the message is rethrown, so the setters' texts reach the caller; the stack
-                // trace survives only in the log.
-                save_Log.saveEndLog(ex.ToString());
-                throw new Exception(ex.Message);
+                Log.save_Log.saveEndLog(exc.ToString());
+                throw new Exception(exc.Message);
             }
         }
     }

@@ -1,157 +1,158 @@
-using Log;
 using System;
 using System.Xml.Serialization;
+
 namespace BrineRo
 {
     public class DatiRiepilogo
     {
         [XmlElement]
-        string aliquotaIVA_;
-        /// <summary>
-        /// The bounds count the characters of the incoming text, not the numeric value: "22.00" (5
-        /// characters) passes, while "22" (2 characters) fails even though it parses.
-        /// </summary>
-        const int aliquotaIvaLimitMin = 4;
-        const int aliquotaIvaLimitMax = 6;
+        private string aliquotaIVA_;
+        private const int aliquotaIvaLimitMin = 4;
+        private const int aliquotaIvaLimitMax = 6;
         [XmlElement]
-        string imponibileImporto_;
-        const int imponibileImportLimitMin = 4;
-        const int imponibileImportoLimitMax = 15;
-        /// <summary>
-        /// Unlike the other two backing fields it has no XmlElement attribute; this changes
-        /// nothing, since XmlSerializer skips private fields either way.
-        /// </summary>
-        string imposta_;
-        const int impostaLimitMin = 4;
-        const int impostaLimitMax = 15;
-
-        public string Natura;
-        public string SpeseAccessorie;
-        public string Arrotondamento;
-        public string EsigibilitaIVA;
-        public string RiferimentoNormativo;
+        private string imponibileImporto_;
+        private const int imponibileImportLimitMin = 1;
+        private const int imponibileImportoLimitMax = 15;
+        [XmlElement]
+        private string imposta_;
+        private const int impostaLimitMin = 1;
+        private const int impostaLimitMax = 15;
+        [XmlElement]
+        private string EsigibilitaIVA_;
+        private const int EsigibilitaIVALimit = 1;
 
         public string AliquotaIVA
         {
-            get
-            {
-                return aliquotaIVA_;
-            }
-
+            //obbligatorio Aliquota IVA se l'operazione è imponibile ovvero, se l'operazione non è imponibile, si deve esporre un valore fittizio pari a 0.00
+            get { return aliquotaIVA_; }
             set
             {
-                save_Log.saveStartLog();
+                Log.save_Log.saveStartLog();
                 try
                 {
-                    // value.ToString() on null throws a NullReferenceException inside the try,
-                    // which lands in the catch and gives the same message as a length out of
-                    // range.
                     if (value.ToString().Length >= aliquotaIvaLimitMin && value.ToString().Length <= aliquotaIvaLimitMax)
                     {
-                        save_Log.saveEndLog();
-                        // The conversion runs after saveEndLog, so a parse failure is logged as an
-                        // error after the end entry has already been written.
-                        aliquotaIVA_ = utilityFatturaPa.convertNun(System.Convert.ToDouble(value.ToString()));
+                        Log.save_Log.saveEndLog();
+                        aliquotaIVA_ = utilityFatturaPa.convertNun(Convert.ToDouble(value.ToString()));
                     }
                     else
                     {
-                        save_Log.saveEndLog();
-                        throw new Exception("Aliquota iva non corretta \n\rVerifivare l\'aliquota iva usata in \'Anagrafiche->documenti->Aliquote Iva\'");
+                        Log.save_Log.saveEndLog();
+                        throw new System.Exception("Aliquota iva non corretta \n\rVerifivare l'aliquota iva usata in 'Anagrafiche->documenti->Aliquote Iva'");
                     }
                 }
-                catch (Exception ex)
+                catch (System.Exception exc)
                 {
-                    save_Log.saveErrorLog(ex.ToString());
-                    throw new Exception("Aliquota iva non corretta \n\rVerifivare l\'aliquota iva usata in \'Anagrafiche->documenti->Aliquote Iva\'");
+                    Log.save_Log.saveErrorLog(exc.ToString());
+                    throw new System.Exception("Aliquota iva non corretta \n\rVerifivare l'aliquota iva usata in 'Anagrafiche->documenti->Aliquote Iva'");
                 }
             }
         }
-
-        public string ImponibileImporto
+        public string Natura;
+        public string SpeseAccessorie;     // C
+        public string Arrotondamento;      // O
+        public string ImponibileImporto    // OBBLIGATORIO Imponibile totale per aliquota IVA
         {
-            get
-            {
-                return imponibileImporto_;
-            }
-
+            get { return imponibileImporto_; }
             set
             {
-                save_Log.saveStartLog();
+                Log.save_Log.saveStartLog();
                 try
                 {
-                    // Accepts 4 to 15 characters, so "1000.00" (7) passes and "5.5" (3) is
-                    // rejected before parsing.
                     if (value.ToString().Length >= imponibileImportLimitMin && value.ToString().Length <= imponibileImportoLimitMax)
                     {
-                        save_Log.saveEndLog();
-                        imponibileImporto_ = utilityFatturaPa.convertNun(System.Convert.ToDouble(value.ToString()));
+                        Log.save_Log.saveEndLog();
+                        imponibileImporto_ = utilityFatturaPa.convertNun(Convert.ToDouble(value.ToString()));
                     }
                     else
                     {
-                        save_Log.saveEndLog();
-                        throw new Exception("Errore nei totali \n\rContattare l\'assistenza");
+                        Log.save_Log.saveEndLog();
+                        throw new Exception("Errore nei totali \n\rContattare l'assistenza");
                     }
                 }
-                catch (Exception ex)
+                catch (System.Exception exc)
                 {
-                    save_Log.saveErrorLog(ex.ToString());
-                    throw new Exception("Errore nei totali \n\rContattare l\'assistenza");
+                    Log.save_Log.saveErrorLog(exc.ToString());
+                    throw new Exception("Errore nei totali \n\rContattare l'assistenza");
                 }
             }
         }
 
-        public string Imposta
+        public string Imposta // OBBLIGATORIO in caso di operazioni non imponibili l’indicazione dell’imposta che deve essere rappresentata con un valore pari a 0.00
         {
-            get
-            {
-                return imposta_;
-            }
-
+            get { return imposta_; }
             set
             {
-                save_Log.saveStartLog();
+                Log.save_Log.saveStartLog();
                 try
                 {
                     if (value.ToString().Length >= impostaLimitMin && value.ToString().Length <= impostaLimitMax)
                     {
-                        save_Log.saveEndLog();
-                        imposta_ = utilityFatturaPa.convertNun(System.Convert.ToDouble(value.ToString()));
+                        Log.save_Log.saveEndLog();
+                        imposta_ = utilityFatturaPa.convertNun(Convert.ToDouble(value.ToString()));
                     }
                     else
                     {
-                        save_Log.saveEndLog();
-                        throw new Exception("Errore nei totali imposta \n\rContattare l\'assistenza");
+                        Log.save_Log.saveEndLog();
+                        throw new Exception(string.Format("Errore nei totali imposta \n\rContattare l'assistenza\n\r imposta: {0}", value.ToString()));
                     }
                 }
-                catch (Exception ex)
+                catch (System.Exception exc)
                 {
-                    save_Log.saveErrorLog(ex.ToString());
-                    throw new Exception("Errore nei totali imposta \n\rContattare l\'assistenza");
+                    Log.save_Log.saveErrorLog(exc.ToString());
+                    throw new Exception(string.Format("Errore nei totali imposta \n\rContattare l'assistenza\n\r Imposta: {0}", value.ToString()));
                 }
             }
+        }
+        public string RiferimentoNormativo;
+        public string EsigibilitaIVA
+        {
+            get { return EsigibilitaIVA_; }
+            set
+            {
+                Log.save_Log.saveStartLog();
+                try
+                {
+                    EsigibilitaIVA_ = utilityFatturaPa.GetStringEsigibilita(value.ToString());
+                    Log.save_Log.saveEndLog();
+                }
+                catch (System.Exception exc)
+                {
+                    Log.save_Log.saveErrorLog(exc.ToString());
+                    throw new Exception(string.Format("Errore nerecupero del codice eigibilità iva: {0}",  value.ToString()));
+                }
+            }
+
         }
 
         public DatiRiepilogo()
         {
+
         }
 
-        public DatiRiepilogo(string aliquotaTmp, string imponibileTmp, string impostaTmp)
+
+        /// <param name="aliquotaTmp"></param>
+        /// <param name="imponibileTmp"></param>
+        /// <param name="impostaTmp"></param>
+        /// <param name="scissione"></param>
+        public DatiRiepilogo(string aliquotaTmp, string imponibileTmp, string impostaTmp, string scissione)
         {
-            save_Log.saveStartLog();
+            Log.save_Log.saveStartLog();
             try
             {
-                // The order decides which message appears: the first invalid value stops
-                // construction, and its setter's message is the one rethrown.
-                AliquotaIVA = aliquotaTmp;
-                ImponibileImporto = imponibileTmp;
-                Imposta = impostaTmp;
-                save_Log.saveEndLog();
+                this.AliquotaIVA = aliquotaTmp;
+                this.ImponibileImporto = imponibileTmp;
+                this.Imposta = impostaTmp;
+                this.EsigibilitaIVA = scissione;
+                Log.save_Log.saveEndLog();
             }
-            catch (Exception ex)
+            catch (System.Exception exc)
             {
-                save_Log.saveErrorLog(ex.ToString());
-                throw new Exception(ex.Message);
+                Log.save_Log.saveErrorLog(exc.ToString());
+                throw new Exception(exc.Message);
             }
+
         }
+
     }
 }

@@ -1,17 +1,16 @@
-/*
- * Withholding tax data as four plain strings with no checks; null fields are not serialized.
- */
 namespace BrineRo
 {
     public class DatiRitenuta
     {
-        public string TipoRitenuta;
-        public string ImportoRitenuta;
-        public string AliquotaRitenuta;
-        public string CausalePagamento;
+        public string TipoRitenuta;               //O     
+        public string ImportoRitenuta;                         //O
+        public string AliquotaRitenuta;            //O
+        public string CausalePagamento;             //O
+
 
         public DatiRitenuta()
         {
+
         }
     }
 }

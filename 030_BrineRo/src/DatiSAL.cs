@@ -1,13 +1,12 @@
-/*
- * A single plain field for a work-progress phase reference, left out of the XML while it is null.
- */
 namespace BrineRo
 {
     public class DatiSAL
     {
-        public string RiferimentoFase;
+        public string RiferimentoFase;                    //OR    Numero intero positivo che indica il numero della fase di avanzamento alla quale la fattura fa riferimento
+
         public DatiSAL()
         {
+
         }
     }
 }

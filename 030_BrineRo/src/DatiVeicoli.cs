@@ -1,6 +1,3 @@
-/*
- * Two plain strings for vehicle data, not serialized while null.
- */
 namespace BrineRo
 {
     public class DatiVeicoli
@@ -9,7 +6,7 @@ namespace BrineRo
         public string TotalePercorso;
 
         public DatiVeicoli()
-        {
-        }
+        { }
+
     }
 }

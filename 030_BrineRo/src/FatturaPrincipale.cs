@@ -1,6 +1,3 @@
-/*
- * Number and date of a main invoice as plain strings, left out of the XML while null.
- */
 namespace BrineRo
 {
     public class FatturaPrincipale
@@ -9,7 +6,6 @@ namespace BrineRo
         public string DataFatturaPrincipale;
 
         public FatturaPrincipale()
-        {
-        }
+        { }
     }
 }

@@ -3,13 +3,13 @@ using System.Runtime.InteropServices;
 
 namespace fatturaPA
 {
-    [ComVisible(true)]
-    [Guid("D85916F8-59DF-4519-8336-BCAC582CA78D")]
+    [ComVisible(true)][Guid("480D2686-19E2-4BE7-901E-34866A5AD5F6")][InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
+
     public interface IFatturaElettronica
     {
 
-
-        bool EsportaFilesFatture(string sqlConnection,string idFattureCsvFormat,string pathFile,string rsaKEy);
-
+        [DispId(1)]
+        bool EsportaFilesFatture(string sqlConnection,string idFattureCsvFormat, string pathFile, string rsaKEy);
+        
     }
 }

@@ -1,3 +1,6 @@
+/*
+ * Number and date of a main invoice as plain strings, left out of the XML while null.
+ */
 namespace BrineRo
 {
     public class FatturaPrincipale
@@ -6,6 +9,7 @@ namespace BrineRo
         public string DataFatturaPrincipale;
 
         public FatturaPrincipale()
-        { }
+        {
+        }
     }
 }

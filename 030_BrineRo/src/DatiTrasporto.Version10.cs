@@ -1,3 +1,8 @@
+/*
+ * Transport data: carrier details, delivery address and plain strings for parcels, weights and
+ * pickup or delivery times. None of it is checked, and each member is left out of the XML while
+ * null.
+ */
 namespace BrineRo
 {
     public class DatiTrasporto
@@ -16,7 +21,7 @@ namespace BrineRo
         public string DataOraConsegna;
 
         public DatiTrasporto()
-        { }
-
+        {
+        }
     }
 }

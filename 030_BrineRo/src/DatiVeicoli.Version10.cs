@@ -1,3 +1,6 @@
+/*
+ * Two plain strings for vehicle data, not serialized while null.
+ */
 namespace BrineRo
 {
     public class DatiVeicoli
@@ -6,7 +9,7 @@ namespace BrineRo
         public string TotalePercorso;
 
         public DatiVeicoli()
-        { }
-
+        {
+        }
     }
 }
