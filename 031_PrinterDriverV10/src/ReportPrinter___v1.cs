@@ -13,13 +13,13 @@ namespace PrinterDriverV10
     public interface ReportPrinter___v1
     {
         
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x40030004)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x40030004)]
         bool Pizzeria_StampaPrecontiChiusura
         {
-            [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x40030004)))]
+            [global::System.Runtime.InteropServices.DispIdAttribute(0x40030004)]
             [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             get;
-            [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x40030004)))]
+            [global::System.Runtime.InteropServices.DispIdAttribute(0x40030004)]
             [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [param: global::System.Runtime.InteropServices.In()]
             set;
@@ -27,7 +27,7 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x68030003)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x68030003)]
         void set_BloccaStampaDescrizioni(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -35,7 +35,7 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x68030002)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x68030002)]
         void set_descrizioniEstese(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -43,12 +43,12 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x68030002)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x68030002)]
         bool get_descrizioniEstese();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x68030001)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x68030001)]
         void set_nonStampareTotaleDocumentoNonFiscale(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -56,11 +56,11 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x68030001)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x68030001)]
         bool get_nonStampareTotaleDocumentoNonFiscale();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x60030005)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x60030005)]
         bool funStampa_BuonoSconto(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -81,7 +81,7 @@ namespace PrinterDriverV10
                     ref double ImportoBuono);
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x60030006)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x60030006)]
         bool funStampa(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -155,7 +155,7 @@ namespace PrinterDriverV10
                     ref string shellReportArguments);
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6003000E)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6003000E)]
         global::BoxObjects.DevStat funStampa_Scontrino(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -198,7 +198,7 @@ namespace PrinterDriverV10
                     ref PrinterType tipoStampante);
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6003000F)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6003000F)]
         bool funStampa_Etichetta(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -224,7 +224,7 @@ namespace PrinterDriverV10
                     ref string PathDbSetting);
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x60030015)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x60030015)]
         void TrimDescrizione(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)]
@@ -242,7 +242,7 @@ namespace PrinterDriverV10
                     ref string returnDescr2);
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x60030016)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x60030016)]
         [return: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)]
         string FormattaCampo(
                     [global::System.Runtime.InteropServices.In()]
@@ -251,7 +251,7 @@ namespace PrinterDriverV10
         ref global::ADODB.Field Field);
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x60030017)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x60030017)]
         bool funStampaStatisticaNoWin(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -272,14 +272,14 @@ namespace PrinterDriverV10
                     ref PrinterType tipoStampante);
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6003001A)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6003001A)]
         bool TestaStatoStampanteFiscale(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
                     ref short ComPortStampante);
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x60030025)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x60030025)]
         bool funStampa_ChiusuraPizzeria(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -306,22 +306,22 @@ namespace PrinterDriverV10
                     [global::System.Runtime.InteropServices.Out()]
                     ref short portaCOM_ECR);
         
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x68030000)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x68030000)]
         string pathCreazionePdf
         {
-            [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x68030000)))]
+            [global::System.Runtime.InteropServices.DispIdAttribute(0x68030000)]
             [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
             [return: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)]
             get;
         }
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x60030029)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x60030029)]
         [return: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)]
         string getSimboloValuta();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6003002A)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6003002A)]
         [return: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.Struct)]
         object SetMultiAzienda(
                     [global::System.Runtime.InteropServices.In()]
@@ -334,12 +334,12 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x68030030)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x68030030)]
         bool get_isLanMode();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x68030030)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x68030030)]
         void set_isLanMode(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -347,13 +347,13 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803002F)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803002F)]
         [return: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)]
         string get_lanMode_IP();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803002F)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803002F)]
         void set_lanMode_IP(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -362,13 +362,13 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803002E)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803002E)]
         [return: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)]
         string get_modello();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803002E)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803002E)]
         void set_modello(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -377,13 +377,13 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803002D)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803002D)]
         [return: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)]
         string get_lanMode_Port();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803002D)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803002D)]
         void set_lanMode_Port(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -392,12 +392,12 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803002C)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803002C)]
         short get_COMmode_ComPort();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803002C)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803002C)]
         void set_COMmode_ComPort(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -405,13 +405,13 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803002B)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803002B)]
         [return: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)]
         string get_COMmode_BaudRate();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803002B)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803002B)]
         void set_COMmode_BaudRate(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -419,7 +419,7 @@ namespace PrinterDriverV10
                     ref string p0);
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x60030058)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x60030058)]
         bool funStampa_Tallon(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -451,13 +451,13 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x68030059)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x68030059)]
         [return: global::System.Runtime.InteropServices.MarshalAs(global::System.Runtime.InteropServices.UnmanagedType.BStr)]
         string get_ReportColumnStringFormat();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x68030059)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x68030059)]
         void set_ReportColumnStringFormat(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -466,12 +466,12 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803005B)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803005B)]
         short get_PrecisioneGiacenza();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803005B)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803005B)]
         void set_PrecisioneGiacenza(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
@@ -479,19 +479,19 @@ namespace PrinterDriverV10
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803005A)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803005A)]
         short get_PrecisioneDecimale();
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.CompilerServices.SpecialNameAttribute()]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6803005A)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6803005A)]
         void set_PrecisioneDecimale(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
                     ref short p0);
         
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
-        [global::System.Runtime.InteropServices.DispIdAttribute(((int)(0x6003005C)))]
+        [global::System.Runtime.InteropServices.DispIdAttribute(0x6003005C)]
         void setRefFiscalDriver(
                     [global::System.Runtime.InteropServices.In()]
                     [global::System.Runtime.InteropServices.Out()]
