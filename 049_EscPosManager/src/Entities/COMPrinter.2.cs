@@ -1,6 +1,0 @@
-namespace EscPosManager.Entities
-{
-    public class COMPrinter
-    {
-    }
-}
