@@ -72,8 +72,7 @@ namespace EscPosManager
                 bg.DoWork += new DoWorkEventHandler(bg_DoWork);
                 bg.RunWorkerCompleted += new RunWorkerCompletedEventHandler(bg_RunWorkerCompleted);
                 // Start the work in the worker thread
-                object arg = policy;
-                bg.RunWorkerAsync(arg);
+                bg.RunWorkerAsync(policy);
             }
             catch (Exception ex)
             {
