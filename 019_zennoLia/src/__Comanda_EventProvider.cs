@@ -73,7 +73,7 @@ namespace zennoLia
             // If the container rejects the interface ID, the failure is thrown here and the
             // connection point stays null, so the next add tries again.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref itfID_Comanda_Event, out pCP);
-            this.m_ConnectionPoint = (IConnectionPoint)pCP;
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 

@@ -71,7 +71,7 @@ namespace zennoLia
             // A failing HRESULT is thrown here, before the field is assigned, so the provider
             // stays uninitialized and the next add retries.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref itfID_easyPOSAnagrafiche_Event, out pCP);
-            this.m_ConnectionPoint = (IConnectionPoint)pCP;
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
