@@ -91,29 +91,29 @@ namespace MLRUNTIMELib {
         }
         
         private void Init() {
-            System.Runtime.InteropServices.ComTypes.IConnectionPoint tmp;
-            tmp = null;
-            System.Guid tmp2;
-            byte[] tmp3 = new byte[16];
-            tmp3[0] = ((byte)(160));
-            tmp3[1] = ((byte)(2));
-            tmp3[2] = ((byte)(18));
-            tmp3[3] = ((byte)(118));
-            tmp3[4] = ((byte)(63));
-            tmp3[5] = ((byte)(249));
-            tmp3[6] = ((byte)(212));
-            tmp3[7] = ((byte)(17));
-            tmp3[8] = ((byte)(190));
-            tmp3[9] = ((byte)(49));
-            tmp3[10] = ((byte)(0));
-            tmp3[11] = ((byte)(32));
-            tmp3[12] = ((byte)(24));
-            tmp3[13] = ((byte)(44));
-            tmp3[14] = ((byte)(30));
-            tmp3[15] = ((byte)(92));
-            tmp2 = new System.Guid(tmp3);
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref tmp2, out tmp);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(tmp));
+            System.Runtime.InteropServices.ComTypes.IConnectionPoint connectionPoint;
+            connectionPoint = null;
+            System.Guid eventInterfaceId;
+            byte[] eventInterfaceIdBytes = new byte[16];
+            eventInterfaceIdBytes[0] = ((byte)(160));
+            eventInterfaceIdBytes[1] = ((byte)(2));
+            eventInterfaceIdBytes[2] = ((byte)(18));
+            eventInterfaceIdBytes[3] = ((byte)(118));
+            eventInterfaceIdBytes[4] = ((byte)(63));
+            eventInterfaceIdBytes[5] = ((byte)(249));
+            eventInterfaceIdBytes[6] = ((byte)(212));
+            eventInterfaceIdBytes[7] = ((byte)(17));
+            eventInterfaceIdBytes[8] = ((byte)(190));
+            eventInterfaceIdBytes[9] = ((byte)(49));
+            eventInterfaceIdBytes[10] = ((byte)(0));
+            eventInterfaceIdBytes[11] = ((byte)(32));
+            eventInterfaceIdBytes[12] = ((byte)(24));
+            eventInterfaceIdBytes[13] = ((byte)(44));
+            eventInterfaceIdBytes[14] = ((byte)(30));
+            eventInterfaceIdBytes[15] = ((byte)(92));
+            eventInterfaceId = new System.Guid(eventInterfaceIdBytes);
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref eventInterfaceId, out connectionPoint);
+            this.m_ConnectionPoint = connectionPoint;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
