@@ -75,13 +75,13 @@ namespace EldaTor
         /// </summary>
         public void add_MAXStatusParams(_DZalmetroEvents_MAXStatusParamsEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
                 // The lock is taken on the provider itself, so every add_ and remove_ method here
-                // serializes on one monitor. The ref flag becomes true only once the lock is
+                // serializes on one monitor. The ref lockTaken becomes true only once the lock is
                 // actually held, which tells the finally block whether to release it.
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 // This is the lazy setup check. It is true before the first subscription of any
                 // event and again after the last one was removed.
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
@@ -110,8 +110,8 @@ namespace EldaTor
             finally
             {
                 // Exit runs only if Enter actually acquired the monitor. An exception before
-                // acquisition leaves flag false, and calling Exit then would throw.
-                if (flag)
+                // acquisition leaves lockTaken false, and calling Exit then would throw.
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -126,12 +126,12 @@ namespace EldaTor
         /// </summary>
         public void remove_MAXStatusParams(_DZalmetroEvents_MAXStatusParamsEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
                 // This takes the same monitor as every add_ method, so a subscription on another
                 // thread cannot add to the list while it is being scanned.
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 // In this block, integer overflow throws instead of wrapping. The only arithmetic
                 // is the loop counter, which is bounded by the list's Count.
                 checked
@@ -191,7 +191,7 @@ namespace EldaTor
             {
                 // Same guard as in the add methods: the monitor is released only if this call
                 // acquired it.
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -206,10 +206,10 @@ namespace EldaTor
         /// </summary>
         public void add_LEO2PowerOn(_DZalmetroEvents_LEO2PowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 // Any earlier subscription to any event leaves the connection point set. Init
                 // therefore runs at most once for each change from idle to active.
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
@@ -227,7 +227,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -242,10 +242,10 @@ namespace EldaTor
         /// </summary>
         public void remove_LEO2PowerOn(_DZalmetroEvents_LEO2PowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -278,7 +278,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -293,10 +293,10 @@ namespace EldaTor
         /// </summary>
         public void add_LEO2StatusParams(_DZalmetroEvents_LEO2StatusParamsEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -312,7 +312,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -325,10 +325,10 @@ namespace EldaTor
         /// </summary>
         public void remove_LEO2StatusParams(_DZalmetroEvents_LEO2StatusParamsEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -361,7 +361,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -375,12 +375,12 @@ namespace EldaTor
         /// </summary>
         public void add_HermesPowerOn(_DZalmetroEvents_HermesPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
                 // Locking on this means that outside code locking the same provider instance also
                 // holds up subscriptions until it releases the lock.
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -394,7 +394,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -408,10 +408,10 @@ namespace EldaTor
         /// </summary>
         public void remove_HermesPowerOn(_DZalmetroEvents_HermesPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -443,7 +443,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -457,10 +457,10 @@ namespace EldaTor
         /// </summary>
         public void add_HermesCMDBlockReceived(_DZalmetroEvents_HermesCMDBlockReceivedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -477,7 +477,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -491,10 +491,10 @@ namespace EldaTor
         /// </summary>
         public void remove_HermesCMDBlockReceived(_DZalmetroEvents_HermesCMDBlockReceivedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -524,7 +524,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -539,10 +539,10 @@ namespace EldaTor
         /// </summary>
         public void add_notifyconnection(_DZalmetroEvents_notifyconnectionEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 // After a full unsubscribe cycle this check is true again, so the connection point
                 // is looked up anew instead of reused.
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
@@ -558,7 +558,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -572,10 +572,10 @@ namespace EldaTor
         /// </summary>
         public void remove_notifyconnection(_DZalmetroEvents_notifyconnectionEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -607,7 +607,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -621,10 +621,10 @@ namespace EldaTor
         /// </summary>
         public void add_receivedtelegram(_DZalmetroEvents_receivedtelegramEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -640,7 +640,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -653,10 +653,10 @@ namespace EldaTor
         /// </summary>
         public void remove_receivedtelegram(_DZalmetroEvents_receivedtelegramEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -686,7 +686,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -700,10 +700,10 @@ namespace EldaTor
         /// </summary>
         public void add_RouterPowerOnReceived(_DZalmetroEvents_RouterPowerOnReceivedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -719,7 +719,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -733,10 +733,10 @@ namespace EldaTor
         /// </summary>
         public void remove_RouterPowerOnReceived(_DZalmetroEvents_RouterPowerOnReceivedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -765,7 +765,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -779,10 +779,10 @@ namespace EldaTor
         /// </summary>
         public void add_DeviceNakTimeout(_DZalmetroEvents_DeviceNakTimeoutEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -798,7 +798,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -812,10 +812,10 @@ namespace EldaTor
         /// </summary>
         public void remove_DeviceNakTimeout(_DZalmetroEvents_DeviceNakTimeoutEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -844,7 +844,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -858,10 +858,10 @@ namespace EldaTor
         /// </summary>
         public void add_DevicePowerOff(_DZalmetroEvents_DevicePowerOffEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -878,7 +878,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -892,10 +892,10 @@ namespace EldaTor
         /// </summary>
         public void remove_DevicePowerOff(_DZalmetroEvents_DevicePowerOffEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -925,7 +925,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -938,10 +938,10 @@ namespace EldaTor
         /// </summary>
         public void add_ZalmetroError(_DZalmetroEvents_ZalmetroErrorEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -957,7 +957,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -970,10 +970,10 @@ namespace EldaTor
         /// </summary>
         public void remove_ZalmetroError(_DZalmetroEvents_ZalmetroErrorEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1002,7 +1002,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1016,10 +1016,10 @@ namespace EldaTor
         /// </summary>
         public void add_TelegramAvailable(_DZalmetroEvents_TelegramAvailableEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1034,7 +1034,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1048,10 +1048,10 @@ namespace EldaTor
         /// </summary>
         public void remove_TelegramAvailable(_DZalmetroEvents_TelegramAvailableEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1080,7 +1080,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1093,10 +1093,10 @@ namespace EldaTor
         /// </summary>
         public void add_TelegramSent(_DZalmetroEvents_TelegramSentEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1112,7 +1112,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1125,10 +1125,10 @@ namespace EldaTor
         /// </summary>
         public void remove_TelegramSent(_DZalmetroEvents_TelegramSentEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1157,7 +1157,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1171,10 +1171,10 @@ namespace EldaTor
         /// </summary>
         public void add_ReceivedTelegram2(_DZalmetroEvents_ReceivedTelegram2EventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1190,7 +1190,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1203,10 +1203,10 @@ namespace EldaTor
         /// </summary>
         public void remove_ReceivedTelegram2(_DZalmetroEvents_ReceivedTelegram2EventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1236,7 +1236,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1250,10 +1250,10 @@ namespace EldaTor
         /// </summary>
         public void add_TouchButtonPressed(_DZalmetroEvents_TouchButtonPressedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1269,7 +1269,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1283,10 +1283,10 @@ namespace EldaTor
         /// </summary>
         public void remove_TouchButtonPressed(_DZalmetroEvents_TouchButtonPressedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1315,7 +1315,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1328,10 +1328,10 @@ namespace EldaTor
         /// </summary>
         public void add_NumpadClosed(_DZalmetroEvents_NumpadClosedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1347,7 +1347,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1360,10 +1360,10 @@ namespace EldaTor
         /// </summary>
         public void remove_NumpadClosed(_DZalmetroEvents_NumpadClosedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1393,7 +1393,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1407,10 +1407,10 @@ namespace EldaTor
         /// </summary>
         public void add_MsgBoxClosed(_DZalmetroEvents_MsgBoxClosedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1426,7 +1426,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1440,10 +1440,10 @@ namespace EldaTor
         /// </summary>
         public void remove_MsgBoxClosed(_DZalmetroEvents_MsgBoxClosedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1472,7 +1472,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1485,10 +1485,10 @@ namespace EldaTor
         /// </summary>
         public void add_ListItemSelected(_DZalmetroEvents_ListItemSelectedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1504,7 +1504,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1517,10 +1517,10 @@ namespace EldaTor
         /// </summary>
         public void remove_ListItemSelected(_DZalmetroEvents_ListItemSelectedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1549,7 +1549,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1562,10 +1562,10 @@ namespace EldaTor
         /// </summary>
         public void add_ListClosed(_DZalmetroEvents_ListClosedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1580,7 +1580,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1593,10 +1593,10 @@ namespace EldaTor
         /// </summary>
         public void remove_ListClosed(_DZalmetroEvents_ListClosedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1626,7 +1626,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1639,10 +1639,10 @@ namespace EldaTor
         /// </summary>
         public void add_KeybInstr(_DZalmetroEvents_KeybInstrEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1657,7 +1657,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1671,10 +1671,10 @@ namespace EldaTor
         /// </summary>
         public void remove_KeybInstr(_DZalmetroEvents_KeybInstrEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1703,7 +1703,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1716,10 +1716,10 @@ namespace EldaTor
         /// </summary>
         public void add_KeybStringInstr(_DZalmetroEvents_KeybStringInstrEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1735,7 +1735,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1748,10 +1748,10 @@ namespace EldaTor
         /// </summary>
         public void remove_KeybStringInstr(_DZalmetroEvents_KeybStringInstrEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1781,7 +1781,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1794,10 +1794,10 @@ namespace EldaTor
         /// </summary>
         public void add_DONPowerOn(_DZalmetroEvents_DONPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1813,7 +1813,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1827,10 +1827,10 @@ namespace EldaTor
         /// </summary>
         public void remove_DONPowerOn(_DZalmetroEvents_DONPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1859,7 +1859,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1872,10 +1872,10 @@ namespace EldaTor
         /// </summary>
         public void add_LEOPowerOn(_DZalmetroEvents_LEOPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1891,7 +1891,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1904,10 +1904,10 @@ namespace EldaTor
         /// </summary>
         public void remove_LEOPowerOn(_DZalmetroEvents_LEOPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -1936,7 +1936,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1949,10 +1949,10 @@ namespace EldaTor
         /// </summary>
         public void add_OMTKeyPowerOn(_DZalmetroEvents_OMTKeyPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -1968,7 +1968,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -1981,10 +1981,10 @@ namespace EldaTor
         /// </summary>
         public void remove_OMTKeyPowerOn(_DZalmetroEvents_OMTKeyPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -2013,7 +2013,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2026,10 +2026,10 @@ namespace EldaTor
         /// </summary>
         public void add_OMTKeyboardPowerOn(_DZalmetroEvents_OMTKeyboardPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -2044,7 +2044,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2058,10 +2058,10 @@ namespace EldaTor
         /// </summary>
         public void remove_OMTKeyboardPowerOn(_DZalmetroEvents_OMTKeyboardPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -2090,7 +2090,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2103,10 +2103,10 @@ namespace EldaTor
         /// </summary>
         public void add_OMTKeyRemoved(_DZalmetroEvents_OMTKeyRemovedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -2121,7 +2121,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2134,10 +2134,10 @@ namespace EldaTor
         /// </summary>
         public void remove_OMTKeyRemoved(_DZalmetroEvents_OMTKeyRemovedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -2167,7 +2167,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2181,10 +2181,10 @@ namespace EldaTor
         /// </summary>
         public void add_OrderCardRead(_DZalmetroEvents_OrderCardReadEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -2200,7 +2200,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2213,10 +2213,10 @@ namespace EldaTor
         /// </summary>
         public void remove_OrderCardRead(_DZalmetroEvents_OrderCardReadEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -2245,7 +2245,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2259,10 +2259,10 @@ namespace EldaTor
         /// </summary>
         public void add_DONStatusParams(_DZalmetroEvents_DONStatusParamsEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -2278,7 +2278,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2292,10 +2292,10 @@ namespace EldaTor
         /// </summary>
         public void remove_DONStatusParams(_DZalmetroEvents_DONStatusParamsEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -2324,7 +2324,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2337,10 +2337,10 @@ namespace EldaTor
         /// </summary>
         public void add_GalvoniaPowerOffInstr(_DZalmetroEvents_GalvoniaPowerOffInstrEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -2356,7 +2356,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2369,10 +2369,10 @@ namespace EldaTor
         /// </summary>
         public void remove_GalvoniaPowerOffInstr(_DZalmetroEvents_GalvoniaPowerOffInstrEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -2401,7 +2401,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2414,10 +2414,10 @@ namespace EldaTor
         /// </summary>
         public void add_FAXReceived(_DZalmetroEvents_FAXReceivedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -2433,7 +2433,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2446,10 +2446,10 @@ namespace EldaTor
         /// </summary>
         public void remove_FAXReceived(_DZalmetroEvents_FAXReceivedEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -2478,7 +2478,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2491,10 +2491,10 @@ namespace EldaTor
         /// </summary>
         public void add_FAXReceived2(_DZalmetroEvents_FAXReceived2EventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -2509,7 +2509,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2523,10 +2523,10 @@ namespace EldaTor
         /// </summary>
         public void remove_FAXReceived2(_DZalmetroEvents_FAXReceived2EventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -2555,7 +2555,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2568,10 +2568,10 @@ namespace EldaTor
         /// </summary>
         public void add_ZalmetroError2(_DZalmetroEvents_ZalmetroError2EventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -2586,7 +2586,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2599,10 +2599,10 @@ namespace EldaTor
         /// </summary>
         public void remove_ZalmetroError2(_DZalmetroEvents_ZalmetroError2EventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -2631,7 +2631,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2644,10 +2644,10 @@ namespace EldaTor
         /// </summary>
         public void add_MAXPowerOn(_DZalmetroEvents_MAXPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 if (RuntimeHelpers.GetObjectValue(m_ConnectionPoint) == null)
                 {
                     Init();
@@ -2663,7 +2663,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
@@ -2677,10 +2677,10 @@ namespace EldaTor
         /// </summary>
         public void remove_MAXPowerOn(_DZalmetroEvents_MAXPowerOnEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref flag);
+                Monitor.Enter(RuntimeHelpers.GetObjectValue(this), ref lockTaken);
                 checked
                 {
                     if (m_aEventSinkHelpers != null)
@@ -2710,7 +2710,7 @@ namespace EldaTor
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(RuntimeHelpers.GetObjectValue(this));
                 }
