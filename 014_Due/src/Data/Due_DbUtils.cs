@@ -127,8 +127,7 @@ namespace Due.Data
 				SqlConnection sqlConnection = entityConnection.StoreConnection as SqlConnection;
 				if (sqlConnection != null)
 				{
-					SqlConnection result = (SqlConnection)((ICloneable)sqlConnection).Clone();
-					return result;
+					return (SqlConnection)((ICloneable)sqlConnection).Clone();
 				}
 				return null;
 			}
@@ -245,8 +244,7 @@ namespace Due.Data
 						typeof(OleDbConnection)
 					}));
 				}
-				OleDbConnection oleDbConnection = (OleDbConnection)entityConnection.StoreConnection;
-				return oleDbConnection;
+				return (OleDbConnection)entityConnection.StoreConnection;
 			}
 			else
 			{
@@ -307,8 +305,7 @@ namespace Due.Data
 				{
 					assembly
 				});
-				EntityConnection result = new EntityConnection(metadataWorkspace, (SqlConnection)conn);
-				return result;
+				return new EntityConnection(metadataWorkspace, (SqlConnection)conn);
 			}
 			if (conn is OleDbConnection)
 			{
@@ -340,12 +337,12 @@ namespace Due.Data
 				return false;
 			}
 			EntityConnectionStringBuilder entityConnectionStringBuilder = new EntityConnectionStringBuilder(entityConnectionString);
-			string text = "res://*/";
-			int num = entityConnectionString.IndexOf(text);
-			int num2 = entityConnectionString.IndexOf(".csdl");
-			if (num >= 0 && num2 >= 0 && num < num2)
+			string metadataPrefix = "res://*/";
+			int prefixIndex = entityConnectionString.IndexOf(metadataPrefix);
+			int csdlIndex = entityConnectionString.IndexOf(".csdl");
+			if (prefixIndex >= 0 && csdlIndex >= 0 && prefixIndex < csdlIndex)
 			{
-				modelName = entityConnectionString.Substring(num + text.Length, num2 - num - text.Length);
+				modelName = entityConnectionString.Substring(prefixIndex + metadataPrefix.Length, csdlIndex - prefixIndex - metadataPrefix.Length);
 			}
 			return Due_DbUtils.TryParseSqlConnectionString(entityConnectionStringBuilder.ProviderConnectionString, out server, out dbName, out username, out password);
 		}
@@ -373,14 +370,14 @@ namespace Due.Data
 			{
 				throw new ArgumentException("Cannot save changes without a valid number of max attempts", "maxAttempts");
 			}
-			int num = 0;
+			int attempt = 0;
 			Exception ex = null;
-			bool flag = false;
-			while (num < maxAttempts)
+			bool saved = false;
+			while (attempt < maxAttempts)
 			{
 				try
 				{
-					num++;
+					attempt++;
 					if (commandsHandler != null)
 					{
 						commandsHandler();
@@ -390,29 +387,29 @@ namespace Due.Data
 						throw new ArgumentNullException("context", "Cannot save changes, since the context is now null");
 					}
 					context.SaveChanges(saveOptions);
-					flag = true;
+					saved = true;
 					Due_DbUtils._log.Info("TrySaveChanges: OK");
 				}
-				catch (Exception ex2)
+				catch (Exception saveException)
 				{
 					if (onErrorHandler != null)
 					{
 						onErrorHandler();
 					}
-					ex = ex2;
-					Due_DbUtils._log.Error("TrySaveChanges (SaveChanges): ", ex2);
+					ex = saveException;
+					Due_DbUtils._log.Error("TrySaveChanges (SaveChanges): ", saveException);
 					continue;
 				}
 				break;
 			}
-			if (flag)
+			if (saved)
 			{
-				num = 0;
-				while (num < maxAttempts)
+				attempt = 0;
+				while (attempt < maxAttempts)
 				{
 					try
 					{
-						num++;
+						attempt++;
 						Due_DbUtils._log.Info("TrySaveChanges: Accepting changes");
 						if (context == null)
 						{
@@ -421,14 +418,14 @@ namespace Due.Data
 						context.AcceptAllChanges();
 						Due_DbUtils._log.Info("TrySaveChanges: Changes accepted");
 					}
-					catch (Exception ex3)
+					catch (Exception acceptException)
 					{
 						if (onErrorHandler != null)
 						{
 							onErrorHandler();
 						}
-						ex = ex3;
-						Due_DbUtils._log.Error("TrySaveChanges (AcceptAllChanges): ", ex3);
+						ex = acceptException;
+						Due_DbUtils._log.Error("TrySaveChanges (AcceptAllChanges): ", acceptException);
 						continue;
 					}
 					return;
@@ -764,33 +761,31 @@ namespace Due.Data
 		}
 		public static string GetLikeFilter(string[] fields, string fieldFunction, string paramName, string paramFunction, string op)
 		{
-			string text = "";
+			string filter = "";
 			for (int i = 0; i < fields.Length; i++)
 			{
-				string text2 = fields[i];
+				string field = fields[i];
 				if (!string.IsNullOrEmpty(fieldFunction))
 				{
-					string text3 = text;
-					text = string.Concat(new string[]
+					filter = string.Concat(new string[]
 					{
-						text3,
+						filter,
 						fieldFunction,
 						"(",
-						text2,
+						field,
 						")"
 					});
 				}
 				else
 				{
-					text += text2;
+					filter += field;
 				}
-				text += " like '%'+";
+				filter += " like '%'+";
 				if (!string.IsNullOrEmpty(paramFunction))
 				{
-					string text4 = text;
-					text = string.Concat(new string[]
+					filter = string.Concat(new string[]
 					{
-						text4,
+						filter,
 						paramFunction,
 						"(",
 						paramName,
@@ -799,15 +794,15 @@ namespace Due.Data
 				}
 				else
 				{
-					text += paramName;
+					filter += paramName;
 				}
-				text += "+'%'";
+				filter += "+'%'";
 				if (i < fields.Length - 1)
 				{
-					text += " " + op + " ";
+					filter += " " + op + " ";
 				}
 			}
-			return text;
+			return filter;
 		}
 		public static string GetFuzzyLikeFilter(string[] fields, string paramName)
 		{
@@ -821,8 +816,7 @@ namespace Due.Data
 			}
 			FieldInfo enumField = Due_ReflectionUtils.GetEnumField(connectionType);
 			Due_ConnectionTypeAttribute attribute = Due_ReflectionUtils.GetAttribute<Due_ConnectionTypeAttribute>(enumField);
-			Type connectionType2 = attribute.ConnectionType;
-			return Due_DbUtils.GetNewConnection(connectionString, connectionType2);
+			return Due_DbUtils.GetNewConnection(connectionString, attribute.ConnectionType);
 		}
 		public static IDbConnection GetNewConnection(string connectionString, string connectionType)
 		{
@@ -931,7 +925,7 @@ namespace Due.Data
 				{
 					throw new InvalidOperationException("CheckConnection: cannot parse connection string");
 				}
-				using (SqlConnection sqlConnection = Due_DbUtils.GetNewSqlConnection(server, dbName, username, password, 3))
+				using (SqlConnection sqlConnection = Due_DbUtils.GetNewSqlConnection(server, dbName, username, password, Due_DbUtils.DEFAULT_CONNECTION_TIMEOUT_FOR_CHECK))
 				{
 					if (sqlConnection.State != System.Data.ConnectionState.Open)
 					{
@@ -951,7 +945,7 @@ namespace Due.Data
 					if (Due_StringUtils.HasContent(sqlConnection.Database))
 					{
 						dbCommand.CommandText = "select * from sys.tables";
-						dbCommand.CommandTimeout = 3600;
+						dbCommand.CommandTimeout = Due_DbUtils.DEFAULT_COMMAND_TIMEOUT;
 						dbCommand.CommandType = CommandType.Text;
 						if (sqlConnection.State != System.Data.ConnectionState.Open)
 						{
@@ -996,7 +990,7 @@ namespace Due.Data
 			{
 				dbCommand.CommandText = command;
 				dbCommand.CommandType = CommandType.Text;
-				dbCommand.CommandTimeout = 3600;
+				dbCommand.CommandTimeout = Due_DbUtils.DEFAULT_COMMAND_TIMEOUT;
 				if (conn.State != System.Data.ConnectionState.Open)
 				{
 					conn.Open();
@@ -1028,7 +1022,7 @@ namespace Due.Data
 			using (IDbCommand dbCommand = conn.CreateCommand())
 			{
 				dbCommand.CommandText = command;
-				dbCommand.CommandTimeout = 3600;
+				dbCommand.CommandTimeout = Due_DbUtils.DEFAULT_COMMAND_TIMEOUT;
 				dbCommand.CommandType = CommandType.Text;
 				dbCommand.Transaction = transaction;
 				if (conn.State != System.Data.ConnectionState.Open)
@@ -1062,7 +1056,7 @@ namespace Due.Data
 			using (IDbCommand dbCommand = conn.CreateCommand())
 			{
 				dbCommand.CommandText = command;
-				dbCommand.CommandTimeout = 3600;
+				dbCommand.CommandTimeout = Due_DbUtils.DEFAULT_COMMAND_TIMEOUT;
 				dbCommand.CommandType = CommandType.Text;
 				if (conn.State != System.Data.ConnectionState.Open)
 				{
@@ -1090,7 +1084,7 @@ namespace Due.Data
 			using (IDbCommand dbCommand = conn.CreateCommand())
 			{
 				dbCommand.CommandText = command;
-				dbCommand.CommandTimeout = 3600;
+				dbCommand.CommandTimeout = Due_DbUtils.DEFAULT_COMMAND_TIMEOUT;
 				dbCommand.CommandType = CommandType.Text;
 				dbCommand.Transaction = transaction;
 				if (conn.State != System.Data.ConnectionState.Open)
@@ -1114,7 +1108,7 @@ namespace Due.Data
 			using (IDbCommand dbCommand = conn.CreateCommand())
 			{
 				dbCommand.CommandText = command;
-				dbCommand.CommandTimeout = 3600;
+				dbCommand.CommandTimeout = Due_DbUtils.DEFAULT_COMMAND_TIMEOUT;
 				dbCommand.CommandType = commandType;
 				Due_DbUtils.AddParameters(dbCommand, parameters);
 				if (conn.State != System.Data.ConnectionState.Open)
@@ -1141,7 +1135,7 @@ namespace Due.Data
 			using (IDbCommand dbCommand = conn.CreateCommand())
 			{
 				dbCommand.CommandText = command;
-				dbCommand.CommandTimeout = 3600;
+				dbCommand.CommandTimeout = Due_DbUtils.DEFAULT_COMMAND_TIMEOUT;
 				dbCommand.Transaction = transaction;
 				dbCommand.CommandType = commandType;
 				Due_DbUtils.AddParameters(dbCommand, parameters);
@@ -1266,7 +1260,7 @@ namespace Due.Data
 			IDbCommand dbCommand = conn.CreateCommand();
 			dbCommand.CommandText = commandText;
 			dbCommand.CommandType = commandType;
-			dbCommand.CommandTimeout = 3600;
+			dbCommand.CommandTimeout = Due_DbUtils.DEFAULT_COMMAND_TIMEOUT;
 			return dbCommand;
 		}
 		public static IDbDataParameter AddParameter<T>(this IDbCommand command, string parameterName, T parameterValue, DbType dbType)
@@ -1357,8 +1351,8 @@ namespace Due.Data
 		{
 			int ordinal = reader.GetOrdinal(columnName);
 			object value = reader.GetValue(ordinal);
-			bool flag = reader.IsDBNull(ordinal);
-			bool flag2 = object.Equals(DBNull.Value, newValue);
+			bool oldValueIsDBNull = reader.IsDBNull(ordinal);
+			bool newValueIsDBNull = object.Equals(DBNull.Value, newValue);
 			Due_SimilarityComparision due_SimilarityComparision = new Due_SimilarityComparision
 			{
 				NewValue = newValue,
@@ -1368,9 +1362,9 @@ namespace Due.Data
 			};
 			try
 			{
-				if (flag2 || newValue == null)
+				if (newValueIsDBNull || newValue == null)
 				{
-					if (value != null && !flag)
+					if (value != null && !oldValueIsDBNull)
 					{
 						due_SimilarityComparision.Message = "New value IS null, but old value IS NOT null";
 						return due_SimilarityComparision;
@@ -1378,15 +1372,15 @@ namespace Due.Data
 				}
 				if (newValue != null)
 				{
-					if (value == null || flag)
+					if (value == null || oldValueIsDBNull)
 					{
 						due_SimilarityComparision.Message = "New value IS NOT null, but old value IS null";
 						return due_SimilarityComparision;
 					}
 				}
-				if (flag2 || newValue == null)
+				if (newValueIsDBNull || newValue == null)
 				{
-					if (value == null || flag)
+					if (value == null || oldValueIsDBNull)
 					{
 						due_SimilarityComparision.Result = true;
 						due_SimilarityComparision.Message = "New value and old value are both null or DBNull";
@@ -1397,9 +1391,9 @@ namespace Due.Data
 				{
 				case SqlDbType.SmallInt:
 				{
-					int? num = Due_MathUtils.ToInt16Nullable(newValue, null);
-					int num2 = reader.GetInt16(ordinal);
-					if (num.GetValueOrDefault() != num2 || !num.HasValue)
+					int? newInt16 = Due_MathUtils.ToInt16Nullable(newValue, null);
+					int oldInt16 = reader.GetInt16(ordinal);
+					if (newInt16.GetValueOrDefault() != oldInt16 || !newInt16.HasValue)
 					{
 						due_SimilarityComparision.Message = "Int16 values are different";
 						return due_SimilarityComparision;
@@ -1408,9 +1402,9 @@ namespace Due.Data
 				}
 				case SqlDbType.Int:
 				{
-					int? num3 = Due_MathUtils.ToInt32Nullable(newValue, null);
-					int num4 = reader.GetInt32(ordinal);
-					if (num3.GetValueOrDefault() != num4 || !num3.HasValue)
+					int? newInt32 = Due_MathUtils.ToInt32Nullable(newValue, null);
+					int oldInt32 = reader.GetInt32(ordinal);
+					if (newInt32.GetValueOrDefault() != oldInt32 || !newInt32.HasValue)
 					{
 						due_SimilarityComparision.Message = "Int32 values are different";
 						return due_SimilarityComparision;
@@ -1419,9 +1413,9 @@ namespace Due.Data
 				}
 				case SqlDbType.BigInt:
 				{
-					long? num5 = Due_MathUtils.ToInt64Nullable(newValue, null);
-					long num6 = reader.GetInt64(ordinal);
-					if (num5.GetValueOrDefault() != num6 || !num5.HasValue)
+					long? newInt64 = Due_MathUtils.ToInt64Nullable(newValue, null);
+					long oldInt64 = reader.GetInt64(ordinal);
+					if (newInt64.GetValueOrDefault() != oldInt64 || !newInt64.HasValue)
 					{
 						due_SimilarityComparision.Message = "Int64 values are different";
 						return due_SimilarityComparision;
@@ -1430,9 +1424,9 @@ namespace Due.Data
 				}
 				case SqlDbType.Bit:
 				{
-					bool? num7 = Due_MathUtils.ToBoolNullable(newValue, null);
-					bool boolean = reader.GetBoolean(ordinal);
-					if (num7.GetValueOrDefault() != boolean || !num7.HasValue)
+					bool? newBoolean = Due_MathUtils.ToBoolNullable(newValue, null);
+					bool oldBoolean = reader.GetBoolean(ordinal);
+					if (newBoolean.GetValueOrDefault() != oldBoolean || !newBoolean.HasValue)
 					{
 						due_SimilarityComparision.Message = "Boolean values are different";
 						return due_SimilarityComparision;
@@ -1451,8 +1445,8 @@ namespace Due.Data
 				case SqlDbType.Float:
 				{
 					due_SimilarityComparision.Epsilon = doubleEpsilon;
-					double num8 = reader.GetDouble(ordinal);
-					if (!Due_MathUtils.IsSimilar((double)Convert.ChangeType(newValue, typeof(double), Due_DbUtils.DEFAULT_SQL_SERVER_DATA_CONVERSION_CULTURE), num8, doubleEpsilon))
+					double oldDouble = reader.GetDouble(ordinal);
+					if (!Due_MathUtils.IsSimilar((double)Convert.ChangeType(newValue, typeof(double), Due_DbUtils.DEFAULT_SQL_SERVER_DATA_CONVERSION_CULTURE), oldDouble, doubleEpsilon))
 					{
 						due_SimilarityComparision.Message = "SqlDbType.Float (double) values are not similar or identical";
 						return due_SimilarityComparision;
@@ -1585,7 +1579,7 @@ namespace Due.Data
 			using (IDbCommand dbCommand = conn.CreateCommand())
 			{
 				dbCommand.CommandText = "select count(*) from sys.databases where name=@name";
-				dbCommand.CommandTimeout = 3600;
+				dbCommand.CommandTimeout = Due_DbUtils.DEFAULT_COMMAND_TIMEOUT;
 				IDbDataParameter nameParameter = dbCommand.AddParameter("@name", DbType.String, ParameterDirection.Input);
 				nameParameter.Value = databaseName;
 				if (conn.State != System.Data.ConnectionState.Open)
@@ -1753,8 +1747,7 @@ namespace Due.Data
 			{
 				return null;
 			}
-			SqlDbType sqlDbType2 = sqlDbType;
-			switch (sqlDbType2)
+			switch (sqlDbType)
 			{
 			case SqlDbType.SmallInt:
 				return Due_MathUtils.ToInt16Nullable(sourceValue, null);
@@ -1808,7 +1801,7 @@ namespace Due.Data
 			{
 				outputColumns = "*";
 			}
-			string text = string.Concat(new object[]
+			string query = string.Concat(new object[]
 			{
 				"SELECT ",
 				outputColumns,
@@ -1818,10 +1811,9 @@ namespace Due.Data
 			});
 			for (int i = 1; i < tables.Length; i++)
 			{
-				object obj = text;
-				text = string.Concat(new object[]
+				query = string.Concat(new object[]
 				{
-					obj,
+					query,
 					"\r\n INNER JOIN ",
 					tables[i],
 					" AS t",
@@ -1830,10 +1822,9 @@ namespace Due.Data
 				});
 				for (int j = 0; j < matchColumns.Length; j++)
 				{
-					object obj2 = text;
-					text = string.Concat(new object[]
+					query = string.Concat(new object[]
 					{
-						obj2,
+						query,
 						" t",
 						i - 1,
 						".",
@@ -1846,12 +1837,12 @@ namespace Due.Data
 					});
 					if (j < matchColumns.Length - 1)
 					{
-						text += "\r\n AND ";
+						query += "\r\n AND ";
 					}
 				}
 			}
-			Due_DbUtils._log.Debug("GetInnerJoinQuery: " + text);
-			return text;
+			Due_DbUtils._log.Debug("GetInnerJoinQuery: " + query);
+			return query;
 		}
 		public static bool TablesHasSameData(IDbConnection conn, string[] tables, string[] matchColumns, int expecedMatchCount, out int retrievedMatches, out string compareCommand)
 		{
@@ -1888,17 +1879,17 @@ namespace Due.Data
 		}
 		public static void RestartSqlServerService(string sqlInstanceName, int waitForStopSeconds, int waitForStartSeconds)
 		{
-			string empty = string.Empty;
-			string text = sqlInstanceName;
-			string text2 = "MSSQLSERVER";
-			if (text.Contains("\\"))
+			string serviceName = string.Empty;
+			string machineName = sqlInstanceName;
+			string instanceName = "MSSQLSERVER";
+			if (machineName.Contains("\\"))
 			{
-				int num = text.IndexOf("\\");
-				text = text.Substring(0, num);
-				text2 = sqlInstanceName.Substring(num + 1);
+				int separatorIndex = machineName.IndexOf("\\");
+				machineName = machineName.Substring(0, separatorIndex);
+				instanceName = sqlInstanceName.Substring(separatorIndex + 1);
 			}
-			empty = string.Equals(text2, "MSSQLSERVER", StringComparison.OrdinalIgnoreCase) ? "MSSQLSERVER" : "MSSQL$" + text2;
-			using (ServiceController serviceController = new ServiceController(empty, text))
+			serviceName = string.Equals(instanceName, "MSSQLSERVER", StringComparison.OrdinalIgnoreCase) ? "MSSQLSERVER" : "MSSQL$" + instanceName;
+			using (ServiceController serviceController = new ServiceController(serviceName, machineName))
 			{
 				serviceController.Stop();
 				serviceController.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds((double)waitForStopSeconds));
