@@ -66,7 +66,7 @@ namespace Due.Data
 
 		public int CommandTimeout
 		{
-			get { return GetAbsoluteSetting("CommandTimeout", 3600); }
+			get { return GetAbsoluteSetting("CommandTimeout", Due_DbUtils.DEFAULT_COMMAND_TIMEOUT); }
 		}
 
 		/// <summary>

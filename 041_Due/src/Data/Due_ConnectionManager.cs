@@ -49,9 +49,7 @@ namespace Due.Data
         {
             get
             {
-                int commandTimeout = GetAbsoluteSetting("CommandTimeout", 3600);
-
-                return commandTimeout;
+                return GetAbsoluteSetting("CommandTimeout", Due_DbUtils.DEFAULT_COMMAND_TIMEOUT);
             }
         }
         
