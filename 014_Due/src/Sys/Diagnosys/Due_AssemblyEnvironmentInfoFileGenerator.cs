@@ -14,8 +14,8 @@ namespace Due.Sys.Diagnosys
             StringBuilder bld = new StringBuilder();
             bld.AppendLine("Descrizione diagnostica:");
 
-            var versionInfo2 = FileVersionInfo.GetVersionInfo(Assembly.GetExecutingAssembly().Location);
-            string fileVersion = versionInfo2.FileVersion;
+            var versionInfo = FileVersionInfo.GetVersionInfo(Assembly.GetExecutingAssembly().Location);
+            string fileVersion = versionInfo.FileVersion;
 
             bld.AppendLine("-Assembly Title = " + assemblyDescriptor.AssemblyTitle);
             bld.AppendLine("-Assembly Product = " + assemblyDescriptor.AssemblyProduct);
