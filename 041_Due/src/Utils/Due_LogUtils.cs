@@ -146,8 +146,8 @@ namespace Due.Utils
                 }
             }
 
-            Hierarchy hier2 = (Hierarchy)log4net.LogManager.GetRepository();
-            Logger logger2 = hier2.Root; logger2.Level = hier2.LevelMap[level];
+            Hierarchy hierRoot = (Hierarchy)log4net.LogManager.GetRepository();
+            Logger loggerRoot = hierRoot.Root; loggerRoot.Level = hierRoot.LevelMap[level];
         }
 
         public static void LogMissingResource(String key, String cultureName)
