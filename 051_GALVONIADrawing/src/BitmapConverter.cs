@@ -150,7 +150,7 @@ namespace GALVONIA.Drawing
 					{
 						Color pix = colorList.GetPixel(width, height);
 						Color targetColor = Color.White;
-						uint v = (uint)(Convert.ToInt32(pix.ToArgb()) & 0xFFFFFF);
+						uint v = (uint)(pix.ToArgb() & 0xFFFFFF);
 						if( v <= _blackLevel )
 						{
 							targetColor = Color.Black;
@@ -200,7 +200,7 @@ namespace GALVONIA.Drawing
 					{
 						Color pix = colorList.GetPixel(width, height);
 						Color targetColor = Color.White;
-						uint v = (uint)(Convert.ToInt32(pix.ToArgb()) & 0xFFFFFF);
+						uint v = (uint)(pix.ToArgb() & 0xFFFFFF);
 						if( v <= omColors.Black )
 						{
 							targetColor = Color.Black;
@@ -302,7 +302,7 @@ namespace GALVONIA.Drawing
 							current /= 2;
 						}
 					
-						if ((int)color == (int)OMIconColorModes.BlackAndWhite)
+						if (color == OMIconColorModes.BlackAndWhite)
 						{
 							bit0 |= bit1;
 						} 

@@ -76,14 +76,12 @@ No arguments displays this help.
 
 		private void ArgumentsError()
 		{
-			string errText = "Arguments not correct.";
-			Console.WriteLine(errText);				
+			Console.WriteLine("Arguments not correct.");
 		}
 
 		private void NoFilesFoundError()
 		{
-			string errText = "No files found.";
-			Console.WriteLine(errText);
+			Console.WriteLine("No files found.");
 		}
 
 		private void CheckArguments(string[] args)
@@ -147,7 +145,7 @@ No arguments displays this help.
 
 				if(!help && file.Length != 0)
 				{
-					FileInfo[] files = (FileInfo[])GetFilesToConvert(file);
+					FileInfo[] files = GetFilesToConvert(file);
 					if(files != null)
 					{
 						StringBuilder sb = new StringBuilder();
@@ -255,8 +253,7 @@ No arguments displays this help.
 					searchstring = file.Substring(last+1);
 				}          
 				DirectoryInfo dir = new DirectoryInfo(path);
-				FileInfo[] files = dir.GetFiles(searchstring);
-				return files;
+				return dir.GetFiles(searchstring);
 			}
 			catch(Exception e)
 			{
