@@ -92,8 +92,7 @@ namespace UPBSimpleClient
                 ReportData cis = new ReportData();
                 cis.Code = ci.Code;
                 cis.Amount = ci.Amount;
-                string simple_result = this.BurnOnly(ci);
-                cis.Response = simple_result;
+                cis.Response = this.BurnOnly(ci);
                 temporary.Add(cis);
             }
             ListaCodici.Clear();
@@ -120,18 +119,17 @@ namespace UPBSimpleClient
                 bool is1f = false;
                 bool is81 = false;
 
-                tcNCRUPBUVResult_v2 tempOut = out_element;
                 try
                 {
                     #region metodo conferma
 
                     for (int i = 0; i <= out_element.xData.Bytes - 1; i++)
                     {
-                        if (tempOut.xData.Buffer[i].ToString("x") == "1f")
+                        if (out_element.xData.Buffer[i].ToString("x") == "1f")
 	                    {
                              is1f = true;
 	                    }
-                        if (tempOut.xData.Buffer[i].ToString("x") == "81")
+                        if (out_element.xData.Buffer[i].ToString("x") == "81")
 	                    {
                             is81 = true;
 	                    }
@@ -139,20 +137,20 @@ namespace UPBSimpleClient
                         {
                             string test= string.Empty;
                             int howmanybiit = 0;
-                            howmanybiit = int.Parse(tempOut.xData.Buffer[i + 2].ToString("x"), System.Globalization.NumberStyles.HexNumber);
-                            for (int j = 1; j <= int.Parse(tempOut.xData.Buffer[i + 2].ToString("x"), System.Globalization.NumberStyles.HexNumber); j++)
+                            howmanybiit = int.Parse(out_element.xData.Buffer[i + 2].ToString("x"), System.Globalization.NumberStyles.HexNumber);
+                            for (int j = 1; j <= int.Parse(out_element.xData.Buffer[i + 2].ToString("x"), System.Globalization.NumberStyles.HexNumber); j++)
                             {
-                                if (tempOut.xData.Buffer[j + i + 2].ToString("x").IsNumeric() && Convert.ToInt32(tempOut.xData.Buffer[j + i + 2].ToString("x")) >= 30 & Convert.ToInt32(tempOut.xData.Buffer[j + i + 2].ToString("x")) <= 39)
+                                if (out_element.xData.Buffer[j + i + 2].ToString("x").IsNumeric() && Convert.ToInt32(out_element.xData.Buffer[j + i + 2].ToString("x")) >= 30 & Convert.ToInt32(out_element.xData.Buffer[j + i + 2].ToString("x")) <= 39)
                                 {
-                                    test = test + (Convert.ToInt32(tempOut.xData.Buffer[j + i + 2].ToString("x")) - 30);
+                                    test = test + (Convert.ToInt32(out_element.xData.Buffer[j + i + 2].ToString("x")) - 30);
                                 }
                                 else
                                 {
-                                    test = test + (char)Convert.ToInt32(tempOut.xData.Buffer[j + i + 2].ToString());
+                                    test = test + (char)Convert.ToInt32(out_element.xData.Buffer[j + i + 2].ToString());
                                 }
                             }
                             
-                            switch (tempOut.xData.Buffer[i + 1].ToString("x"))
+                            switch (out_element.xData.Buffer[i + 1].ToString("x"))
                             {
                                 case "0":
 
@@ -187,7 +185,7 @@ namespace UPBSimpleClient
                     StringBuilder builder = new StringBuilder();
                     foreach (var item in deCodes)
                     {
-                        decRet = (char)item;
+                        decRet = item;
                         if (decRet > 34)
 	                        builder.Append(item);
                     }
