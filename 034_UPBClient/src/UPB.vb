@@ -42,41 +42,41 @@ Public Class UPB
     Private Function strError(ByRef cod As Integer) As String
         Dim Tmp As String
         Select Case cod
-            Case 0
+            Case NCRPOS_RES_OK
                 Tmp = "ncrpos_RES_OK"
-            Case 1
+            Case NCRPOS_RES_WAITING
                 Tmp = "ncrpos_RES_WAITING"
-            Case 2
+            Case NCRPOS_RES_NEEDEDPIN
                 Tmp = "ncrpos_RES_NEEDEDPIN"
-            Case 3
+            Case NCRPOS_RES_NEEDEDSELECTION
                 Tmp = "ncrpos_RES_NEEDEDSELECTION"
-            Case 255
+            Case NCRPOS_RES_ERR_EFTFAILURE
                 Tmp = "ncrpos_RES_ERR_EFTFAILURE"
-            Case 254
+            Case NCRPOS_RES_ERR_ABORTED
                 Tmp = "ncrpos_RES_ERR_ABORTED"
-            Case 253
+            Case NCRPOS_RES_ERR_INTERNAL
                 Tmp = "ncrpos_RES_ERR_INTERNAL"
-            Case 252
+            Case NCRPOS_RES_ERR_TOUTAMOUNT
                 Tmp = "ncrpos_RES_ERR_TOUTAMOUNT"
-            Case 251
+            Case NCRPOS_RES_ERR_TOUTTALLY
                 Tmp = "ncrpos_RES_ERR_TOUTTALLY"
-            Case 250
+            Case NCRPOS_RES_ERR_BADAMOUNT
                 Tmp = "ncrpos_RES_ERR_BADAMOUNT"
-            Case 249
+            Case NCRPOS_RES_ERR_UNEXPMSG
                 Tmp = "ncrpos_RES_ERR_UNEXPMSG"
-            Case 248
+            Case NCRPOS_RES_ERR_TALLY
                 Tmp = "ncrpos_RES_ERR_TALLY"
-            Case 247
+            Case NCRPOS_RES_ERR_INVALIDHANDLE
                 Tmp = "ncrpos_RES_ERR_INVALIDHANDLE"
-            Case 246
+            Case NCRPOS_RES_ERR_OUTOFSEQUENCE
                 Tmp = "ncrpos_RES_ERR_OUTOFSEQUENCE"
-            Case 245
+            Case NCRPOS_RES_ERR_NODATA
                 Tmp = "ncrpos_RES_ERR_NODATA"
-            Case 244
+            Case NCRPOS_RES_ERR_BADTID
                 Tmp = "ncrpos_RES_ERR_BADTID"
-            Case 243
+            Case NCRPOS_RES_ERR_BUSY
                 Tmp = "ncrpos_RES_ERR_BUSY"
-            Case 242
+            Case NCRPOS_RES_ERR_NOCARDDATA
                 Tmp = "ncrpos_RES_ERR_NOCARDDATA"
             Case Else
                 Tmp = "Result=" & cod
@@ -120,7 +120,7 @@ Public Class UPB
             pUV_In.productID(i) = Asc(Mid(Parameter, i + 1, 1))
         Next
         pUV_In.amount = 0
-        pUV_In.currencyType = 69 ' E
+        pUV_In.currencyType = NCRPOS_CURR_EURO
 
         i = 0
         ' Left-pads with zeros and keeps the last 5 characters: "42" becomes "00042", "1234567"
