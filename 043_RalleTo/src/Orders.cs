@@ -63,10 +63,10 @@ namespace RalleTo
             try
             {
             var factory = new OrderFactory(BaseUrl, Account, Password);
-            List<order> productsList;
+            List<order> ordersList;
 
             if (DateTimeInterval == null)
-                productsList = factory.GetAll();
+                ordersList = factory.GetAll();
             else
             {
                 var dateUpdString = "date_upd";
@@ -78,11 +78,11 @@ namespace RalleTo
                 catch { }
 
                 var filter = new Dictionary<string, string>() { { dateUpdString, DateTimeInterval } };
-                productsList = factory.GetByFilter(filter);
+                ordersList = factory.GetByFilter(filter);
             }
 
 
-            foreach (var order in productsList)
+            foreach (var order in ordersList)
             {
                 try
                 {
@@ -150,31 +150,31 @@ namespace RalleTo
                     if (invoiceAddress_ != null)
                         countryI = countryFactory.Get(Convert.ToInt64(invoiceAddress_.id_country));
 
-                    string countryIInname = null;
-                    string countryDinName = null;
+                    string invoiceCountryName = null;
+                    string deliveryCountryName = null;
 
                     try
                     {
 
-                        countryDinName = countryD.name.Where(ln => ln.id == this.defaultLanguageId).Select(ln => ln.Value).FirstOrDefault();
-                        countryIInname = countryI.name.Where(ln => ln.id == this.defaultLanguageId).Select(ln => ln.Value).FirstOrDefault();
+                        deliveryCountryName = countryD.name.Where(ln => ln.id == this.defaultLanguageId).Select(ln => ln.Value).FirstOrDefault();
+                        invoiceCountryName = countryI.name.Where(ln => ln.id == this.defaultLanguageId).Select(ln => ln.Value).FirstOrDefault();
                     }
                     catch (Exception) { }
 
 
-                    int? localCustomerIDy = null;
-                    int localCustomerId = (int)customer.id.Value;
-                    localCustomerIDy = GetLocalIdBy(localCustomerId, "customer", ConnectionStringDB);
-                    bool customerExists = localCustomerIDy.HasValue ? true : false;
+                    int? localCustomerId = null;
+                    int webId = (int)customer.id.Value;
+                    localCustomerId = GetLocalIdBy(webId, "customer", ConnectionStringDB);
+                    bool customerExists = localCustomerId.HasValue ? true : false;
                     if (mustBillToAThirdParty)
-                        localCustomerIDy = thirdPartyCustomerIdForBilling;
+                        localCustomerId = thirdPartyCustomerIdForBilling;
                     else if (moduloPanifici == false)
                     {
                         if (b2b == null || b2b == "false" || !customerExists)
                         {
                             int? OurReferenceToTheCustomerFromHimself = Util_AssKey.GetLocalIDFromRemoteID_orNull(customer.id, Util_AssKey.EntityType.Customer, this.ConnectionStringDB);
-                            db.setCliente(ref localCustomerIDy, string.Format("{0} {1}", customer.firstname, customer.lastname), customer.company, invoiceAddress_.address1, invoiceAddress_.postcode, invoiceAddress_.city, invoiceState != null ? invoiceState.iso_code : null, countryIInname, invoiceAddress_.vat_number, invoiceAddress_.dni, null, invoiceAddress_.phone, invoiceAddress_.phone_mobile, customer.email, customer.website, customer.note, null, null, null, string.Empty);
-                            Util_AssKey.CreateAssociation(customer.id, localCustomerIDy, Util_AssKey.EntityType.Customer, this.ConnectionStringDB);
+                            db.setCliente(ref localCustomerId, string.Format("{0} {1}", customer.firstname, customer.lastname), customer.company, invoiceAddress_.address1, invoiceAddress_.postcode, invoiceAddress_.city, invoiceState != null ? invoiceState.iso_code : null, invoiceCountryName, invoiceAddress_.vat_number, invoiceAddress_.dni, null, invoiceAddress_.phone, invoiceAddress_.phone_mobile, customer.email, customer.website, customer.note, null, null, null, string.Empty);
+                            Util_AssKey.CreateAssociation(customer.id, localCustomerId, Util_AssKey.EntityType.Customer, this.ConnectionStringDB);
                         }
                     }
 
@@ -234,8 +234,8 @@ namespace RalleTo
                         else
                             deliveryAddressIDCliente = Util_AssKey.GetLocalIDFromRemoteID(customer.id, Util_AssKey.EntityType.Customer, this.ConnectionStringDB);
 
-                        localCustomerId = (int)deliveryAddress_.id.Value;
-                        idIndirizzoD = GetLocalIdBy(localCustomerId, "addresses", ConnectionStringDB);
+                        webId = (int)deliveryAddress_.id.Value;
+                        idIndirizzoD = GetLocalIdBy(webId, "addresses", ConnectionStringDB);
                     }
                     catch (Exception)
                     {
@@ -246,7 +246,7 @@ namespace RalleTo
                         if (b2b == null || (idIndirizzoD.HasValue == false))
                         {
 
-                            db.setIndirizzo(ref idIndirizzoD, deliveryAddressIDCliente, deliveryAddressFinalName, deliveryAddress_.address1, deliveryAddress_.postcode, deliveryAddress_.city, deliveryState != null ? deliveryState.iso_code : null, countryDinName, string.IsNullOrWhiteSpace(deliveryAddress_.vat_number) ? deliveryAddress_.dni : deliveryAddress_.vat_number, deliveryAddressTelephones);
+                            db.setIndirizzo(ref idIndirizzoD, deliveryAddressIDCliente, deliveryAddressFinalName, deliveryAddress_.address1, deliveryAddress_.postcode, deliveryAddress_.city, deliveryState != null ? deliveryState.iso_code : null, deliveryCountryName, string.IsNullOrWhiteSpace(deliveryAddress_.vat_number) ? deliveryAddress_.dni : deliveryAddress_.vat_number, deliveryAddressTelephones);
                             Util_AssKey.CreateAssociation(deliveryAddress_.id, idIndirizzoD, Util_AssKey.EntityType.Address, this.ConnectionStringDB);
 
                             var hasDefaultAddress = this.HasDefaultAddress(deliveryAddressIDCliente);
@@ -264,39 +264,39 @@ namespace RalleTo
                     {
                         int? OurReferenceToTheCustomerAdressFromHimself_ = Util_AssKey.GetLocalIDFromRemoteID_orNull(invoiceAddress_.id, Util_AssKey.EntityType.Address, this.ConnectionStringDB);
 
-                        string countryIIname = string.Empty;
+                        string invoiceAddressFinalName = string.Empty;
                         if (!string.IsNullOrWhiteSpace(invoiceAddress_.firstname) || !string.IsNullOrWhiteSpace(invoiceAddress_.lastname))
                         {
-                            countryIIname = string.Format("{0} {1}", invoiceAddress_.firstname, invoiceAddress_.lastname).Trim();
+                            invoiceAddressFinalName = string.Format("{0} {1}", invoiceAddress_.firstname, invoiceAddress_.lastname).Trim();
                             if (!string.IsNullOrWhiteSpace(invoiceAddress_.company))
-                                countryIIname = string.Format("{0} - {1}", countryIIname, invoiceAddress_.company);
+                                invoiceAddressFinalName = string.Format("{0} - {1}", invoiceAddressFinalName, invoiceAddress_.company);
                         }
                         else
                             if (!string.IsNullOrWhiteSpace(invoiceAddress_.company))
-                            countryIIname = invoiceAddress_.company;
+                            invoiceAddressFinalName = invoiceAddress_.company;
                         else
-                            countryIIname = "DATI NON INSERITI";
+                            invoiceAddressFinalName = "DATI NON INSERITI";
 
-                        var deliveryAddressTelephonei = string.Empty;
+                        var invoiceAddressTelephones = string.Empty;
 
                         bool phoneAndMobileDiffer2 = (!string.IsNullOrWhiteSpace(invoiceAddress_.phone) && !string.IsNullOrWhiteSpace(invoiceAddress_.phone_mobile)) &&
                                                         !(invoiceAddress_.phone.Equals(invoiceAddress_.phone_mobile));
 
                         if (!string.IsNullOrWhiteSpace(invoiceAddress_.phone))
-                            deliveryAddressTelephonei = invoiceAddress_.phone;
+                            invoiceAddressTelephones = invoiceAddress_.phone;
 
                         if (phoneAndMobileDiffer2)
-                            deliveryAddressTelephonei += " - ";
+                            invoiceAddressTelephones += " - ";
 
                         if (!string.IsNullOrWhiteSpace(invoiceAddress_.phone_mobile))
                             if (!invoiceAddress_.phone_mobile.Equals(invoiceAddress_.phone))
-                                deliveryAddressTelephonei += invoiceAddress_.phone_mobile;
+                                invoiceAddressTelephones += invoiceAddress_.phone_mobile;
 
-                        localCustomerId = (int)invoiceAddress_.id.Value;
-                        invoiceAddressIDDest = GetLocalIdBy(localCustomerId, "addresses", ConnectionStringDB);
+                        webId = (int)invoiceAddress_.id.Value;
+                        invoiceAddressIDDest = GetLocalIdBy(webId, "addresses", ConnectionStringDB);
                         if (b2b == null || invoiceAddressIDDest.HasValue == false)
                         {
-                            db.setIndirizzo(ref invoiceAddressIDDest, Util_AssKey.GetLocalIDFromRemoteID(customer.id, Util_AssKey.EntityType.Customer, this.ConnectionStringDB), countryIIname, invoiceAddress_.address1, invoiceAddress_.postcode, invoiceAddress_.city, invoiceState != null ? invoiceState.iso_code : null, countryIInname, string.IsNullOrWhiteSpace(invoiceAddress_.vat_number) ? invoiceAddress_.dni : invoiceAddress_.vat_number, deliveryAddressTelephonei);
+                            db.setIndirizzo(ref invoiceAddressIDDest, Util_AssKey.GetLocalIDFromRemoteID(customer.id, Util_AssKey.EntityType.Customer, this.ConnectionStringDB), invoiceAddressFinalName, invoiceAddress_.address1, invoiceAddress_.postcode, invoiceAddress_.city, invoiceState != null ? invoiceState.iso_code : null, invoiceCountryName, string.IsNullOrWhiteSpace(invoiceAddress_.vat_number) ? invoiceAddress_.dni : invoiceAddress_.vat_number, invoiceAddressTelephones);
                             Util_AssKey.CreateAssociation(invoiceAddress_.id, invoiceAddressIDDest, Util_AssKey.EntityType.Address, this.ConnectionStringDB);
                         }
                     }
@@ -391,11 +391,11 @@ namespace RalleTo
                     #region
 
                     if (moduloPanifici.Value == false)
-                        db.setTestataOrdineCliente(ref idOrderPresta, localCustomerIDy == null ? idCliente_ : localCustomerIDy, idPagamento_, (int?)order.id, System.Convert.ToDateTime(order.date_add), order.total_paid_tax_excl, order.total_paid_tax_incl - order.total_paid_tax_excl,
+                        db.setTestataOrdineCliente(ref idOrderPresta, localCustomerId == null ? idCliente_ : localCustomerId, idPagamento_, (int?)order.id, System.Convert.ToDateTime(order.date_add), order.total_paid_tax_excl, order.total_paid_tax_incl - order.total_paid_tax_excl,
                                                                        order.total_paid_tax_incl, null, idIndirizzoD == null ? idAdfrPartenza : idIndirizzoD, order.conversion_rate,
                                                                        idCorriere, invoiceAddressIDDest == null ? idAdfrArrivo : invoiceAddressIDDest, dataDiConsegna_, descOrderGift, statusOrder);
                     else
-                       db.setTestataOrdineClientePanifici(ref idOrderPresta, localCustomerIDy == null ? idCliente_ : localCustomerIDy, idPagamento_, (int?)order.id, System.Convert.ToDateTime(order.date_add), order.total_paid_tax_excl, order.total_paid_tax_incl - order.total_paid_tax_excl,
+                       db.setTestataOrdineClientePanifici(ref idOrderPresta, localCustomerId == null ? idCliente_ : localCustomerId, idPagamento_, (int?)order.id, System.Convert.ToDateTime(order.date_add), order.total_paid_tax_excl, order.total_paid_tax_incl - order.total_paid_tax_excl,
                                                                        order.total_paid_tax_incl, null, idIndirizzoD == null ? idAdfrPartenza : idIndirizzoD, order.conversion_rate,
                                                                        idCorriere, invoiceAddressIDDest == null ? idAdfrArrivo : invoiceAddressIDDest, dataDiConsegna_, descOrderGift, statusOrder, order.id.ToString());
 
@@ -405,9 +405,9 @@ namespace RalleTo
 
                     int localOrderID = Util_AssKey.GetLocalIDFromRemoteID(order.id, Util_AssKey.EntityType.Order, this.ConnectionStringDB);
 
-                    var productsFactory = new OrderDetailsFactory(BaseUrl, Account, Password);
-                    var filter2 = new Dictionary<string, string>() { { "id_order", order.id.ToString() } };
-                    var orderDetails = productsFactory.GetByFilter(filter2);
+                    var orderDetailsFactory = new OrderDetailsFactory(BaseUrl, Account, Password);
+                    var orderDetailsFilter = new Dictionary<string, string>() { { "id_order", order.id.ToString() } };
+                    var orderDetails = orderDetailsFactory.GetByFilter(orderDetailsFilter);
 
                     // dettaglio ordine inizio
                     int numeroRiga = 1;
@@ -735,9 +735,7 @@ namespace RalleTo
                 connection.Open();
                 using (var command = connection.CreateCommand())
                 {
-                    var SqlQuery1 = "select LocalKey from [dbo].[AssociationKey] where [Entity] = @Entity and [RemoteKey]=  @RemoteKey";
-
-                    command.CommandText = SqlQuery1;
+                    command.CommandText = "select LocalKey from [dbo].[AssociationKey] where [Entity] = @Entity and [RemoteKey]=  @RemoteKey";
                     command.Parameters.AddWithValue("@Entity", Entity);
                     command.Parameters.AddWithValue("@RemoteKey", idWeb);
 
