@@ -226,10 +226,10 @@ namespace CalteRel
                         {
                             rdr.Read();
 
-                            nameBackup = rdr.GetString(0).ToString();
+                            nameBackup = rdr.GetString(0);
 
                             rdr.Read();
-                            ldfBackup = rdr.GetString(0).ToString();
+                            ldfBackup = rdr.GetString(0);
                         }
                     }
 

@@ -99,7 +99,7 @@ namespace CalteRel
                 using (XmlReader reader = XmlReader.Create(_directoryXML + @"\Analysis.xml"))
                 {
                     reader.ReadToFollowing(_node);
-                    content = reader.ReadElementContentAsString().ToString();
+                    content = reader.ReadElementContentAsString();
                 }
                 DUE_Log.savelog("End readXML");
                 return content;
