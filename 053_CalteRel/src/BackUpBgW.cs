@@ -10,7 +10,7 @@ namespace CalteRel
 
         private BackgroundWorker bkgWorker = null;
         
-        public void executeBackUpBgW(string TypeWS, string TypeWs, String customer,string attachedFile,string destinationPath,  waitForm _tmpWaitForm, bool send)
+        public void executeBackUpBgW(string softwareType, string pcType, String customer,string attachedFile,string destinationPath,  waitForm _tmpWaitForm, bool send)
         {
             this.waitForm = _tmpWaitForm;
             DirectoryUsing directory = new DirectoryUsing(destinationPath);
@@ -22,7 +22,7 @@ namespace CalteRel
             bkgWorker.ProgressChanged += new ProgressChangedEventHandler(UpdateGui);
             bkgWorker.RunWorkerCompleted += new RunWorkerCompletedEventHandler(WorkCompleted);
          
-            bkgWorker.RunWorkerAsync(new DoWorkArguments() { softwareType = TypeWS, pcType = TypeWs, customerName = customer, destinationPath = destinationPath, isSend=send, directory=directory, mailAttachFile=attachedFile});
+            bkgWorker.RunWorkerAsync(new DoWorkArguments() { softwareType = softwareType, pcType = pcType, customerName = customer, destinationPath = destinationPath, isSend=send, directory=directory, mailAttachFile=attachedFile});
         }
 
         private void WorkCompleted(object sender, RunWorkerCompletedEventArgs e)
@@ -97,9 +97,8 @@ namespace CalteRel
 
             bkgWorker.ReportProgress(0, "startzip");
             //Facciamo uno zip veloce
-            String pathtoDir = pathtosave;
             String pathDirDest = pathToZip + @"\" + _nameCustomer + "_" + _typeSW + "_" + DateTime.Now.ToString("ddMMyyyy") + ".zip";
-            DUE_manageZIP.createFastZip(pathtoDir, pathDirDest);
+            DUE_manageZIP.createFastZip(pathtosave, pathDirDest);
             bkgWorker.ReportProgress(0, "endZip");
             bkgWorker.ReportProgress(0, "FullBackupComplited");
             e.Result = datiLavoro;

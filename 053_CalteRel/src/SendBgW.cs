@@ -31,8 +31,8 @@ namespace CalteRel
 
         private void ExecuteSendWork(object sender, DoWorkEventArgs e)
         {
-            DoWorkArguments global = (DoWorkArguments)e.Argument;
-            String pathZip = global.destinationPath;
+            DoWorkArguments datiLavoro = (DoWorkArguments)e.Argument;
+            String pathZip = datiLavoro.destinationPath;
             String rivenditore = "";
             bkgWorker.ReportProgress(0, "startFTP");
             Send.sendFTPfile(pathZip);
