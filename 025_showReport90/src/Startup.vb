@@ -14,9 +14,9 @@ Public Class Startup
         Dim cmdArgs(11) As String
         For i As Integer = 0 To My.Application.CommandLineArgs.Count - 1
             If i <= 11 Then
-                s = s & My.Application.CommandLineArgs.Item(i).ToString & Environment.NewLine
-                Console.WriteLine(String.Format("{0} - {1}", i, My.Application.CommandLineArgs.Item(i).ToString))
-                cmdArgs(i) = My.Application.CommandLineArgs.Item(i).ToString
+                s = s & My.Application.CommandLineArgs.Item(i) & Environment.NewLine
+                Console.WriteLine(String.Format("{0} - {1}", i, My.Application.CommandLineArgs.Item(i)))
+                cmdArgs(i) = My.Application.CommandLineArgs.Item(i)
             End If
         Next
         s = s & "AVVIATO"
