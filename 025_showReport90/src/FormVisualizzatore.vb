@@ -32,7 +32,7 @@ Public Class FormVisualizzatore
     End Function
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim FormReloc As Boolean
+        Dim Collated As Boolean
         Try
             NumSetFocus = 0
             ' In PRELOAD mode, loading does nothing here. The timer later loads vuoto.rpt and
@@ -42,7 +42,7 @@ Public Class FormVisualizzatore
             End If
 
 
-            FormReloc = False
+            Collated = False
             Dim NomeStampante As String
             Dim PaperSource As String
             PaperSource = ""
@@ -80,9 +80,9 @@ Public Class FormVisualizzatore
             pPath = System.AppDomain.CurrentDomain.BaseDirectory() & "\ShowReport90.ini"
 
             If ReadINI(pPath, NomeStampante, "Collate") = "1" Then
-                FormReloc = True
+                Collated = True
             Else
-                FormReloc = False
+                Collated = False
             End If
             pPath = System.AppDomain.CurrentDomain.BaseDirectory() & "\ShowReport90.ini"
 
@@ -156,9 +156,9 @@ Public Class FormVisualizzatore
                     If CDbl(PrintOnePageAtTime) = 0 Then
                         If IsNumeric(Argomenti(6)) Then
                             ' Start and end page 0 mean all pages.
-                            CustomerReport.PrintToPrinter(CInt(Argomenti(6)), FormReloc, 0, 0)
+                            CustomerReport.PrintToPrinter(CInt(Argomenti(6)), Collated, 0, 0)
                         Else
-                            CustomerReport.PrintToPrinter(1, FormReloc, 0, 0)
+                            CustomerReport.PrintToPrinter(1, Collated, 0, 0)
                         End If
                     Else
                         ' Each page goes as its own job, repeated for each copy. With 3 pages and
@@ -170,10 +170,10 @@ Public Class FormVisualizzatore
                         For iPage = 1 To LastPage
                             If IsNumeric(Argomenti(6)) Then
                                 For k = 1 To CInt(Argomenti(6))
-                                    CustomerReport.PrintToPrinter(1, FormReloc, iPage, iPage)
+                                    CustomerReport.PrintToPrinter(1, Collated, iPage, iPage)
                                 Next
                             Else
-                                CustomerReport.PrintToPrinter(1, FormReloc, iPage, iPage)
+                                CustomerReport.PrintToPrinter(1, Collated, iPage, iPage)
                             End If
                         Next
                     End If
@@ -213,7 +213,7 @@ Public Class FormVisualizzatore
 
         Dim xmlDoc As XmlDocument = New XmlDocument()
         Try
-            Dim tmpstr As String
+            Dim nomeCampo As String
             ' With no resolver, no external DTD or entity is fetched while the XML loads.
             xmlDoc.XmlResolver = Nothing
             ' Whitespace-only values stay as text nodes, so FirstChild is not Nothing for a value
@@ -230,19 +230,19 @@ Public Class FormVisualizzatore
                     ' If any child element is missing, this node throws and is skipped after a
                     ' message. Any change already made to the object, such as suppression, stays
                     ' in place.
-                    tmpstr = ""
-                    tmpstr = _nodeCheques("NomeCampo").FirstChild.Value
+                    nomeCampo = ""
+                    nomeCampo = _nodeCheques("NomeCampo").FirstChild.Value
 
                     If _nodeCheques("NascondiCampo").FirstChild.Value = "1" Then
-                        CustomerReport.ReportDefinition.ReportObjects(tmpstr).ObjectFormat.EnableSuppress = True
+                        CustomerReport.ReportDefinition.ReportObjects(nomeCampo).ObjectFormat.EnableSuppress = True
                     End If
 
                     ' An x or y of "0" keeps the position designed in the report.
                     If _nodeCheques("x").FirstChild.Value <> "0" Then
-                        CustomerReport.ReportDefinition.ReportObjects(tmpstr).Left = CInt(_nodeCheques("x").FirstChild.Value)
+                        CustomerReport.ReportDefinition.ReportObjects(nomeCampo).Left = CInt(_nodeCheques("x").FirstChild.Value)
                     End If
                     If _nodeCheques("y").FirstChild.Value <> "0" Then
-                        CustomerReport.ReportDefinition.ReportObjects(tmpstr).Top = CInt(_nodeCheques("y").FirstChild.Value)
+                        CustomerReport.ReportDefinition.ReportObjects(nomeCampo).Top = CInt(_nodeCheques("y").FirstChild.Value)
                     End If
                     ' For a multi-line value, the formula text becomes a quoted Crystal string
                     ' with each ' doubled and each CR LF joined by chr(10). For example, a'b, CR
@@ -252,20 +252,20 @@ Public Class FormVisualizzatore
                     ElseIf _nodeCheques("isMultiLine").FirstChild.Value <> "1" Then
                         ' il tipo di parametro è nella tabella di testo
 
-                        CType(CustomerReport.ReportDefinition.ReportObjects(tmpstr), TextObject).Text = " "
-                        CType(CustomerReport.ReportDefinition.ReportObjects(tmpstr), TextObject).Text = _nodeCheques("ValoreCampo").FirstChild.Value
+                        CType(CustomerReport.ReportDefinition.ReportObjects(nomeCampo), TextObject).Text = " "
+                        CType(CustomerReport.ReportDefinition.ReportObjects(nomeCampo), TextObject).Text = _nodeCheques("ValoreCampo").FirstChild.Value
 
                     Else
                         ' il tipo di parametro è formato da più righe
                         ' setta una formula field che contiene immediatamente il contenuto 
-                        CustomerReport.DataDefinition.FormulaFields(tmpstr).Text = "'" & _nodeCheques("ValoreCampo").FirstChild.Value.Replace("'", "''").Replace(vbCrLf, "' + chr(10) + '") & "'"
+                        CustomerReport.DataDefinition.FormulaFields(nomeCampo).Text = "'" & _nodeCheques("ValoreCampo").FirstChild.Value.Replace("'", "''").Replace(vbCrLf, "' + chr(10) + '") & "'"
 
                     End If
 
 
                 Catch ex As Exception
 
-                    MessageBox.Show("Problema nell'impostazione del campo " & tmpstr & ". Errore:" & ex.Message, "DUE")
+                    MessageBox.Show("Problema nell'impostazione del campo " & nomeCampo & ". Errore:" & ex.Message, "DUE")
 
                 End Try
 
@@ -427,7 +427,7 @@ Public Class FormVisualizzatore
                 Dim oRptDatabase As Database
                 Dim oRptTables As CrystalDecisions.CrystalReports.Engine.Tables
                 Dim oCrConnectionInfo As ConnectionInfo
-                Dim szRptControlName As Table
+                Dim oRptTable As Table
                 Dim oRptSubreports As ReportDocument
                 Dim oCrTableLogOnInfo As TableLogOnInfo
 
@@ -440,9 +440,9 @@ Public Class FormVisualizzatore
                 oCrConnectionInfo.UserID = userID
                 oCrConnectionInfo.Password = passWord
 
-                For Each szRptControlName In oRptTables
+                For Each oRptTable In oRptTables
 
-                    oCrTableLogOnInfo = szRptControlName.LogOnInfo
+                    oCrTableLogOnInfo = oRptTable.LogOnInfo
 
 
                     ' Tables named "Image" keep their own logon info.
@@ -450,22 +450,22 @@ Public Class FormVisualizzatore
 
 
                         oCrTableLogOnInfo.ConnectionInfo = oCrConnectionInfo
-                        szRptControlName.ApplyLogOnInfo(oCrTableLogOnInfo)
+                        oRptTable.ApplyLogOnInfo(oCrTableLogOnInfo)
 
                     End If
                 Next
 
                 For Each oRptSubreports In _oRpt.Subreports
-                    For Each szRptControlName In oRptSubreports.Database.Tables
+                    For Each oRptTable In oRptSubreports.Database.Tables
 
-                        oCrTableLogOnInfo = szRptControlName.LogOnInfo
+                        oCrTableLogOnInfo = oRptTable.LogOnInfo
 
 
                         If oCrTableLogOnInfo.TableName <> "Image" Then
 
 
                             oCrTableLogOnInfo.ConnectionInfo = oCrConnectionInfo
-                            szRptControlName.ApplyLogOnInfo(oCrTableLogOnInfo)
+                            oRptTable.ApplyLogOnInfo(oCrTableLogOnInfo)
 
                         End If
                     Next

@@ -30,7 +30,7 @@ Module StartupModule
             Else
                 FlagError = False
                 If CmdArgs(1) <> "PRELOAD" And CmdArgs(1) <> "KILL" Then
-                    Dim dirname, filename, keyname As String
+                    Dim iniFile, iniSection, iniKey As String
                     ' When arguments 4 and 5 are both empty or "NULL", the viewer opens visibly
                     ' with launch spacing. Otherwise it opens minimized and hidden from the
                     ' taskbar.
@@ -38,11 +38,11 @@ Module StartupModule
 
                         If File.Exists(AppDomain.CurrentDomain.BaseDirectory & "\ShowReport90.sem") = True Then
 
-                            dirname = AppDomain.CurrentDomain.BaseDirectory & "\ShowReport90.ini"
-                            keyname = "Delay Semaforo ms Before"
-                            filename = "Value"
+                            iniFile = AppDomain.CurrentDomain.BaseDirectory & "\ShowReport90.ini"
+                            iniSection = "Delay Semaforo ms Before"
+                            iniKey = "Value"
 
-                            If ReadINI(dirname, keyname, filename) = "" Then
+                            If ReadINI(iniFile, iniSection, iniKey) = "" Then
                                 n = 1400
                                 WriteINI(AppDomain.CurrentDomain.BaseDirectory & "\ShowReport90.ini", "Delay Semaforo ms Before", "Value", CStr(n))
                             Else
