@@ -113,8 +113,7 @@ namespace FenreTix.Classes.Reflection
       }
       else
       {
-        PropertyInfo[] props2 = tt.GetProperties(BindingFlags.Public | BindingFlags.Instance | BindingFlags.FlattenHierarchy);
-        return props2;
+        return tt.GetProperties(BindingFlags.Public | BindingFlags.Instance | BindingFlags.FlattenHierarchy);
       }
     }
 
@@ -311,8 +310,7 @@ namespace FenreTix.Classes.Reflection
 
     public static FieldInfo GetEnumField(this Enum value)
     {
-      FieldInfo fi = value.GetType().GetField(value.ToString());
-      return fi;
+      return value.GetType().GetField(value.ToString());
     }
 
     public static string GetResourcesRoot(this Assembly asm)
@@ -373,8 +371,7 @@ namespace FenreTix.Classes.Reflection
 
     public static T[] GetAttributes<T>(this MemberInfo fi) where T : Attribute
     {
-      T[] attrs = (T[])fi.GetCustomAttributes(typeof(T), false);
-      return attrs;
+      return (T[])fi.GetCustomAttributes(typeof(T), false);
     }
 
     #region CopyPropertiesTo
