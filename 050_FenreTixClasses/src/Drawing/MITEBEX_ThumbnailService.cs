@@ -62,7 +62,7 @@ namespace FenreTix.Classes.Drawing
                 colr = this.JPGTransparentColor;
             }
 
-            using (Bitmap bmp = (Bitmap)MITEBEX_HelperDrawing.ResampleImageToFitToNewSize(srcImg, colr, newSize))
+            using (Bitmap bmp = MITEBEX_HelperDrawing.ResampleImageToFitToNewSize(srcImg, colr, newSize))
             {
                 try
                 {
@@ -134,7 +134,7 @@ namespace FenreTix.Classes.Drawing
 
         public void GeneratePNGThumbnail(Image srcImg, FileInfo dst, Color backColor, Size newSize)
         {
-            using (Bitmap bmp = (Bitmap)MITEBEX_HelperDrawing.ResampleImageToFitToNewSize(srcImg, backColor, newSize))
+            using (Bitmap bmp = MITEBEX_HelperDrawing.ResampleImageToFitToNewSize(srcImg, backColor, newSize))
             {
                 try
                 {
@@ -150,7 +150,7 @@ namespace FenreTix.Classes.Drawing
 
         public void GeneratePNGThumbnail(Image srcImg, Stream dst, Color backColor, Size newSize)
         {
-            using (Bitmap bmp = (Bitmap)MITEBEX_HelperDrawing.ResampleImageToFitToNewSize(srcImg, backColor, newSize))
+            using (Bitmap bmp = MITEBEX_HelperDrawing.ResampleImageToFitToNewSize(srcImg, backColor, newSize))
             {
                 bmp.SavePNG(dst);
             }
@@ -163,7 +163,7 @@ namespace FenreTix.Classes.Drawing
                 backColor = this.JPGTransparentColor;
             }
 
-            using (Bitmap bmp = (Bitmap)MITEBEX_HelperDrawing.ResampleImageToFitToNewSize(srcImg, backColor, newSize))
+            using (Bitmap bmp = MITEBEX_HelperDrawing.ResampleImageToFitToNewSize(srcImg, backColor, newSize))
             {
                 bmp.SaveJPG(dst, JPGQualityLevel);
             }

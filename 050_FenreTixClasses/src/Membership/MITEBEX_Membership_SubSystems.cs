@@ -89,7 +89,7 @@ namespace FenreTix.Classes.Membership
 		/// <param name="p"></param>
 		public MITEBEX_MembershipSubSystem(MITEBEX_IService o, MembershipProvider p) : base(o, p)
 		{
-			this._rsss = FindService<MITEBEX_RoleSubSystem>() as MITEBEX_RoleSubSystem;
+			this._rsss = FindService<MITEBEX_RoleSubSystem>();
 			
 			if (this._rsss == null)
 			{

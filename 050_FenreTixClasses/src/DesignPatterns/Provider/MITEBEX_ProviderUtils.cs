@@ -200,9 +200,7 @@ namespace FenreTix.Classes.DesignPatterns.Provider
                 }
 
                 MITEBEX_IItemHandler dynamicReference = dynamicLoaderService.GetItem(code, identity);
-                // ToXmlDom's result is cast to XmlDocument, so a non-null node of another type
-                // throws InvalidCastException instead of being assigned.
-                extendendMetadataContainer.ExtendedMetadata = (XmlDocument)dynamicReference.DynamicReference.ToXmlDom();
+                extendendMetadataContainer.ExtendedMetadata = dynamicReference.DynamicReference.ToXmlDom();
             }
             else
             {
@@ -272,7 +270,7 @@ namespace FenreTix.Classes.DesignPatterns.Provider
                                 _log.Debug("HandleDynamicMetadataLoadFailure: New item created using XML. Assigning new XML to extended metadata");
                             }
 
-                            extendendMetadataContainer.ExtendedMetadata = (XmlDocument)newItem.ToXmlDom();
+                            extendendMetadataContainer.ExtendedMetadata = newItem.ToXmlDom();
                         }
 
                         break;
