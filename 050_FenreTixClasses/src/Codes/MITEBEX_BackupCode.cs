@@ -108,8 +108,7 @@ namespace FenreTix.Classes.Codes {
 			if(lastSplitterPos == backupCode.Length - 1) {
 				throw new MITEBEX_ArgumentException(1322, "The BACKUP_CONCATENATION_CHAR ('" + BACKUP_CONCATENATION_CHAR + "') must not be at the end of the given backup code ('" + backupCode + "')", "backupCode");
 			}
-			var backupToken = backupCode.Substring(lastSplitterPos + 1);
-			return backupToken;
+			return backupCode.Substring(lastSplitterPos + 1);
 		}
 
 	}

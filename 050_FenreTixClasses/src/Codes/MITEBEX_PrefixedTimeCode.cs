@@ -72,8 +72,7 @@ namespace FenreTix.Classes.Codes {
 			: base(info, context) { }
 
 		public MITEBEX_IBackupCode GetBackupCodeForToken (string token) {
-			MITEBEX_BackupCode backup = new MITEBEX_BackupCode(this, token);
-			return backup;
+			return new MITEBEX_BackupCode(this, token);
 		}
 
 		#endregion

@@ -192,8 +192,7 @@ namespace FenreTix.Classes.Codes {
 		#region MITEBEX_IBackupableCode
 
 		public MITEBEX_IBackupCode GetBackupCodeForToken (string token) {
-			MITEBEX_BackupCode backup = new MITEBEX_BackupCode(this, token);
-			return backup;
+			return new MITEBEX_BackupCode(this, token);
 		}
 
 		#endregion

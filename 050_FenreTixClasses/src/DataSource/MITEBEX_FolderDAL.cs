@@ -97,9 +97,7 @@ namespace FenreTix.Classes.DataSource
                 string message = "Cannot get the file full path for the given key '" + key + "'";
                 throw new MITEBEX_ArgumentException(1238, message, "key");
             }
-            string report;
-            report = Path.Combine(this.GetFolderFullPathForItemKey(key), this.ItemFileName);
-            return report;
+            return Path.Combine(this.GetFolderFullPathForItemKey(key), this.ItemFileName);
         }
 
         /// <summary>

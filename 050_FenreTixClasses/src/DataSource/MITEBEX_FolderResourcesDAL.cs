@@ -108,8 +108,7 @@ namespace FenreTix.Classes.DataSource
             string virtualPath = MITEBEX_UtilsWeb.ResolveVirtualFileNameAgainstPhysicalFileName(newResFI, ApplicationLocationDescriptor.ApplicationFolder, ApplicationLocationDescriptor.ApplicationUrlString);
             new Uri(virtualPath);
 
-            MITEBEX_FSResource newResource = new MITEBEX_FSResource(newResFI, resourceName);
-            return newResource;
+            return new MITEBEX_FSResource(newResFI, resourceName);
             }
 
         private static FileInfo GetResourceFileInfo(string itemFolder, string resourceName)

@@ -105,9 +105,7 @@ namespace FenreTix.Classes.Drawing
             {
                 img.Save(strm, imageFormat);
 
-                byte[] toRet = strm.ToArray();
-
-                return toRet;
+                return strm.ToArray();
             }
         }
     }

@@ -50,9 +50,7 @@ namespace FenreTix.Classes.Economy
 
             var fromRate = t.Exchange;
 
-            var r = (fromRate / f);
-           
-            return r;
+            return fromRate / f;
         }
 
         public MITEBEX_CurrencyDescriptorsList Currencies

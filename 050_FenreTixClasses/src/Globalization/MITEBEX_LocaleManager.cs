@@ -214,8 +214,7 @@ namespace FenreTix.Classes.Globalization
             if (asm == null) throw new MITEBEX_LocaleManagerException("Cannot generate a base name from a null assembly reference !");
 
             string asmn = asm.GetName().Name;
-            string basn = asmn + ".AppRes.local";
-            return basn; 
+            return asmn + ".AppRes.local"; 
 
         }
 

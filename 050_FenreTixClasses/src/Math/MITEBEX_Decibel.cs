@@ -247,9 +247,7 @@ namespace FenreTix.Classes.Math
 
             // Dividing Math.Log by Math.Log(10) gives log10 by change of base. For [70, 60],
             // 10·log10(1.1·10^7) ≈ 70.41 dB.
-            double ret = 10 * System.Math.Log(cumulativeValue) / System.Math.Log(10);
-
-            return ret;
+            return 10 * System.Math.Log(cumulativeValue) / System.Math.Log(10);
         }
 
         /// <summary>
@@ -263,9 +261,7 @@ namespace FenreTix.Classes.Math
         {
             // Example: l1 = 80 and l2 = 70 give 10^8 + 10^7 = 1.1·10^8, which is about 80.41 dB.
             double val = System.Math.Pow(10, l1 / 10.0) + System.Math.Pow(10, l2 / 10.0);
-            double ret = 10 * System.Math.Log(val) / System.Math.Log(10);
-
-            return ret;
+            return 10 * System.Math.Log(val) / System.Math.Log(10);
         }
 
         /// <summary>
@@ -284,9 +280,7 @@ namespace FenreTix.Classes.Math
 
             // Example: l1 = 63.01 and l2 = 60 give about 2·10^6 − 10^6 = 10^6, which is 60 dB.
             // Removing a source from a combined level recovers the other source.
-            double ret = 10 * System.Math.Log(System.Math.Pow(10, l1 / 10.0) - System.Math.Pow(10, l2 / 10.0)) / System.Math.Log(10);
-
-            return ret;
+            return 10 * System.Math.Log(System.Math.Pow(10, l1 / 10.0) - System.Math.Pow(10, l2 / 10.0)) / System.Math.Log(10);
         }
 
         /// <summary>
@@ -379,9 +373,7 @@ namespace FenreTix.Classes.Math
             if((double)l1 <= (double)l2)
                 throw new MITEBEX_ArgumentException(802, "l2 must be smaller than l1!");
 
-            double ret = (l1 - l2).Value;
-
-            return ret;
+            return (l1 - l2).Value;
         }
 
         /// <summary>

@@ -240,9 +240,7 @@ namespace FenreTix.Classes.Security
             Dictionary<MITEBEX_IIdentityProfile, MITEBEX_AuthorizationAction> values = EvaluateAuthorizations(identityProfiles);
             MITEBEX_DataAdapter adapter = new MITEBEX_DataAdapter();
 
-            DataSet retValue = adapter.GetDataSet<MITEBEX_IIdentityProfile, MITEBEX_AuthorizationAction>(values);
-
-            return retValue;
+            return adapter.GetDataSet<MITEBEX_IIdentityProfile, MITEBEX_AuthorizationAction>(values);
         }
 
         public MITEBEX_AuthorizationAction EvaluateAuthorization(MITEBEX_IIdentityProfile identity)

@@ -25,8 +25,7 @@ namespace FenreTix.Classes.Security
             {
                 sout.Append(b.ToString("x2").ToLower());
             }
-            string hash = sout.ToString();
-            return hash;
+            return sout.ToString();
 		}
 
 		public string GetFileHash(string f)
@@ -59,9 +58,7 @@ namespace FenreTix.Classes.Security
 			{
 				sout.Append(b.ToString("x2"));
 			}
-			string hash = sout.ToString();
-			
-			return hash;
+			return sout.ToString();
 		}
     }	
 }

@@ -462,8 +462,7 @@ namespace FenreTix.Classes.Services
                 FilterByIdentityAuhorization<BaseType>(items, mappingKey, identity);
 
             MITEBEX_DataAdapter dataAdapter = new MITEBEX_DataAdapter();
-            DataSet ds = dataAdapter.GetDataSet(filterDediredItems);
-            return ds;
+            return dataAdapter.GetDataSet(filterDediredItems);
         }
 
         public BaseType[] FindAsIdentityAuthorizedMappingArrayBySearchString(string searchString, string mappingKey, MITEBEX_IIdentityProfile identity)
@@ -492,8 +491,7 @@ namespace FenreTix.Classes.Services
                 (searchString, identity);
 
             MITEBEX_DataAdapter dataAdapter = new MITEBEX_DataAdapter();
-            DataSet ds = dataAdapter.GetDataSet(results);
-            return ds;
+            return dataAdapter.GetDataSet(results);
         }
 
         /// <summary>

@@ -162,8 +162,7 @@ namespace FenreTix.Classes.Xml
         /// </summary>
         public static String getStringaPulita(String str)
         {
-            String returns = Regex.Replace(str, "[^\x20-\x7D\xE0\xE8\xE9\xF2\xF9\xCC\xCD\xA9\xAE]", " ");
-            return returns;
+            return Regex.Replace(str, "[^\x20-\x7D\xE0\xE8\xE9\xF2\xF9\xCC\xCD\xA9\xAE]", " ");
         }
 
         /// <summary>

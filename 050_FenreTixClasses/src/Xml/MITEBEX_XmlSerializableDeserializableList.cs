@@ -94,8 +94,7 @@ namespace FenreTix.Classes.Xml
             var adapter = new DesignPatterns.Adapter.MITEBEX_DataAdapter();
             // The DataSet is built from the array of matches, which is a separate copy, not from
             // the inner list.
-            var ds = adapter.GetDataSet(res);
-            return ds;
+            return adapter.GetDataSet(res);
         }
 
         #endregion

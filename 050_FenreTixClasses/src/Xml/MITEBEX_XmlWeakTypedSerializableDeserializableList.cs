@@ -662,8 +662,7 @@ namespace FenreTix.Classes.Xml
 			// The inner list itself, with all its items, is handed to MITEBEX_DataAdapter to build the
 			// DataSet.
 			var adapter = new MITEBEX_DataAdapter();
-			var ds = adapter.GetDataSet(this.internalList);
-			return ds;
+			return adapter.GetDataSet(this.internalList);
 		}
         #endregion
 

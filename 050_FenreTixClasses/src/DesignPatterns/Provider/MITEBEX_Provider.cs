@@ -306,8 +306,7 @@ namespace FenreTix.Classes.DesignPatterns.Provider
                     }
                 }
             }
-            MITEBEX_IItemHandler[] result = listResult.ToArray();
-            return result;
+            return listResult.ToArray();
         }
 
 
@@ -337,8 +336,7 @@ namespace FenreTix.Classes.DesignPatterns.Provider
                     }
                 }
             }
-            MITEBEX_IItemHandler[] result = listResult.ToArray();
-            return result;
+            return listResult.ToArray();
         }
 
         public bool TrueForAll(Predicate<MITEBEX_IItemHandler> match, MITEBEX_IIdentityProfile identity)
@@ -388,8 +386,7 @@ namespace FenreTix.Classes.DesignPatterns.Provider
                 foreach (Type t in f.SupportedBasicTypes)
                     if (!l.Contains(t))
                         l.Add(t);
-            Type[] result = l.ToArray();
-            return result;
+            return l.ToArray();
 
         }
 

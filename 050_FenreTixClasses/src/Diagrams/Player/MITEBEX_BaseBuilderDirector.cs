@@ -29,8 +29,7 @@ namespace FenreTix.Classes.Diagrams.Player
             {
                 Builder.Start(null);
                 DriveBuilder(item,identity);
-                OutputType ret = Builder.End();
-                return ret;
+                return Builder.End();
             }
             catch (Exception ex)
             {
