@@ -10,15 +10,15 @@ namespace FenreTix.Classes.DB
         public MITEBEX_DbProxyDependentService(MITEBEX_IService parent)
             : base(parent)
         {
-            MITEBEX_DbProxyFactoryService ep = this.FindService<MITEBEX_DbProxyFactoryService>();
-            if (ep == null)
+            MITEBEX_DbProxyFactoryService proxyFactory = this.FindService<MITEBEX_DbProxyFactoryService>();
+            if (proxyFactory == null)
             {
                 throw new MITEBEX_InvalidOperationException(034536677000,
                     "Cannot generate a '" + Name
                     + "' without a valid db proxy service");
             }
 
-            DatabaseProxy = ep.GetNewProxy();
+            DatabaseProxy = proxyFactory.GetNewProxy();
             if (DatabaseProxy == null)
             {
                 throw new MITEBEX_InvalidOperationException(532587657,

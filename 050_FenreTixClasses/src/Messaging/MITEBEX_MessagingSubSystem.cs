@@ -415,9 +415,9 @@ namespace FenreTix.Classes.Messaging
 
 		private MITEBEX_MessageTemplate GetTemplate(string templateKey, MITEBEX_IIdentityProfile identity)
 		{
-			XmlNode nEt = this.MessageTemplatesSource.LoadData(new MITEBEX_StringCode(templateKey), identity);
+			XmlNode templateNode = this.MessageTemplatesSource.LoadData(new MITEBEX_StringCode(templateKey), identity);
 			MITEBEX_MessageTemplate mailTemplate = new MITEBEX_MessageTemplate(MessageTemplateStylesSource);
-			mailTemplate.FromXmlNode(nEt);
+			mailTemplate.FromXmlNode(templateNode);
 			return mailTemplate;
 		}
 

@@ -114,35 +114,35 @@ namespace FenreTix.Classes.Notifications
 
         public MITEBEX_ObserverNotificationRulesList Find(MITEBEX_IObserverNotification e)
         {
-            MITEBEX_ObserverNotificationRulesList rltr = new MITEBEX_ObserverNotificationRulesList();
+            MITEBEX_ObserverNotificationRulesList matchingRules = new MITEBEX_ObserverNotificationRulesList();
 
             foreach (MITEBEX_ObserverNotificationRule r in _rules)
                 if (r.IsMatch(e))
-                    rltr.Add(r);
+                    matchingRules.Add(r);
 
-            return rltr;
+            return matchingRules;
         }
 
         public MITEBEX_ObserverNotificationRulesList Find(MITEBEX_ObserverNotificationRule e)
         {
-            MITEBEX_ObserverNotificationRulesList rltr = new MITEBEX_ObserverNotificationRulesList();
+            MITEBEX_ObserverNotificationRulesList matchingRules = new MITEBEX_ObserverNotificationRulesList();
 
             foreach (MITEBEX_ObserverNotificationRule r in _rules)
                 if (r.IsMatch(e))
-                    rltr.Add(r);
+                    matchingRules.Add(r);
 
-            return rltr;
+            return matchingRules;
         }
 
         public MITEBEX_ObserverNotificationRulesList FindBySourceTarget(MITEBEX_ObserverNotificationRule e)
         {
-            MITEBEX_ObserverNotificationRulesList rltr = new MITEBEX_ObserverNotificationRulesList();
+            MITEBEX_ObserverNotificationRulesList matchingRules = new MITEBEX_ObserverNotificationRulesList();
 
             foreach (MITEBEX_ObserverNotificationRule r in _rules)
                 if (r.IsMatchBySourceTarget(e))
-                    rltr.Add(r);
+                    matchingRules.Add(r);
 
-            return rltr;
+            return matchingRules;
         }
 
         public MITEBEX_XmlSerializableStringList IgnoredUsernames

@@ -239,27 +239,27 @@ namespace FenreTix.Classes.DesignPatterns.Provider
 
             foreach (MITEBEX_IItemHandler c in array)
             {
-                var npc = (MITEBEX_ItemHandler)c;
+                var itemHandler = (MITEBEX_ItemHandler)c;
 
-                if (npc.DynamicReference == null)
+                if (itemHandler.DynamicReference == null)
                 {
                     ret[i] = default(T);
                 }
                 else
                 {
-                    if (!npc.DynamicReference.IsInstanceDerivedFromType(typeof(T)))
+                    if (!itemHandler.DynamicReference.IsInstanceDerivedFromType(typeof(T)))
                     {
                         throw new MITEBEX_Exception(
                             902L,
                             String.Format(
                                 "Cannot unwrap the container with index {0}, because the DynamicReference ({1}) is not compatible with the given type {2}",
                                 i,
-                                npc.DynamicReference.GetType().FullName,
+                                itemHandler.DynamicReference.GetType().FullName,
                                 typeof(T).FullName)
                             );
                     }
 
-                    ret[i] = (T)npc.DynamicReference;
+                    ret[i] = (T)itemHandler.DynamicReference;
                 }
 
                 i++;
@@ -275,9 +275,7 @@ namespace FenreTix.Classes.DesignPatterns.Provider
         {
             Hashtable retHT = MITEBEX_ItemHandler.GetUniqueContainers(foundItems);
 
-            MITEBEX_IItemHandler[] retI = MITEBEX_ItemHandler.GetArray(retHT);
-
-            return retI;
+            return MITEBEX_ItemHandler.GetArray(retHT);
         }
 
         /// <summary>
