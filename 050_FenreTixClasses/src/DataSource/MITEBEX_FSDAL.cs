@@ -252,7 +252,7 @@ namespace FenreTix.Classes.DataSource
                 do
                 {
                     // a backup made in the same tick moves on to the next free one
-                    string backupToken = (backupTicks++).ToString().PadLeft(19, '0');
+                    string backupToken = (backupTicks++).ToString().PadLeft(MITEBEX_PrefixedTimeCode.DATE_TIME_TICKS_LENGTH, '0');
                     backupCode = key.GetBackupCodeForToken(backupToken);
                     backUpFullFilePath = this.GetDateTimeBasedBackupFullFileName(backupCode);
                 } while (File.Exists(backUpFullFilePath));
