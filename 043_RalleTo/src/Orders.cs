@@ -2,8 +2,8 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using PrestaSharp;
-using RalleTo.Factories;
-using RalleTo.Entities;
+using PrestaSharp.Factories;
+using PrestaSharp.Entities;
 using System.Data.SqlClient;
 using System.Data;
 
