@@ -296,7 +296,7 @@ Partial Public Class FormComanda
             qtaDaAggiornare = -1000
         End If
 
-        Dim SoloAumentoQta As Boolean = False
+        Dim segnalaRiga As Boolean = False
 
         ' -1 means the UPDATE below leaves qtaPreModifica untouched. The current quantity is
         ' recorded only on the row's first change, so the quantity from before any edit is kept
@@ -317,20 +317,20 @@ Partial Public Class FormComanda
         ' example, on a row of 3 never changed before, qta = -1 stores qtaPreModifica 3 and qta 2
         ' and sets segnalazione=1.
         If qta < 0 And rigaModificata = False Then
-            SoloAumentoQta = True
+            segnalaRiga = True
         End If
 
         ' On a row already changed, a reduction is flagged only when it drops below the quantity
         ' from before the first change. With stored 3, current 2 and qta = -1, the result is 1 <
         ' 3, so the row is flagged.
         If qta < 0 And qta_Corrente < qtaDaAggiornare Then
-            SoloAumentoQta = True
+            segnalaRiga = True
         End If
 
         ' A format change on a row never changed before is flagged, but it records no pre-change
         ' quantity.
         If formato <> Due_FormatoPietanza.FormatoNormale And rigaModificata = False Then
-            SoloAumentoQta = True
+            segnalaRiga = True
             qtaPreModifica = -1
         End If
 
@@ -344,11 +344,11 @@ Partial Public Class FormComanda
             txtVisoreBold.Text = ""
             txtVisoreIngredienti.Text = ""
 
-            Dim nrighentest As Int32
-            nrighentest = Due_DbCeUtils.ExecuteScalar(Of Int32)("Select count(*) as nRighe from PIZ_tabComande where idComanda=" & _idcomanda & " AND IDTAVOLO=" & _idtavolo, Due_OrderManDAL.GlobalLocalDbConnection, 0)
+            Dim nRighe As Int32
+            nRighe = Due_DbCeUtils.ExecuteScalar(Of Int32)("Select count(*) as nRighe from PIZ_tabComande where idComanda=" & _idcomanda & " AND IDTAVOLO=" & _idtavolo, Due_OrderManDAL.GlobalLocalDbConnection, 0)
 
             ' When no line of this order is left for the table, the order id is cleared to 0.
-            If nrighentest = 0 Then
+            If nRighe = 0 Then
 
                 _idcomanda = 0
 
@@ -361,14 +361,14 @@ Partial Public Class FormComanda
                 EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.GestioneDescrizionePreModifica(Me._idcomanda, idRigaMod, idRigaMod)
             End If
 
-            Dim modificatoStr As String
+            Dim formatoStr As String
 
             ' The formato column is written only for the free formats; normal, half, quarter and
             ' third never set it here.
             If formato <> Due_FormatoPietanza.FormatoNormale And formato <> Due_FormatoPietanza.Mezza And formato <> Due_FormatoPietanza.Quarto And formato <> Due_FormatoPietanza.Terzo Then
-                modificatoStr = "formato=" & formato & ","
+                formatoStr = "formato=" & formato & ","
             Else
-                modificatoStr = ""
+                formatoStr = ""
             End If
 
             Dim qtaMezzaStr As String
@@ -384,7 +384,7 @@ Partial Public Class FormComanda
                 qtaMezzaStr = ""
             End If
 
-            Dim SqlUpdateDescrizionePreModifica As String = ""
+            Dim sqlDescrizioniLingua As String = ""
             Dim i As Integer
 
 
@@ -393,31 +393,31 @@ Partial Public Class FormComanda
             ' always follow in the SET list.
             For i = 1 To 4
 
-                SqlUpdateDescrizionePreModifica = SqlUpdateDescrizionePreModifica & "" & "Descrizione_Lingua_" & i & "=N'" & EasyPDA_SQL.Due.EasyPDA.Data.Due_DatabaseFormattingUtils.SqlEscape(descrizioneLingua(i - 1)) & "',"
+                sqlDescrizioniLingua = sqlDescrizioniLingua & "" & "Descrizione_Lingua_" & i & "=N'" & EasyPDA_SQL.Due.EasyPDA.Data.Due_DatabaseFormattingUtils.SqlEscape(descrizioneLingua(i - 1)) & "',"
             Next
 
 
             ' There are four UPDATE variants. qtaPreModifica is written only when it is not -1,
-            ' and segnalazione=1 only when SoloAumentoQta is set. prezzo is written only for
+            ' and segnalazione=1 only when segnalaRiga is set. prezzo is written only for
             ' non-normal formats. Totale is always the quantity times the chosen price, e.g. 2 ×
             ' 4.50 = 9.
             If qtaPreModifica = -1 Then
-                If SoloAumentoQta = False Then
+                If segnalaRiga = False Then
 
-                    EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.ExecuteLocalNonQuery("UPDATE PIZ_TabComande SET " & SqlUpdateDescrizionePreModifica & modificatoStr & IIf(formato <> Due_FormatoPietanza.FormatoNormale, "prezzo=" & Replace(prezzoSelezionato.ToString, ",", ".") & ",", "").ToString & " descrizione='" & EasyPDA_SQL.Due.EasyPDA.Data.Due_DatabaseFormattingUtils.SqlEscape(descrizione) & "',  " & qtaMezzaStr & " qta=" & Replace(qta_Corrente.ToString, ",", ".") & ", Totale=" & Replace(qta_Corrente * prezzoSelezionato, ",", ".") & "  WHERE idComanda=" & _idcomanda & " AND Riga=" & idRigaMod)
+                    EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.ExecuteLocalNonQuery("UPDATE PIZ_TabComande SET " & sqlDescrizioniLingua & formatoStr & IIf(formato <> Due_FormatoPietanza.FormatoNormale, "prezzo=" & Replace(prezzoSelezionato.ToString, ",", ".") & ",", "").ToString & " descrizione='" & EasyPDA_SQL.Due.EasyPDA.Data.Due_DatabaseFormattingUtils.SqlEscape(descrizione) & "',  " & qtaMezzaStr & " qta=" & Replace(qta_Corrente.ToString, ",", ".") & ", Totale=" & Replace(qta_Corrente * prezzoSelezionato, ",", ".") & "  WHERE idComanda=" & _idcomanda & " AND Riga=" & idRigaMod)
 
                 Else
-                    EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.ExecuteLocalNonQuery("UPDATE PIZ_TabComande SET " & SqlUpdateDescrizionePreModifica & modificatoStr & IIf(formato <> Due_FormatoPietanza.FormatoNormale, "prezzo=" & Replace(prezzoSelezionato.ToString, ",", ".") & ",", "").ToString & " descrizione='" & EasyPDA_SQL.Due.EasyPDA.Data.Due_DatabaseFormattingUtils.SqlEscape(descrizione) & "', " & qtaMezzaStr & " segnalazione=1,  qta=" & Replace(qta_Corrente.ToString, ",", ".") & ", Totale=" & Replace(qta_Corrente * prezzoSelezionato, ",", ".") & " WHERE idComanda=" & _idcomanda & " AND Riga=" & idRigaMod)
+                    EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.ExecuteLocalNonQuery("UPDATE PIZ_TabComande SET " & sqlDescrizioniLingua & formatoStr & IIf(formato <> Due_FormatoPietanza.FormatoNormale, "prezzo=" & Replace(prezzoSelezionato.ToString, ",", ".") & ",", "").ToString & " descrizione='" & EasyPDA_SQL.Due.EasyPDA.Data.Due_DatabaseFormattingUtils.SqlEscape(descrizione) & "', " & qtaMezzaStr & " segnalazione=1,  qta=" & Replace(qta_Corrente.ToString, ",", ".") & ", Totale=" & Replace(qta_Corrente * prezzoSelezionato, ",", ".") & " WHERE idComanda=" & _idcomanda & " AND Riga=" & idRigaMod)
 
                 End If
             Else
 
-                If SoloAumentoQta = False Then
+                If segnalaRiga = False Then
 
-                    EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.ExecuteLocalNonQuery("UPDATE PIZ_TabComande SET " & SqlUpdateDescrizionePreModifica & modificatoStr & IIf(formato <> Due_FormatoPietanza.FormatoNormale, "prezzo=" & Replace(prezzoSelezionato.ToString, ",", ".") & ",", "").ToString & " descrizione='" & EasyPDA_SQL.Due.EasyPDA.Data.Due_DatabaseFormattingUtils.SqlEscape(descrizione) & "', " & qtaMezzaStr & " qtaPreModifica=" & Replace(qtaPreModifica.ToString, ",", ".") & ", qta=" & Replace(qta_Corrente.ToString, ",", ".") & ", Totale=" & Replace(qta_Corrente * prezzoSelezionato, ",", ".") & " WHERE idComanda=" & _idcomanda & " AND Riga=" & idRigaMod)
+                    EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.ExecuteLocalNonQuery("UPDATE PIZ_TabComande SET " & sqlDescrizioniLingua & formatoStr & IIf(formato <> Due_FormatoPietanza.FormatoNormale, "prezzo=" & Replace(prezzoSelezionato.ToString, ",", ".") & ",", "").ToString & " descrizione='" & EasyPDA_SQL.Due.EasyPDA.Data.Due_DatabaseFormattingUtils.SqlEscape(descrizione) & "', " & qtaMezzaStr & " qtaPreModifica=" & Replace(qtaPreModifica.ToString, ",", ".") & ", qta=" & Replace(qta_Corrente.ToString, ",", ".") & ", Totale=" & Replace(qta_Corrente * prezzoSelezionato, ",", ".") & " WHERE idComanda=" & _idcomanda & " AND Riga=" & idRigaMod)
 
                 Else
-                    EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.ExecuteLocalNonQuery("UPDATE PIZ_TabComande SET " & SqlUpdateDescrizionePreModifica & modificatoStr & IIf(formato <> Due_FormatoPietanza.FormatoNormale, "prezzo=" & Replace(prezzoSelezionato.ToString, ",", ".") & ",", "").ToString & " descrizione='" & EasyPDA_SQL.Due.EasyPDA.Data.Due_DatabaseFormattingUtils.SqlEscape(descrizione) & "', " & qtaMezzaStr & " segnalazione=1, qtaPreModifica=" & Replace(qtaPreModifica.ToString, ",", ".") & ", qta=" & Replace(qta_Corrente.ToString, ",", ".") & ", Totale=" & Replace(qta_Corrente * prezzoSelezionato, ",", ".") & " WHERE idComanda=" & _idcomanda & " AND Riga=" & idRigaMod)
+                    EasyPDA_SQL.Due.EasyPDA.Data.Due_OrderManDAL.ExecuteLocalNonQuery("UPDATE PIZ_TabComande SET " & sqlDescrizioniLingua & formatoStr & IIf(formato <> Due_FormatoPietanza.FormatoNormale, "prezzo=" & Replace(prezzoSelezionato.ToString, ",", ".") & ",", "").ToString & " descrizione='" & EasyPDA_SQL.Due.EasyPDA.Data.Due_DatabaseFormattingUtils.SqlEscape(descrizione) & "', " & qtaMezzaStr & " segnalazione=1, qtaPreModifica=" & Replace(qtaPreModifica.ToString, ",", ".") & ", qta=" & Replace(qta_Corrente.ToString, ",", ".") & ", Totale=" & Replace(qta_Corrente * prezzoSelezionato, ",", ".") & " WHERE idComanda=" & _idcomanda & " AND Riga=" & idRigaMod)
                 End If
             End If
 

@@ -30,10 +30,7 @@ Partial Public Class FormComanda
     Private Function PrezzoMenuDelGiorno(indiceMenuDelGiorno As Integer, idPietanza As Integer) As Double
         If (indiceMenuDelGiorno < 1 Or indiceMenuDelGiorno > 2) Then Return 0
 
-        Dim res As Double
-        res = CType(Due_DataContext.MenuDelGiorno, EasyPDA_SQL.Due.EasyPDA.BO.Due_MenuDelGiorno).GetPrezzo(indiceMenuDelGiorno, idPietanza)
-
-        Return res
+        Return CType(Due_DataContext.MenuDelGiorno, EasyPDA_SQL.Due.EasyPDA.BO.Due_MenuDelGiorno).GetPrezzo(indiceMenuDelGiorno, idPietanza)
     End Function
 
     ''' <summary>

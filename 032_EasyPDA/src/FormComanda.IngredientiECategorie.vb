@@ -178,7 +178,6 @@ Partial Public Class FormComanda
             MenuItem1.Enabled = False
             MenuItem3.Enabled = False
 
-            '2010_07_20 fix #318
             MenuItem3.Enabled = Not frameIngredienti.Visible
 
 
@@ -230,7 +229,6 @@ Partial Public Class FormComanda
             MenuItem1.Enabled = True
             MenuItem3.Enabled = True
 
-            '2010_07_20 fix #318
             MenuItem3.Enabled = True
 
 

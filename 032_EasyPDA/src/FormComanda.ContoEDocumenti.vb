@@ -33,7 +33,7 @@ Partial Public Class FormComanda
     Private Sub frameTurni_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             SetTurnoCorrente(frameTurni.SelectedIndex)
-            ShowFrame(CType(Me.frameArticoli, Control))
+            ShowFrame(Me.frameArticoli)
         Catch ex As Exception
             _log.Error("frameTurni_SelectedIndexChanged: " & Due_ReflectionUtils.GetExtendedDescription(ex), ex)
             MessageBox.Show(Due_ReflectionUtils.GetReadableMessage(ex))
