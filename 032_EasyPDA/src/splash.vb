@@ -345,9 +345,7 @@ Public Class splash
             res = res.Remove(0, 3)
         End If
 
-        res = Due_StringUtils.FromCamelCasingToPhrase(res)
-
-        Return res
+        Return Due_StringUtils.FromCamelCasingToPhrase(res)
     End Function
 
     Private Sub sqlCopier_SincronizationTableComplete(ByVal tableName As String) Handles _sqlCopier.SincronizationTableComplete
