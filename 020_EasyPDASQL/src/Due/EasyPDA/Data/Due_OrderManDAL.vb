@@ -1307,9 +1307,7 @@ Namespace Due.EasyPDA.Data
                     'Esecuzione query e invio parametri.
                     cmd.ExecuteNonQuery()
 
-                    Dim idMessaggio As Integer = Due_MathUtils.ToInt32NotNullable(cmd.Parameters("@INDEX_MESSAGGIO_CREATO").Value, -1)
-
-                    Return idMessaggio
+                    Return Due_MathUtils.ToInt32NotNullable(cmd.Parameters("@INDEX_MESSAGGIO_CREATO").Value, -1)
 
                 End Using
             Catch ex As Exception
@@ -1349,31 +1347,21 @@ Namespace Due.EasyPDA.Data
         ''' in AggiornaCategorie.
         ''' </summary>
         Public Shared Function GetLinguaUtente(ByVal idUtente As Integer) As Integer
-            Dim linguaUtente As Integer
-
-            linguaUtente = Due_DbCeUtils.ExecuteScalar(Of Integer)("Select tabPersonale.idLingua from tabPersonale inner join tabUtenti on tabUtenti.idUtente=tabPersonale.idUtente where tabPersonale.idUtente=" & idUtente, GlobalLocalDbConnection, 0)
-
-            Return linguaUtente
+            Return Due_DbCeUtils.ExecuteScalar(Of Integer)("Select tabPersonale.idLingua from tabPersonale inner join tabUtenti on tabUtenti.idUtente=tabPersonale.idUtente where tabPersonale.idUtente=" & idUtente, GlobalLocalDbConnection, 0)
         End Function
 
         ''' <summary>
         ''' Falls back to Tahoma when the language has no row.
         ''' </summary>
         Public Shared Function GetFontLingua(ByVal idLingua As Integer) As String
-            Dim fontAttuale As String
-
-            fontAttuale = Due_DbCeUtils.ExecuteScalar(Of String)("Select font from PIZ_tabLingue where idLingua=" & idLingua, GlobalLocalDbConnection, "Tahoma")
-
-            Return fontAttuale
+            Return Due_DbCeUtils.ExecuteScalar(Of String)("Select font from PIZ_tabLingue where idLingua=" & idLingua, GlobalLocalDbConnection, "Tahoma")
         End Function
 
         ''' <summary>
         ''' Returns 0 when the table has no row.
         ''' </summary>
         Public Shared Function getIdListinoTavolo(ByVal idTavolo As Integer) As Integer
-            Dim idListino As Integer
-            idListino = Due_DbCeUtils.ExecuteScalar(Of Integer)("Select idListino from Piz_tabTavoli where idTavolo=" & idTavolo, GlobalLocalDbConnection, 0)
-            Return idListino
+            Return Due_DbCeUtils.ExecuteScalar(Of Integer)("Select idListino from Piz_tabTavoli where idTavolo=" & idTavolo, GlobalLocalDbConnection, 0)
         End Function
 
         ''' <summary>
@@ -1467,11 +1455,9 @@ Namespace Due.EasyPDA.Data
         End Function
 
         Private Shared Function GetNewLocalDbConnection() As SqlCeConnection
-            Dim cnn As SqlCeConnection
             Dim cnnString As String = GetLocalDbConnectionString()
 
-            cnn = New SqlCeConnection(cnnString)
-            Return cnn
+            Return New SqlCeConnection(cnnString)
         End Function
 
         ''' <summary>
@@ -2232,10 +2218,7 @@ Namespace Due.EasyPDA.Data
         ''' Always returns 1.
         ''' </summary>
         Public Shared Function FunGetidListinoPredefinito() As Integer
-            Dim idListinoPred As Integer
-            idListinoPred = 1
-
-            Return idListinoPred
+            Return 1
         End Function
 
         ''' <summary>
