@@ -25,8 +25,7 @@ Public NotInheritable Class Utility
     Private Shared Function getPath() As String
         Try
             Dim mPath As String = System.Reflection.Assembly.GetExecutingAssembly.GetModules()(0).FullyQualifiedName
-            mPath = mPath.Substring(0, mPath.LastIndexOf("\"))
-            Return mPath
+            Return mPath.Substring(0, mPath.LastIndexOf("\"))
         Catch ex As Exception
             _log.Error("getPath: " & Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
             Return ""
@@ -36,8 +35,7 @@ Public NotInheritable Class Utility
     Public Shared Function GetStringaErroreStampanti(ByVal stringaErrore As String) As String
         Try
             Dim crLf As String = ChrW(&H20) + vbCr
-            stringaErrore = stringaErrore.Replace("<L>", "").Replace("<N>", crLf)
-            Return stringaErrore
+            Return stringaErrore.Replace("<L>", "").Replace("<N>", crLf)
         Catch ex As Exception
             _log.Error("GetStringaErroreStampanti: " & Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
             Return ""
