@@ -538,8 +538,7 @@ Public Class Pietanza
     Public Function getImponibile(ByVal index As Integer) As Double
         Try
             Dim tempPrezzo As Double = getPrezzo(index)
-            Dim tempImponibile As Double = tempPrezzo / (1 + (getIva() / 100))
-            Return tempImponibile
+            Return tempPrezzo / (1 + (getIva() / 100))
         Catch ex As Exception
             _log.Error("getImponibile: " + Global.Due.Utils.Due_ReflectionUtils.GetExtendedDescription(ex), ex)
         End Try
