@@ -132,7 +132,7 @@ Public Class OptionsForm
             Palmare.Text = SettingsHandler.Settings.GetString("NomePalmare")
 
             Dim sServerIp As String = SettingsHandler.Settings.GetString("IpAddress")
-            If sServerIp = "0.0.0.0" Then
+            If sServerIp = EasyPDAGlobal.ConstValues.EmptyAddress Then
                 sServerIp = GetDefaultAddress()
             End If
             Try
@@ -176,15 +176,15 @@ Public Class OptionsForm
 
     Private Function GetDefaultAddress() As String
         Dim nDefConn As Integer = EasyPDA_Utils.Registry.GetInt(EasyPDA_Utils.Registry.RootKey.HKeyLocalMachine, "Software\Microsoft\Windows CE Services\Partners", "PCur")
-        If nDefConn = 0 Then Return "0.0.0.0"
+        If nDefConn = 0 Then Return EasyPDAGlobal.ConstValues.EmptyAddress
 
         Dim sValore As String = EasyPDA_Utils.Registry.GetString(EasyPDA_Utils.Registry.RootKey.HKeyLocalMachine, String.Format("{0}\P{1}", "Software\Microsoft\Windows CE Services\Partners", nDefConn), "PName")
-        If sValore = "" Then Return "0.0.0.0"
+        If sValore = "" Then Return EasyPDAGlobal.ConstValues.EmptyAddress
         Return GetHostAddress(sValore)
     End Function
 
     Private Function GetHostAddress(ByVal host As String) As String
-        Dim value As String = "0.0.0.0"
+        Dim value As String = EasyPDAGlobal.ConstValues.EmptyAddress
         Try
             Dim hEntry As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(host)
             If Not hEntry Is Nothing Then
