@@ -34,7 +34,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda {
         /// <param name="keyCode">Key code</param>
         /// <returns>Focused?</returns>
         protected virtual bool FocusItem( Due_OrderManDevice device, short keyCode ) {
-            return device.FocusItem( keyCode, 117 );
+            return device.FocusItem( keyCode, TOUCH_RECT_KEY_OFFSET );
         }
 
         #endregion
@@ -50,7 +50,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda {
         protected virtual bool RemoveItem( Due_OrderManDevice device, short keyCode ) {
 
             // Vengono ignorati i tasti corrispondenti a rimozione su elementi nulli
-            device.FocusItem( keyCode, 117 );
+            device.FocusItem( keyCode, TOUCH_RECT_KEY_OFFSET );
 
             if ( device.ComandaSelectedItem is RigaComanda ) {
 
@@ -59,7 +59,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda {
                 return true;
             }
             else {
-                return device.RemoveItem( keyCode, 117 );
+                return device.RemoveItem( keyCode, TOUCH_RECT_KEY_OFFSET );
             }
 
         }
@@ -132,7 +132,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda {
                 return handleActionOnContextualList( device, parameters );
             }
 
-            if ( device.LastKeyCode >= 117 && device.LastKeyCode < device.ComandaWindowSize + 117 ) {
+            if ( device.LastKeyCode >= TOUCH_RECT_KEY_OFFSET && device.LastKeyCode < device.ComandaWindowSize + TOUCH_RECT_KEY_OFFSET ) {
                 switch ( wedelCount ) {
                     case 0: {
                             if ( handleTouchWedelCount0( device, touchType, device.LastKeyCode ) ) {
@@ -262,7 +262,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda {
                                     return false;
                                 }
                             }
-                            bool OK = device.IncreaseItem( keyCode, -1, 117 );
+                            bool OK = device.IncreaseItem( keyCode, -1, TOUCH_RECT_KEY_OFFSET );
                             if ( OK == false ) {
                                 Display.MessageBox( GetLocalizedString( "PermissionErrorTitle" ), GetLocalizedString( "PermissionErrorBody" ) );
                             }
@@ -283,7 +283,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda {
                                     return false;
                                 }
                             }
-                            bool OK = device.IncreaseItem( keyCode, +1, 117 );
+                            bool OK = device.IncreaseItem( keyCode, +1, TOUCH_RECT_KEY_OFFSET );
                             if ( OK == false ) {
                                 Display.MessageBox( GetLocalizedString( "PermissionErrorTitle" ), GetLocalizedString( "PermissionErrorBody" ) );
                             }
@@ -349,7 +349,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda {
         /// <returns>Eseguito correttamente?</returns>
         private bool GoToEditComandaItem( Due_OrderManDevice device, short keyCode ) {
 
-            if ( !device.FocusItem( keyCode, 117 ) ) {
+            if ( !device.FocusItem( keyCode, TOUCH_RECT_KEY_OFFSET ) ) {
                 return false;
             }
 
@@ -375,7 +375,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda {
         /// <param name="keyCode">Key code premuto</param>
         private bool OpenVariazioni( Due_OrderManDevice device, short keyCode ) {
 
-            if ( !device.FocusItem( keyCode, 117 ) ) {
+            if ( !device.FocusItem( keyCode, TOUCH_RECT_KEY_OFFSET ) ) {
                 return false;
             }
 
@@ -421,7 +421,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda {
         /// <returns>Azione eseguita correttamente?</returns>
         private bool OpenListTurni( Due_OrderManDevice device, short keyCode ) {
 
-            if ( !device.FocusItem( keyCode, 117 ) ) {
+            if ( !device.FocusItem( keyCode, TOUCH_RECT_KEY_OFFSET ) ) {
                 return false;
             }
 

@@ -29,7 +29,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 
             bool somethingRendered = false;
 
-            int yLoc = 12 + 19;
+            int yLoc = yStartOffset;
 
             if (ShowGoToPrintDocumentWindowToolButton)
             {
@@ -44,7 +44,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                     Channel.RunMacro(device, _goToPrintDocumentWindowToolButtonTouchMacro);
                 }
 
-                yLoc += 19;
+                yLoc += buttonHeight;
             }
 
             if (ShowImmediatePrintDocument1ToolButton && ImmediatePrintDocument1ToolButtonIndex >= 0)
@@ -60,7 +60,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                     Channel.RunMacro(device, _immediatePrintDocumentWindowToolButtonTouchMacro);
                 }
 
-                yLoc += 19;
+                yLoc += buttonHeight;
             }
 
 
@@ -77,7 +77,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                     Channel.RunMacro(device, _printOrderWindowToolButtonTouchMacro);
                 }
 
-                 yLoc += 19;
+                 yLoc += buttonHeight;
             }
 
             if (ShowMoveRowsOnTableToolButton)
@@ -93,32 +93,32 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                     Channel.RunMacro(device, _moveRowsWindowToolButtonTouchMacro);
                 }
 
-                yLoc += 19;
+                yLoc += buttonHeight;
             }
 
             if (SecurityManager.CheckUserPermission("ModificaPrezzoRiga", device.User.ID) && ShowChangePriceToolButton)
             {
                 if (!device.IsOnlyTouchDefinitionNeededForGui(this) || device.PropertyBag["RenderedShowChangePriceToolButtonAtLeastOnce"] == null)
                 {
-                    Display.SetGraphicLocation(146, yLoc);
-                    Display.ExtGraphicsShowIcon(BUTTON_CHANGE_PRICE_ICON, 1, 157, 24, 0, "");
+                    Display.SetGraphicLocation(xLeft, yLoc);
+                    Display.ExtGraphicsShowIcon(BUTTON_CHANGE_PRICE_ICON, 1, BUTTON_CHANGE_PRICE_KEY, 24, 0, "");
                     somethingRendered = true;
                     device.PropertyBag["RenderedShowChangePriceToolButtonAtLeastOnce"] = 1;
                 }
                 else
                 {
-                    Display.TouchRect(157, 146, yLoc, 158, yLoc + 19, 24, 0, "");
+                    Display.TouchRect(BUTTON_CHANGE_PRICE_KEY, xLeft, yLoc, 158, yLoc + buttonHeight, 24, 0, "");
                 }
 
-                yLoc += 19;
+                yLoc += buttonHeight;
             }
 
             if (this.UseFamilyGrouping == true && this.FamilyGroupCount > 1)
             {
                 if (!device.IsOnlyTouchDefinitionNeededForGui(this) || device.PropertyBag["RenderedCurrentFamilyGroup"] == null)
                 {
-                    Display.SetGraphicLocation(146, yLoc);
-                    Display.ExtGraphicsShowIcon(BLANK_ICON, 1, 159, 4, 0, LIST_NAME_FAMIGLIE_RAGGRUPPAMENTO_ATTIVA);
+                    Display.SetGraphicLocation(xLeft, yLoc);
+                    Display.ExtGraphicsShowIcon(BLANK_ICON, 1, BUTTON_CHANGE_ACTIVE_FAMILY_GROUP_KEY, 4, 0, LIST_NAME_FAMIGLIE_RAGGRUPPAMENTO_ATTIVA);
                     Display.InverseOff(device);
                     Display.FontProp(device, 1, 0, 4);
                     Display.SetGraphicLocation(150, yLoc + 2);
@@ -139,18 +139,18 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                 }
                 else
                 {
-                    Display.TouchRect(159, 146, yLoc, 158, yLoc + 19, 4, 0, LIST_NAME_FAMIGLIE_RAGGRUPPAMENTO_ATTIVA);
+                    Display.TouchRect(BUTTON_CHANGE_ACTIVE_FAMILY_GROUP_KEY, xLeft, yLoc, 158, yLoc + buttonHeight, 4, 0, LIST_NAME_FAMIGLIE_RAGGRUPPAMENTO_ATTIVA);
                 }
 
-                yLoc += 19;
+                yLoc += buttonHeight;
             }
 
             if (UsaMarce)
             {
                 if (!device.IsOnlyTouchDefinitionNeededForGui(this) || device.PropertyBag["RenderedCurrentMarce"] == null)
                 {
-                    Display.SetGraphicLocation(146, yLoc);
-                    Display.ExtGraphicsShowIcon(BLANK_ICON, 1, 160, 4, 0, LIST_NAME_MARCE);
+                    Display.SetGraphicLocation(xLeft, yLoc);
+                    Display.ExtGraphicsShowIcon(BLANK_ICON, 1, BUTTON_PRINT_MARCIA_KEY, 4, 0, LIST_NAME_MARCE);
 
                     int oldtid = device.Tavolo.id;
                     int oldtid2 = oldtid;
@@ -185,10 +185,10 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                 }
                 else
                 {
-                    Display.TouchRect(160, 146, yLoc, 158, yLoc + 19, 4, 0, LIST_NAME_MARCE);
+                    Display.TouchRect(BUTTON_PRINT_MARCIA_KEY, xLeft, yLoc, 158, yLoc + buttonHeight, 4, 0, LIST_NAME_MARCE);
                 }
 
-                yLoc += 19;
+                yLoc += buttonHeight;
             }
 
             if (ShowSubTables)
@@ -197,7 +197,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                 {
                     if (device.Tavolo.IsTavoloMaster)
                     {
-                        RenderNavigableTables(device, device.Tavolo, 146, 154, ref yLoc, 19, 140, ref somethingRendered);
+                        RenderNavigableTables(device, device.Tavolo, xLeft, xRight, ref yLoc, buttonHeight, maxY, ref somethingRendered);
                     }
                     else
                     {
@@ -205,7 +205,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 
                         if (masterTable != null)
                         {
-                            RenderNavigableTables(device, masterTable, 146, 154, ref yLoc, 19, 140, ref somethingRendered);
+                            RenderNavigableTables(device, masterTable, xLeft, xRight, ref yLoc, buttonHeight, maxY, ref somethingRendered);
                         }
                     }
                 }
@@ -254,13 +254,13 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
 
                             string renderingKey = "RenderedNavigableTable_" + displayedTableNumber;
 
-                            int key = 161 + displayedTableNumber;
+                            int key = BUTTON_SUBTABLE_BASE_KEY + displayedTableNumber;
 
                             string iconName = BUTTON_SUBTABLE_BASE_ICON + displayedTableNumber;
 
-                            int y = yOffset + 15 * renderedButtons;
+                            int y = yOffset + subTableButtonHeight * renderedButtons;
 
-                            somethingRendered = RenderTableButton(device, xLeft, xRight, y, 18, renderingKey, key, iconName, somethingRendered);
+                            somethingRendered = RenderTableButton(device, xLeft, xRight, y, tableButtonHeight, renderingKey, key, iconName, somethingRendered);
 
                             renderedButtons++;
 

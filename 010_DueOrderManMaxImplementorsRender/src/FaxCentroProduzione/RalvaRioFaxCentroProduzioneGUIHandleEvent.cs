@@ -37,7 +37,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.FaxCentroProduzione
 				if ("lslb" == listName)
 				{
 					zennoLia.Sala selected = RalvaRioSalaUtils.GetSalaByDeviceListIndex(device, indexInList);
-					if (device.LastTouchButtonPressed == 147)
+					if (device.LastTouchButtonPressed == BUTTON_1_KEY)
 					{
 						SetSala1(device, selected);									
 						device.ResetGuiRefreshPendingMode();
@@ -49,7 +49,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.FaxCentroProduzione
 				}
 				if (RalvaRioSalaUtils.IsCodeSala(listName))
 				{
-					if (device.LastTouchButtonPressed == 147)
+					if (device.LastTouchButtonPressed == BUTTON_1_KEY)
 					{
 						RalvaRioFaxCentroProduzioneGUIBase.SetTavolo1(indexInList, device);
 						device.ResetGuiRefreshPendingMode();
@@ -61,7 +61,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.FaxCentroProduzione
                 
 				if ("cpro" == listName)
 				{
-                    if (device.LastTouchButtonPressed == 148)
+                    if (device.LastTouchButtonPressed == BUTTON_CENTRO_PRODUZIONE_KEY)
 					{
 						SetCentroProduzione(device, indexInList);
 						device.ResetGuiRefreshPendingMode();
@@ -99,19 +99,19 @@ namespace Due.OrderMan.Max.Implementors.Rendering.FaxCentroProduzione
 			device.LastKeyCode = MelviTro.GetSingleKeyCode(parameters, -1);
             switch (device.LastKeyCode)
 			{
-				case 147: // Imposta luogo di consegna 1
+				case BUTTON_1_KEY: // Imposta luogo di consegna 1
 				{
 					device.LastResumableState = "RENDER_FAX_CENTRO_PRODUZIONE_GUI";
 					device.State = "WAITING_ACTION_ON_FAX_CENTRO_PRODUZIONE_GUI";
 					return true;
 				}
-				case 148:
+				case BUTTON_CENTRO_PRODUZIONE_KEY:
 				{
 					device.LastResumableState = "RENDER_FAX_CENTRO_PRODUZIONE_GUI";
 					device.State = "WAITING_ACTION_ON_FAX_CENTRO_PRODUZIONE_GUI";
 					return true;
 				}
-				case 149: // Ritorna alla gui precedente
+				case BUTTON_BACK_TO_OPZIONI_KEY: // Ritorna alla gui precedente
 				{
 					device.ResetGuiRefreshPendingMode();
 					RalvaRioFaxCentroProduzioneGUIBase.SetCentroProduzione(device, null);

@@ -49,7 +49,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.FaxCentroProduzione
             int buttonsX = 18;
 			Display.SetGraphicLocation(3,3);
 			Display.RenderMessage(GetLocalizedString("SelectTable"));
-			Display.AddButton(displayWidth, 147, "...", "lslb", 8, buttonsHeight, buttonsX, 
+			Display.AddButton(displayWidth, BUTTON_1_KEY, "...", "lslb", 8, buttonsHeight, buttonsX, 
 				RalvaRioTavoloUtils.GetSalaTavoloDescription(
 				    RalvaRioFaxCentroProduzioneGUIBase.GetSala1(device), 
 				    RalvaRioFaxCentroProduzioneGUIBase.GetTavolo1(device), true)
@@ -57,11 +57,11 @@ namespace Due.OrderMan.Max.Implementors.Rendering.FaxCentroProduzione
 
 			Display.SetGraphicLocation(3,40);
 			Display.RenderMessage(GetLocalizedString("SelectProductionCenter"));
-			Display.AddButton(displayWidth, 148, "...", "cpro", 8, 56, buttonsX, 
+			Display.AddButton(displayWidth, BUTTON_CENTRO_PRODUZIONE_KEY, "...", "cpro", 8, 56, buttonsX, 
 				RalvaRioCentroProduzioneUtils.GetCentroProduzioneDescription(RalvaRioFaxCentroProduzioneGUIBase.GetCentroProduzione(device)));
 
 			buttonsHeight = 123;
-			Display.AddButton(displayWidth, 149, GetLocalizedString("GoBack"), 4, buttonsHeight, 0);
+			Display.AddButton(displayWidth, BUTTON_BACK_TO_OPZIONI_KEY, GetLocalizedString("GoBack"), 4, buttonsHeight, 0);
 
 			if (RalvaRioFaxCentroProduzioneGUIBase.GetTavolo1(device) != null && RalvaRioFaxCentroProduzioneGUIBase.GetCentroProduzione(device) != null)
 				Display.RenderMessage(GetLocalizedString("EndMessage"), false, 2, 76);

@@ -32,7 +32,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ModificaRigaPietanza
             if (device.ComandaSelectedItem != null && device.ComandaSelectedItem is RigaComanda)
             {
                 Display.SetGraphicLocation(x1, y1);
-                Display.ExtGraphicsShowIcon(BUTTON_MRP_ICON, 1, 113, 8, 0, "");
+                Display.ExtGraphicsShowIcon(BUTTON_MRP_ICON, 1, BUTTON_MRP_KEY, 8, 0, "");
             }
 
             return true;

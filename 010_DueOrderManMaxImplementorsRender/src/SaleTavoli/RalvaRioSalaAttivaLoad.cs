@@ -22,7 +22,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SaleTavoli {
 				Display.RenderMessage(i, true);
 			}
 
-			device.KeyCodesForLists.Add((short)98);
+			device.KeyCodesForLists.Add(SALA_ATTIVA_BUTTON_KEY);
 			return true;
 		}
 

@@ -36,7 +36,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SaleTavoli {
 			}
 
 			if (device.IsTouchDefinitionNeededForGui(this) && (device.Tavolo == null)) {
-				Display.TouchRect(98,buttonX1,buttonY1,buttonX2,buttonY2,4,0,LIST_NAME_SALE);
+				Display.TouchRect(SALA_ATTIVA_BUTTON_KEY,buttonX1,buttonY1,buttonX2,buttonY2,4,0,LIST_NAME_SALE);
 				Display.ForceRendering(device,"SalaAttiva");
 				Display.ForceRendering(device,"TavoloAttivo");
 				Display.ForceRendering(device,"Comanda");

@@ -40,7 +40,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SaleTavoli {
 
 			if (device.IsTouchDefinitionNeededForGui(this) && (device.Tavolo == null)) {
 				int selectedSaleId = RalvaRioSalaUtils.GetIdSalaSuOrderman(DAL,(device.Sala as Sala).id,0);
-				Display.TouchRect(99,buttonX1,buttonY1,buttonX2,buttonY2,4,0,RalvaRioSalaUtils.GetCodeSala(selectedSaleId));
+				Display.TouchRect(TAVOLO_ATTIVO_BUTTON_KEY,buttonX1,buttonY1,buttonX2,buttonY2,4,0,RalvaRioSalaUtils.GetCodeSala(selectedSaleId));
 				Display.ForceRendering(device,"SalaAttiva");
 				Display.ForceRendering(device,"TavoloAttivo");
 				Display.ForceRendering(device,"Comanda");

@@ -149,12 +149,12 @@ namespace Due.OrderMan.Max.Implementors.Rendering.StampaDocumento
 								// column again on the next row
 								if (i % 2 == 0)
 								{
-									Display.AddButton(windowWidth, 237 + i, DocumentsManager.GetDocumentDescription(documentType),
+									Display.AddButton(windowWidth, BUTTON_SELECT_TIPO_KEY + i, DocumentsManager.GetDocumentDescription(documentType),
 									                  FirstButtonRightX, firstButtonLeftX + i * buttonHeight, 0);
 								}
 								else
 								{
-									Display.AddButton(windowWidth, 237 + i, DocumentsManager.GetDocumentDescription(documentType),
+									Display.AddButton(windowWidth, BUTTON_SELECT_TIPO_KEY + i, DocumentsManager.GetDocumentDescription(documentType),
 									                  SecondButtonLeftX, firstButtonLeftX + (i - 1) * buttonHeight, 0);
 								}
 							}
@@ -171,7 +171,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.StampaDocumento
 
 			// Renders back button
 			currentYPos = 127;
-			Display.AddButton(windowWidth, 136, GetLocalizedString("GoBack"), 90, currentYPos, 0);
+			Display.AddButton(windowWidth, BUTTON_BACK_TO_OPZIONI_KEY, GetLocalizedString("GoBack"), 90, currentYPos, 0);
 
 			// Now enable touch input
 			Display.TouchEnable();
@@ -190,14 +190,14 @@ namespace Due.OrderMan.Max.Implementors.Rendering.StampaDocumento
 			Display.RenderMessage(GetLocalizedString("Cash"), false, 100, 0);
 
 			// Create the button to set received money
-			Display.AddButton(windowWidth, 137,
+			Display.AddButton(windowWidth, BUTTON_SET_RECEIVED_MONEY_CASH,
 			                  string.Format(GetLocalizedString("SetReceivedMoney"), MoneyManager.MoneySymbol),
 			                  100, 8, 0);
 
 			// Create the button to set money for second currency
 			if (MoneyManager.ShowDoubleMoneyValues)
 			{
-				Display.AddButton(windowWidth, 138,
+				Display.AddButton(windowWidth, BUTTON_SET_RECEIVED_MONEY_CASH2,
 				                  string.Format(GetLocalizedString("SetReceivedMoney2"), MoneyManager.MoneySymbol2),
 				                  130, 8, 0);
 			}
@@ -214,12 +214,12 @@ namespace Due.OrderMan.Max.Implementors.Rendering.StampaDocumento
 			Display.RenderMessage(GetLocalizedString("Fidelity"), false, 100, 24);
 
 			// Create the button to enter the fidelity code
-			Display.AddButton(windowWidth, 143,
+			Display.AddButton(windowWidth, BUTTON_SET_RECEIVED_MONEY_FIDELITY,
 			                  string.Format(GetLocalizedString("FidelityCode"), MoneyManager.MoneySymbol),
 			                  100, 32, 0);
 
 			// Create the button to create a fidelity
-			Display.AddButton(windowWidth, 135,
+			Display.AddButton(windowWidth, BUTTON_CREATE_FIDELITY,
 			                  string.Format(GetLocalizedString("CreateFidelity"), MoneyManager.MoneySymbol2),
 			                  130, 32, 0);
 		}
@@ -235,7 +235,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.StampaDocumento
 			Display.RenderMessage(GetLocalizedString("CreditCard"), false, 100, 48);
 
 			// Create the button to set received money
-			Display.AddButton(windowWidth, 142,
+			Display.AddButton(windowWidth, BUTTON_SET_RECEIVED_MONEY_CREDIT_CARD,
 			                  string.Format(GetLocalizedString("SetReceivedMoney"), MoneyManager.MoneySymbol),
 			                  100, 56, 0);
 		}

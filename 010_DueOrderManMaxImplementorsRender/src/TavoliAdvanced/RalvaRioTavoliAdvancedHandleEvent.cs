@@ -28,7 +28,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.TavoliAdvanced
 
             device.LastKeyCode = MelviTro.GetSingleKeyCode(parameters);
 
-            if (device.LastKeyCode == 146)
+            if (device.LastKeyCode == TAVOLI_ADVANCED_BUTTON_KEY)
             {
                 short wedelCount = MelviTro.GetWedelCount(parameters);
 

@@ -18,7 +18,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.TavoliAdvanced
             base.Execute(device, msg, parameters);
             RenderLoadMessage(device, msg);
 
-            device.KeyCodesForLists.Add(146);
+            device.KeyCodesForLists.Add(TAVOLI_ADVANCED_BUTTON_KEY);
 
             return true;
         }

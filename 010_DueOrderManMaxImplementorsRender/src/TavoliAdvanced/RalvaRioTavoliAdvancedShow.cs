@@ -33,7 +33,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.TavoliAdvanced
 
             if (device.IsTouchDefinitionNeededForGui(this) && device.Tavolo == null)
             {
-                Display.TouchRect(146, x1, y1, x2, y2, 40, 0, "");
+                Display.TouchRect(TAVOLI_ADVANCED_BUTTON_KEY, x1, y1, x2, y2, 40, 0, "");
             }
 
             return true;

@@ -25,7 +25,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Variazioni
 
         public string GetCodeListaCategorieVariazioniPerCategoriaPietanze(byte indexCategoriaPietanze)
         {
-            byte[] v = {113,1,(byte)++indexCategoriaPietanze,1};
+            byte[] v = {Due_OrderManDAL.CODE_CATEGORIA_PIETANZE_PREFIX,1,(byte)++indexCategoriaPietanze,1};
             var listName = MelviTro.ToPolyString(v);
             return listName;
         }
