@@ -56,14 +56,12 @@ namespace Due.OrderMan.Max.Implementors.Rendering.CategoriePietanze
 				return null;
 			}
 
-			if (oneBasedIndex < 1 || oneBasedIndex > device.CategoriaPietanze.GetPietanzeVibili().Count())
+			if (oneBasedIndex < 1 || oneBasedIndex > device.CategoriaPietanze.GetPietanzeVisibili().Count())
 			{
 				return null;
 			}
 
-			Pietanza pietanza = device.CategoriaPietanze.GetPietanzeVibili()[oneBasedIndex - 1];
-
-			return pietanza;
+			return device.CategoriaPietanze.GetPietanzeVisibili()[oneBasedIndex - 1];
 		}
 	}
 }

@@ -35,11 +35,11 @@ namespace Due.OrderMan.Max.Implementors.Rendering.CategoriePietanze
 				RenderLoadMessage(device, msg);	
 			}
 			
-			int totalePietanzen = this.RenderPietanze(device);
+			int totalePietanze = this.RenderPietanze(device);
 
 			if (this.ShowDetailedInfoOnLoad)
 			{
-				Display.RenderMessage(totalePietanzen, true);
+				Display.RenderMessage(totalePietanze, true);
 			}
 
 			if (this.ShowDetailedInfoOnLoad)
@@ -58,7 +58,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.CategoriePietanze
 				Display.RenderMessage(totaleCategorie, true);
 			}
 
-			device.KeyCodesForLists.Add((short)(BUTTON_ADD_P_KEY));
+			device.KeyCodesForLists.Add(BUTTON_ADD_P_KEY);
 			
 			return true;
 		}
@@ -122,7 +122,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.CategoriePietanze
 			Display.SetListType(3, 0, 0, 0);
 			Display.PrintOEM(this.GetLocalizedString("DishesList") + s.descrizione + "\r");
 
-			List<Pietanza> pietanze = s.GetPietanzeVibili();
+			List<Pietanza> pietanze = s.GetPietanzeVisibili();
 
             foreach (Pietanza pietanza in pietanze)
 			{

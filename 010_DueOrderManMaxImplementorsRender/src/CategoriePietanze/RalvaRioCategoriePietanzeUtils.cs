@@ -75,9 +75,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.CategoriePietanze
 
 			if (PietanzeVisibility.ContainsKey(pid))
 			{
-				bool ret = PietanzeVisibility[pid];
-				
-				return ret;
+				return PietanzeVisibility[pid];
 			}
 
 			_log.WarnFormat("Pietanza visibility not found by id='{0}'", pid);
@@ -85,7 +83,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.CategoriePietanze
 			return false;
 		}
 
-		public static List<Pietanza> GetPietanzeVibili(this Categoria categoriaPietanze)
+		public static List<Pietanza> GetPietanzeVisibili(this Categoria categoriaPietanze)
 		{
 			if (categoriaPietanze == null)
 			{
