@@ -422,8 +422,8 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
                         {
                             ComandaManager.AddNewPietanza(device, forceNew, null, pietanza, multiplier, device.TurnoAttivo, device.FamigliaComandaAttiva, device.User);
 
-                            int rightLeavesCountforOperatorsRelations = ComandaManager.GetComandaItemsCountFromFlattenRepresentation(device.Comanda);
-                            device.UpdateComandaWindow(rightLeavesCountforOperatorsRelations);
+                            int itemsCount = ComandaManager.GetComandaItemsCountFromFlattenRepresentation(device.Comanda);
+                            device.UpdateComandaWindow(itemsCount);
 
                             /* Refresh comanda. */
                             RalvaRioRenderingUtils.ForceRendering(device, "ComandaTotale");
@@ -502,8 +502,8 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
                             }
                         }
                         /* Refresh comanda. */
-                        int rightLeavesCountforOperatorsRelations = ComandaManager.GetComandaItemsCountFromFlattenRepresentation(device.Comanda);
-                        device.UpdateComandaWindow(rightLeavesCountforOperatorsRelations);
+                        int itemsCount = ComandaManager.GetComandaItemsCountFromFlattenRepresentation(device.Comanda);
+                        device.UpdateComandaWindow(itemsCount);
                     }
                     else
                     {
@@ -520,8 +520,8 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
                         {
                             ComandaManager.AddNewPietanza(device, forceNew, null, pietanza, multiplier, device.TurnoAttivo, device.FamigliaComandaAttiva, device.User);
 
-                            int rightLeavesCountforOperatorsRelations = ComandaManager.GetComandaItemsCountFromFlattenRepresentation(device.Comanda);
-                            device.UpdateComandaWindow(rightLeavesCountforOperatorsRelations);
+                            int itemsCount = ComandaManager.GetComandaItemsCountFromFlattenRepresentation(device.Comanda);
+                            device.UpdateComandaWindow(itemsCount);
 
                             /* Refresh comanda. */
                             RalvaRioRenderingUtils.ForceRendering(device, "ComandaTotale");
@@ -569,8 +569,8 @@ namespace Due.OrderMan.Max.Implementors.Rendering.MenuCard
                         if (DAL.CanAddVariazione(rigaComanda, codiceVariazione))
                         {
                             DAL.AddVariazione(device, rigaComanda, codiceVariazione, tipoVariazione);
-                            int rightLeavesCountforOperatorsRelations = ComandaManager.GetComandaItemsCountFromFlattenRepresentation(device.Comanda);
-                            device.UpdateComandaWindow(rightLeavesCountforOperatorsRelations);
+                            int itemsCount = ComandaManager.GetComandaItemsCountFromFlattenRepresentation(device.Comanda);
+                            device.UpdateComandaWindow(itemsCount);
                         }
                         else
                         {
