@@ -637,9 +637,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering
 
         public int InitializeAntenna(int portNumber, int baudRate)
         {
-            int ret = OrderManCtrl.initialize(portNumber, baudRate);
-
-            return ret;
+            return OrderManCtrl.initialize(portNumber, baudRate);
         }
 
 

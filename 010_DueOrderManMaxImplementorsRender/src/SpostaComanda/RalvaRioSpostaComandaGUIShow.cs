@@ -33,7 +33,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SpostaComanda {
 
 				int x = initialX;
 				if (device.Sala != null) {
-					String tavoloCodice = RalvaRioSalaUtils.GetCodeSala(DAL, (device.Sala as zennoLia.Sala).id, 0);
+					String tavoloCodice = RalvaRioSalaUtils.GetCodeSala(DAL, device.Sala.id, 0);
 					Display.AddButton(messageWindowWidth, MOVE_FROM_TABLE_IN_CURRENT_ROOM_BUTTON_KEY, GetLocalizedString("MoveFromThisTableInCurrentRoomButton"), tavoloCodice, x, initialY + 17);
 					x = x + incrementY;
 				}
@@ -48,7 +48,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SpostaComanda {
 
 			int x2 = initialX;
 			if (device.Sala != null) {
-				String tavoloCodice = RalvaRioSalaUtils.GetCodeSala(DAL, (device.Sala as zennoLia.Sala).id, 0);
+				String tavoloCodice = RalvaRioSalaUtils.GetCodeSala(DAL, device.Sala.id, 0);
 				Display.AddButton(messageWindowWidth, MOVE_TO_TABLE_IN_CURRENT_ROOM_BUTTON_KEY, GetLocalizedString("ToThisTableInCurrentRoomButton"), tavoloCodice, x2, initialY + 17);
 				x2 = x2 + incrementY;
 			}

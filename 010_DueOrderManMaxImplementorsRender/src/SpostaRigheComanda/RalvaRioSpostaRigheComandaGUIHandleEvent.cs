@@ -17,7 +17,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SpostaRigheComanda
       private void AddRiga (Due_OrderManDevice device, int oneBasedIndex, int multiplier)
       {
          Due_OrderManSubOrderRows sr =
-             this.SpostaRigheComandaManager.GetPendingSubOrder (device, true, false) as Due_OrderManSubOrderRows;
+             this.SpostaRigheComandaManager.GetPendingSubOrder (device, true, false);
 
          RigaComanda[] righe = sr.GetRigheDisponibili();
 

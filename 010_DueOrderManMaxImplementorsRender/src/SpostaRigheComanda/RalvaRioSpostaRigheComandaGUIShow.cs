@@ -40,7 +40,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.SpostaRigheComanda
          base.Execute(device, msg, parameters);
 
          Due_OrderManSubOrderRows sr =
-            SpostaRigheComandaManager.GetPendingSubOrder (device, true, true) as Due_OrderManSubOrderRows;
+            SpostaRigheComandaManager.GetPendingSubOrder (device, true, true);
 
          RigaComanda[] righe = sr.GetRigheDisponibili();
 

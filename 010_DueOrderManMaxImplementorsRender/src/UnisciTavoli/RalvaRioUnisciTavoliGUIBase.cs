@@ -24,8 +24,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.UnisciTavoli
 
         public static zennoLia.Tavolo GetTavolo2(Due_OrderManDevice device)
         {
-            var t = (Tavolo)device.PropertyBag["UnisciTavoli_Tavolo_2"];
-            return t;
+            return (Tavolo)device.PropertyBag["UnisciTavoli_Tavolo_2"];
         }
 
         public static void SetTavolo2(int index, Due_OrderManDevice device)
@@ -45,8 +44,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.UnisciTavoli
 
         public static zennoLia.Tavolo GetTavolo1(Due_OrderManDevice device)
         {
-            var t = (Tavolo)device.PropertyBag["UnisciTavoli_Tavolo_1"];
-            return t;
+            return (Tavolo)device.PropertyBag["UnisciTavoli_Tavolo_1"];
         }
 
         #endregion 1
@@ -59,8 +57,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.UnisciTavoli
 
         public static zennoLia.Sala GetSala2(Due_OrderManDevice device)
         {
-            var t = (Sala)device.PropertyBag["UnisciTavoli_Sala_2"];
-            return t;
+            return (Sala)device.PropertyBag["UnisciTavoli_Sala_2"];
         }
 
         #endregion 2
@@ -69,8 +66,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.UnisciTavoli
 
         public static zennoLia.Sala GetSala1(Due_OrderManDevice device)
         {
-            var t = (Sala) device.PropertyBag["UnisciTavoli_Sala_1"];
-            return t;
+            return (Sala) device.PropertyBag["UnisciTavoli_Sala_1"];
         }
 
         #endregion 1

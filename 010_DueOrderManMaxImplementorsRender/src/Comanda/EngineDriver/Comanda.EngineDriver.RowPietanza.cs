@@ -68,8 +68,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda.EngineDriver
                 {
                     descLength -= this.FamigliaDisplay.Length;
                 }
-                string desc = Due_StringUtils.ToString(Descrizione, string.Empty, System.Math.Max(descLength, 0), descLength, ' ');
-                return desc;
+                return Due_StringUtils.ToString(Descrizione, string.Empty, System.Math.Max(descLength, 0), descLength, ' ');
             }
         }
         public int Turno { get; private set; }

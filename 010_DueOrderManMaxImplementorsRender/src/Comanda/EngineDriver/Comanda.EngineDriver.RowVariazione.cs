@@ -26,14 +26,12 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda.EngineDriver
                 if (RenderPrezzo)
                 {
                     int descLength = MaxLength - this.PrezzoDisplay.Length - 3;
-                    string desc = Due_StringUtils.ToString(Descrizione, string.Empty, descLength, descLength, ' ');
-                    return desc;
+                    return Due_StringUtils.ToString(Descrizione, string.Empty, descLength, descLength, ' ');
                 }
                 else
                 {
                     int descLength = MaxLength - 1; // 1 ' '
-                    string desc = Due_StringUtils.ToString(Descrizione, string.Empty, descLength, descLength, ' ');
-                    return desc;
+                    return Due_StringUtils.ToString(Descrizione, string.Empty, descLength, descLength, ' ');
                 }
 
             }

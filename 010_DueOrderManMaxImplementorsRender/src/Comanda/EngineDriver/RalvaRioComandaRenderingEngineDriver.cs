@@ -166,9 +166,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.Comanda.EngineDriver {
         /// <param name="device">Device per cui creare un nuovo driver</param>
         public static RalvaRioComandaRenderingEngineDriver GetNewDriver( Due_OrderManDevice device ) {
 
-            var driver = new RalvaRioComandaRenderingEngineDriver( device );
-
-            return driver;
+            return new RalvaRioComandaRenderingEngineDriver( device );
         }
 
         /// <summary>

@@ -114,7 +114,7 @@ namespace Due.Fidelity
 
 				foreach (Due_DocumentType type in DocumentsManager.DocumentTypes)
 				{
-					if (type.ID == (int)DocumentIDToCreateAfterFidelityCreation)
+					if (type.ID == DocumentIDToCreateAfterFidelityCreation)
 					{
 						return type;
 					}

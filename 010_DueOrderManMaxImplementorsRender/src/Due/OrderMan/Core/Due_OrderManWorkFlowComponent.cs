@@ -42,9 +42,9 @@ namespace Due.OrderMan.Core
 		protected virtual void InitializeInternal()
 		{
 			// GET COMMAND 
-			Loader = (Due_IOrderManCommand)GetCommand("Loader", CommandsConfig.LoaderClass);
-			RenderingEngine = (Due_IOrderManCommand)GetCommand("RenderingEngine", CommandsConfig.RendererClass);
-			FeedbackHandler = (Due_IOrderManCommand)GetCommand("FeedbackHandler", CommandsConfig.EventsHandlerClass);
+			Loader = GetCommand("Loader", CommandsConfig.LoaderClass);
+			RenderingEngine = GetCommand("RenderingEngine", CommandsConfig.RendererClass);
+			FeedbackHandler = GetCommand("FeedbackHandler", CommandsConfig.EventsHandlerClass);
 		}
 
 		private Due_IOrderManCommand GetCommand(string itemKey, string className)
