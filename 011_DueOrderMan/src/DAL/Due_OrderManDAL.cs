@@ -354,8 +354,7 @@ namespace Due.OrderMan.DAL
 
         public kTipoVariazione GetTipoVariazione(string tipoVariazione)
         {
-            var tipo = (kTipoVariazione)Enum.Parse(typeof(kTipoVariazione), tipoVariazione);
-            return tipo;
+            return (kTipoVariazione)Enum.Parse(typeof(kTipoVariazione), tipoVariazione);
         }
 
         #endregion
@@ -543,7 +542,7 @@ namespace Due.OrderMan.DAL
                         for (int i = 0; i < CategorieVariazioni.Length; i++)
                         {
                             var cat = CategorieVariazioni[i];
-                            var catVarList = new byte[] { 107, 1, 1, 0x01 };
+                            var catVarList = new byte[] { CODE_CATEGORIA_VARIAZIONI_PREFIX, 1, 1, 0x01 };
 
                             catVarList[3] = (byte)(i + 1);
 
@@ -1026,9 +1025,7 @@ namespace Due.OrderMan.DAL
             {
                 var keyString = "C_" + idCategoria; ;
                 object key = keyString;
-                categoriaVariazioni catVar = (categoriaVariazioni)c.Item(ref key);
-
-                return catVar;
+                return (categoriaVariazioni)c.Item(ref key);
             }
             catch(Exception ex)
             {
@@ -1214,7 +1211,7 @@ namespace Due.OrderMan.DAL
             {
                 return false;
             }
-            statiTavolo stato = (statiTavolo)tavolo.statoTavolo;
+            statiTavolo stato = tavolo.statoTavolo;
 
             if (stato == statiTavolo.Tavolo_StaBloccato) return true;
             if (stato == statiTavolo.Tavolo_Pagato) return true;
