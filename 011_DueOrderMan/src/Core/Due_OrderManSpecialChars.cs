@@ -23,10 +23,10 @@ namespace Due.OrderMan.Core
         /// conversion.
         /// </summary>
         public const char CR = (char)13;
-        public const char TAB = (char)'\t';
-        public const char US = (char)'_';
+        public const char TAB = '\t';
+        public const char US = '_';
 
-        public const char SPACE = (char)' ';
+        public const char SPACE = ' ';
 
         public const char COMMA = ',';
 

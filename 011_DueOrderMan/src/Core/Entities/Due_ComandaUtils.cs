@@ -587,9 +587,7 @@ namespace Due.OrderMan.Core.Entities
 				(outer, inner) => new ConfrontoQuantitaCorrenteQuantitaMassima() { idMenuDelGiorno = outer.idMenuDelGiorno, idGruppoCategoria = inner.idGruppoCategoria, quantita = outer.quantita, quantitaMassima = outer.quantita * inner.quantitaMassima })
 			.ToList();
 
-			bool _result = qta_pietanze_cumulative_per_gruppi_categorie.All(q => massime_quantita_permesse.Where(m => m.idMenuDelGiorno == q.idMenuDelGiorno && m.idGruppoCategoria == q.idGruppoCategoria).Sum(m => m.quantitaMassima) >= q.quantita);
-
-			return _result;
+			return qta_pietanze_cumulative_per_gruppi_categorie.All(q => massime_quantita_permesse.Where(m => m.idMenuDelGiorno == q.idMenuDelGiorno && m.idGruppoCategoria == q.idGruppoCategoria).Sum(m => m.quantitaMassima) >= q.quantita);
 		}
 
 		/// <summary>

@@ -86,8 +86,8 @@ namespace Due.OrderMan.Core.Entities
             if (comandaTmp == null)
             {
                 comandaTmp = new ComandaClass();
-                Due_ComandaUtils.SetSala((Comanda)comandaTmp, sala);
-                Due_ComandaUtils.SetTavolo((Comanda)comandaTmp, tavolo);
+                Due_ComandaUtils.SetSala(comandaTmp, sala);
+                Due_ComandaUtils.SetTavolo(comandaTmp, tavolo);
             }
 
             ((_CentroProduzione)(centroProduzione)).SendFaxOrderman(ref comandaTmp, ref cFaxData);
