@@ -916,7 +916,7 @@ namespace Due.OrderMan.Core
                     continue;
                 }
 
-                var encounteredMode = (Due_RefreshPendingMode)pair.Value;
+                var encounteredMode = pair.Value;
                 switch (encounteredMode)
                 {
                     case Due_RefreshPendingMode.RequestedBySelf:
@@ -1429,9 +1429,9 @@ namespace Due.OrderMan.Core
 
         public void UpdateComandaWindow(int itemIndex)
         {
-            double half1 = (double)itemIndex - 1;
-            double half2 = (double)ComandaWindowSize;
-            ComandaWindowLowerBoundIndex = (int)Math.Floor(half1 / half2) * ComandaWindowSize;
+            double zeroBasedIndex = (double)itemIndex - 1;
+            double windowSize = (double)ComandaWindowSize;
+            ComandaWindowLowerBoundIndex = (int)Math.Floor(zeroBasedIndex / windowSize) * ComandaWindowSize;
         }
 
         public override string ToString()

@@ -105,8 +105,8 @@ namespace Due.OrderMan.DAL
             foreach (Due_OrderManPietanzaAddingDescriptor d in device.PendingPietanze)
             {
                 ComandaManager.AddNewPietanza(device, d.FromMenuDelGiorno, d.IdMenuDelGiorno, d.Pietanza, d.Multiplier, device.TurnoAttivo, device.FamigliaComandaAttiva, device.User);
-                int rct = ComandaManager.GetComandaItemsCountFromFlattenRepresentation(device.Comanda);
-                device.UpdateComandaWindow(rct);
+                int itemsCount = ComandaManager.GetComandaItemsCountFromFlattenRepresentation(device.Comanda);
+                device.UpdateComandaWindow(itemsCount);
             }
             Flush(device);
             return null;

@@ -32,16 +32,16 @@ namespace Due.OrderMan.Core.Entities
 
         public Due_OrderManStatiAggiuntaPietanzeList GetProblems()
         {
-            Due_OrderManStatiAggiuntaPietanzeList praoblemList = new Due_OrderManStatiAggiuntaPietanzeList();
+            Due_OrderManStatiAggiuntaPietanzeList problemList = new Due_OrderManStatiAggiuntaPietanzeList();
             
-            foreach (Due_OrderManStatoAggiuntaPietanza statoAgiuntaPietanza in this)
+            foreach (Due_OrderManStatoAggiuntaPietanza statoAggiuntaPietanza in this)
             {
-                if (statoAgiuntaPietanza.StorageLevel == Data.Due_StorageAlertLevel.Excedeed || statoAgiuntaPietanza.StorageLevel == Data.Due_StorageAlertLevel.Low)
+                if (statoAggiuntaPietanza.StorageLevel == Data.Due_StorageAlertLevel.Excedeed || statoAggiuntaPietanza.StorageLevel == Data.Due_StorageAlertLevel.Low)
                 {
-                    praoblemList.Add(statoAgiuntaPietanza);
+                    problemList.Add(statoAggiuntaPietanza);
                 }
             }
-            return praoblemList;
+            return problemList;
         }
     }
 }
