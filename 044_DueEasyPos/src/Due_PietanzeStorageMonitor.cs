@@ -91,8 +91,7 @@ namespace Due.EasyPos
 
         public Due_StorageState GetStorageState(int id)
         {
-            Due_StorageState state = _storageStates.Where(s => s.Id == id).FirstOrDefault();
-            return state;
+            return _storageStates.Where(s => s.Id == id).FirstOrDefault();
         }
 
         public double GetAvailability(int id)
