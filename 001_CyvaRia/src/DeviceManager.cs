@@ -111,16 +111,16 @@ namespace CyvaRia
             StringBuilder deviceName = new StringBuilder("");
             uint k = 0;
             int error;
-            string dd = "";
+            string deviceNames = "";
             //device enumeration loop. Loops through all the coms on from the currently installed devices
             do
             {
                 error = EnumeratePorts(k, "ports", deviceName);
                 k++;
-                dd += deviceName.ToString();
-                dd = dd + ";";
+                deviceNames += deviceName.ToString();
+                deviceNames = deviceNames + ";";
             } while (error == 0);
-            return (GetComPortNames(dd, UsbDeviceName));
+            return (GetComPortNames(deviceNames, UsbDeviceName));
         }
 
         private static string GetComPortNames(string ports, string UsbDeviceName)
