@@ -71,8 +71,8 @@ public class AOIButtonController : AOIButtonMethod
             do
             {
                 handlerOut = tmpEventOut;
-                var newhandlerIn = (OnLoggedOutDelegate)Delegate.Combine(handlerOut, value);
-                tmpEventOut = Interlocked.CompareExchange(ref m_OnLoggedOut, newhandlerIn, handlerOut);
+                var newhandlerOut = (OnLoggedOutDelegate)Delegate.Combine(handlerOut, value);
+                tmpEventOut = Interlocked.CompareExchange(ref m_OnLoggedOut, newhandlerOut, handlerOut);
             } while (tmpEventOut != handlerOut);
         }
         remove
