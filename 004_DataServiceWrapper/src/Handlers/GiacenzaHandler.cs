@@ -177,9 +177,9 @@ namespace DataServiceWrapper.Handlers
 
                 String filter = "tabMagazzini?$filter=";
 
-                foreach (String art in listaMagazziniByDescrizione)
+                foreach (String descrizione in listaMagazziniByDescrizione)
                 {
-                    filter += "Magazzino eq '" + art + "' or ";
+                    filter += "Magazzino eq '" + descrizione + "' or ";
                 }
                 filter = filter.Substring(0, filter.Length - 4);
 
@@ -211,10 +211,10 @@ namespace DataServiceWrapper.Handlers
             return retVal;
         }
 
-        private int GetIDMagByDescr(string p)
+        private int GetIDMagByDescr(string descrizione)
         {
             Due_dbDataContext context = new Due_dbDataContext(connectionDB);
-            return context.tabMagazzinis.SingleOrDefault(m => m.Magazzino == p).IdMagazzino;
+            return context.tabMagazzinis.SingleOrDefault(m => m.Magazzino == descrizione).IdMagazzino;
         }
 
         public String GetGiacenzaArticoli(List<int> listaArticoliByID, bool saltaBarcodeInesistenti, bool cancellaByArticolo)
@@ -387,8 +387,7 @@ namespace DataServiceWrapper.Handlers
                 {
                     if (reader.Read())
                     {
-                        int retVal = reader.GetInt32(0);
-                        return retVal;
+                        return reader.GetInt32(0);
                     }
                     else
                         return null;
@@ -809,8 +808,7 @@ namespace DataServiceWrapper.Handlers
                 {
                     if (reader.Read())
                     {
-                        int retVal = reader.GetInt32(0);
-                        return retVal;
+                        return reader.GetInt32(0);
                     }
                     else
                         return null;
