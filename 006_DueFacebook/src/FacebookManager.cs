@@ -142,20 +142,16 @@ namespace Due.Facebook
 
 
 			var parameters = new Dictionary<string, object>();
-			String dataPost = message;
-
-			String path = imagePath;
-
 			String imageName = "Immagine";
 			var mediaObject = new FacebookMediaObject
 			{
 				FileName = imageName,
 				ContentType = "image/jpeg"
 			};
-			mediaObject.SetValue(File.ReadAllBytes(path));
+			mediaObject.SetValue(File.ReadAllBytes(imagePath));
 
 			parameters.Add("source", mediaObject);
-			parameters.Add("message", dataPost);
+			parameters.Add("message", message);
 
 			//Se ci sono degli errori lo facciamo sapere all'utente
 			dynamic result;
