@@ -352,12 +352,10 @@ namespace TalviDex
 
             try
             {
-                string appo;
                 string outResult = "";
                 foreach (MULTIFiscalPrinter.CurrentECRModels modello in Enum.GetValues(typeof(MULTIFiscalPrinter.CurrentECRModels)))
                 {
-                    appo = modello.ToString();
-                    outResult += appo + ";";
+                    outResult += modello.ToString() + ";";
                 }
                 return outResult;
 
@@ -416,10 +414,10 @@ return -1;
         }
         public bool StampaScontrino()
         {
-            string[] d12 = scontrino.ToArray();
+            string[] righeScontrino = scontrino.ToArray();
             scontrino = null;
             bool result = false;
-            foreach (string s in d12)
+            foreach (string s in righeScontrino)
             {
                 result = InviaRigaACRF(s);
                 if (result == false)
@@ -432,24 +430,18 @@ return -1;
 
         public bool InviaRigaACRF(string comando)
         {
-            bool b = false;
             string OutReceiving;
-            b = this.InviaRigaACRF_Code(comando, out OutReceiving, false);
-            return b;
+            return this.InviaRigaACRF_Code(comando, out OutReceiving, false);
         }
 
         public bool InviaRigaACRF(string comando, out string returnStringIO)
         {
-            bool b = false;
-            b = this.InviaRigaACRF_Code(comando, out returnStringIO, false);
-            return b;
+            return this.InviaRigaACRF_Code(comando, out returnStringIO, false);
         }
         public bool InviaRigaACRF(string comando, bool forceSendCommand)
         {
-            bool b = false;
             string OutReceiving;
-            b = this.InviaRigaACRF_Code(comando, out OutReceiving, forceSendCommand);
-            return b;
+            return this.InviaRigaACRF_Code(comando, out OutReceiving, forceSendCommand);
         }
 
         private bool InviaRigaACRF_Code(string comando, out string stringOut, bool forceSendCommand)
@@ -466,7 +458,7 @@ return -1;
             try
             {
                 this.codeError = StatoErrori.NESSUNERRORE;
-                IOUserData = MySerialTest.DirectIO(0, 0, (object)comando);
+                IOUserData = MySerialTest.DirectIO(0, 0, comando);
                 string comandoTop = comando.Substring(0, 2).ToUpper();
                 stringOut = IOUserData.Object.ToString();
                 if (stringOut == "" && comandoTop == "=T")
@@ -557,8 +549,7 @@ return -1;
                 if (readBuffer.Length != 0)
                 {
                     string substring = readBuffer.Substring(11, 2);
-                    string str2 = substring;
-                    switch (str2)
+                    switch (substring)
                     {
                         case "00":
                             {
@@ -577,8 +568,7 @@ return -1;
                             }
                     }
                     substring = readBuffer.Substring(13, 1);
-                    str2 = substring;
-                    switch (str2)
+                    switch (substring)
                     {
                         case "L":
                             {
@@ -693,13 +683,13 @@ return -1;
             if (!isDeviceConnected()) return false;
             if (!this.testStatusPrinter(StatoChiave.REG, StatoTransazione.Normale)) return false;
 
-            string[] d12 = caricaPLU.ToArray();
+            string[] righePLU = caricaPLU.ToArray();
             bool result = InviaRigaACRF("=K");
             if (!result) return false;
             result = InviaRigaACRF("=C4");
             if (!result) return false;
 
-            foreach (string s in d12)
+            foreach (string s in righePLU)
             {
                 result = InviaRigaACRF(s);
                 if (result == false)
