@@ -22,7 +22,7 @@ namespace Due.Data {
 				conn.Open();
 			}
 
-			var sc = new ServerConnection((SqlConnection)conn);
+			var sc = new ServerConnection(conn);
 			var srv = new Server(sc);
 			var db = srv.Databases[dbName];
 			if (db == null) {
@@ -47,7 +47,7 @@ namespace Due.Data {
 				conn.Open();
 			}
 
-			var sc = new ServerConnection((SqlConnection)conn);
+			var sc = new ServerConnection(conn);
 			var srv = new Server(sc);
 
 			try {
