@@ -400,8 +400,7 @@ namespace Due.Stats.Cubes
             string configurationVariantHash = GetConfigurationVariantHashByName(configurationVariantName);
 
             String directory = new FileInfo(this.GetType().Assembly.Location).Directory.FullName;
-            String path = String.Format("{0}\\{1}_{2}.DueStatsDockState", directory, configurationHash, configurationVariantHash);
-            return path;
+            return String.Format("{0}\\{1}_{2}.DueStatsDockState", directory, configurationHash, configurationVariantHash);
         }
 
         private string GetGridStateConfigurationFilePath(string configurationVariantName)
@@ -410,8 +409,7 @@ namespace Due.Stats.Cubes
             string configurationVariantHash = GetConfigurationVariantHashByName(configurationVariantName);
 
             String directory = new FileInfo(this.GetType().Assembly.Location).Directory.FullName;
-            String path = String.Format("{0}\\{1}_{2}.DueStatsGridState", directory, configurationHash, configurationVariantHash);
-            return path;
+            return String.Format("{0}\\{1}_{2}.DueStatsGridState", directory, configurationHash, configurationVariantHash);
         }
         #endregion
 
