@@ -129,12 +129,12 @@ namespace zennoLia
                     if (this.m_aEventSinkHelpers != null)
                     {
                         int count = this.m_aEventSinkHelpers.Count;
-                        int num = 0;
+                        int index = 0;
                         if (0 < count)
                         {
                             while (true)
                             {
-                                __Comanda_SinkHelper __Comanda_SinkHelper = (__Comanda_SinkHelper)this.m_aEventSinkHelpers[num];
+                                __Comanda_SinkHelper __Comanda_SinkHelper = (__Comanda_SinkHelper)this.m_aEventSinkHelpers[index];
                                 // Helpers created for the other events leave this field null, so
                                 // the null check skips them without calling Equals.
                                 if (__Comanda_SinkHelper.m_AggiuntaQtaRigaPrecedenteDelegate != null && __Comanda_SinkHelper.m_AggiuntaQtaRigaPrecedenteDelegate.Equals(OldDelegate))
@@ -142,7 +142,7 @@ namespace zennoLia
                                     // Example: with one InserimentoNuovaRiga helper and one
                                     // AggiuntaQtaRigaPrecedente helper listed, count is 2, so
                                     // removing this one keeps the connection point for the other.
-                                    this.m_aEventSinkHelpers.RemoveAt(num);
+                                    this.m_aEventSinkHelpers.RemoveAt(index);
                                     this.m_ConnectionPoint.Unadvise(__Comanda_SinkHelper.m_dwCookie);
                                     if (count <= 1)
                                     {
@@ -158,10 +158,10 @@ namespace zennoLia
                                     // needs two remove calls.
                                     break;
                                 }
-                                num++;
+                                index++;
                                 // Reaching count without a match ends the scan and leaves the list
                                 // and the connection point unchanged.
-                                if (num >= count)
+                                if (index >= count)
                                 {
                                     break;
                                 }
@@ -229,18 +229,18 @@ namespace zennoLia
                     if (this.m_aEventSinkHelpers != null)
                     {
                         int count = this.m_aEventSinkHelpers.Count;
-                        int num = 0;
+                        int index = 0;
                         if (0 < count)
                         {
                             while (true)
                             {
-                                __Comanda_SinkHelper __Comanda_SinkHelper = (__Comanda_SinkHelper)this.m_aEventSinkHelpers[num];
+                                __Comanda_SinkHelper __Comanda_SinkHelper = (__Comanda_SinkHelper)this.m_aEventSinkHelpers[index];
                                 // Matching uses delegate equality, not reference identity, so a
                                 // newly built delegate for the same target and method finds the
                                 // stored helper.
                                 if (__Comanda_SinkHelper.m_InserimentoNuovaRigaDelegate != null && __Comanda_SinkHelper.m_InserimentoNuovaRigaDelegate.Equals(OldDelegate))
                                 {
-                                    this.m_aEventSinkHelpers.RemoveAt(num);
+                                    this.m_aEventSinkHelpers.RemoveAt(index);
                                     this.m_ConnectionPoint.Unadvise(__Comanda_SinkHelper.m_dwCookie);
                                     if (count <= 1)
                                     {
@@ -254,8 +254,8 @@ namespace zennoLia
                                     }
                                     break;
                                 }
-                                num++;
-                                if (num >= count)
+                                index++;
+                                if (index >= count)
                                 {
                                     break;
                                 }
@@ -323,17 +323,17 @@ namespace zennoLia
                     if (this.m_aEventSinkHelpers != null)
                     {
                         int count = this.m_aEventSinkHelpers.Count;
-                        int num = 0;
+                        int index = 0;
                         if (0 < count)
                         {
                             while (true)
                             {
-                                __Comanda_SinkHelper __Comanda_SinkHelper = (__Comanda_SinkHelper)this.m_aEventSinkHelpers[num];
+                                __Comanda_SinkHelper __Comanda_SinkHelper = (__Comanda_SinkHelper)this.m_aEventSinkHelpers[index];
                                 if (__Comanda_SinkHelper.m_NuovoNumeroComandaLocaleDelegate != null && __Comanda_SinkHelper.m_NuovoNumeroComandaLocaleDelegate.Equals(OldDelegate))
                                 {
                                     // The loop exits right after RemoveAt, so the indices shifted
                                     // by the removal are never read.
-                                    this.m_aEventSinkHelpers.RemoveAt(num);
+                                    this.m_aEventSinkHelpers.RemoveAt(index);
                                     this.m_ConnectionPoint.Unadvise(__Comanda_SinkHelper.m_dwCookie);
                                     if (count <= 1)
                                     {
@@ -343,8 +343,8 @@ namespace zennoLia
                                     }
                                     break;
                                 }
-                                num++;
-                                if (num >= count)
+                                index++;
+                                if (index >= count)
                                 {
                                     break;
                                 }
@@ -410,15 +410,15 @@ namespace zennoLia
                     if (this.m_aEventSinkHelpers != null)
                     {
                         int count = this.m_aEventSinkHelpers.Count;
-                        int num = 0;
+                        int index = 0;
                         if (0 < count)
                         {
                             while (true)
                             {
-                                __Comanda_SinkHelper __Comanda_SinkHelper = (__Comanda_SinkHelper)this.m_aEventSinkHelpers[num];
+                                __Comanda_SinkHelper __Comanda_SinkHelper = (__Comanda_SinkHelper)this.m_aEventSinkHelpers[index];
                                 if (__Comanda_SinkHelper.m_SetIdUtenteRichiestaStampaDelegate != null && __Comanda_SinkHelper.m_SetIdUtenteRichiestaStampaDelegate.Equals(OldDelegate))
                                 {
-                                    this.m_aEventSinkHelpers.RemoveAt(num);
+                                    this.m_aEventSinkHelpers.RemoveAt(index);
                                     this.m_ConnectionPoint.Unadvise(__Comanda_SinkHelper.m_dwCookie);
                                     if (count <= 1)
                                     {
@@ -431,8 +431,8 @@ namespace zennoLia
                                     }
                                     break;
                                 }
-                                num++;
-                                if (num >= count)
+                                index++;
+                                if (index >= count)
                                 {
                                     break;
                                 }
@@ -498,17 +498,17 @@ namespace zennoLia
                     if (this.m_aEventSinkHelpers != null)
                     {
                         int count = this.m_aEventSinkHelpers.Count;
-                        int num = 0;
+                        int index = 0;
                         if (0 < count)
                         {
                             while (true)
                             {
-                                __Comanda_SinkHelper __Comanda_SinkHelper = (__Comanda_SinkHelper)this.m_aEventSinkHelpers[num];
+                                __Comanda_SinkHelper __Comanda_SinkHelper = (__Comanda_SinkHelper)this.m_aEventSinkHelpers[index];
                                 // The null test is needed because helpers of the other four events
                                 // leave this field unset.
                                 if (__Comanda_SinkHelper.m_ForzaRefreshComandaDelegate != null && __Comanda_SinkHelper.m_ForzaRefreshComandaDelegate.Equals(OldDelegate))
                                 {
-                                    this.m_aEventSinkHelpers.RemoveAt(num);
+                                    this.m_aEventSinkHelpers.RemoveAt(index);
                                     this.m_ConnectionPoint.Unadvise(__Comanda_SinkHelper.m_dwCookie);
                                     if (count <= 1)
                                     {
@@ -518,8 +518,8 @@ namespace zennoLia
                                     }
                                     break;
                                 }
-                                num++;
-                                if (num >= count)
+                                index++;
+                                if (index >= count)
                                 {
                                     break;
                                 }

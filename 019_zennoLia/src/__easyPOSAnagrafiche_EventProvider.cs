@@ -117,17 +117,17 @@ namespace zennoLia
                     if (this.m_aEventSinkHelpers != null)
                     {
                         int count = this.m_aEventSinkHelpers.Count;
-                        int num = 0;
+                        int index = 0;
                         if (0 < count)
                         {
                             while (true)
                             {
-                                __easyPOSAnagrafiche_SinkHelper __easyPOSAnagrafiche_SinkHelper = (__easyPOSAnagrafiche_SinkHelper)this.m_aEventSinkHelpers[num];
+                                __easyPOSAnagrafiche_SinkHelper __easyPOSAnagrafiche_SinkHelper = (__easyPOSAnagrafiche_SinkHelper)this.m_aEventSinkHelpers[index];
                                 // Delegate equality compares target and method, so a delegate
                                 // built again for the same handler matches the stored one.
                                 if (__easyPOSAnagrafiche_SinkHelper.m_ConnServerIsDownDelegate != null && __easyPOSAnagrafiche_SinkHelper.m_ConnServerIsDownDelegate.Equals(OldDelegate))
                                 {
-                                    this.m_aEventSinkHelpers.RemoveAt(num);
+                                    this.m_aEventSinkHelpers.RemoveAt(index);
                                     this.m_ConnectionPoint.Unadvise(__easyPOSAnagrafiche_SinkHelper.m_dwCookie);
                                     // count was read before RemoveAt, so 1 means the list is now
                                     // empty; with two helpers, the first removal keeps the
@@ -141,8 +141,8 @@ namespace zennoLia
                                     }
                                     break;
                                 }
-                                num++;
-                                if (num >= count)
+                                index++;
+                                if (index >= count)
                                 {
                                     break;
                                 }
