@@ -96,7 +96,7 @@ namespace zennoLia
 
         #endregion Construction
 
-        #region IA_EventAddDelete interface
+        #region __SyncroLocalData_Event add and remove methods
 
         /// <summary>
         /// Subscribes a handler for the list-of-tasks event; the other add methods differ only in
@@ -451,6 +451,6 @@ namespace zennoLia
             }
         }
 
-        #endregion IA_EventAddDelete interface
+        #endregion __SyncroLocalData_Event add and remove methods
     }
 }
