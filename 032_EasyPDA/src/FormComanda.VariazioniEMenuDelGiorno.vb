@@ -331,7 +331,6 @@ Partial Public Class FormComanda
         pnl.Location = New Point(0, 0)
         pnl.Width = Me.ClientSize.Width
 
-        
         ' Top is 0 here, so the panel takes the full client height.
         pnl.Height = Me.ClientSize.Height - pnl.Top
         pnl.BringToFront()
