@@ -21,7 +21,7 @@ namespace TalviDex
         private List<string> listaStringheInRicezione;
 
         private Timer TimerDataReceiving;
-        private MULTIFiscalPrinter MySerialTest;
+        private MULTIFiscalPrinter MyFiscalPrinter;
         private DirectIOData IOUserData;
 
         private bool inReceiving = false;
@@ -65,15 +65,15 @@ namespace TalviDex
             TimerDataReceiving.Enabled = false;
             TimerDataReceiving.Tick += TimerDataReceiving_Tick;
 
-            MySerialTest = new MULTIFiscalPrinter();
-            MySerialTest.DirectIOEvent += RispondiAEvento;
-            MySerialTest.StatusUpdateEvent += RispondiAEventoStausUpdate;
-            MySerialTest.ErrorEvent += RispondiAErrorEvent;
-            MySerialTest.Cmd_Timeout = 20000;
-            MySerialTest.Cmd_LongTimeout = 120000;
-            MySerialTest.TimeOutEvent += RispondiATimeOutEvent;
-            MySerialTest.LANSocketEvent += RispondiALANSocketEvent;
-            MySerialTest.FormMode = false;
+            MyFiscalPrinter = new MULTIFiscalPrinter();
+            MyFiscalPrinter.DirectIOEvent += RispondiAEvento;
+            MyFiscalPrinter.StatusUpdateEvent += RispondiAEventoStausUpdate;
+            MyFiscalPrinter.ErrorEvent += RispondiAErrorEvent;
+            MyFiscalPrinter.Cmd_Timeout = 20000;
+            MyFiscalPrinter.Cmd_LongTimeout = 120000;
+            MyFiscalPrinter.TimeOutEvent += RispondiATimeOutEvent;
+            MyFiscalPrinter.LANSocketEvent += RispondiALANSocketEvent;
+            MyFiscalPrinter.FormMode = false;
             _isCartaEsaurita = false;
             ISConnected = false;
             List<string> listaStringheInRicezione = new List<string>();
@@ -87,8 +87,8 @@ namespace TalviDex
                 if (!ISInitialized)
                 {
                     this.SetTipoStampante(tipoStampante, writeLog);
-                    MySerialTest.IsServer = false;
-                    MySerialTest.IsLAN = true;
+                    MyFiscalPrinter.IsServer = false;
+                    MyFiscalPrinter.IsLAN = true;
 
                     ISInitialized = true;
                 }
@@ -121,10 +121,10 @@ namespace TalviDex
                 if (!ISConnected)
                 {
                     SetTipoStampante(tipoStampante, writeLog);
-                    MySerialTest.USBComMode = false;
-                    MySerialTest.ECRPortCOM = comPort;
-                    MySerialTest.ECRBaudRateCOM = baudRate;
-                    MySerialTest.Open();
+                    MyFiscalPrinter.USBComMode = false;
+                    MyFiscalPrinter.ECRPortCOM = comPort;
+                    MyFiscalPrinter.ECRBaudRateCOM = baudRate;
+                    MyFiscalPrinter.Open();
 
                     ISConnected = this.isDeviceConnected(true);
                     outInizializzazione = ISConnected;
@@ -148,7 +148,7 @@ namespace TalviDex
         {
             try
             {
-                MySerialTest.OpenIP(lan_ipToConnect, lan_portToConnect);
+                MyFiscalPrinter.OpenIP(lan_ipToConnect, lan_portToConnect);
 
                 for (int i = 1; i <= 100; i++)
                 {
@@ -214,140 +214,140 @@ namespace TalviDex
             switch (tipoProtocollo)
             {
                 case "DUCK":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_DUCK;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_DUCK;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "FLASH":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLASH;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLASH;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "FLEA":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLEA;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLEA;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "FLEXY":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLEXY;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLEXY;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "FLEXYT":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLEXYT;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLEXYT;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "FLY2T":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLY2T;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLY2T;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "FLY2TOUCH":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLY2TOUCH;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLY2TOUCH;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "FLYAT":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLYAT;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLYAT;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "FLYXT":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLYXT;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLYXT;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "GLOBE":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_GLOBE;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_GLOBE;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "IGLOBE":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_IGLOBE;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_IGLOBE;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "ISWING":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ISWING;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ISWING;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "KBOX":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_KBOX;
-                    MySerialTest.OldProtocol = true;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_KBOX;
+                    MyFiscalPrinter.OldProtocol = true;
                     break;
                 case "KONTIKY":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_KONTIKY;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_KONTIKY;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "ONDA":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ONDA;
-                    MySerialTest.OldProtocol = true;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ONDA;
+                    MyFiscalPrinter.OldProtocol = true;
                     break;
                 case "ONDA_S":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ONDA;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ONDA;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "OVER":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_OVER;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_OVER;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "OVERTOUCH":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_OVERTOUCH;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_OVERTOUCH;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "PRINTF":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_PRINTF;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_PRINTF;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "SPOT":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_SPOT;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_SPOT;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "SWING":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_SWING;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_SWING;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "TBOX":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_TBOX;
-                    MySerialTest.OldProtocol = true;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_TBOX;
+                    MyFiscalPrinter.OldProtocol = true;
                     break;
                 case "TILL":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_TILL;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_TILL;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "TOUCHME":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_TOUCHME;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_TOUCHME;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "ZERO5":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO5;
-                    MySerialTest.OldProtocol = true;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO5;
+                    MyFiscalPrinter.OldProtocol = true;
                     break;
                 case "ZERO55":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO55;
-                    MySerialTest.OldProtocol = true;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO55;
+                    MyFiscalPrinter.OldProtocol = true;
                     break;
                 case "ZERO55_S":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO55;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO55;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "ZERO5T":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO5T;
-                    MySerialTest.OldProtocol = true;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO5T;
+                    MyFiscalPrinter.OldProtocol = true;
                     break;
                 case "ZERO55T":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO55T;
-                    MySerialTest.OldProtocol = true;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO55T;
+                    MyFiscalPrinter.OldProtocol = true;
                     break;
                 case "ZERO8":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO8;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO8;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 case "ZERO8T":
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO8T;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_ZERO8T;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
                 default:
-                    MySerialTest.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_PRINTF;
-                    MySerialTest.OldProtocol = false;
+                    MyFiscalPrinter.ECRModels = MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_PRINTF;
+                    MyFiscalPrinter.OldProtocol = false;
                     break;
             }
-            MySerialTest.WriteLOG = writeLog;
+            MyFiscalPrinter.WriteLOG = writeLog;
         }
         public string getListOfCRFModels()
         {
-            if (MySerialTest == null) { 
-                MySerialTest = new MULTIFiscalPrinter(); 
+            if (MyFiscalPrinter == null) { 
+                MyFiscalPrinter = new MULTIFiscalPrinter(); 
             }
 
             try
@@ -458,7 +458,7 @@ return -1;
             try
             {
                 this.codeError = StatoErrori.NESSUNERRORE;
-                IOUserData = MySerialTest.DirectIO(0, 0, comando);
+                IOUserData = MyFiscalPrinter.DirectIO(0, 0, comando);
                 string comandoTop = comando.Substring(0, 2).ToUpper();
                 stringOut = IOUserData.Object.ToString();
                 if (stringOut == "" && comandoTop == "=T")
@@ -714,7 +714,7 @@ return -1;
 
         private bool IsSupported_InvioPLU()
         {
-            switch (this.MySerialTest.ECRModels)
+            switch (this.MyFiscalPrinter.ECRModels)
             {
                 case MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_DUCK:
                     return false;
@@ -781,7 +781,7 @@ return -1;
 
         private string strResetPLU()
         {
-            switch (this.MySerialTest.ECRModels)
+            switch (this.MyFiscalPrinter.ECRModels)
             {
                 case MULTIFiscalPrinter.CurrentECRModels.ECR_MODEL_FLY2T:
                     return "130000000000000000000000000000000000000000000";
@@ -828,7 +828,7 @@ return -1;
         {
             try
             {
-                MySerialTest.Close();
+                MyFiscalPrinter.Close();
                 ISConnected = false;
                 inReceiving = false;
                 ISConnected = false;
