@@ -35,7 +35,7 @@ namespace Due.OrderMan.Max.Implementors.Rendering.ComandaToolBar
                 Display.LoadIconFile(device, "SubTable_" + i + ".om.icon", true, BUTTON_SUBTABLE_BASE_ICON + i);
 			}
     
-            int y = 31;
+            int y = yStartOffset;
             if (ShowGoToPrintDocumentWindowToolButton)
             {
                 Channel.OpenDeviceForMacro(device);
