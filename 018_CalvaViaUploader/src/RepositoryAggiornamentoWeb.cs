@@ -80,8 +80,7 @@ namespace CalvaViaUploader
 
                 //Prendo tutti gli aggiornamenti non processati
                 List<tabWeb_Aggiornamenti> listaAggiornamenti = new List<tabWeb_Aggiornamenti>();
-                var prova = dataContext.tabWeb_Aggiornamenti;
-                listaAggiornamenti = prova.Where(w => w.Processato == false).OrderBy(w => w.id).ToList();
+                listaAggiornamenti = dataContext.tabWeb_Aggiornamenti.Where(w => w.Processato == false).OrderBy(w => w.id).ToList();
                 ////
                 //   PRODOTTI
                 //
