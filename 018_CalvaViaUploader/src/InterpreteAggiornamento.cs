@@ -779,11 +779,11 @@ namespace CalvaViaUploader
                     {
                         SincronizzatoreCombinazioni sincro = new SincronizzatoreCombinazioni();
                         logger.Info("INIZIO sincronizzazione Combinazioni");
-                        string t = ConfigurationManager.AppSettings["Prodotto_GestisciCampoReferencePerAmazon"];
-                        if (t == null)
-                            t = "false";
+                        string gestisciCampoReferencePerAmazon = ConfigurationManager.AppSettings["Prodotto_GestisciCampoReferencePerAmazon"];
+                        if (gestisciCampoReferencePerAmazon == null)
+                            gestisciCampoReferencePerAmazon = "false";
                         List<string> listaPrefissi = null;
-                        if ("true".Equals(t))
+                        if ("true".Equals(gestisciCampoReferencePerAmazon))
                         {
                             listaPrefissi = new List<string>();
                             using (SqlConnection connection = new SqlConnection(connString))
@@ -883,13 +883,13 @@ namespace CalvaViaUploader
                     //GruppoVarianteWeb
                     int idGruppo = int.Parse(AggWeb.Codice1);
                     bool EnsureAssociation = true;
-                    bool fecthing = true;
+                    bool fetching = true;
                     logger.Info("INIZIO sincronizzazione Gruppo Varianti");
-                    RepositoryOption repOption = new RepositoryOption(Program.ConnectionString, Program.Host, Program.APIKey, EnsureAssociation, fecthing);
+                    RepositoryOption repOption = new RepositoryOption(Program.ConnectionString, Program.Host, Program.APIKey, EnsureAssociation, fetching);
                     repOption.ensureWebOption(idGruppo, null);
                     logger.Info("FINE sincronizzazione Gruppo Varianti");
                     logger.Info("INIZIO sincronizzazione Valore Varianti del Gruppo");
-                    RepositoryOptionValue repOptionValue = new RepositoryOptionValue(Program.ConnectionString, Program.Host, Program.APIKey, EnsureAssociation, fecthing);
+                    RepositoryOptionValue repOptionValue = new RepositoryOptionValue(Program.ConnectionString, Program.Host, Program.APIKey, EnsureAssociation, fetching);
                     repOptionValue.ensureWebOptionValueForOptionGroup(idGruppo);
                     logger.Info("FINE sincronizzazione Valore Varianti del Gruppo");
                 }
@@ -898,10 +898,10 @@ namespace CalvaViaUploader
                     //Valore Variante WEB
                     int idValoreVariante = int.Parse(AggWeb.Codice1);
                     bool EnsureAssociation = true;
-                    bool fecthing = true;
+                    bool fetching = true;
 
                     logger.Info("INIZIO sincronizzazione Valore Variante");
-                    RepositoryOptionValue repOptionValue = new RepositoryOptionValue(Program.ConnectionString, Program.Host, Program.APIKey, EnsureAssociation, fecthing);
+                    RepositoryOptionValue repOptionValue = new RepositoryOptionValue(Program.ConnectionString, Program.Host, Program.APIKey, EnsureAssociation, fetching);
                     repOptionValue.ensureWebOptionValue(idValoreVariante, null);
                     logger.Info("FINE sincronizzazione Valore Variante");
                 }
