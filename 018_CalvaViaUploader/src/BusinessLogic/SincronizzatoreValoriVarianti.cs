@@ -47,12 +47,12 @@ namespace CalvaViaUploader.BusinessLogic
       // se non ho il remoteId devo effettuare un'insert
       if (valoreVariante.remoteId == null)
       {
-        this.AggiugiGruppo(valoreVariante);
+        this.AggiungiValore(valoreVariante);
       }
-      // se ho il remoteId devo effettuare un'update del Gruppo di Variante remoto
+      // se ho il remoteId devo effettuare un'update del Valore di Variante remoto
       else
       {
-        this.AggiornaGruppo(valoreVariante);
+        this.AggiornaValore(valoreVariante);
       }
     }
 
@@ -60,7 +60,7 @@ namespace CalvaViaUploader.BusinessLogic
 
 
 
-    private void AggiugiGruppo(RepositoryValoriVarianti.ValoreVariante valoreVariante)
+    private void AggiungiValore(RepositoryValoriVarianti.ValoreVariante valoreVariante)
     {
       var valoreDaAggiungere = new product_option_value();
       valoreDaAggiungere.id_attribute_group = valoreVariante.remoteGruppoVarianteId;
@@ -76,14 +76,14 @@ namespace CalvaViaUploader.BusinessLogic
     }
 
 
-    private void AggiornaGruppo(RepositoryValoriVarianti.ValoreVariante valoreVariante)
+    private void AggiornaValore(RepositoryValoriVarianti.ValoreVariante valoreVariante)
     {
       var valoreDaAggiornare = this.productOptionValueFactory.Get(valoreVariante.remoteId.Value);
       if (valoreDaAggiornare == null)
       {
         // il valore remoto non esiste più: lo ricreo e aggiorno l'associazione
         assKey.RemoveAssociationKey("OptionValue", valoreVariante.remoteId.Value);
-        this.AggiugiGruppo(valoreVariante);
+        this.AggiungiValore(valoreVariante);
         return;
       }
       foreach (language lingua in valoreDaAggiornare.name)
