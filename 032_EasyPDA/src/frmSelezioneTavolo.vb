@@ -579,11 +579,11 @@ Public Class frmSelezioneTavolo
         'GENERO MESSAGGIO CHE BLOCCA L'ACCESSO AD ALTRE PDA
         Due_OrderManDAL.ExecuteRemoteNonQuery("Insert into piz_Messaggi(TipoMessaggio,UtenteMittente,DataOra) values('LOCKTAV','" & Due_DatabaseFormattingUtils.SqlEscape(EasyPDAGlobal.NomePalmare) & "',getdate())")
         Dim MostraStatoTavoli As Boolean = False
-        Using g As New frmTavoli
+        Using formTavoli As New frmTavoli
 
-            g.ShowDialog()
-            If g.Tag IsNot Nothing Then
-                MostraStatoTavoli = CBool(g.Tag)
+            formTavoli.ShowDialog()
+            If formTavoli.Tag IsNot Nothing Then
+                MostraStatoTavoli = CBool(formTavoli.Tag)
             End If
         End Using
 
@@ -860,10 +860,10 @@ Public Class frmSelezioneTavolo
             Dim budgetMinimo As Double = 0.0
             ' Missing keys leave both values at 0, and RefreshInfo then clears the panel.
             If _budgetMinimoTavolo.ContainsKey("T_" & CType(idTavolo, String)) Then
-                budgetMinimo = CDbl(_budgetMinimoTavolo("T_" & CType(idTavolo, String)))
+                budgetMinimo = _budgetMinimoTavolo("T_" & CType(idTavolo, String))
             End If
             If _importoComandaTavolo.ContainsKey("T_" & CType(idTavolo, String)) Then
-                importoComanda = CDbl(_importoComandaTavolo("T_" & CType(idTavolo, String)))
+                importoComanda = _importoComandaTavolo("T_" & CType(idTavolo, String))
             End If
             InfoTavoli.RefreshInfo(budgetMinimo, importoComanda)   'pulisce di conseguenza quando non ci sono dati
 
@@ -1276,9 +1276,9 @@ Public Class frmSelezioneTavolo
         tmr.Interval = 2000
         tmr.Enabled = False
 
-        Dim com As String = ""
-        Dim idSalaTavolo As Integer
-        Dim idTavolo As Integer
+        Dim descrizioneSalaTavolo As String = ""
+        Dim idComandaServer As Integer
+        Dim indexMessaggioStampa As Integer
         Dim numeroComandeInviate As Integer = 0
 
         Using sdaCmd As New SqlCeDataAdapter("Select distinct idSala, idTavolo, idComanda, statoComandaPDA from PIZ_tabComande where statoComandaPDA is not null order by idComanda asc, idSala, idTavolo, statoComandaPDA", Due_OrderManDAL.GlobalLocalDbConnection)
@@ -1291,20 +1291,20 @@ Public Class frmSelezioneTavolo
                         ' statoComandaPDA 0 sends the order without printing; any other value also
                         ' prints it.
                         If CType(dtsCmd.Tables(0).Rows(i)("statoComandaPDA"), Integer) = 0 Then stampa = False Else stampa = True
-                        Dim risultato As Boolean = Due_OrderManDAL.InviaComandaAServer(CInt(dtsCmd.Tables(0).Rows(i)("idTavolo")), CInt(dtsCmd.Tables(0).Rows(i)("idSala")), stampa, idSalaTavolo, False, idTavolo, True)
+                        Dim risultato As Boolean = Due_OrderManDAL.InviaComandaAServer(CInt(dtsCmd.Tables(0).Rows(i)("idTavolo")), CInt(dtsCmd.Tables(0).Rows(i)("idSala")), stampa, idComandaServer, False, indexMessaggioStampa, True)
                         ' An order counts as sent only when the server call succeeds and
-                        ' idSalaTavolo is not -1.
-                        If risultato And idSalaTavolo <> -1 Then
+                        ' idComandaServer is not -1.
+                        If risultato And idComandaServer <> -1 Then
                             numeroComandeInviate += 1
-                            com = Due_OrderManDAL.GetDescrizioneSalaTavolo(CInt(dtsCmd.Tables(0).Rows(i)("idSala")), CInt(dtsCmd.Tables(0).Rows(i)("idTavolo")))
+                            descrizioneSalaTavolo = Due_OrderManDAL.GetDescrizioneSalaTavolo(CInt(dtsCmd.Tables(0).Rows(i)("idSala")), CInt(dtsCmd.Tables(0).Rows(i)("idTavolo")))
                             EasyPDAGlobal.RispostaStampaVeloce = Due_StatoStampa.Attesa
                             Application.DoEvents()
                             _currentIndexStampa = -1
-                            ' The value returned through idTavolo is used as the piz_Messaggi id
-                            ' that tmr_Tick polls and that is deleted after success.
-                            _currentIndexStampa = idTavolo
+                            ' The value returned through indexMessaggioStampa is used as the
+                            ' piz_Messaggi id that tmr_Tick polls and that is deleted after success.
+                            _currentIndexStampa = indexMessaggioStampa
                             EasyPDAGlobal.erroreStampa = False
-                            Using wait As New frmWait(com, "Invio comande sospese")
+                            Using wait As New frmWait(descrizioneSalaTavolo, "Invio comande sospese")
                                 ' tmr polls for the print confirmation every 2000 ms while the
                                 ' wait dialog is open.
                                 tmr.Enabled = True
@@ -1318,7 +1318,7 @@ Public Class frmSelezioneTavolo
                             If EasyPDAGlobal.RispostaStampaVeloce = Due_StatoStampa.Ok Then
                                 'aggiorno lo stato tavolo nel locale
                                 Due_OrderManDAL.AggiornaStatoTavolo(CInt(dtsCmd.Tables(0).Rows(i)("idSala")), CInt(dtsCmd.Tables(0).Rows(i)("idTavolo")), 0, -1)
-                                Due_OrderManDAL.ExecuteRemoteNonQuery("delete from piz_Messaggi where id=" & CStr(idTavolo))
+                                Due_OrderManDAL.ExecuteRemoteNonQuery("delete from piz_Messaggi where id=" & CStr(indexMessaggioStampa))
 
                             End If
                         End If
