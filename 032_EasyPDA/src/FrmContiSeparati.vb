@@ -125,12 +125,10 @@ Public Class FrmContiSeparati
 
         Try
 
-            Dim idSala As Integer = _idSala
-            Dim idTavolo As Integer = _idTavolo
-            Dim isStampata As Boolean = False
-            Dim isArrivata As Boolean = False
-            Dim isFiscale As Boolean = False
-            If Due_OrderManDAL.RecuperaComandaServer(idSala, idTavolo, isStampata, isArrivata, isFiscale) = True Then
+            Dim esisteComandaLocaleDaInviareAlServer As Boolean = False
+            Dim problemaRete As Boolean = False
+            Dim modificareComandaPDA As Boolean = False
+            If Due_OrderManDAL.RecuperaComandaServer(_idSala, _idTavolo, esisteComandaLocaleDaInviareAlServer, problemaRete, modificareComandaPDA) = True Then
                 Dim conn As SqlClient.SqlConnection = Due_OrderManDAL.GetNewOpenedRemoteServerConnection()
                 If Not conn Is Nothing Then
                     If conn.State = ConnectionState.Closed Then
