@@ -7,7 +7,7 @@ Public Class frmWait
     ''' <summary>
     ''' Step counter for the progress bar; it cycles from 0 to 10.
     ''' </summary>
-    Private i As Integer
+    Private passo As Integer
     Private VersoDX As Boolean
 
     Protected Overrides Sub OnActivated(ByVal e As System.EventArgs)
@@ -46,15 +46,15 @@ Public Class frmWait
             Exit Sub
         End If
         Try
-            If i = 10 Then
+            If passo = 10 Then
                 VersoDX = True
             End If
-            ' Because i runs 0 to 10, the bar shows 0, 10, ... 100 and then restarts at 0. At 500
+            ' Because passo runs 0 to 10, the bar shows 0, 10, ... 100 and then restarts at 0. At 500
             ' ms per tick, one sweep takes 5.5 s.
-            ProgressBar.Value = i * 10
-            i = i + 1
-            If i = 11 Then
-                i = 0
+            ProgressBar.Value = passo * 10
+            passo = passo + 1
+            If passo = 11 Then
+                passo = 0
             End If
             ' A reply value of 1 ends the wait. The animation stops, the result appears after
             ' TimerUscita's 1 s, and the 15 s timeout is cancelled.
