@@ -290,7 +290,6 @@ Public Class FrmNuovoMessaggio
 
     Private Function GetID(ByVal NomeStampante As String) As String
 
-        Dim R As String = ""
         ' Uses the same bounds as the combo fill, so the trailing element is skipped. Returns ""
         ' when no name matches.
         For i As Integer = 0 To UBound(Me._nomiStampanti) - 1
@@ -298,7 +297,7 @@ Public Class FrmNuovoMessaggio
                 Return Me._idStampanti(i)
             End If
         Next
-        Return R
+        Return ""
     End Function
 
 #End Region
