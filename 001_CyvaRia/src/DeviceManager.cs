@@ -217,13 +217,13 @@ namespace CyvaRia
                     }
                 }
                 hDevInfo = SetupDiGetClassDevsA(ref myguids[0], 0, (System.IntPtr)0, DIGCF_PRESENT);// Change the flags to ENUMERATE_ALL_DEVICES & DIGCF_PRESENT the return all possible  devices
-                if (hDevInfo.ToInt32() == -1)
+                if (hDevInfo.ToInt64() == -1)
                 {
                     DeviceName = new StringBuilder("");
                     return (-3);
                 }
 
-                devInfoData.cbSize = 28; //16 + 4 + 4 + 4;
+                devInfoData.cbSize = IntPtr.Size == 8 ? 32 : 28; //4 + 16 + 4 + 4 in 32 bit; 4 + 16 + 4 + 4 padding + 8 in 64 bit
                 devInfoData.DevInst = 0;      // devInfo not initialized
                 devInfoData.ClassGuid = Guid.Empty;    // devInfo not initialized
                 devInfoData.Reserved = 0;     // devInfo not initialized
@@ -289,14 +289,14 @@ namespace CyvaRia
                     }
 
                     hDevInfo = SetupDiGetClassDevsA(ref myguids[0], 0, (System.IntPtr)0, DIGCF_PRESENT);// Change the flags to ENUMERATE_ALL_DEVICES & DIGCF_PRESENT the return all possible  devices
-                    if (hDevInfo.ToInt32() == -1)
+                    if (hDevInfo.ToInt64() == -1)
                     {
                         DeviceName = new StringBuilder("");
                         error = -3;
                         break;
                     }
 
-                    devInfoData.cbSize = 28; //16 + 4 + 4 + 4;
+                    devInfoData.cbSize = IntPtr.Size == 8 ? 32 : 28; //4 + 16 + 4 + 4 in 32 bit; 4 + 16 + 4 + 4 padding + 8 in 64 bit
                     devInfoData.DevInst = 0;      // devInfo not initialized
                     devInfoData.ClassGuid = Guid.Empty;    // devInfo not initialized
                     devInfoData.Reserved = 0;     // devInfo not initialized

@@ -9,7 +9,8 @@
  * pseudo-terminal of a simulated one). A port's friendly name is the text of COM<n>.name beside it,
  * else the product string of the USB device behind the tty (sysfs), else "Communications Port",
  * followed by " (COM<n>)" as Windows shows it. Disabling a port renames its link to
- * COM<n>.disabled, enabling it renames it back.
+ * COM<n>.disabled, enabling it renames it back. As Windows does, a call refuses an SP_DEVINFO_DATA
+ * whose cbSize is not the structure's size in the calling process (28 bytes for 32 bit, 32 for 64 bit).
  */
 #include <ctype.h>
 #include <dirent.h>
@@ -93,7 +94,7 @@ static struct devinfo_set *get_set(void *handle)
 static struct port *get_port(struct devinfo_set *set, const SP_DEVINFO_DATA *data)
 {
     DWORD index;
-    if (set == NULL || data == NULL)
+    if (set == NULL || data == NULL || data->cbSize != sizeof(SP_DEVINFO_DATA))
         return NULL;
     index = data->DevInst - DEVINST_BASE;
     if (data->DevInst < DEVINST_BASE || index >= (DWORD)set->count)
@@ -215,7 +216,8 @@ void *SetupDiGetClassDevsA(const GUID *classGuid, unsigned int enumerator, void 
 BOOL SetupDiEnumDeviceInfo(void *deviceInfoSet, DWORD memberIndex, SP_DEVINFO_DATA *deviceInfoData)
 {
     struct devinfo_set *set = get_set(deviceInfoSet);
-    if (set == NULL || deviceInfoData == NULL || memberIndex >= (DWORD)set->count)
+    if (set == NULL || deviceInfoData == NULL || deviceInfoData->cbSize != sizeof(SP_DEVINFO_DATA)
+        || memberIndex >= (DWORD)set->count)
         return 0;
     deviceInfoData->ClassGuid = ports_guid;
     deviceInfoData->DevInst = DEVINST_BASE + memberIndex;
