@@ -625,6 +625,8 @@ return -1;
                 if (File.Exists(pathOutputFile)) File.Delete(pathOutputFile);
 
                 letturaPLU = new List<string>();
+                listaStringheInRicezione = new List<string>();
+                counterRowReceived = 0;
                 inReceiving = false;
                 
                 if (!IsSupported_InvioPLU()) return false;

@@ -99,6 +99,22 @@ public class RegisterTests : IDisposable
     }
 
     [Fact]
+    public void ASecondPluReadingHoldsOnlyTheTableOnce()
+    {
+        Connect();
+        Assert.True(ecr.accodaPLU("12345", "PANINO", 12.3));
+        Assert.True(ecr.aggiornaPLU());
+
+        string first = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName());
+        string second = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName());
+        Assert.True(ecr.LeggiPLU(first));
+        Assert.True(ecr.LeggiPLU(second));
+
+        Assert.Equal(new[] { "0000000012345;+0000000;0000001230" }, File.ReadAllLines(first));
+        Assert.Equal(new[] { "0000000012345;+0000000;0000001230" }, File.ReadAllLines(second));
+    }
+
+    [Fact]
     public void AModelWithoutPluTableRefusesThePluJobs()
     {
         Connect("PRINTF");
