@@ -14,6 +14,10 @@ sealed class FakeEscPosPrinter : IDisposable
     private readonly TcpListener listener;
     public readonly List<byte[]> Jobs = new List<byte[]>();
     public volatile byte StatusByte = 18;
+    /// <summary>Status bytes answered, in order, before StatusByte.</summary>
+    public readonly Queue<byte> EarlyStatusBytes = new Queue<byte>();
+    /// <summary>When set, each connection is reset as soon as it is accepted.</summary>
+    public volatile bool ResetConnections;
     public volatile int StatusQueries;
 
     public FakeEscPosPrinter()
@@ -65,6 +69,12 @@ sealed class FakeEscPosPrinter : IDisposable
             {
                 return;
             }
+            if (ResetConnections)
+            {
+                client.Client.LingerState = new LingerOption(true, 0);
+                client.Close();
+                continue;
+            }
             new Thread(() => Talk(client)) { IsBackground = true }.Start();
         }
     }
@@ -84,7 +94,12 @@ sealed class FakeEscPosPrinter : IDisposable
                     if (job.Length == 0 && read == 3 && buffer[0] == 0x10 && buffer[1] == 0x04 && buffer[2] == 0x04)
                     {
                         StatusQueries++;
-                        stream.Write(new[] { StatusByte }, 0, 1);
+                        byte reply;
+                        lock (EarlyStatusBytes)
+                        {
+                            reply = EarlyStatusBytes.Count > 0 ? EarlyStatusBytes.Dequeue() : StatusByte;
+                        }
+                        stream.Write(new[] { reply }, 0, 1);
                         continue;
                     }
                     job.Write(buffer, 0, read);

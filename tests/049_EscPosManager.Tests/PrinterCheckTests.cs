@@ -45,6 +45,25 @@ public class PrinterCheckTests
     }
 
     [Fact]
+    public void AReadyReplyAfterAFaultOnAnEarlierAttemptLeavesNoErrorCode()
+    {
+        using (FakeEscPosPrinter fake = new FakeEscPosPrinter())
+        {
+            fake.EarlyStatusBytes.Enqueue(114);
+            TestPolicy policy = Policy(Printer("cassa", fake.Port));
+            policy.RetriesNumber = 1;
+
+            Status status = (Status)Assert.Single(new Manager().checkStatus(policy));
+
+            Assert.Equal(2, fake.StatusQueries);
+            Assert.True(status.IsAvailable);
+            Assert.False(status.IsInPermanentError);
+            Assert.Equal(-1, status.ErrorCode);
+            Assert.Equal("", status.ErrorMessage);
+        }
+    }
+
+    [Fact]
     public void APrinterNobodyAnswersForIsReportedOfflineAfterItsRetries()
     {
         TestPolicy policy = Policy(Printer("spenta", FakeEscPosPrinter.DeadPort()));
@@ -69,6 +88,19 @@ public class PrinterCheckTests
 
             Assert.NotNull(chosen);
             Assert.Equal("bar", chosen.Name);
+        }
+    }
+
+    [Fact]
+    public void APrinterThatResetsTheConnectionIsNotChosen()
+    {
+        using (FakeEscPosPrinter reset = new FakeEscPosPrinter())
+        {
+            reset.ResetConnections = true;
+            TestPolicy policy = Policy(Printer("reset", reset.Port));
+            policy.RetriesNumber = 20;
+
+            Assert.Null(new Manager().returnFirstAvailablePrinter(policy));
         }
     }
 

@@ -220,6 +220,9 @@ namespace EscPosManager.Logic
                                      * USCITO DAL LOOP
                                      */
                                 status.IsAvailable = true;
+                                status.IsInPermanentError = false;
+                                status.ErrorCode = -1;
+                                status.ErrorMessage = "";
                                 break;
                             case 114:
                                 /*

@@ -141,7 +141,7 @@ namespace EscPosManager.Logic
                         }
                         catch (Exception exp)
                         {
-                            esitoRicezione = exp.Message;
+                            esitoRicezione = null;
                         }
                         // A non-null esitoRicezione ends the whole search with this printer.
                         if (esitoRicezione != null)
@@ -255,7 +255,7 @@ namespace EscPosManager.Logic
                             byte esitoRealTime = Convert.ToByte(carattere);
                             Log("checkStatus -> Ritorno dalla stampante: " + esitoRealTime);
                             // Every known failure reply and every unknown byte is stored as
-                            // ErrorCode. Only 18 leaves ErrorCode at -1, which performCheck reads
+                            // ErrorCode. Only 18 sets ErrorCode back to -1, which performCheck reads
                             // as printed. 30 marks the printer available while still setting a
                             // code. Example: reply 126 gives IsAvailable false, ErrorCode 126 and
                             // the message "carta esaurita".
@@ -263,6 +263,9 @@ namespace EscPosManager.Logic
                             {
                                 case 18:
                                     esito.IsAvailable = true;
+                                    esito.IsInPermanentError = false;
+                                    esito.ErrorCode = -1;
+                                    esito.ErrorMessage = "";
                                     break;
                                 case 114: 
                                     esito.IsAvailable = false;
