@@ -125,10 +125,10 @@ Public Class FrmNuovoMessaggio
 
             Dim conn As SqlClient.SqlConnection = Due_OrderManDAL.GetNewOpenedRemoteServerConnection
             If TabControl1.SelectedIndex = 1 Then
-                Due_OrderManDAL.SendMessageToServer(Nothing, conn, _idTavolo, _IdSala, "SMS_TO_PDA", Due_DatabaseFormattingUtils.SqlEscape(Me.txtMessaggio.Text), "", "", EasyPDAGlobal.NomePalmare, Due_DatabaseFormattingUtils.SqlEscape(Me.comboDestinatari.Text), "", "", "", False)
+                Due_OrderManDAL.SendMessageToServer(Nothing, conn, _idTavolo, _IdSala, "SMS_TO_PDA", Me.txtMessaggio.Text, "", "", EasyPDAGlobal.NomePalmare, Me.comboDestinatari.Text, "", "", "", False)
             Else
-                ' The printer path passes the text both escaped and as typed.
-                Due_OrderManDAL.SendMessageToServer(Nothing, conn, _idTavolo, _IdSala, "SMSCUCINA", Due_DatabaseFormattingUtils.SqlEscape(Me.txtMessaggio.Text), Me.txtMessaggio.Text, "", EasyPDAGlobal.NomePalmare, "", "", "", GetID(Me.prt1.Text), False)
+                ' The printer path passes the text twice, as the message and as MESSAGGIO1.
+                Due_OrderManDAL.SendMessageToServer(Nothing, conn, _idTavolo, _IdSala, "SMSCUCINA", Me.txtMessaggio.Text, Me.txtMessaggio.Text, "", EasyPDAGlobal.NomePalmare, "", "", "", GetID(Me.prt1.Text), False)
             End If
 
             InputPanel.Enabled = False

@@ -88,6 +88,15 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub ChangedRow_KeepsAnApostropheInItsDescription()
+        OrdinaMargheritaConMozzarella(1)
+        Dim riga As Integer = CInt(LocalScalar("SELECT Riga FROM PIZ_tabComande WHERE idTavolo = 7001 AND Variazione = 0"))
+        Dim idComanda As Integer = CInt(LocalScalar("SELECT idComanda FROM PIZ_tabComande WHERE idTavolo = 7001 AND Variazione = 0"))
+        Assert.True(Due_OrderManDAL.ModificaPietanza(idComanda, Tavolo, Sala, riga, "Pizza dell'oste", 1, 6.5, 10, 7001, "", False, -1, 1))
+        Assert.Equal("Pizza dell'oste", CStr(LocalScalar("SELECT Descrizione FROM PIZ_tabComande WHERE idTavolo = 7001 AND Variazione = 0")))
+    End Sub
+
+    <Fact>
     Public Sub QueuedOrder_IsCountedAsSuspended()
         OrdinaMargheritaConMozzarella(1)
         Dim prima As Integer = Due_OrderManDAL.GetCountComandeSospeseLocali()

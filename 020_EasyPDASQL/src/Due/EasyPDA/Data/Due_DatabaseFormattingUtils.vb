@@ -31,7 +31,7 @@ Public NotInheritable Class Due_DatabaseFormattingUtils
     End Function
 
     Public Shared Function SqlEscape(ByVal val As Object) As String
-        Return (Global.Due.Utils.Due_StringUtils.ToString(val, String.Empty)).Replace("'", Chr(34))
+        Return (Global.Due.Utils.Due_StringUtils.ToString(val, String.Empty)).Replace("'", "''")
     End Function
 
 End Class
