@@ -182,9 +182,10 @@ namespace Due.CF.Components
             // area.
             using (Pen borderPen = new Pen(BorderColor, 1))
                 gfx.DrawRectangle(borderPen, 0, 0, this.ClientSize.Width - 1, this.ClientSize.Height - 1);
-            // The bar spans Value/Maximum of the width less four pixels for border and margin:
-            // Value 50, Maximum 100 and width 200 give 98 pixels.
-            int barLength = (int)(((double)Value / (double)Maximum) * (this.ClientSize.Width - 4));
+            // The bar spans (Value - Minimum)/(Maximum - Minimum) of the width less four pixels for
+            // border and margin, like the percentage: Value 50, Minimum 0, Maximum 100 and width 200
+            // give 98 pixels.
+            int barLength = (int)(((double)(Value - Minimum) / (double)(Maximum - Minimum)) * (this.ClientSize.Width - 4));
             // The BackColor layer starts one pixel in and the ForeColor layer two pixels in, with
             // the same length. This leaves a thin BackColor edge around the filled part, and the
             // area beyond the bar is not filled here.

@@ -29,6 +29,20 @@ namespace DueCFComponents.Tests
             Assert.Equal("Sync", bar.RenderedText);
         }
 
+        [Fact]
+        public void ProgressBarLengthIsMeasuredFromMinimumLikeItsCaption()
+        {
+            // 75 in 50..100 is half way: the caption says 50% and the bar fills half of the 100 inner pixels
+            var bar = new Due_ProgressBar { Minimum = 50, Maximum = 100, Value = 75, Width = 104, Height = 40 };
+            Assert.Equal("50%", bar.RenderedText);
+            using (var bmp = new Bitmap(104, 40))
+            {
+                bar.DrawToBitmap(bmp, new Rectangle(0, 0, 104, 40));
+                Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(2 + 49, 35).ToArgb());
+                Assert.NotEqual(Color.Blue.ToArgb(), bmp.GetPixel(2 + 50, 35).ToArgb());
+            }
+        }
+
         [Theory]
         [InlineData(85, "LightGreen")]
         [InlineData(70, "LightGreen")]
