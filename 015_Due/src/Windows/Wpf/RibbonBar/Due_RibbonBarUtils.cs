@@ -1,7 +1,7 @@
 /*
  * Creates a ribbon's application menu when it has none, and finds a direct child of a menu or menu
- * item by its Tag. Three extension overloads do the lookup; the static type of the argument picks
- * the overload, and that decides whether Tags are compared by value or by reference.
+ * item by its Tag. Three extension overloads do the lookup, by the static type of the argument; all
+ * three compare Tags by value.
  */
 using System;
 using System.Windows.Controls.Ribbon;
@@ -60,10 +60,10 @@ namespace Due.Windows.Wpf.RibbonBar
         /// </summary>
         public static RibbonApplicationMenuItem GetChildMenuItemByTagValue(this RibbonApplicationMenu rootCulturesMI, object tagValue)
         {
-            // Here == on object compares references, so only the very same Tag instance matches,
-            // not an equal copy such as another string with the same text.
+            // Tags are compared by value, so an equal copy such as another string with the same
+            // text matches too.
             return rootCulturesMI.Items.Cast<RibbonApplicationMenuItem>()
-                .Where(i => i.Tag == tagValue).FirstOrDefault();
+                .Where(i => Object.Equals(i.Tag, tagValue)).FirstOrDefault();
         }
     }
 }
