@@ -132,5 +132,14 @@ namespace DataServiceWrapper.Tests
             Assert.False(string.IsNullOrEmpty(result));
             Assert.Equal(99.0, Convert.ToDouble(Sql("SELECT Giacenza FROM tabGiacenze WHERE IdMagazzino = 1")));
         }
+
+        [Fact]
+        public void ByBarcodeWithWrongPasswordGivesAnErrorAndLeavesTheStock()
+        {
+            var result = Handler("wrong").GetGiacenzaArticoliByBarcode(new List<string> { "800000000001" }, new List<string> { "1" }, false);
+
+            Assert.False(string.IsNullOrEmpty(result));
+            Assert.Equal(99.0, Convert.ToDouble(Sql("SELECT Giacenza FROM tabGiacenze WHERE IdMagazzino = 1")));
+        }
     }
 }

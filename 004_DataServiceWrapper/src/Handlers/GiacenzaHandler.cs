@@ -113,14 +113,14 @@ namespace DataServiceWrapper.Handlers
                 filter = filter.Substring(0, filter.Length - 3);
                 filter += ")";
 
-                //  Metto un delete delle giacenze prima di inserirne di nuove a seconda dell'articolo e del magazzino
-                DeleteGiacenzaByBarcodeArticoloAndIdMagazzino(artIDs,magIds); 
-
                 // query sui DATI
                 RestRequest restRequestData = new RestRequest(filter, Method.GET);
                 IRestResponse restResponse = restClient.Execute(restRequestData);
                 TechEntities.OData ODataResult = JsonConvert.DeserializeObject<TechEntities.OData>(restResponse.Content);
                 giacenze.AddRange(ODataResult.Value);
+
+                //  Metto un delete delle giacenze prima di inserirne di nuove a seconda dell'articolo e del magazzino
+                DeleteGiacenzaByBarcodeArticoloAndIdMagazzino(artIDs,magIds); 
 
                 logger.Info("Numero record ritornati: " + ODataResult.Value.Count);
                 logger.Info(DateTime.Now.ToLongTimeString());
@@ -246,15 +246,13 @@ namespace DataServiceWrapper.Handlers
                     IRestResponse restResponse = restClient.Execute(restRequestData);
                     TechEntities.OData ODataResult = JsonConvert.DeserializeObject<TechEntities.OData>(restResponse.Content);
                     giacenze.AddRange(ODataResult.Value);
-                    if (cancellaByArticolo)
-                    {
-                        DeleteGiacenzaByIDArticolo(id);
-                    }
                 }
 
                 // salvo i risultati in DB
                 if (cancellaByArticolo)
                 {
+                    foreach (int id in listaArticoliByID)
+                        DeleteGiacenzaByIDArticolo(id);
                     retVal += SaveGiacenzaToDBInBulkMode(giacenze);
                 }
                 else
@@ -488,11 +486,10 @@ namespace DataServiceWrapper.Handlers
                         IRestResponse restResponse = restClient.Execute(restRequestData);
                         TechEntities.OData ODataResult = JsonConvert.DeserializeObject<TechEntities.OData>(restResponse.Content);
                         giacenze.AddRange(ODataResult.Value);
-                        if (cancellaByMagazzino)
-                        {
-                            DeleteGiacenzaByIDMagazzino(id);
-                        }
                     }
+                    if (cancellaByMagazzino)
+                        foreach (int id in listaMagazziniByID)
+                            DeleteGiacenzaByIDMagazzino(id);
                 }
 
                 // salvo i risultati in DB
@@ -680,6 +677,12 @@ namespace DataServiceWrapper.Handlers
                     // salvo i risultati in DB
                     if (cancellaByMagazzino)
                     {
+                        // senza risposta valida del web service non cancello le giacenze del magazzino
+                        if (giacenze == null)
+                        {
+                            retVal += "Giacenze del magazzino " + magDescr + " non ricevute dal web service\n";
+                            continue;
+                        }
                         DeleteGiacenzaByIDMagazzino(magID.Value);
                         retVal += SaveGiacenzaToDBInBulkMode(giacenze);
                     }
