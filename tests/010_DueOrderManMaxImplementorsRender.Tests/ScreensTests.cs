@@ -67,6 +67,28 @@ namespace Due.OrderMan.Max.Tests
             Assert.Equal("WAITING_17_FOR_RENDER_MAIN", device.State);
         }
 
+        // The keys of the password keyboard go into the device's keyboard buffer: its backspace key (254) takes the
+        // last character off, its CL key (255) empties the buffer.
+        [Fact]
+        public void ThePasswordKeyboardsBackspaceAndClearKeysEditTheTypedBuffer()
+        {
+            const int serial = 9022;
+            Due_OrderManDevice device = _s.PowerOnPastLicenceCheck(serial);
+            Due_OrderManWorkFlowComponent keyboard = _s.Manager.Components["PasswordKeyboard"];
+            System.Action<short> press = key => keyboard.HandleFeedback(device, null, new System.Collections.Hashtable { { "keyCode", key } });
+
+            press(65);
+            press(66);
+            press(49);
+            Assert.Equal("AB1", device.KeyboardBuffer);
+            press(254);
+            Assert.Equal("AB", device.KeyboardBuffer);
+            press(255);
+            Assert.Equal("", device.KeyboardBuffer);
+            press(254);
+            Assert.Equal("", device.KeyboardBuffer);
+        }
+
         // After the login the main screen offers the rooms (there are several); the waiter picks the room, then a
         // table from the room's list, which opens the table's order on the main screen.
         [Fact]

@@ -32,6 +32,16 @@ namespace Due.OrderMan.Max.Implementors.Rendering.PasswordKeyboard
                 device.KeyboardBuffer = "";
             }
 
+            // Cancella
+            if (device.LastKeyCode == 254 && device.KeyboardBuffer.Length > 0)
+                device.KeyboardBuffer = device.KeyboardBuffer.Substring(0, device.KeyboardBuffer.Length - 1);
+
+            // CL
+            if (device.LastKeyCode == 255)
+            {
+                device.KeyboardBuffer = "";
+            }
+
             // Spazio
             if (device.LastKeyCode == 32)
                 device.KeyboardBuffer += (char)device.LastKeyCode;
