@@ -1272,6 +1272,29 @@ namespace CalvaViaUploader
                             throw new BusinessLogic.SynchException("Non è stato possibile recuperare i dati del CLIENTE da aggiornare da Prestashop");
                         }
 
+                        #region mappatura dati
+
+                        if (customerInfo.Birthday != null)
+                            customerToUpdate.birthday = customerInfo.Birthday.Value.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture);
+                        if (customerInfo.WebUsername != null)
+                            customerToUpdate.email = customerInfo.WebUsername;
+                        if (customerInfo.FirstName != null)
+                            customerToUpdate.firstname = customerInfo.FirstName;
+
+                        if (customerInfo.LastName != null && customerInfo.LastName.Trim() != "")
+                            customerToUpdate.lastname = customerInfo.LastName;
+                        else
+                            customerToUpdate.lastname = customerInfo.FirstName;
+
+                        customerToUpdate.active = Convert.ToInt32(customerInfo.IsActive);
+                        if (customerInfo.Note != null)
+                            customerToUpdate.note = customerInfo.Note.Trim();
+
+                        customerToUpdate.id_gender = customerInfo.GenderId == null ? (long?)null : Convert.ToInt64(customerInfo.GenderId);
+                        if (customerInfo.Siret != null)
+                            customerToUpdate.siret = customerInfo.Siret;
+                        #endregion
+
                         logger.Info("INIZIO aggiornamento CLIENTE in PrestaShop");
                         customerFactory.Update(customerToUpdate);
                         logger.Info("FINE aggiornamento CLIENTE in PrestaShop");

@@ -170,6 +170,24 @@ namespace CalvaViaUploader.Tests
         }
 
         [Fact]
+        public void ChangesOfACustomerAlreadyInTheShopReachTheShop()
+        {
+            Sql("INSERT INTO tabClienti (RagioneSociale1, RagioneSociale2, WebUsername, StatoCliente, Sesso) VALUES ('Mario', 'Rossi', 'mario.rossi@example.com', 1, 'M')");
+            var mario = Convert.ToInt32(Sql("SELECT idCliente FROM tabClienti"));
+            Sql(string.Format("INSERT INTO tabWeb_Aggiornamenti (idTipoDato, idTipoOperazione, Codice1, Codice2) VALUES (12, 1, '{0}', '{0}')", mario));
+            Run("/carica_dati_aggiornati=1");
+
+            Sql(string.Format("UPDATE tabClienti SET RagioneSociale2 = 'Verdi', WebUsername = 'mario.verdi@example.com' WHERE idCliente = {0};" +
+                "INSERT INTO tabWeb_Aggiornamenti (idTipoDato, idTipoOperazione, Codice1, Codice2) VALUES (12, 1, '{0}', '{0}')", mario));
+            Run("/carica_dati_aggiornati=1");
+
+            Assert.Null(shop.Store.Get("customers", 2));
+            var customer = shop.Store.Get("customers", 1);
+            Assert.Equal("Verdi", ShopStore.Value(customer, "lastname"));
+            Assert.Equal("mario.verdi@example.com", ShopStore.Value(customer, "email"));
+        }
+
+        [Fact]
         public void RepeatedChangesOfOneProductAreAllTakenAndTheProductUploaded()
         {
             // the first of the two is passed over as superseded by the second
