@@ -126,6 +126,14 @@ namespace Prestashop.Net.Api.Tests
         }
 
         [Fact]
+        public void CustomerAskedOfAnUnreachableShopIsReportedWithItsCause()
+        {
+            var failure = Assert.Throws<ServiceException>(() => new CustomerDal("http://127.0.0.1:1/api/", Key).Get(1));
+
+            Assert.IsType<WebException>(failure.InnerException);
+        }
+
+        [Fact]
         public void CustomerIsReadBackWithItsDates()
         {
             shop.Store.Add("customers", System.Xml.Linq.XElement.Parse("<customer><id/><firstname>Mario</firstname><lastname>Rossi</lastname><email>mario.rossi@example.com</email><birthday>1980-05-17</birthday><date_add/><date_upd/></customer>"));

@@ -114,6 +114,10 @@ namespace Prestashop.Net.Api.Dal
                 logger.Error(ex.Response);
 
                 webResponse = ex.Response;
+                if (webResponse == null)
+                {
+                    throw new ServiceException(string.Format("Generic exception. Status [{0}]", ex.Status), ex);
+                }
             }
 
             try
@@ -141,7 +145,7 @@ namespace Prestashop.Net.Api.Dal
                 Console.WriteLine(request.RequestUri.ToString() + " <--errore --> " + ex.ToString());
                 logger.Error(request.RequestUri.ToString());
                 logger.Error(ex);
-                return null;
+                throw new ServiceException("The response could not be read.", ex);
             }
         }
     }
