@@ -194,6 +194,28 @@ public class FolderDalTests
             Assert.False(File.Exists(dal.Item1.GetFileFullPathForItemKey(key)));
         }
     }
+
+    [Fact]
+    public void DbFileDalsCountTheFileItemsTheyFindWhenOnlyFileLoadingIsOn()
+    {
+        var sa = MITEBEX_IdentityProfile.CreateSuperAdministrator();
+        var fileDal = new MITEBEX_DBFileDAL(new MITEBEX_RootService(), Path.Combine(Path.GetTempPath(), "fenretix_" + Path.GetRandomFileName()), MITEBEX_FSDALAutoConfigMode.RelativePathMustBeResolvedAgainstBinPath);
+        var folderDal = new MITEBEX_DBFolderDAL(new MITEBEX_RootService(), Path.Combine(Path.GetTempPath(), "fenretix_" + Path.GetRandomFileName()), MITEBEX_FSDALAutoConfigMode.RelativePathMustBeResolvedAgainstBinPath);
+        foreach (var dal in new Tuple<MITEBEX_FSDAL, MITEBEX_DbFsDALBehaviour>[] { Tuple.Create((MITEBEX_FSDAL)fileDal, fileDal.Behaviour), Tuple.Create((MITEBEX_FSDAL)folderDal, folderDal.Behaviour) })
+        {
+            dal.Item1.ItemFileExtension = ".xml";
+            dal.Item1.BackupFileExtension = ".bak";
+            dal.Item1.CodeType = typeof(MITEBEX_StringCode);
+            dal.Item2.IsDataSavingToDbEnabled = false;
+            dal.Item2.IsDataLoadingFromDbEnabled = false;   // the database keeps its precedence, but is not read
+            dal.Item1.SaveData(Order("5"), new MITEBEX_StringCode("ord1"), MITEBEX_DataSourceSaveMode.AllowOverwrite, sa);
+            dal.Item1.SaveData(Order("5"), new MITEBEX_StringCode("ord2"), MITEBEX_DataSourceSaveMode.AllowOverwrite, sa);
+            dal.Item1.SaveData(Order("6"), new MITEBEX_StringCode("ord3"), MITEBEX_DataSourceSaveMode.AllowOverwrite, sa);
+
+            Assert.Equal(2, dal.Item1.FindBySearchHandler("/order[table='5']", null, sa).Length);
+            Assert.Equal(2, dal.Item1.CountBySearchHandler("/order[table='5']", null, sa));
+        }
+    }
 }
 
 public class SecurityTests

@@ -53,6 +53,34 @@ public class DbXmlDalTests
     }
 
     [Fact]
+    public void DbFileDalsLoadAnItemThatOnlyTheFilesHoldWhenTheDatabaseComesFirst()
+    {
+        string server = Environment.GetEnvironmentVariable("DUE_SQLSERVER");
+        Assert.False(string.IsNullOrEmpty(server), "DUE_SQLSERVER must name the SQL Server stand-in (e.g. 127.0.0.1,14330)");
+        var sa = MITEBEX_IdentityProfile.CreateSuperAdministrator();
+        var key = new MITEBEX_StringCode("ord-" + Guid.NewGuid().ToString("N"));
+        var fileDal = new MITEBEX_DBFileDAL(new MITEBEX_RootService(), System.IO.Path.Combine(System.IO.Path.GetTempPath(), "fenretix_" + System.IO.Path.GetRandomFileName()), MITEBEX_FSDALAutoConfigMode.RelativePathMustBeResolvedAgainstBinPath);
+        fileDal.ConnectionString = "Data Source=" + server + ";Initial Catalog=FenreTix;User ID=sa;Password=x";
+        fileDal.LoadCommand = "XmlItems_Load";
+        fileDal.CheckDataExistenceCommand = "XmlItems_CheckDataExistence";
+        var folderDal = new MITEBEX_DBFolderDAL(new MITEBEX_RootService(), System.IO.Path.Combine(System.IO.Path.GetTempPath(), "fenretix_" + System.IO.Path.GetRandomFileName()), MITEBEX_FSDALAutoConfigMode.RelativePathMustBeResolvedAgainstBinPath);
+        folderDal.ConnectionString = fileDal.ConnectionString;
+        folderDal.LoadCommand = "XmlItems_Load";
+        folderDal.CheckDataExistenceCommand = "XmlItems_CheckDataExistence";
+        foreach (var dal in new Tuple<MITEBEX_FSDAL, MITEBEX_DbFsDALBehaviour>[] { Tuple.Create((MITEBEX_FSDAL)fileDal, fileDal.Behaviour), Tuple.Create((MITEBEX_FSDAL)folderDal, folderDal.Behaviour) })
+        {
+            dal.Item1.ItemFileExtension = ".xml";
+            dal.Item1.BackupFileExtension = ".bak";
+            dal.Item1.CodeType = typeof(MITEBEX_StringCode);
+            dal.Item2.IsDataSavingToDbEnabled = false;
+            dal.Item1.SaveData(FolderDalTests.Order("3"), key, MITEBEX_DataSourceSaveMode.AllowOverwrite, sa);
+
+            // both stores are read, the database first: the item is not there, so it comes from the files
+            Assert.Equal("3", dal.Item1.LoadData(key, sa)["table"].InnerText);
+        }
+    }
+
+    [Fact]
     public void DbScriptInReaderModeGivesARowsReaderStillOpen()
     {
         var dal = NewDal();

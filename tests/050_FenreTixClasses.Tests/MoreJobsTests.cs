@@ -24,6 +24,17 @@ public class GlobalizationTests
         var e = Assert.Throws<MITEBEX_DeserializationException>(() => new MITEBEX_GlobalizationService(new MITEBEX_RootService()).FromXmlNode(bad.DocumentElement));
         Assert.Equal(810, Assert.IsType<MITEBEX_Exception>(e.InnerException).Code);
     }
+
+    [Fact]
+    public void ResourcesManagerWithoutAnApplicationLocaleManagerAddsAndSearchesAnAssembly()
+    {
+        var manager = new MITEBEX_DynamicResourcesManager(new MITEBEX_RootService(), typeof(MITEBEX_RootService).Assembly, false);
+        Assert.Null(manager.GetLocalizedObject("Greeting"));
+
+        // this assembly holds AppRes.local.resx, under the base name the locale managers look for
+        Assert.Equal(AddResourcesAssemblyResult.Ok, manager.AddResourcesAssembly(typeof(GlobalizationTests).Assembly));
+        Assert.Equal("Benvenuti", manager.GetLocalizedObject("Greeting"));
+    }
 }
 
 public class ThumbnailTests

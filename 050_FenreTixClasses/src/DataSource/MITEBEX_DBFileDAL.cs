@@ -227,7 +227,7 @@ namespace FenreTix.Classes.DataSource
             {
                 case MITEBEX_DbFsPrecedence.DbHasPrecedenceOverFs:
                     /* caricamento solo da DB o da DB e poi da Fs*/
-                    if (Behaviour.IsDataLoadingFromDbEnabled)
+                    if (Behaviour.IsDataLoadingFromDbEnabled && _dbDAL.CheckDataExistence(key, identity))
                     {
                         o = _dbDAL.LoadData(key, identity);
                     }
@@ -242,7 +242,7 @@ namespace FenreTix.Classes.DataSource
                     return o;
                 case MITEBEX_DbFsPrecedence.FsHasPrecedenceOverDb:
                     /* caricamento solo da Fs o da Fs e poi da DB'*/
-                    if (Behaviour.IsDataLoadingFromFsEnabled)
+                    if (Behaviour.IsDataLoadingFromFsEnabled && base.ExecuteCheckDataExistence(key, identity))
                     {
                         o = base.ExecuteLoadData(key, identity);
                     }
@@ -560,15 +560,21 @@ namespace FenreTix.Classes.DataSource
             switch (Behaviour.DataLoadingPrecedence)
             {
                 case MITEBEX_DbFsPrecedence.DbHasPrecedenceOverFs:
-                   if (Behaviour.IsDataLoadingFromDbEnabled)
+                case MITEBEX_DbFsPrecedence.FsHasPrecedenceOverDb:
+                    /* come la ricerca: entrambe le sorgenti abilitate, un item presente in entrambe contato una volta */
+                    if (Behaviour.IsDataLoadingFromDbEnabled)
                     {
                         count += _dbDAL.CountBySearchHandler(countHandlerKey, parameters, identity);
                     }
-                    break;
-                case MITEBEX_DbFsPrecedence.FsHasPrecedenceOverDb:
                     if (Behaviour.IsDataLoadingFromFsEnabled)
                     {
-                        count += base.ExecuteCountBySearchHandler(countHandlerKey, fullCountHandlerKey, parameters, identity);
+                        foreach (var item in base.ExecuteFindBySearchHandler(countHandlerKey, fullCountHandlerKey, parameters, identity))
+                        {
+                            if (!Behaviour.IsDataLoadingFromDbEnabled || !_dbDAL.CheckDataExistence(item.Key, identity))
+                            {
+                                count++;
+                            }
+                        }
                     }
                     break;
                 default:

@@ -158,7 +158,7 @@ namespace FenreTix.Classes.DataSource
             switch (_behaviour.DataLoadingPrecedence)
             {
                 case MITEBEX_DbFsPrecedence.DbHasPrecedenceOverFs:
-                    if (_behaviour.IsDataLoadingFromDbEnabled)
+                    if (_behaviour.IsDataLoadingFromDbEnabled && _dbDAL.CheckDataExistence(key, identity))
                     {
                         res = _dbDAL.LoadData(key, identity);
                     }
@@ -172,7 +172,7 @@ namespace FenreTix.Classes.DataSource
                     }
                     return res;
                 case MITEBEX_DbFsPrecedence.FsHasPrecedenceOverDb:
-                    if (_behaviour.IsDataLoadingFromFsEnabled)
+                    if (_behaviour.IsDataLoadingFromFsEnabled && base.ExecuteCheckDataExistence(key, identity))
                     {
                         res = base.ExecuteLoadData(key, identity);
                     }
@@ -423,15 +423,21 @@ namespace FenreTix.Classes.DataSource
             switch (_behaviour.DataLoadingPrecedence)
             {
                 case MITEBEX_DbFsPrecedence.DbHasPrecedenceOverFs:
+                case MITEBEX_DbFsPrecedence.FsHasPrecedenceOverDb:
+                    // come la ricerca: entrambe le sorgenti abilitate, un item presente in entrambe contato una volta
                     if (_behaviour.IsDataLoadingFromDbEnabled)
                     {
                         count += _dbDAL.CountBySearchHandler(countHandlerKey, parameters, identity);
                     }
-                    break;
-                case MITEBEX_DbFsPrecedence.FsHasPrecedenceOverDb:
                     if (_behaviour.IsDataLoadingFromFsEnabled)
                     {
-                        count += base.ExecuteCountBySearchHandler(countHandlerKey, fullCountHandlerKey, parameters, identity);
+                        foreach (var item in base.ExecuteFindBySearchHandler(countHandlerKey, fullCountHandlerKey, parameters, identity))
+                        {
+                            if (!_behaviour.IsDataLoadingFromDbEnabled || !_dbDAL.CheckDataExistence(item.Key, identity))
+                            {
+                                count++;
+                            }
+                        }
                     }
                     break;
             }

@@ -260,7 +260,9 @@ namespace FenreTix.Classes.Globalization
 		{
 			get
 			{
-				return GetApplicationLocaleManager().CurrentCultureName;
+				// without locale managers, the culture a new locale manager starts with
+				MITEBEX_LocaleManager localeMan = GetApplicationLocaleManager();
+				return localeMan != null ? localeMan.CurrentCultureName : CultureInfo.CurrentUICulture.Name;
 			}
 		}
 		
