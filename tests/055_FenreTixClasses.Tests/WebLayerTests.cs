@@ -185,6 +185,38 @@ public class WebLayerTests : IClassFixture<WebSite>
     }
 
     [Fact]
+    public void BoxFooterSetOnTheFirstRequestStaysAfterAPostBack()
+    {
+        var browser = _site.NewBrowser();
+        HttpResponseMessage response;
+        string first = Get(browser, "Postback.aspx", out response);
+        Assert.Contains("Service included", first);
+
+        string html = PostBack(browser, first, "Post");
+        Assert.Contains("Service included", html);
+    }
+
+    [Fact]
+    public void BookmarkLinkGivesTheCodeAndTitleWithReservedCharactersBackWhole()
+    {
+        var browser = _site.NewBrowser();
+        HttpResponseMessage response;
+        string html = Get(browser, "Bookmark.aspx?RCICode=" + Uri.EscapeDataString("T5&room=2"), out response);
+        Assert.Contains("<span id=\"Code\">T5&room=2</span>", html);
+
+        string href = WebUtility.HtmlDecode(Regex.Match(html, "<a id=\"Share\"[^>]* href=\"([^\"]*)\"").Groups[1].Value);
+        var query = System.Web.HttpUtility.ParseQueryString(new Uri(_site.BaseUrl, href).Query);
+        Assert.Equal("T5&room=2", query["RCICode"]);
+        Assert.Equal("Sala & Bar", query["title"]);
+        // the page address that is the whole link stays an address
+        string here = WebUtility.HtmlDecode(Regex.Match(html, "<a id=\"Here\"[^>]* href=\"([^\"]*)\"").Groups[1].Value);
+        Assert.StartsWith(_site.BaseUrl + "Bookmark.aspx?RCICode=", here);
+
+        // the page the link leads to reads the code whole
+        Assert.Contains("<span id=\"Code\">T5&room=2</span>", Get(browser, href, out response));
+    }
+
+    [Fact]
     public void FolderEditorShowsAFileAddedInAClickHandlerBesideTheOneItHas()
     {
         File.WriteAllText(Path.Combine(_site.Root, "App_Data", "menu.txt"), "Margherita 7.50");

@@ -221,23 +221,33 @@ public class MITEBEX_WebBookmarkLinkIcon:MITEBEX_BaseWebControl
 			return _bookmark.Url;	
 		}
 		
-		string url=MITEBEX_Utils.SafeCastToString(_bookmark.Url);
+		string template=MITEBEX_Utils.SafeCastToString(_bookmark.Url);
+		string url=template;
 		
 		if(this.Page!=null)
 		{
-			// Example: the template "?u=$PageUrl$&t=$PageTitle$" on a page titled "News" has the
-			// title and request URL inserted as they are, with no URL encoding.
-			url=url.Replace(_pageTitlePlaceHolder,this.Page.Title);
+			// Example: the template "?u=$PageUrl$&t=$PageTitle$" on a page titled "News & Views" has the
+			// title and request URL inserted URL encoded, as query values ("t=News+%26+Views"); a
+			// placeholder before the template's '?', such as a whole "$PageUrl$", is inserted as it is.
+			url=url.Replace(_pageTitlePlaceHolder,GetUrlValue(template,_pageTitlePlaceHolder,this.Page.Title));
 			
 			if(this.Page.Request!=null)
 			{
-				url=url.Replace(_pageUrlPlaceHolder,MITEBEX_Utils.SafeCastToString(this.Page.Request.Url));
+				url=url.Replace(_pageUrlPlaceHolder,GetUrlValue(template,_pageUrlPlaceHolder,MITEBEX_Utils.SafeCastToString(this.Page.Request.Url)));
 				//if the bookmark uri supports content dedication, it's checked if there's a code, coming from routing parameters, to be placed in the uri
-				url=url.Replace(this.RCICodePlaceHolder,this.RCICode);
+				url=url.Replace(this.RCICodePlaceHolder,GetUrlValue(template,this.RCICodePlaceHolder,this.RCICode));
 			}
 		}
 		
 		return url;
+	}
+	
+	// a value whose placeholder stands in the template's query is URL encoded, so that the page
+	// reading the query (RCICode from Request.QueryString) gets it back whole
+	private static string GetUrlValue(string template,string placeHolder,string value)
+	{
+		int queryStart=template.IndexOf('?');
+		return (queryStart>=0 && template.IndexOf(placeHolder)>queryStart) ? HttpUtility.UrlEncode(value) : value;
 	}
 	
 	#region content dedication

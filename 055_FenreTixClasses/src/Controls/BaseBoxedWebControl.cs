@@ -20,6 +20,7 @@ namespace FenreTix.Classes.Controls
 #endregion
 
   private MITEBEX_Label _lazyFooterText;
+  private String _savedFooterText;
 
 #region Footer's props
 
@@ -608,7 +609,8 @@ namespace FenreTix.Classes.Controls
       TitleCssClass,
       FooterCssClass,
       ContainerCssClass,
-      AutoHide
+      AutoHide,
+      ( _lazyFooterText != null ? _lazyFooterText.Text : String.Empty )
     };
     return savedState;
   }
@@ -624,6 +626,10 @@ namespace FenreTix.Classes.Controls
     FooterCssClass = ( String )svs[ cnt++ ];
     ContainerCssClass = ( String )svs[ cnt++ ];
     AutoHide = ( Boolean )svs[ cnt++ ];
+    // the footer label is made with the child controls: its text waits for it when they are not made yet
+    _savedFooterText = ( String )svs[ cnt++ ];
+    if ( _lazyFooterText != null )
+      _lazyFooterText.Text = _savedFooterText;
   }
 
   #region Rendering
@@ -639,6 +645,7 @@ namespace FenreTix.Classes.Controls
     {
       _lazyFooterText = new MITEBEX_Label();
       _lazyFooterText.ID = ID + "_footer";
+      _lazyFooterText.Text = _savedFooterText;
     }
 
     base.CreateChildControls();

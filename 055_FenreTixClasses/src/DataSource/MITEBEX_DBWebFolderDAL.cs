@@ -464,14 +464,15 @@ namespace FenreTix.Classes.DataSource
             switch (_behaviour.DataLoadingPrecedence)
             {
                 case MITEBEX_DbFsPrecedence.DbFs:
+                case MITEBEX_DbFsPrecedence.FsDb:
+                    // come la ricerca: entrambe le sorgenti abilitate, un item presente in entrambe contato una volta
                     if (_behaviour.IsDataLoadingFromDbEnabled)
                         ret += _dbDAL.CountBySearchHandler(countHandlerKey, parameters, identity);
-                    break;
 
-
-                case MITEBEX_DbFsPrecedence.FsDb:
                     if (_behaviour.IsDataLoadingFromFsEnabled)
-                        ret += base.ExecuteCountBySearchHandler(countHandlerKey, fullCountHandlerKey, parameters, identity);
+                        foreach (var item in base.ExecuteFindBySearchHandler(countHandlerKey, fullCountHandlerKey, parameters, identity))
+                            if (!_behaviour.IsDataLoadingFromDbEnabled || !_dbDAL.CheckDataExistence(item.Key, identity))
+                                ret++;
                     break;
 
             }

@@ -1,7 +1,7 @@
 <%@ Page Language="C#" %>
 <%@ Register Assembly="FenbeLix" Namespace="FenreTix.Classes.Controls" TagPrefix="ftx" %>
 <script runat="server">
-    // Descriptions are set in code on the first request only; "Post" posts the page back as it is,
+    // Descriptions and the bill's footer are set in code on the first request only; "Post" posts the page back as it is,
     // "AddMenu" and "AddDrinks" add the files App_Data/menu.txt and drinks.txt to the folder editor in their click handlers.
     protected void Page_Load(object sender, EventArgs e)
     {
@@ -12,6 +12,7 @@
             Room.Description = "Dining room";
             Tables.Description = "Free tables";
             Orders.Description = "Open orders";
+            Bill.FooterText = "Service included";
         }
     }
 
@@ -33,6 +34,7 @@
     <ftx:MITEBEX_DropDownList ID="Room" runat="server"><asp:ListItem>Sala</asp:ListItem></ftx:MITEBEX_DropDownList>
     <ftx:MITEBEX_ListBox ID="Tables" runat="server"><asp:ListItem>T1</asp:ListItem></ftx:MITEBEX_ListBox>
     <ftx:MITEBEX_BulletedList ID="Orders" runat="server"><asp:ListItem>Pizza</asp:ListItem></ftx:MITEBEX_BulletedList>
+    <ftx:MITEBEX_HeaderBox ID="Bill" runat="server" Title="Bill" />
     <ftx:MITEBEX_FolderFilesEditor ID="Files" runat="server" />
     <asp:Button ID="Post" runat="server" Text="Post" />
     <asp:Button ID="AddMenu" runat="server" Text="Add menu" OnClick="AddMenu_Click" />
