@@ -1182,30 +1182,7 @@ namespace CalvaViaUploader
 
                         customerToUpdate.date_add = Prestashop.Net.Api.Helper.SerializationHelper.DateToString(DateTime.Now);
 
-                        #region mappatura dati
-
-                        if (customerInfo.Birthday != null)
-                            customerToUpdate.birthday = customerInfo.Birthday.Value.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture);
-                        if (customerInfo.WebUsername != null)
-                            customerToUpdate.email = customerInfo.WebUsername;
-                        if (customerInfo.FirstName != null)
-                            customerToUpdate.firstname = customerInfo.FirstName;
-                        
-                        if (customerInfo.LastName != null && customerInfo.LastName.Trim() != "")
-                            customerToUpdate.lastname = customerInfo.LastName;
-                        else
-                            customerToUpdate.lastname = customerInfo.FirstName;
-
-                        int isCustomerActive = Convert.ToInt32(customerInfo.IsActive);
-                        customerToUpdate.active = isCustomerActive;
-                        if (customerInfo.Note != null)
-                            customerToUpdate.note = customerInfo.Note.Trim();
-
-                        int genderId = customerInfo.GenderId;
-                        customerToUpdate.id_gender = customerInfo.GenderId == null ? (long?)null : Convert.ToInt64(customerInfo.GenderId);
-                        if (customerInfo.Siret != null)
-                            customerToUpdate.siret = customerInfo.Siret;
-                        #endregion
+                        MappaDatiCliente(customerInfo, customerToUpdate);
 
                         if (string.IsNullOrEmpty(customerToUpdate.passwd))
                             customerToUpdate.passwd = StringHelper.GetRandomString(8, 8, '_');
@@ -1272,28 +1249,7 @@ namespace CalvaViaUploader
                             throw new BusinessLogic.SynchException("Non è stato possibile recuperare i dati del CLIENTE da aggiornare da Prestashop");
                         }
 
-                        #region mappatura dati
-
-                        if (customerInfo.Birthday != null)
-                            customerToUpdate.birthday = customerInfo.Birthday.Value.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture);
-                        if (customerInfo.WebUsername != null)
-                            customerToUpdate.email = customerInfo.WebUsername;
-                        if (customerInfo.FirstName != null)
-                            customerToUpdate.firstname = customerInfo.FirstName;
-
-                        if (customerInfo.LastName != null && customerInfo.LastName.Trim() != "")
-                            customerToUpdate.lastname = customerInfo.LastName;
-                        else
-                            customerToUpdate.lastname = customerInfo.FirstName;
-
-                        customerToUpdate.active = Convert.ToInt32(customerInfo.IsActive);
-                        if (customerInfo.Note != null)
-                            customerToUpdate.note = customerInfo.Note.Trim();
-
-                        customerToUpdate.id_gender = customerInfo.GenderId == null ? (long?)null : Convert.ToInt64(customerInfo.GenderId);
-                        if (customerInfo.Siret != null)
-                            customerToUpdate.siret = customerInfo.Siret;
-                        #endregion
+                        MappaDatiCliente(customerInfo, customerToUpdate);
 
                         logger.Info("INIZIO aggiornamento CLIENTE in PrestaShop");
                         customerFactory.Update(customerToUpdate);
@@ -1685,6 +1641,34 @@ namespace CalvaViaUploader
                 }
             }
             return 0;
+        }
+
+        /// <summary>
+        /// Riporta sul cliente di PrestaShop i dati del cliente locale
+        /// </summary>
+        private static void MappaDatiCliente(Prestashop.Net.Api.Model.Customer customerInfo, PrestaSharp.Entities.customer customerToUpdate)
+        {
+            if (customerInfo.Birthday != null)
+                customerToUpdate.birthday = customerInfo.Birthday.Value.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture);
+            if (customerInfo.WebUsername != null)
+                customerToUpdate.email = customerInfo.WebUsername;
+            if (customerInfo.FirstName != null)
+                customerToUpdate.firstname = customerInfo.FirstName;
+
+            if (customerInfo.LastName != null && customerInfo.LastName.Trim() != "")
+                customerToUpdate.lastname = customerInfo.LastName;
+            else
+                customerToUpdate.lastname = customerInfo.FirstName;
+
+            int isCustomerActive = Convert.ToInt32(customerInfo.IsActive);
+            customerToUpdate.active = isCustomerActive;
+            if (customerInfo.Note != null)
+                customerToUpdate.note = customerInfo.Note.Trim();
+
+            int genderId = customerInfo.GenderId;
+            customerToUpdate.id_gender = customerInfo.GenderId == null ? (long?)null : Convert.ToInt64(customerInfo.GenderId);
+            if (customerInfo.Siret != null)
+                customerToUpdate.siret = customerInfo.Siret;
         }
 
         /// <summary>
