@@ -414,6 +414,7 @@ return -1;
         }
         public bool StampaScontrino()
         {
+            if (scontrino == null) return false;
             string[] righeScontrino = scontrino.ToArray();
             scontrino = null;
             bool result = false;
@@ -685,6 +686,7 @@ return -1;
             if (!isDeviceConnected()) return false;
             if (!this.testStatusPrinter(StatoChiave.REG, StatoTransazione.Normale)) return false;
 
+            if (caricaPLU == null) return false;
             string[] righePLU = caricaPLU.ToArray();
             bool result = InviaRigaACRF("=K");
             if (!result) return false;

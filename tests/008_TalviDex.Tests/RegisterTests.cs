@@ -43,6 +43,15 @@ public class RegisterTests : IDisposable
     }
 
     [Fact]
+    public void AReceiptWithNoLinesQueuedIsRefused()
+    {
+        Connect();
+
+        Assert.False(ecr.StampaScontrino());
+        Assert.Empty(register.Receipts);
+    }
+
+    [Fact]
     public void TheDailyClosureTotalsTheDaysReceipts()
     {
         Connect();
@@ -96,6 +105,15 @@ public class RegisterTests : IDisposable
 
         Assert.True(ecr.cancellaTuttiPLU());
         Assert.Empty(register.PluTable);
+    }
+
+    [Fact]
+    public void AnUploadWithNoPluQueuedIsRefused()
+    {
+        Connect();
+
+        Assert.False(ecr.aggiornaPLU());
+        Assert.DoesNotContain(register.Journal, c => c == "=C4");
     }
 
     [Fact]
