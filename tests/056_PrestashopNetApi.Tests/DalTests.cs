@@ -85,6 +85,24 @@ namespace Prestashop.Net.Api.Tests
         }
 
         [Fact]
+        public void ProductIsSentWithItsPriceAndWeightUnderFrenchCulture()
+        {
+            var culture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("fr-FR");
+            try
+            {
+                var product = new ProductDal(shop.BaseUrl, Key).Insert(new Product { CategoryId = 2, Name = Text("Pagnotta"), Description = Text("Pane"), LinkRewrite = Text("pagnotta"), SalePrice = 12.5, Weight = 1.5 });
+
+                Assert.Equal("12.5", ShopStore.Value(shop.Store.Get("products", product.Id.Value), "price"));
+                Assert.Equal("1.5", ShopStore.Value(shop.Store.Get("products", product.Id.Value), "weight"));
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = culture;
+            }
+        }
+
+        [Fact]
         public void CategoryImageFromAFileGoesToTheCategory()
         {
             var category = new CategoryDal(shop.BaseUrl, Key).Insert(new Category { ParentId = 2, IsActive = true, Name = Text("Pane"), LinkRewrite = Text("pane") });

@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 
 namespace Prestashop.Net.Api.Helper
 {
@@ -10,7 +11,7 @@ namespace Prestashop.Net.Api.Helper
 
             // This method returns true if the specified numeric string is successfully parsed, and otherwise false.
             // In this case we want to know if this method fails so we return the reverse.
-            return !Decimal.TryParse(value, out resultNumber);
+            return !Decimal.TryParse(value, NumberStyles.Number, CultureInfo.InvariantCulture, out resultNumber);
         }
     }
 }

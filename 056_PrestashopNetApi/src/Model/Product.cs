@@ -1,5 +1,6 @@
 using Prestashop.Net.Api.Helper;
 using System;
+using System.Globalization;
 using System.Runtime.Serialization;
 
 namespace Prestashop.Net.Api.Model
@@ -243,7 +244,7 @@ namespace Prestashop.Net.Api.Model
             set
             {
                 decimal valueParsed = 0;
-                bool converted = decimal.TryParse(value, out valueParsed);
+                bool converted = decimal.TryParse(value, NumberStyles.Number, CultureInfo.InvariantCulture, out valueParsed);
 
                 if (converted)
                 {
