@@ -217,7 +217,7 @@ namespace DUE_FTP
                         ftpClient.Credentials = new NetworkCredential(_username, _password);
 
                         var remoteFile = remoteFolder;
-                        var destFolder = Path.GetDirectoryName(destinatinFolder);
+                        var destFolder = destinatinFolder;
 
                         ftpClient.Connect();
                         if (ftpClient.IsConnected)

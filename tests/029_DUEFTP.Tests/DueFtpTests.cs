@@ -119,13 +119,26 @@ public class DueFtpTests : IClassFixture<FtpServerFixture>
 
         var client = Client();
         bool ok = false;
-        try { ok = client.DownloadFileInFolder("/many", Path.Combine(target, "x")); } catch { }
+        try { ok = client.DownloadFileInFolder("/many", target + Path.DirectorySeparatorChar); } catch { }
         Assert.True(ok, client.GetErrorDescription());
 
         Assert.Equal("content of 1.txt", File.ReadAllText(Path.Combine(target, "1.txt")));
         Assert.Equal("content of 2.txt", File.ReadAllText(Path.Combine(target, "2.txt")));
         Assert.Equal(0, new FileInfo(Path.Combine(target, "0.txt")).Length);
         Assert.False(File.Exists(Path.Combine(target, "3.txt")));
+    }
+
+    [Fact]
+    public void DownloadFileInFolderWritesIntoAFolderGivenWithoutTrailingSeparator()
+    {
+        Remote("bare", "b.txt");
+        string target = Path.Combine(local, "bare");
+        Directory.CreateDirectory(target);
+
+        Assert.True(Client().DownloadFileInFolder("/bare", target));
+
+        Assert.Equal("content of b.txt", File.ReadAllText(Path.Combine(target, "b.txt")));
+        Assert.False(File.Exists(Path.Combine(local, "b.txt")));
     }
 
     [Fact]
