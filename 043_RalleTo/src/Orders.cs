@@ -82,6 +82,8 @@ namespace RalleTo
             }
 
 
+            // un ordine non importato non ferma gli altri, ma l'errore arriva al chiamante alla fine
+            var orderErrors = new List<Exception>();
             foreach (var order in ordersList)
             {
                 try
@@ -462,11 +464,13 @@ namespace RalleTo
                     }
 
                 }
-                catch (Exception)
+                catch (Exception exception)
                 {
-
+                    orderErrors.Add(new Exception("Ordine " + order.id + " non importato", exception));
                 }
             }
+            if (orderErrors.Count > 0)
+                throw new AggregateException(orderErrors);
             }
             finally
             {

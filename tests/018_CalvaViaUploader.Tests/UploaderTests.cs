@@ -270,6 +270,23 @@ namespace CalvaViaUploader.Tests
         }
 
         [Fact]
+        public void DownloadWithAnOrderThatCannotBeImportedIsNotMarkedCorrect()
+        {
+            shop.Store.Add("customers", System.Xml.Linq.XElement.Parse("<customer><id/><lastname>Rossi</lastname><firstname>Mario</firstname><email>mario.rossi@example.com</email></customer>"));
+            shop.Store.Add("addresses", System.Xml.Linq.XElement.Parse("<address><id/><id_customer>1</id_customer><id_country>1</id_country><lastname>Rossi</lastname><firstname>Mario</firstname><address1>Via Roma 1</address1><postcode>20100</postcode><city>Milano</city></address>"));
+            var order = "<order><id/><id_address_delivery>1</id_address_delivery><id_address_invoice>1</id_address_invoice><id_customer>{0}</id_customer><id_carrier>2</id_carrier><current_state>2</current_state><payment>Bonifico bancario</payment><total_paid_tax_incl>5.00</total_paid_tax_incl><total_paid_tax_excl>4.10</total_paid_tax_excl><conversion_rate>1</conversion_rate></order>";
+            shop.Store.Add("orders", System.Xml.Linq.XElement.Parse(string.Format(order, 1)));
+            // order 2's customer is no longer in the shop
+            shop.Store.Add("orders", System.Xml.Linq.XElement.Parse(string.Format(order, 9)));
+            shop.Store.Add("orders", System.Xml.Linq.XElement.Parse(string.Format(order, 1)));
+
+            Run("/scarica_ordini=1");
+
+            Assert.Equal(1L, Convert.ToInt64(Sql("SELECT COUNT(*) FROM tabTestataOrdiniCliente WHERE NumeroOrdine = 3")));
+            Assert.Equal(0L, Convert.ToInt64(Sql("SELECT importOrdiniCompletatoCorrettamente FROM tabWeb_BatchAggiornamenti")));
+        }
+
+        [Fact]
         public void WrongApiKeyStopsTheBatchBeforeAnyUpload()
         {
             Sql("INSERT INTO tabWeb_Aggiornamenti (idTipoDato, idTipoOperazione, Codice1, Codice2) VALUES (1, 1, '100', '100')");
