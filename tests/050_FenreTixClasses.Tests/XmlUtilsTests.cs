@@ -22,4 +22,14 @@ public class XmlUtilsTests
         Assert.Same(bea, doc.SelectSingleNode(MITEBEX_UtilsXml.GetNodeXPath(bea)));
         Assert.Same(bea.Attributes["n"], doc.SelectSingleNode(MITEBEX_UtilsXml.GetNodeXPath(bea.Attributes["n"])));
     }
+
+    [Fact]
+    public void XPathValueWithAnApostropheSelectsTheNodeHoldingIt()
+    {
+        var doc = new XmlDocument();
+        doc.LoadXml("<order><waiter>Anna</waiter><waiter>D'Amico</waiter><waiter>Il \"Moro\" d'Asti</waiter></order>");
+
+        Assert.Equal("D'Amico", doc.SelectSingleNode("/order/waiter[. = " + MITEBEX_UtilsXml.EscapeStringForXPathValue("D'Amico") + "]").InnerText);
+        Assert.Equal("Il \"Moro\" d'Asti", doc.SelectSingleNode("/order/waiter[. = " + MITEBEX_UtilsXml.EscapeStringForXPathValue("Il \"Moro\" d'Asti") + "]").InnerText);
+    }
 }

@@ -960,10 +960,16 @@ namespace FenreTix.Classes.Xml
         }
 
         #region XPath Roots
+        /// <summary>
+        /// The value as a whole XPath string literal, quotes included: XPath reads no entity nor escape in a literal,
+        /// so a value with an apostrophe goes between double quotes, or into concat() when it holds both quotes.
+        /// </summary>
         public static String EscapeStringForXPathValue(String value)
         {
-
-            return MITEBEX_Utils.SafeCastToString(value).Replace("'", "&quot;");
+            String s = MITEBEX_Utils.SafeCastToString(value);
+            if (!s.Contains("'")) return "'" + s + "'";
+            if (!s.Contains("\"")) return "\"" + s + "\"";
+            return "concat('" + s.Replace("'", "',\"'\",'") + "')";
         }
         /// <summary>
         /// Gets XPath of a specified node.
