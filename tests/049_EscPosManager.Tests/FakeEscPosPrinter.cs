@@ -18,6 +18,8 @@ sealed class FakeEscPosPrinter : IDisposable
     public readonly Queue<byte> EarlyStatusBytes = new Queue<byte>();
     /// <summary>When set, each connection is reset as soon as it is accepted.</summary>
     public volatile bool ResetConnections;
+    /// <summary>When set, a status query is answered by closing the connection without a reply.</summary>
+    public volatile bool HangUpOnStatusQuery;
     public volatile int StatusQueries;
 
     public FakeEscPosPrinter()
@@ -94,6 +96,10 @@ sealed class FakeEscPosPrinter : IDisposable
                     if (job.Length == 0 && read == 3 && buffer[0] == 0x10 && buffer[1] == 0x04 && buffer[2] == 0x04)
                     {
                         StatusQueries++;
+                        if (HangUpOnStatusQuery)
+                        {
+                            break;
+                        }
                         byte reply;
                         lock (EarlyStatusBytes)
                         {

@@ -11,14 +11,17 @@ using Xunit;
 public class JobMonitorTests
 {
     [Theory]
-    [InlineData(18, true, -1)]
-    [InlineData(126, false, 126)]
-    public void AJobSentToALocalQueueIsWatchedUntilItsVerdict(byte printerStatus, bool printed, short code)
+    [InlineData(18, false, true, -1)]
+    [InlineData(126, false, false, 126)]
+    [InlineData(30, false, true, 30)]
+    [InlineData(18, true, false, 0)]
+    public void AJobSentToALocalQueueIsWatchedUntilItsVerdict(byte printerStatus, bool hangsUp, bool printed, short code)
     {
         using (FakeEscPosPrinter fake = new FakeEscPosPrinter())
         using (CupsQueue queue = new CupsQueue("EscPosTest" + fake.Port, fake.Port))
         {
             fake.StatusByte = printerStatus;
+            fake.HangUpOnStatusQuery = hangsUp;
             string file = Path.GetTempFileName();
             File.WriteAllText(file, "SCONTRINO 1\n\x1dV\x01");
             int jobId = queue.Print(file);

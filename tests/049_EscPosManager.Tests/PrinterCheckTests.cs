@@ -105,6 +105,20 @@ public class PrinterCheckTests
     }
 
     [Fact]
+    public void APrinterThatResetsTheConnectionAlwaysGetsAStatus()
+    {
+        using (FakeEscPosPrinter reset = new FakeEscPosPrinter())
+        {
+            reset.ResetConnections = true;
+            for (int i = 0; i < 40; i++)
+            {
+                Status status = (Status)Assert.Single(new Manager().checkStatus(Policy(Printer("reset", reset.Port))));
+                Assert.False(status.IsAvailable);
+            }
+        }
+    }
+
+    [Fact]
     public void NoPrinterIsChosenWhenNoneAnswersReady()
     {
         using (FakeEscPosPrinter cover = new FakeEscPosPrinter())

@@ -321,6 +321,14 @@ namespace EscPosManager.Logic
                     {
                         String m = ex.Message;
                         Log("Errore nel metodo checkStatus: " + (ex.InnerException ?? ex).StackTrace);
+                        if (i == retries)
+                        {
+                            status.IsAvailable = false;
+                            status.IsInPermanentError = true;
+                            status.ErrorCode = 48;
+                            status.ErrorMessage = "stampante offline";
+                            result.Add(status);
+                        }
                     }
                 }
             }
@@ -394,7 +402,7 @@ namespace EscPosManager.Logic
                 Status esito = (Status)esiti[0];
                 ret.ErrorCode = esito.ErrorCode;
                 ret.ErrorMessage = esito.ErrorMessage;
-                ret.Printed = esito.ErrorCode > 0 ? false : true;
+                ret.Printed = esito.IsAvailable;
                 Log("Popolato oggetto per il ritorno -> printed: " + ret.Printed.ToString() + ", errorCode: " + ret.ErrorCode);
             }
             return ret;
@@ -413,7 +421,7 @@ namespace EscPosManager.Logic
                 s = (Status)esiti[0];
             }
             catch (Exception) { }
-            if (s.ErrorCode > 0)
+            if (!s.IsAvailable)
                 //c'è un errore reale! ritorno l'arrayList con l'errore!
                 return esiti;
             return new ArrayList();

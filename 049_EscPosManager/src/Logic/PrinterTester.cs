@@ -255,9 +255,9 @@ namespace EscPosManager.Logic
                             byte esitoRealTime = Convert.ToByte(carattere);
                             Log("checkStatus -> Ritorno dalla stampante: " + esitoRealTime);
                             // Every known failure reply and every unknown byte is stored as
-                            // ErrorCode. Only 18 sets ErrorCode back to -1, which performCheck reads
-                            // as printed. 30 marks the printer available while still setting a
-                            // code. Example: reply 126 gives IsAvailable false, ErrorCode 126 and
+                            // ErrorCode. Only 18 sets ErrorCode back to -1. 18 and 30 mark the
+                            // printer available, which performCheck reads as printed, and 30 still
+                            // sets a code. Example: reply 126 gives IsAvailable false, ErrorCode 126 and
                             // the message "carta esaurita".
                             switch (esitoRealTime)
                             {
@@ -334,10 +334,18 @@ namespace EscPosManager.Logic
                         }
                         catch (Exception exp)
                         {
-                            // The exception is logged and the attempt loop carries on without
-                            // adding a Status for this attempt.
+                            // The exception is logged and the attempt loop carries on. On the last
+                            // attempt the printer is recorded offline, as when it cannot connect.
                             esitoRicezione = exp.Message;
                             Log("Errore nel metodo checkStatus: " + (exp.InnerException != null ? exp.InnerException : exp).StackTrace);
+                            if (numeroTentativo == numeroTentativi)
+                            {
+                                esito.IsAvailable = false;
+                                esito.IsInPermanentError = true;
+                                esito.ErrorCode = 48;
+                                esito.ErrorMessage = "stampante offline";
+                                listaEsiti.Add(esito);
+                            }
                         }
                     }
                 }
@@ -429,16 +437,15 @@ namespace EscPosManager.Logic
                 Log("Errore nel metodo performCheck: " + (er.InnerException != null ? er.InnerException : er).StackTrace);
             }
 
-            // The first Status decides the outcome. ErrorCode -1, from reply 18, gives Printed
-            // true, and any positive code gives Printed false with that code. Example: reply 30
-            // yields ErrorCode 30 and Printed false, even though checkStatus marked the printer
-            // available.
+            // The first Status decides the outcome: Printed is true when checkStatus marked the
+            // printer available, with its code. Example: reply 30 yields ErrorCode 30 and Printed
+            // true, and a printer that hangs up without a reply gives ErrorCode 0 and Printed false.
             if (esiti.Count > 0)
             {
                 Status esito = (Status)esiti[0];
                 status.ErrorCode = esito.ErrorCode;
                 status.ErrorMessage = esito.ErrorMessage;
-                status.Printed = (esito.ErrorCode > 0 ? false : true);
+                status.Printed = esito.IsAvailable;
                 Log("Popolato oggetto per il ritorno -> printed: " + status.Printed + ", errorCode: " + status.ErrorCode);
             }
 
@@ -446,9 +453,9 @@ namespace EscPosManager.Logic
         }
 
         /// <summary>
-        /// Keeps the list only when its first Status carries a positive error code, and otherwise
-        /// returns an empty list. For an empty input, esiti[0] throws and the default Status with
-        /// code -1 is kept, so an empty list comes back.
+        /// Keeps the list only when its first Status marks the printer unavailable, and otherwise
+        /// returns an empty list. For an empty input, esiti[0] throws and the default Status, which
+        /// is available, is kept, so an empty list comes back.
         /// </summary>
         private ArrayList cleanResult(ArrayList esiti)
         {
@@ -461,7 +468,7 @@ namespace EscPosManager.Logic
             {
             }
 
-            if (esito.ErrorCode > 0)
+            if (!esito.IsAvailable)
             {
                 return esiti;
             }
