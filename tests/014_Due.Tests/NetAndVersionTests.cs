@@ -1,4 +1,6 @@
 using System;
+using System.Net;
+using System.Net.Sockets;
 using System.Threading;
 using Due.Net;
 using Due.Sys;
@@ -28,6 +30,25 @@ namespace Due.Tests
             {
                 manager.StopListeningOnPort(port);
             }
+        }
+
+        [Fact]
+        public void PortFreedAfterAFailedStartCanBeListenedOn()
+        {
+            var manager = new Due_UdpMessagesManager();
+            int started = 0;
+            manager.Started += (s, e) => started++;
+            // another program's socket (Mono's own UdpClient would share the port)
+            var other = new Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp);
+            other.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, false);
+            other.Bind(new IPEndPoint(IPAddress.Any, 0));
+            int port = ((IPEndPoint)other.LocalEndPoint).Port;
+
+            Assert.ThrowsAny<SocketException>(() => manager.StartListeningOnPort(port));
+            other.Close();
+            manager.StartListeningOnPort(port);
+            try { Assert.Equal(1, started); }
+            finally { manager.StopListeningOnPort(port); }
         }
     }
 

@@ -93,5 +93,12 @@ namespace Due.Tests
         {
             Assert.Equal("Caffè", System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(Due_StringUtils.EncodeTo64("Caffè"))));
         }
+
+        [Fact]
+        public void SignedNumbersPassTheNumericCharsChecks()
+        {
+            Assert.True(Due_StringUtils.AreAllValidNumericDoubleChars((-1.5).ToString()));
+            Assert.True((-15).ToString().AreAllValidNumericIntChars());
+        }
     }
 }

@@ -29,7 +29,16 @@ namespace Due.Net
             l.Started += new Due_ValueEvent<IPEndPoint>(l_Started);
             l.Stopped += new Due_ValueEvent<IPEndPoint>(l_Stopped);
 
-            l.Start();
+            try
+            {
+                l.Start();
+            }
+            catch
+            {
+                // the port could not be bound (e.g. another process holds it): it is not listened on
+                _listeners.Remove(port);
+                throw;
+            }
         }
 
         public bool IsListeningOnPort(int port)

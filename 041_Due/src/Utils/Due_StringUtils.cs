@@ -565,9 +565,13 @@ namespace Due.Utils
                 return (result);
             }
 
+            // a sign may also stand inside the number (e.g. "-15")
+            string signs = System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign +
+                System.Globalization.NumberFormatInfo.CurrentInfo.PositiveSign;
+
             foreach (char c in str)
             {
-                result &= Char.IsDigit(c);
+                result &= Char.IsDigit(c) || signs.IndexOf(c) >= 0;
             }
 
             return (result);
@@ -596,9 +600,15 @@ namespace Due.Utils
                 return (result);
             }
 
+            // a sign or separator may also stand inside the number (e.g. "-1.5")
+            string signsAndSeparators = System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign +
+                System.Globalization.NumberFormatInfo.CurrentInfo.PositiveSign +
+                System.Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator +
+                System.Globalization.NumberFormatInfo.CurrentInfo.NumberGroupSeparator;
+
             foreach (char c in str)
             {
-                result &= Char.IsDigit(c);
+                result &= Char.IsDigit(c) || signsAndSeparators.IndexOf(c) >= 0;
             }
 
             return (result);
