@@ -125,6 +125,22 @@ namespace DataServiceWrapper.Tests
         }
 
         [Fact]
+        public void ByWarehouseUpdateModeSavesFractionalStockUnderAnItalianCulture()
+        {
+            var culture = System.Globalization.CultureInfo.CurrentCulture;
+            System.Globalization.CultureInfo.CurrentCulture = new System.Globalization.CultureInfo("it-IT");
+            try
+            {
+                Assert.Null(Handler().GetGiacenza(new List<int> { 1 }, false, false));
+            }
+            finally
+            {
+                System.Globalization.CultureInfo.CurrentCulture = culture;
+            }
+            Assert.Equal(7.5, Convert.ToDouble(Sql("SELECT Giacenza FROM tabGiacenze WHERE Barcode = '800000000002'")));
+        }
+
+        [Fact]
         public void WrongPasswordGivesAnErrorAndLeavesTheStock()
         {
             var result = Handler("wrong").GetGiacenza(new List<int> { 1 }, false, false);

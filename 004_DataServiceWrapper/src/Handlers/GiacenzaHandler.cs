@@ -8,6 +8,7 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using System.Data.SqlClient;
+using System.Globalization;
 using System.Linq;
 using System.Runtime.InteropServices;
 
@@ -318,9 +319,9 @@ namespace DataServiceWrapper.Handlers
                             if (giacenzaID.HasValue)
                             {
                                 // a questo punto devo fare un update
-                                string update = "update dbo.tabGiacenze set  Giacenza=" + giac.Giacenza + " ,Ordinato=" + giac.Ordinato
-                                    + " ,Arrivato=" + giac.Arrivato + " ,Impegnato=" + giac.Impegnato + " ,Disponibile=" + giac.Disponibile
-                                    + " ,ScortaMinima=" + giac.ScortaMinima + " where IdArticolo=" + artID + " and IdGiacenza=" + giacenzaID;
+                                string update = "update dbo.tabGiacenze set  Giacenza=" + Convert.ToString(giac.Giacenza, CultureInfo.InvariantCulture) + " ,Ordinato=" + Convert.ToString(giac.Ordinato, CultureInfo.InvariantCulture)
+                                    + " ,Arrivato=" + Convert.ToString(giac.Arrivato, CultureInfo.InvariantCulture) + " ,Impegnato=" + Convert.ToString(giac.Impegnato, CultureInfo.InvariantCulture) + " ,Disponibile=" + Convert.ToString(giac.Disponibile, CultureInfo.InvariantCulture)
+                                    + " ,ScortaMinima=" + Convert.ToString(giac.ScortaMinima, CultureInfo.InvariantCulture) + " where IdArticolo=" + artID + " and IdGiacenza=" + giacenzaID;
                                 try
                                 {
                                     command.CommandText = update;
@@ -340,8 +341,8 @@ namespace DataServiceWrapper.Handlers
                                 string insert = "INSERT INTO dbo.tabGiacenze(IdMagazzino,Barcode,IdArticolo,Giacenza,Ordinato,Arrivato,Impegnato "
                                     + ",Disponibile,ScortaMinima ,dataAgg ,UtenteUltimoAccesso) VALUES ( "
                                     + giac.IdMagazzino  + ",@Barcode," + artID + ","
-                                    + giac.Giacenza + "," + giac.Ordinato  + "," + giac.Arrivato  + ","
-                                    + giac.Impegnato  + "," + giac.Disponibile + "," + giac.ScortaMinima + ",GETDATE(),'DataServiceWrapper')";
+                                    + Convert.ToString(giac.Giacenza, CultureInfo.InvariantCulture) + "," + Convert.ToString(giac.Ordinato, CultureInfo.InvariantCulture)  + "," + Convert.ToString(giac.Arrivato, CultureInfo.InvariantCulture)  + ","
+                                    + Convert.ToString(giac.Impegnato, CultureInfo.InvariantCulture)  + "," + Convert.ToString(giac.Disponibile, CultureInfo.InvariantCulture) + "," + Convert.ToString(giac.ScortaMinima, CultureInfo.InvariantCulture) + ",GETDATE(),'DataServiceWrapper')";
                                 try
                                 {
                                     command.CommandText = insert;
@@ -746,9 +747,9 @@ namespace DataServiceWrapper.Handlers
                             if (giacenzaID.HasValue)
                             {
                                 // a questo punto devo fare un update
-                                string update = "update dbo.tabGiacenze set  Giacenza=" + giac.Giacenza + " ,Ordinato=" + giac.Ordinato
-                                    + " ,Arrivato=" + giac.Arrivato + " ,Impegnato=" + giac.Impegnato + " ,Disponibile=" + giac.Disponibile
-                                    + " ,ScortaMinima=" + giac.ScortaMinima + " where IdMagazzino=" + magID + " and IdGiacenza=" + giacenzaID;
+                                string update = "update dbo.tabGiacenze set  Giacenza=" + Convert.ToString(giac.Giacenza, CultureInfo.InvariantCulture) + " ,Ordinato=" + Convert.ToString(giac.Ordinato, CultureInfo.InvariantCulture)
+                                    + " ,Arrivato=" + Convert.ToString(giac.Arrivato, CultureInfo.InvariantCulture) + " ,Impegnato=" + Convert.ToString(giac.Impegnato, CultureInfo.InvariantCulture) + " ,Disponibile=" + Convert.ToString(giac.Disponibile, CultureInfo.InvariantCulture)
+                                    + " ,ScortaMinima=" + Convert.ToString(giac.ScortaMinima, CultureInfo.InvariantCulture) + " where IdMagazzino=" + magID + " and IdGiacenza=" + giacenzaID;
                                 try
                                 {
                                     command.CommandText = update;
@@ -767,8 +768,8 @@ namespace DataServiceWrapper.Handlers
                                 string insert = "INSERT INTO dbo.tabGiacenze(IdMagazzino,Barcode,IdArticolo,Giacenza,Ordinato,Arrivato,Impegnato "
                                     + ",Disponibile,ScortaMinima ,dataAgg ,UtenteUltimoAccesso) VALUES ( "
                                     + magID + ",@Barcode," + giac.IdArticolo + ","
-                                    + giac.Giacenza + "," + giac.Ordinato + "," + giac.Arrivato + ","
-                                    + giac.Impegnato + "," + giac.Disponibile + "," + giac.ScortaMinima + ",GETDATE(),'DataServiceWrapper')";
+                                    + Convert.ToString(giac.Giacenza, CultureInfo.InvariantCulture) + "," + Convert.ToString(giac.Ordinato, CultureInfo.InvariantCulture) + "," + Convert.ToString(giac.Arrivato, CultureInfo.InvariantCulture) + ","
+                                    + Convert.ToString(giac.Impegnato, CultureInfo.InvariantCulture) + "," + Convert.ToString(giac.Disponibile, CultureInfo.InvariantCulture) + "," + Convert.ToString(giac.ScortaMinima, CultureInfo.InvariantCulture) + ",GETDATE(),'DataServiceWrapper')";
                                 try
                                 {
                                     command.CommandText = insert;
