@@ -397,12 +397,12 @@ namespace zennoLia
         }
 
         /// <summary>
-        /// Runs Finalize directly, then tells the garbage collector not to call the finalizer again
+        /// Releases the sinks directly, then tells the garbage collector not to call the finalizer again
         /// for this object.
         /// </summary>
         public void Dispose()
         {
-            this.Finalize();
+            this.ReleaseSinks();
             System.GC.SuppressFinalize(this);
         }
     }
