@@ -171,19 +171,29 @@ public class FolderDalTests
         }
     }
 
-    [Fact]
-    public void FileDeleteOfTheDbFileDalsRemovesTheFileWhenFileLoadingIsOff()
+    /// <summary>A DB file DAL and a DB folder DAL over fresh folders, storing .xml items only in their files.</summary>
+    static Tuple<MITEBEX_FSDAL, MITEBEX_DbFsDALBehaviour>[] DbFileDalsWithoutDbSaving()
     {
-        var sa = MITEBEX_IdentityProfile.CreateSuperAdministrator();
-        var key = new MITEBEX_StringCode("ord1");
         var fileDal = new MITEBEX_DBFileDAL(new MITEBEX_RootService(), Path.Combine(Path.GetTempPath(), "fenretix_" + Path.GetRandomFileName()), MITEBEX_FSDALAutoConfigMode.RelativePathMustBeResolvedAgainstBinPath);
         var folderDal = new MITEBEX_DBFolderDAL(new MITEBEX_RootService(), Path.Combine(Path.GetTempPath(), "fenretix_" + Path.GetRandomFileName()), MITEBEX_FSDALAutoConfigMode.RelativePathMustBeResolvedAgainstBinPath);
-        foreach (var dal in new Tuple<MITEBEX_FSDAL, MITEBEX_DbFsDALBehaviour>[] { Tuple.Create((MITEBEX_FSDAL)fileDal, fileDal.Behaviour), Tuple.Create((MITEBEX_FSDAL)folderDal, folderDal.Behaviour) })
+        var dals = new Tuple<MITEBEX_FSDAL, MITEBEX_DbFsDALBehaviour>[] { Tuple.Create((MITEBEX_FSDAL)fileDal, fileDal.Behaviour), Tuple.Create((MITEBEX_FSDAL)folderDal, folderDal.Behaviour) };
+        foreach (var dal in dals)
         {
             dal.Item1.ItemFileExtension = ".xml";
             dal.Item1.BackupFileExtension = ".bak";
             dal.Item1.CodeType = typeof(MITEBEX_StringCode);
             dal.Item2.IsDataSavingToDbEnabled = false;
+        }
+        return dals;
+    }
+
+    [Fact]
+    public void FileDeleteOfTheDbFileDalsRemovesTheFileWhenFileLoadingIsOff()
+    {
+        var sa = MITEBEX_IdentityProfile.CreateSuperAdministrator();
+        var key = new MITEBEX_StringCode("ord1");
+        foreach (var dal in DbFileDalsWithoutDbSaving())
+        {
             dal.Item2.IsDataDeletingToDbEnabled = false;
             dal.Item2.IsDataLoadingFromDbEnabled = false;
             dal.Item1.SaveData(Order("4"), key, MITEBEX_DataSourceSaveMode.AllowOverwrite, sa);
@@ -199,14 +209,8 @@ public class FolderDalTests
     public void DbFileDalsCountTheFileItemsTheyFindWhenOnlyFileLoadingIsOn()
     {
         var sa = MITEBEX_IdentityProfile.CreateSuperAdministrator();
-        var fileDal = new MITEBEX_DBFileDAL(new MITEBEX_RootService(), Path.Combine(Path.GetTempPath(), "fenretix_" + Path.GetRandomFileName()), MITEBEX_FSDALAutoConfigMode.RelativePathMustBeResolvedAgainstBinPath);
-        var folderDal = new MITEBEX_DBFolderDAL(new MITEBEX_RootService(), Path.Combine(Path.GetTempPath(), "fenretix_" + Path.GetRandomFileName()), MITEBEX_FSDALAutoConfigMode.RelativePathMustBeResolvedAgainstBinPath);
-        foreach (var dal in new Tuple<MITEBEX_FSDAL, MITEBEX_DbFsDALBehaviour>[] { Tuple.Create((MITEBEX_FSDAL)fileDal, fileDal.Behaviour), Tuple.Create((MITEBEX_FSDAL)folderDal, folderDal.Behaviour) })
+        foreach (var dal in DbFileDalsWithoutDbSaving())
         {
-            dal.Item1.ItemFileExtension = ".xml";
-            dal.Item1.BackupFileExtension = ".bak";
-            dal.Item1.CodeType = typeof(MITEBEX_StringCode);
-            dal.Item2.IsDataSavingToDbEnabled = false;
             dal.Item2.IsDataLoadingFromDbEnabled = false;   // the database keeps its precedence, but is not read
             dal.Item1.SaveData(Order("5"), new MITEBEX_StringCode("ord1"), MITEBEX_DataSourceSaveMode.AllowOverwrite, sa);
             dal.Item1.SaveData(Order("5"), new MITEBEX_StringCode("ord2"), MITEBEX_DataSourceSaveMode.AllowOverwrite, sa);
